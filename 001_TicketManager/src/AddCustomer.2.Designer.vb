@@ -1,0 +1,54 @@
+Partial Class AddCustomer
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents SaveButton As System.Windows.Forms.Button
+    Friend WithEvents TitleLabel As System.Windows.Forms.Label
+    Friend WithEvents FirstNameTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents PhoneTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents MobileTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents AddressLabel As System.Windows.Forms.Label
+    Friend WithEvents NameLabel As System.Windows.Forms.Label
+    Friend WithEvents AddressTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents PostcodeLabel As System.Windows.Forms.Label
+    Friend WithEvents PhoneLabel As System.Windows.Forms.Label
+    Friend WithEvents EmailLabel2 As System.Windows.Forms.Label
+    Friend WithEvents DateLabel As System.Windows.Forms.Label
+    Friend WithEvents TelNumbersGrid As System.Windows.Forms.DataGridView
+    Friend WithEvents AgeTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents AgeLabel As System.Windows.Forms.Label
+    Friend WithEvents CustomerCodeTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents DiscountNumeric As System.Windows.Forms.NumericUpDown
+    Friend WithEvents QuantityLabel As System.Windows.Forms.Label
+    Friend WithEvents NoteTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents SearchLabel As System.Windows.Forms.Label
+    Friend WithEvents OptionOneCheckBox As System.Windows.Forms.CheckBox
+    Friend WithEvents ActiveCheckBox As System.Windows.Forms.CheckBox
+    Friend WithEvents OptionThreeCheckBox As System.Windows.Forms.CheckBox
+    Friend WithEvents ConsentCheckBox As System.Windows.Forms.CheckBox
+    Friend WithEvents CityTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents StateTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents CountryTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents CityLabel As System.Windows.Forms.Label
+    Friend WithEvents StateLabel As System.Windows.Forms.Label
+    Friend WithEvents CountryLabel As System.Windows.Forms.Label
+    Friend WithEvents CompanyLabel As System.Windows.Forms.Label
+    Friend WithEvents ReferenceLabel As System.Windows.Forms.Label
+    Friend WithEvents FirstIndexComboBox As System.Windows.Forms.ComboBox
+    Friend WithEvents GenderLabel As System.Windows.Forms.Label
+    Friend WithEvents GenderComboBox As System.Windows.Forms.ComboBox
+    Friend WithEvents FirstItemComboBox As System.Windows.Forms.ComboBox
+    Friend WithEvents SecondItemComboBox As System.Windows.Forms.ComboBox
+    Friend WithEvents StatusLabel As System.Windows.Forms.Label
+    Friend WithEvents DiscountUpDown As System.Windows.Forms.NumericUpDown
+    Friend WithEvents DiscountPercentTextBox2 As System.Windows.Forms.TextBox
+    Friend WithEvents EmergencyContactLabel As System.Windows.Forms.Label
+    Friend WithEvents DescriptionColumn As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DeleteButtonColumn As System.Windows.Forms.DataGridViewButtonColumn
+    Friend WithEvents FirstNumberTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents MiddleNameLabel As System.Windows.Forms.Label
+    Friend WithEvents DiscountPercentTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents ReferralLabel As System.Windows.Forms.Label
+    Friend WithEvents DescriptionTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents ZipLabel As System.Windows.Forms.Label
+    Friend WithEvents CommentTextBox As System.Windows.Forms.TextBox
+End Class

@@ -1,0 +1,140 @@
+Imports App
+
+Partial Public Class ManagerForm
+    Inherits Form
+
+    Private Sub PrintButt_Click(sender As Object, e As EventArgs) Handles PrintButt.Click
+        Try
+            ' Any visible grid that has no rows stops the print, even if another visible grid has
+            ' rows.
+            If (HistoryGrid2.Visible AndAlso HistoryGrid2.RowCount = 0) Or (OrdersGrid.Visible AndAlso OrdersGrid.RowCount = 0) Or (DetailsGrid.Visible AndAlso DetailsGrid.RowCount = 0) Then
+                MsgBox("هیچ ردیفی برای چاپ وجود ندارد!", MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                Exit Sub
+            End If
+
+            Dim tmpPDGV As New PrintDGVCopy
+            Dim newTitle As String = ""
+            Dim newTextCLeft As String = ""
+            Dim newTextCRight As String = ""
+            Dim newTextRLeft As String = ""
+            Dim newTextRRight As String = ""
+            Dim newTextLLeft As String = ""
+            Dim newTextLRight As String = ""
+            Dim newFooterLeft As String = ""
+            Dim newFooterCenrer As String = ""
+            Dim newFooterRight As String = ""
+
+            ' MonthlyReportRadio prints one date and DailyReportRadio prints a from–to range. If
+            ' neither is checked, the title is empty and only the time lines are printed.
+            If MonthlyReportRadio.Checked Then
+                newTitle = "گزارش فروش روزانه صندوق"
+                newTextCLeft = "تاریخ: " & ComboBox02.Text & "/" & ComboBox06.Text & "/" & ComboBox04.Text & vbNewLine
+            ElseIf DailyReportRadio.Checked Then
+                newTitle = "گزارش فروش صندوق"
+                newTextCLeft = "از تاریخ: " & ComboBox02.Text & "/" & ComboBox06.Text & "/" & ComboBox04.Text & vbNewLine & "تا تاریخ: " & ComboBox01.Text & "/" & ComboBox05.Text & "/" & ComboBox03.Text & vbNewLine
+            End If
+            ' Adding 100 and dropping the first character zero-pads 0 to 99 to two digits, e.g. 7
+            ' gives "107", then "07". ItemCount is split as HHMM, e.g. 1435 gives "14:35".
+            ' FactureDate is split as yyyyMMdd without padding, e.g. 12340506 gives "1234/5/6".
+            newTextCLeft &= "از ساعت: " & (NumericUpDown02.Value + 100).ToString.Substring(1) & ":" & (NumericUpDown01.Value + 100).ToString.Substring(1) & vbNewLine & "تا ساعت: " & (EndHourUpDown2.Value + 100).ToString.Substring(1) & ":" & (EndMinuteUpDown.Value + 100).ToString.Substring(1) & vbNewLine & "زمان و تاریخ چاپ: " & (Math.Floor(DatabaseHelper.ItemCount / 100) + 100).ToString.Substring(1) & ":" & (DatabaseHelper.ItemCount Mod 100 + 100).ToString.Substring(1) & "    " & Math.Floor(DatabaseHelper.FactureDate / 10000) & "/" & Math.Floor(DatabaseHelper.FactureDate / 100) Mod 100 & "/" & DatabaseHelper.FactureDate Mod 100
+            Dim newContRows As String = ""
+            ' Summary rows are built only when HistoryGrid2 is hidden. The layout used depends on
+            ' which summary boxes are visible.
+            If Not HistoryGrid2.Visible Then
+                If ClearableTextBox2.Visible Then
+                    newContRows = Label11.Text & "                " & ReferenceTextBox2.Text & " " & DatabaseHelper.ReservedLabel & vbNewLine _
+                                & Label3.Text & "             " & ClearableTextBox2.Text & " " & DatabaseHelper.ReservedLabel & vbNewLine _
+                               & Label4.Text & "                    " & ClearableTextBox1.Text & " " & DatabaseHelper.ReservedLabel & vbNewLine _
+                                & Label10.Text & "                    " & NumberSummaryTextBox.Text & " " & DatabaseHelper.ReservedLabel & vbNewLine _
+                               & Label08.Text & "        " & DiscountSummaryTextBox.Text & " " & DatabaseHelper.ReservedLabel & vbNewLine _
+                               & Label09.Text & "                " & PaymentSummaryTextBox.Text & " عدد" & vbNewLine _
+                                & Label12.Text & "                 " & NoteTextBox3.Text & " عدد"
+                ElseIf Not NoteTextBox3.Visible Then
+                    newContRows = Label11.Text & "                " & ReferenceTextBox2.Text & " " & DatabaseHelper.ReservedLabel & vbNewLine _
+                               & Label10.Text & "                    " & NumberSummaryTextBox.Text & " " & DatabaseHelper.ReservedLabel & vbNewLine _
+                               & Label08.Text & "        " & DiscountSummaryTextBox.Text & " " & DatabaseHelper.ReservedLabel & vbNewLine _
+                               & Label09.Text & "                " & PaymentSummaryTextBox.Text & " عدد"
+                Else
+                    newContRows = Label11.Text & "                " & ReferenceTextBox2.Text & " " & DatabaseHelper.ReservedLabel & vbNewLine _
+                   & Label12.Text & "                 " & NoteTextBox3.Text & " عدد"
+                End If
+
+                ' These checks make sure an item is selected before column 1 of the selected item
+                ' is read as the cashier name.
+                If AllTicketsCheck.Checked AndAlso DueCombo.Text <> "" AndAlso DueCombo.SelectedValue IsNot Nothing AndAlso TypeOf DueCombo.SelectedValue Is Integer Then
+                    newTextCLeft &= (vbNewLine & "صندوق‌دار: " & DueCombo.SelectedItem(1))
+                End If
+            End If
+
+            ' Every box is assigned below, so text edited in an earlier run is replaced each time.
+            PrintOptionsForm.Close()
+            PrintOptionsForm.Txt_Title.Text = newTitle
+            PrintOptionsForm.Txt_CTextArea.Text = newTextCRight
+            ' The date and time block goes into the right text area, and the summary rows go into
+            ' the right footer. The other boxes get empty strings.
+            PrintOptionsForm.Txt_RTextArea.Text = newTextCLeft
+            PrintOptionsForm.Txt_LTextArea.Text = newTextRLeft
+            PrintOptionsForm.Txt_CTextArea_.Text = newTextRRight
+            PrintOptionsForm.Txt_RTextArea_.Text = newFooterLeft
+            PrintOptionsForm.Txt_LTextArea_.Text = newFooterCenrer
+            PrintOptionsForm.Txt_CFooter.Text = newFooterRight
+            PrintOptionsForm.Txt_RFooter.Text = newContRows
+            PrintOptionsForm.Txt_LFooter.Text = newTextLLeft
+            PrintOptionsForm.Txt_Footer.Text = newTextLRight
+
+            ' Cancelling the dialog prints nothing.
+            If PrintOptionsForm.ShowDialog = System.Windows.Forms.DialogResult.OK Then
+                tmpPDGV.PrintTitle = PrintOptionsForm.Txt_Title.Text
+                tmpPDGV.PrintTextCenter = PrintOptionsForm.Txt_CTextArea.Text
+                tmpPDGV.PrintTextRight = PrintOptionsForm.Txt_RTextArea.Text
+                tmpPDGV.PrintTextLeft = PrintOptionsForm.Txt_LTextArea.Text
+                tmpPDGV.PrintTextCenter_ = PrintOptionsForm.Txt_CTextArea_.Text
+                tmpPDGV.PrintTextRight_ = PrintOptionsForm.Txt_RTextArea_.Text
+                tmpPDGV.PrintTextLeft_ = PrintOptionsForm.Txt_LTextArea_.Text
+                tmpPDGV.PrintFooterCenter = PrintOptionsForm.Txt_CFooter.Text
+                tmpPDGV.PrintFooterRight = PrintOptionsForm.Txt_RFooter.Text
+                tmpPDGV.PrintFooterLeft = PrintOptionsForm.Txt_LFooter.Text
+                tmpPDGV.PrintFooter = PrintOptionsForm.Txt_Footer.Text
+                tmpPDGV.NewFontRows = New Font("B Mitra", 11, FontStyle.Regular)
+                tmpPDGV.FastPrint = DatabaseHelper.FastPrint
+                ' ColumnCount always comes from DetailsGrid, whichever grid is printed.
+                If HistoryGrid2.Visible Then
+                    tmpPDGV.ColumnCount = DetailsGrid.Columns.Count - 1
+                    tmpPDGV.PrintTheDataGridView(HistoryGrid2, Nothing)
+                ElseIf OrdersGrid.Visible Then
+                    tmpPDGV.ColumnCount = DetailsGrid.Columns.Count - 1
+                    tmpPDGV.PrintTheDataGridView(OrdersGrid, Nothing)
+                ElseIf DetailsGrid.Visible Then
+                    tmpPDGV.ColumnCount = DetailsGrid.Columns.Count - 1
+                    tmpPDGV.PrintTheDataGridView(DetailsGrid, Nothing)
+                End If
+            End If
+        Catch ex As Exception
+            ' Errors are tagged with the handler name and logged, not rethrown.
+            ex.Source = "PrintButt_Click"
+            ReceiptUtilities.LogException(ex, False)
+        End Try
+    End Sub
+
+    Private Sub CustomerComboBox_Click(sender As Object, e As EventArgs) Handles CustomerComboBox.Click
+        ' The lookup is reloaded from the Customers table on each click.
+        Administrator.Close()
+        Dim tmpTable As DataTable = DatabaseHelper.ExecuteQuery("SELECT CustomerCode,CustomerID,FullName,Phone,Mobile,Address,0 AS SelectVal FROM Customers ", True, 30, True, True)
+        Administrator.DataGridView_.DataSource = tmpTable
+        Administrator.ShowDialog()
+        ' ro stays Nothing when the lookup closes without a selection, and then the current
+        ' customer is kept.
+        If Administrator.ro IsNot Nothing Then
+            Dim SelectedID As String = Administrator.ro.Item("CustomerID").ToString
+            CustomerComboBox.SelectedValue = Administrator.ro.Item("CustomerID")
+        End If
+    End Sub
+
+    Private Sub ExportButt_Click(sender As Object, e As EventArgs) Handles ExportButt.Click
+
+    End Sub
+
+    Private Sub ExportGridToCsv(sender As Object, e As EventArgs) Handles ExportDataGridViewToExcelButt.Click, ExportDataGridViewToExcelButt2.Click, ExportButt.Click
+
+    End Sub
+End Class

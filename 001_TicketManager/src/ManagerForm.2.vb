@@ -1,0 +1,278 @@
+Imports App
+
+Partial Public Class ManagerForm
+    Inherits System.Windows.Forms.Form
+
+    ''' <summary>
+    ''' Loads data for the newly selected tab each time the selection changes, so the grids are
+    ''' requeried on every visit. Any exception is logged rather than shown.
+    ''' </summary>
+    Private Sub OnMainTabIndexChanged(ByVal sender As TabControl, ByVal e As System.EventArgs)
+        Try
+            ' A tab with an empty name is handled like the overview tab.
+            If sender.SelectedTab.Name = OverviewTab.Name Or sender.SelectedTab.Name = "" Then
+
+                _dataTable = DatabaseHelper.ExecuteQuery("SELECT * FROM Rolls WHERE Active=1", True, 30, True, True)
+                ComboColumn1.DataSource = _dataTable
+                ComboColumn1.DisplayMember = "Topic"
+                ComboColumn1.ValueMember = "RollID"
+                ' A separate BindingContext keeps this combo's current row independent of other
+                ' controls bound to the same table.
+                RollComboBox.BindingContext = New BindingContext
+                ' This is the same table ComboColumn1 is bound to, so the blank row shows up in
+                ' the grid column as well.
+                Dim TmpRow As DataRow = _dataTable.NewRow
+                TmpRow("Topic") = ""
+                TmpRow("RollID") = DBNull.Value
+                _dataTable.Rows.Add(TmpRow)
+                RollComboBox.DataSource = _dataTable
+                RollComboBox.DisplayMember = "Topic"
+                RollComboBox.ValueMember = "RollID"
+                ' DBNull selects the blank row added above, so no role is preselected.
+                RollComboBox.SelectedValue = DBNull.Value
+                ItemsGrid2.Visible = False
+
+                Dim T As DataTable = DatabaseHelper.ExecuteQuery("SELECT * FROM Users", True, 30, True, True)
+                AttachmentsGrid.DataSource = T
+
+            ElseIf sender.SelectedTab.Name = DetailsTab2.Name Then
+
+                Dim T As DataTable
+                T = DatabaseHelper.ExecuteQuery("SELECT * FROM Ticketbooths", True, 30, True, True)
+                HistoryGrid.DataSource = T
+
+            ElseIf sender.SelectedTab.Name = DetailsTab.Name Then
+
+                Dim T As DataTable
+                T = DatabaseHelper.ExecuteQuery("SELECT * FROM Kiosks", True, 30, True, True)
+                EntriesGrid.DataSource = T
+
+            ElseIf sender.SelectedTab.Name = CustomerCategoryTab.Name Then
+
+                Dim T As DataTable
+                T = DatabaseHelper.ExecuteQuery("SELECT * FROM CustomerCategories", True, 30, True, True)
+                CustomerCategoriesGrid.DataSource = T
+
+            ElseIf sender.SelectedTab.Name = MuseumTab.Name Then
+
+                Dim T As DataTable
+                T = DatabaseHelper.ExecuteQuery("SELECT * FROM Museums ORDER BY LayoutIndex", True, 30, True, True)
+                ItemsGrid.DataSource = T
+
+            ElseIf sender.SelectedTab.Name = SettingsTab.Name Then
+
+                ' A RadioButton only raises CheckedChanged when its value changes. Clearing it
+                ' first makes the handler run even if it was already checked.
+                MonthlyReportRadio.Checked = False
+                MonthlyReportRadio.Checked = True
+
+                Dim T As DataTable
+                T = DatabaseHelper.ExecuteQuery("SELECT FullName,CustomerID,CustomerCode FROM Customers ORDER BY FullName", True, 30, True, True)
+                CustomerComboBox.DataSource = T
+                CustomerComboBox.DisplayMember = "FullName"
+                CustomerComboBox.ValueMember = "CustomerID"
+                CustomerComboBox.SelectedValue = DBNull.Value
+
+                T = DatabaseHelper.ExecuteQuery("SELECT Topic,MuseumID FROM Museums ORDER BY LayoutIndex", True, 30, True, True)
+                CategoryComboBox.DataSource = T
+                CategoryComboBox.DisplayMember = "Topic"
+                CategoryComboBox.ValueMember = "MuseumID"
+                CategoryComboBox.SelectedValue = DBNull.Value
+
+                T = DatabaseHelper.ExecuteQuery("SELECT FullName,UserID FROM Users WHERE RollID=2 OR RollID=5 ORDER BY FullName", True, 30, True, True)
+                DueCombo.DataSource = T
+                DueCombo.DisplayMember = "FullName"
+                DueCombo.ValueMember = "UserID"
+                DueCombo.SelectedValue = DBNull.Value
+
+                T = DatabaseHelper.ExecuteQuery("SELECT InstanceName,KioskID FROM Kiosks ORDER BY InstanceName", True, 30, True, True)
+                CategoryCombo.DataSource = T
+                CategoryCombo.DisplayMember = "InstanceName"
+                CategoryCombo.ValueMember = "KioskID"
+                CategoryCombo.SelectedValue = DBNull.Value
+
+                T = DatabaseHelper.ExecuteQuery("SELECT Topic,ProvinceID FROM Provinces ORDER BY Topic", True, 30, True, True)
+                ProvinceComboBox.DataSource = T
+                ProvinceComboBox.DisplayMember = "Topic"
+                ProvinceComboBox.ValueMember = "ProvinceID"
+                ProvinceComboBox.SelectedValue = DBNull.Value
+                ' The combo and the grid column share one table, so any row change shows in both.
+                ProvinceComboColumn.DataSource = T
+                ProvinceComboColumn.DisplayMember = "Topic"
+                ProvinceComboColumn.ValueMember = "ProvinceID"
+
+                T = DatabaseHelper.ExecuteQuery("SELECT Topic,CountryID FROM Countries WHERE Active=1 ORDER BY Topic", True, 30, True, True)
+                ComboBox09.DataSource = T
+                ComboBox09.DisplayMember = "Topic"
+                ComboBox09.ValueMember = "CountryID"
+                ' One table serves both the country combo and the grid column.
+                CountryComboColumn.DataSource = T
+                CountryComboColumn.DisplayMember = "Topic"
+                CountryComboColumn.ValueMember = "CountryID"
+                ComboBox09.SelectedValue = DBNull.Value
+
+                ' Two rows are added: value 0 with a fixed label, and a DBNull row with blank text
+                ' that stands for no selection.
+                T = DatabaseHelper.ExecuteQuery("SELECT Topic,CustomerCategoryID FROM CustomerCategories ORDER BY Topic", True, 30, True, True)
+                Dim TmpRow As DataRow = T.NewRow
+                TmpRow("CustomerCategoryID") = 0
+                TmpRow("Topic") = "عادی"
+                T.Rows.Add(TmpRow)
+                TmpRow = T.NewRow
+                TmpRow("CustomerCategoryID") = DBNull.Value
+                TmpRow("Topic") = ""
+                T.Rows.Add(TmpRow)
+                ComboBox08.DataSource = T
+                ComboBox08.DisplayMember = "Topic"
+                ComboBox08.ValueMember = "CustomerCategoryID"
+                ComboBox08.SelectedValue = DBNull.Value
+                CustomerCategoryComboColumn.DataSource = T
+                CustomerCategoryComboColumn.DisplayMember = "Topic"
+                CustomerCategoryComboColumn.ValueMember = "CustomerCategoryID"
+
+                T = DatabaseHelper.ExecuteQuery("SELECT PayBillTypeID,Topic FROM PayBillTypes", True, 30, True, True)
+                PayBillTypeComboColumn.DataSource = T
+                PayBillTypeComboColumn.ValueMember = "PayBillTypeID"
+                PayBillTypeComboColumn.DisplayMember = "Topic"
+
+                ' Each ID is multiplied by 10 and its last digit marks the source, so cashiers and
+                ' kiosks can share one value column. For example, UserID 7 becomes 71 and KioskID
+                ' 3 becomes 32. Both queries use the same column names, so Merge stacks the rows
+                ' into one table.
+                T = DatabaseHelper.ExecuteQuery("SELECT UserID*10+1 AS CashierID_KioskID,FullName AS Topic FROM Users", True, 30, True, True)
+                T.Merge(DatabaseHelper.ExecuteQuery("SELECT KioskID*10+2 AS CashierID_KioskID,InstanceName AS Topic FROM Kiosks", True, 30, True, True))
+                ' Two extra rows: one with value 0 and one with DBNull. Both have blank text, so
+                ' either value shows as empty in the grid.
+                TmpRow = T.NewRow
+                TmpRow("CashierID_KioskID") = 0
+                TmpRow("Topic") = ""
+                T.Rows.Add(TmpRow)
+                TmpRow = T.NewRow
+                TmpRow("CashierID_KioskID") = DBNull.Value
+                TmpRow("Topic") = ""
+                T.Rows.Add(TmpRow)
+                CashierKioskComboColumn.DataSource = T
+                CashierKioskComboColumn.ValueMember = "CashierID_KioskID"
+                CashierKioskComboColumn.DisplayMember = "Topic"
+
+                ' Same extra rows as the customer categories: 0 with a fixed label, and DBNull for
+                ' no selection.
+                T = DatabaseHelper.ExecuteQuery("SELECT Topic,PartnerCompanyID FROM PartnerCompanies ORDER BY Topic", True, 30, True, True)
+                TmpRow = T.NewRow
+                TmpRow("PartnerCompanyID") = 0
+                TmpRow("Topic") = "عادی"
+                T.Rows.Add(TmpRow)
+                TmpRow = T.NewRow
+                TmpRow("PartnerCompanyID") = DBNull.Value
+                TmpRow("Topic") = ""
+                T.Rows.Add(TmpRow)
+                FilterComboBox.DataSource = T
+                FilterComboBox.DisplayMember = "Topic"
+                FilterComboBox.ValueMember = "PartnerCompanyID"
+                FilterComboBox.SelectedValue = DBNull.Value
+
+            ElseIf sender.SelectedTab.Name = GeneralSettingsTab.Name Then
+
+                DatabaseHelper.LoadAppSettings()
+                ' Times are stored as minutes since midnight. For example, 510 gives 8 hours and
+                ' 30 minutes.
+                EstimateUpDown.Value = ReceiptUtilities.Company.StartMinutes \ 60
+                StartMinuteUpDown.Value = ReceiptUtilities.Company.StartMinutes Mod 60
+                EndHourUpDown.Value = ReceiptUtilities.Company.EndMinutes \ 60
+                EndMinuteUpDown2.Value = ReceiptUtilities.Company.EndMinutes Mod 60
+                NoteTextBox2.Text = ReceiptUtilities.Company.Note
+                DescriptionTextBox4.Text = ReceiptUtilities.Company.Description
+                ReferenceTextBox.Text = ReceiptUtilities.Company.Reference
+                CodeTextBox.Text = ReceiptUtilities.Company.Code
+                TitleTextBox.Text = ReceiptUtilities.Company.Title
+                DescriptionTextBox.Text = ReceiptUtilities.Company.Subtitle
+                SecondValueTextBox.Text = ReceiptUtilities.Company.SecondValue
+                FirstValueTextBox.Text = ReceiptUtilities.Company.FirstValue
+                EmailTextBox.Text = ReceiptUtilities.Company.Email
+                DescriptionTextBox3.Text = ReceiptUtilities.Company.Footer
+                If ReceiptUtilities.Company.UseClosedMode = True Then
+                    ClosedRadioButton2.Checked = True
+                Else
+                    OpenRadioButton2.Checked = True
+                End If
+                If ReceiptUtilities.Company.ShowClosedOnly = True Then
+                    ClosedRadioButton.Checked = True
+                Else
+                    AllRadioButton.Checked = True
+                End If
+                ' Only Large checks OpenRadioButton; every other paper size checks
+                ' PendingRadioButton.
+                If ReceiptUtilities.Company.PaperSize = ReceiptUtilities.PaperScale.Large Then
+                    OpenRadioButton.Checked = True
+                Else
+                    PendingRadioButton.Checked = True
+                End If
+                ActiveCheckBox.Checked = ReceiptUtilities.Company.IsActive
+                MinCountUpDown.Value = ReceiptUtilities.Company.MinCount
+                MaxCountUpDown.Value = ReceiptUtilities.Company.MaxCount
+                PageSizeUpDown.Value = ReceiptUtilities.Company.PageSize
+                FirstPictureBox.Image = ReceiptUtilities.Company.FirstImage
+                IconPictureBox.Image = ReceiptUtilities.Company.Icon
+
+                ComboBox2.DataSource = DatabaseHelper.ExecuteQuery("SELECT TicketboothID,Topic FROM Ticketbooths", True, 30, True, True)
+                ComboBox2.DisplayMember = "Topic"
+                ComboBox2.ValueMember = "TicketboothID"
+                ' Preselects the booth saved in the settings store.
+                ComboBox2.SelectedValue = ReceiptUtilities.Company.StoreID
+
+            ElseIf sender.SelectedTab.Name = AdvancedSettingsTab.Name Then
+
+                Dim T As DataTable
+
+                T = DatabaseHelper.ExecuteQuery("SELECT * FROM Provinces ORDER BY ProvinceID", True, 30, True, True)
+                DataGridView1.DataSource = T
+
+                T = DatabaseHelper.ExecuteQuery("SELECT * FROM Countries ORDER BY CountryID", True, 30, True, True)
+                CountriesGrid.DataSource = T
+
+            ElseIf sender.SelectedTab.Name = DetailsTabPage.Name Then
+
+                Dim T As DataTable
+
+                T = DatabaseHelper.ExecuteQuery("SELECT * FROM PartnerCompanies ORDER BY PartnerCompanyID", True, 30, True, True)
+                PartnerCompaniesGrid.DataSource = T
+
+            ElseIf sender.SelectedTab.Name = SummaryTabPage.Name Then
+
+                Dim T As DataTable
+                ' Computed columns: COUNT gives 0 for customers with no factures, while SUM gives
+                ' NULL. The CustomerCategoryID column holds the category Topic rather than the ID.
+                ' Mobile falls back to Phone. Edit and Factures are NULL placeholder columns.
+                T = DatabaseHelper.ExecuteQuery("SELECT C.CustomerID,C.CustomerCode,C.FullName,C.FatherName,ISNULL(C.Mobile,C.Phone) AS Phone,(SELECT Topic FROM CustomerCategories WHERE CustomerCategoryID=C.CustomerCategoryID) AS CustomerCategoryID,C.ValidityTime,C.PurchaseCeiling,(SELECT COUNT(FactureID) FROM Factures WHERE CustomerID=C.CustomerID) AS BuyTicketCount,(SELECT SUM(Payment) FROM Factures WHERE CustomerID=C.CustomerID) AS TotalOrders,NULL AS [Edit],NULL AS Factures FROM Customers AS C ORDER BY C.FullName", True, 30, True, True)
+                AttachmentGrid.DataSource = T
+
+            End If
+        Catch ex As Exception
+            ' Overwrites Source so the log entry names this handler.
+            ex.Source = "MainTabControl_TabIndexChanged"
+            ReceiptUtilities.LogException(ex, False)
+        End Try
+
+    End Sub
+
+    ''' <summary>
+    ''' Saves the chosen booth as StoreID into the encrypted settings file, then confirms with a
+    ''' right-to-left message box.
+    ''' </summary>
+    Private Sub SaveStoreSettings(ByVal sender As Object, ByVal e As System.EventArgs) Handles SaveStoreButton.Click
+
+        ' CUShort needs the selected TicketboothID to fit 0 to 65535.
+        ReceiptUtilities.Company.StoreID = CUShort(ComboBox2.SelectedValue)
+        ' The settings store is only edited as a plain .mdb. Strip the header into AppSett.mdb,
+        ' save, replace Appett.ASI with a headered copy, then delete the plain file. The order
+        ' matters: saving before this copy would write to the wrong file.
+        ReceiptUtilities.CopyWithoutHeader(AppHost.Application.Info.DirectoryPath & "\Appett.ASI", AppHost.Application.Info.DirectoryPath & "\AppSett.mdb")
+        DatabaseHelper.SaveSettings(New String() {"StoreID"}, New String() {CStr(ReceiptUtilities.Company.StoreID)})
+        ReceiptUtilities.DeleteFilePermanently(AppHost.Application.Info.DirectoryPath & "\Appett.ASI")
+        ReceiptUtilities.CopyWithHeader(AppHost.Application.Info.DirectoryPath & "\AppSett.mdb", AppHost.Application.Info.DirectoryPath & "\Appett.ASI")
+        ReceiptUtilities.DeleteFilePermanently(AppHost.Application.Info.DirectoryPath & "\AppSett.mdb")
+        MsgBox("با موفقیت ثبت شد. ", MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.MsgBoxRtlReading, "ثبت")
+
+    End Sub
+
+End Class

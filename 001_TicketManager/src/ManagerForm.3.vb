@@ -1,0 +1,166 @@
+Imports App
+
+Partial Public Class ManagerForm
+    Inherits System.Windows.Forms.Form
+
+    ''' <summary>
+    ''' The clicked button is matched by Name to choose which grid and table to save.
+    ''' </summary>
+    Private Sub SaveSelectedTableClick(ByVal sender As Button, ByVal e As System.EventArgs)
+        Dim grid As New DataGridView
+        Dim tableName As String = ""
+
+        ' Users rows are checked before anything is written. The first row with a blank name or no
+        ' role aborts the whole save.
+        If CType(sender, Button).Name = DeleteButton2.Name Then
+
+            For Each row As DataGridViewRow In AttachmentsGrid.Rows
+                If (row.IsNewRow) Then Continue For
+                ' A name made only of spaces counts as empty.
+                If (row.Cells("FullNameCol").Value Is DBNull.Value OrElse row.Cells("FullNameCol").Value.ToString.Replace(" ", "") = "") Then
+                    MsgBox("نام کامل را وارد کنید!", MsgBoxStyle.MsgBoxRtlReading + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Exclamation, "خطا")
+                    Exit Sub
+                End If
+                If (row.Cells("RollIDCol").Value Is DBNull.Value) Then
+                    MsgBox("سمت را انتخاب کنید!", MsgBoxStyle.MsgBoxRtlReading + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Exclamation, "خطا")
+                    Exit Sub
+                End If
+
+            Next
+
+            grid = AttachmentsGrid
+            tableName = "Users"
+        ElseIf CType(sender, Button).Name = CloseButton.Name Then
+            grid = HistoryGrid
+            tableName = "Ticketbooths"
+
+        ElseIf CType(sender, Button).Name = KiosksButton.Name Then
+            grid = EntriesGrid
+            tableName = "Kiosks"
+
+        ElseIf CType(sender, Button).Name = CustomerCategoriesButton.Name Then
+            grid = CustomerCategoriesGrid
+            tableName = "CustomerCategories"
+
+        ElseIf CType(sender, Button).Name = MuseumsButton.Name Then
+            grid = ItemsGrid
+            tableName = "Museums"
+
+        ElseIf CType(sender, Button).Name = Button3.Name Then
+            grid = DataGridView1
+            tableName = "Provinces"
+
+        ElseIf CType(sender, Button).Name = Button4.Name Then
+            grid = CountriesGrid
+            tableName = "Countries"
+
+        ElseIf CType(sender, Button).Name = ConfirmButton.Name Then
+            grid = PartnerCompaniesGrid
+            tableName = "PartnerCompanies"
+
+        End If
+
+        ' On success the table is queried again, so the grid shows the rows as stored.
+        If (DatabaseHelper.UpdateTable(grid.DataSource, "Select * FROM " & tableName)) Then
+            MsgBox("تغییرات با موفقیت ثبت شد.", MsgBoxStyle.MsgBoxRtlReading, "ثبت")
+            Dim table As DataTable = DatabaseHelper.ExecuteQuery("Select * FROM " & tableName, True, 30, True, True)
+            grid.DataSource = table
+            ' Runs after every successful save, whichever table was edited.
+            DatabaseHelper.LoadUsers()
+        Else
+            MsgBox("خطا در ثبت تغییرات!", MsgBoxStyle.MsgBoxRtlReading + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Exclamation, "خطا")
+        End If
+
+    End Sub
+
+#Region "Rolls"
+
+    Private Sub SaveRollItemsClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click
+        If AuthenticateUser() Then
+            ' The list starts and ends with a comma, so each id is wrapped in commas. For example,
+            ' items 3 and 7 checked give ",3,7," and none checked gives ",".
+            Dim ids As String = ","
+            For Each row As DataGridViewRow In ItemsGrid2.Rows
+                ' Unchecked cells and cells never set compare as not True, so their items are left
+                ' out.
+                If (row.Cells(ResolvedColumn2.Name).Value = True) Then
+                    ids &= row.Cells(ItemIdColumn.Name).Value & ","
+                End If
+            Next
+
+            If (DatabaseHelper.ExecuteQuery("Update Rolls SET ItemIDs='" & ids.Replace("'", "''") & _
+                             "' WHERE RollID=" & RollComboBox.SelectedValue, False, 30, True, True)) Then
+                MsgBox("تغییرات با موفقیت ثبت شد.", MsgBoxStyle.MsgBoxRtlReading + MsgBoxStyle.MsgBoxRight, "ثبت")
+
+                ' Both role pickers are rebound to the same fresh Rolls table.
+                _dataTable = DatabaseHelper.ExecuteQuery("SELECT * FROM Rolls", True, 30, True, True)
+                ComboColumn1.DataSource = _dataTable
+                ComboColumn1.DisplayMember = "Topic"
+                ComboColumn1.ValueMember = "RollID"
+
+                RollComboBox.DataSource = _dataTable
+                RollComboBox.DisplayMember = "Topic"
+                RollComboBox.ValueMember = "RollID"
+
+                ' The grid is hidden and the selection cleared, so a role must be chosen again
+                ' before further edits.
+                ItemsGrid2.Visible = False
+                RollComboBox.SelectedItem = Nothing
+            Else
+                MsgBox("خطا در ثبت تغییرات!", MsgBoxStyle.MsgBoxRtlReading + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Exclamation, "خطا")
+            End If
+
+            ' A non-Admin user may have just edited their own role, so their AllowedIds are
+            ' reloaded from the database. "0" marks no access when the lookup fails or finds no
+            ' user.
+            If (ReceiptUtilities.CurrentService.Title <> "Admin") Then
+                Dim userTable As DataTable = DatabaseHelper.GetUserByPassword(ReceiptUtilities.CurrentService.Code, ReceiptUtilities.CurrentService.Status)
+                If (userTable Is Nothing And DatabaseHelper.MessageText <> "") Then
+                    ReceiptUtilities.CurrentService.AllowedIds = "0"
+                    MsgBox(DatabaseHelper.MessageText, DatabaseHelper.MessageStyle, DatabaseHelper.MessageTitle)
+                Else
+                    If (userTable.Rows.Count > 0) Then
+                        ' A null ItemIDs becomes an empty string, which is kept apart from the "0"
+                        ' no-access marker.
+                        ReceiptUtilities.CurrentService.AllowedIds = If(userTable.Rows(0).Item("ItemIDs") Is DBNull.Value, "", userTable.Rows(0).Item("ItemIDs"))
+                    Else
+                        ReceiptUtilities.CurrentService.AllowedIds = "0"
+                    End If
+                End If
+            End If
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Re-verifies identity through the modal verification dialog, which replaces CurrentService.
+    ''' Every path restores the saved service, so this only checks credentials and never switches
+    ''' the signed-in user. A Nothing AllowedIds means no credentials came back, "0" means they were
+    ''' rejected, and only Pending status passes.
+    ''' </summary>
+    Private Function AuthenticateUser()
+        Dim savedService As ReceiptUtilities.ServiceInfo = ReceiptUtilities.CurrentService
+        AppHost.Forms.frmVerificationCode.Close()
+        AppHost.Forms.frmVerificationCode.BackgroundImage = Nothing
+        AppHost.Forms.frmVerificationCode.ShowDialog()
+        If (ReceiptUtilities.CurrentService.AllowedIds Is Nothing) Then
+            ReceiptUtilities.CurrentService = savedService
+            Return False
+        End If
+        If (ReceiptUtilities.CurrentService.AllowedIds = "0") Then
+            MsgBox("اطلاعات وارد شده صحیح نمی‌باشد!", MsgBoxStyle.MsgBoxRtlReading + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Exclamation, "خطا")
+            ReceiptUtilities.CurrentService = savedService
+            Return False
+        End If
+        If (ReceiptUtilities.CurrentService.Status = ReceiptUtilities.ServiceStatus.Pending) Then
+            ReceiptUtilities.CurrentService = savedService
+            Return True
+        Else
+            MsgBox("این عملیات برای شما مجاز نمی‌باشد!", MsgBoxStyle.MsgBoxRtlReading + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Exclamation, "خطا")
+            ReceiptUtilities.CurrentService = savedService
+            Return False
+        End If
+    End Function
+
+#End Region
+
+End Class

@@ -1,0 +1,284 @@
+Imports System.Drawing.Text
+Imports System.IO.StringReader
+Imports System.IO.Ports
+Imports App
+
+Partial Public Class ManagerForm
+    Inherits System.Windows.Forms.Form
+
+    ''' <summary>
+    ''' Handles content clicks in several grids of this form and branches on the clicked column's
+    ''' name. Each button column opens a dialog for its row, and the text columns in the last
+    ''' branches only switch the input language.
+    ''' </summary>
+    Private Sub HandleGridCellContentClick(ByVal grid As System.Windows.Forms.DataGridView, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+        ' Header clicks arrive with RowIndex -1, and grid.Rows(-1) would throw.
+        If e.RowIndex > -1 Then
+            If grid.Columns(e.ColumnIndex).Name = EditCustomerButtonColumn.Name Then
+                ' My.Forms hands out one shared instance per form. ShowDialog throws if that
+                ' instance is already visible, so it is closed before its properties are set and
+                ' it is shown again.
+                My.Forms.CustomerForm.Close()
+                My.Forms.CustomerForm.CustomerCode = grid.Rows(e.RowIndex).Cells(CustomerCodeColumn.Name).Value
+                My.Forms.CustomerForm.CustomerCodeTextBox.Text = grid.Rows(e.RowIndex).Cells(CustomerCodeColumn.Name).Value
+                My.Forms.CustomerForm.ShowDialog()
+            ElseIf grid.Columns(e.ColumnIndex).Name = FacturesButtonColumn.Name Then
+                My.Forms.CustomerSummaryForm.Close()
+                My.Forms.CustomerSummaryForm.CustomerCode = grid.Rows(e.RowIndex).Cells(CustomerCodeColumn.Name).Value
+                My.Forms.CustomerSummaryForm.ShowDialog()
+            ElseIf grid.Columns(e.ColumnIndex).Name = ButtonColumn6.Name Then
+                ' A DBNull key means the row has not been saved yet, so there is no ID to attach
+                ' the password to. The message is shown and nothing opens.
+                If grid.Rows(e.RowIndex).Cells(TextColumn3.Name).Value Is DBNull.Value Then
+                    MsgBox("ابتدا ذخیره کنید سپس رمز عبور را تعیین کنید!", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                ElseIf AuthenticateUser() Then
+                    My.Forms.UserForm.Close()
+                    My.Forms.UserForm.UserID = grid.Rows(e.RowIndex).Cells(TextColumn3.Name).Value
+                    My.Forms.UserForm.RollID = grid.Rows(e.RowIndex).Cells(ComboColumn1.Name).Value
+                    ' Only a flag reaches UserForm: 0 when no password is stored and 1 when one
+                    ' exists. The stored value itself is not passed.
+                    My.Forms.UserForm.PassWord = If(grid.Rows(e.RowIndex).Cells(TextColumn6.Name).Value Is DBNull.Value, 0, 1)
+                    My.Forms.UserForm.ShowDialog()
+                End If
+            ElseIf grid.Columns(e.ColumnIndex).Name = ButtonColumn4.Name Then
+                If grid.Rows(e.RowIndex).Cells(TextColumn3.Name).Value Is DBNull.Value Then
+                    MsgBox("ابتدا ذخیره کنید سپس سطح دسترسی را تعیین کنید!", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                Else
+                    Dim c = New PlaceGrant
+                    Dim bytes As Byte()
+                    ' bytes stays Nothing for a DBNull cell, and then no place is pre-checked.
+                    If grid.Rows(e.RowIndex).Cells(ButtonColumn3.Name).Value IsNot DBNull.Value Then bytes = grid.Rows(e.RowIndex).Cells(ButtonColumn3.Name).Value
+                    With My.Forms
+                        .PlaceSelectionDialog.Close()
+                        ' This keeps Places non-Nothing when the status is neither Active,
+                        ' Suspended nor Blocked. The dialog then opens with an empty list instead
+                        ' of failing on Columns.Add.
+                        c.Places = New DataTable
+                        ' The status decides the list: Active offers museums, while Suspended or
+                        ' Blocked offer ticketbooths.
+                        If grid.Rows(e.RowIndex).Cells(ComboColumn1.Name).Value = ReceiptUtilities.ServiceStatus.Active Then
+                            c.Places = DatabaseHelper.ExecuteQuery("SELECT MuseumID AS PlaceID,Topic FROM Museums WHERE Active=1 ORDER BY LayoutIndex", True, 30, True, True)
+                        ElseIf grid.Rows(e.RowIndex).Cells(ComboColumn1.Name).Value = ReceiptUtilities.ServiceStatus.Suspended _
+                            Or grid.Rows(e.RowIndex).Cells(ComboColumn1.Name).Value = ReceiptUtilities.ServiceStatus.Blocked Then
+                            c.Places = DatabaseHelper.ExecuteQuery("SELECT TicketboothID AS PlaceID,Topic FROM Ticketbooths WHERE Active=1", True, 30, True, True)
+                        End If
+                        ' The column is added without a type, so it is a String column and True is
+                        ' stored as text.
+                        c.Places.Columns.Add("Select")
+                        If bytes IsNot Nothing Then
+                            ' The cursor carries the current RowIndex to the predicate, so a row
+                            ' is pre-checked when the predicate accepts any entry of the stored
+                            ' bytes.
+                            With New PlaceGrant.PlaceGrantCursor
+                                .Closure = c
+                                For .RowIndex = 0 To c.Places.Rows.Count - 1
+                                    If bytes.ToList.FindIndex(AddressOf .MatchesPlaceA) > -1 Then c.Places.Rows(.RowIndex)("Select") = True
+                                Next
+                            End With
+                        End If
+                        .PlaceSelectionDialog.PlacesGrid.DataSource = c.Places
+                        ' The cell is overwritten only on OK, so Cancel keeps the previous
+                        ' selection bytes.
+                        If .PlaceSelectionDialog.ShowDialog = Windows.Forms.DialogResult.OK Then grid.Rows(e.RowIndex).Cells(ButtonColumn3.Name).Value = .PlaceSelectionDialog.Bytes.ToArray
+                    End With
+                End If
+            ElseIf grid.Columns(e.ColumnIndex).Name = ButtonColumn1.Name Then
+                If grid.Rows(e.RowIndex).Cells(DescriptionColumn.Name).Value Is DBNull.Value Then
+                    MsgBox("ابتدا ذخیره کنید سپس دسترسی به گونه بازدید کننده را تعیین کنید!", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                Else
+                    Dim c = New CategoryGrant
+                    Dim bytes() As Byte
+                    If grid.Rows(e.RowIndex).Cells(TextColumn1.Name).Value IsNot DBNull.Value Then bytes = grid.Rows(e.RowIndex).Cells(TextColumn1.Name).Value
+                    My.Forms.PlaceSelectionDialog.Close()
+                    c.Places = New DataTable
+                    c.Places = DatabaseHelper.ExecuteQuery("SELECT CustomerCategoryID AS PlaceID,Topic FROM CustomerCategories WHERE Active=1", True, 30, True, True)
+                    c.Places.Columns.Add("Select")
+                    If bytes IsNot Nothing Then
+                        With New CategoryGrant.CategoryGrantCursor
+                            .Closure = c
+                            For .RowIndex = 0 To c.Places.Rows.Count - 1
+                                If bytes.ToList.FindIndex(AddressOf .MatchesPlaceB) > -1 Then c.Places.Rows(.RowIndex)("Select") = True
+                            Next
+                        End With
+                    End If
+                    My.Forms.PlaceSelectionDialog.PlacesGrid.DataSource = c.Places
+                    If My.Forms.PlaceSelectionDialog.ShowDialog = Windows.Forms.DialogResult.OK Then grid.Rows(e.RowIndex).Cells(TextColumn1.Name).Value = My.Forms.PlaceSelectionDialog.Bytes.ToArray
+                End If
+            ElseIf grid.Columns(e.ColumnIndex).Name = ButtonColumn2.Name Then
+                If grid.Rows(e.RowIndex).Cells(DescriptionColumn.Name).Value Is DBNull.Value Then
+                    MsgBox("ابتدا ذخیره کنید سپس دسترسی به " & If(ReceiptUtilities.Company.PlaceTitle Is Nothing, "موزه", ReceiptUtilities.Company.PlaceTitle) & "‌ها را تعیین کنید!", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                Else
+                    Dim c = New MuseumGrant
+                    Dim bytes() As Byte
+                    If grid.Rows(e.RowIndex).Cells(MuseumColumn.Name).Value IsNot DBNull.Value Then bytes = grid.Rows(e.RowIndex).Cells(MuseumColumn.Name).Value
+                    My.Forms.PlaceSelectionDialog.Close()
+                    c.Places = New DataTable
+                    c.Places = DatabaseHelper.ExecuteQuery("SELECT MuseumID AS PlaceID,Topic FROM Museums WHERE Active=1 ORDER BY LayoutIndex", True, 30, True, True)
+                    c.Places.Columns.Add("Select")
+                    If bytes IsNot Nothing Then
+                        With New MuseumGrant.MuseumGrantCursor
+                            .Closure = c
+                            For .RowIndex = 0 To c.Places.Rows.Count - 1
+                                If bytes.ToList.FindIndex(AddressOf .MatchesPlaceC) > -1 Then c.Places.Rows(.RowIndex)("Select") = True
+                            Next
+                        End With
+                    End If
+                    My.Forms.PlaceSelectionDialog.PlacesGrid.DataSource = c.Places
+                    If My.Forms.PlaceSelectionDialog.ShowDialog = Windows.Forms.DialogResult.OK Then grid.Rows(e.RowIndex).Cells(MuseumColumn.Name).Value = My.Forms.PlaceSelectionDialog.Bytes.ToArray
+                End If
+            ElseIf grid.Columns(e.ColumnIndex).Name = MuseumButtonColumn.Name Then
+                If grid.Rows(e.RowIndex).Cells(TeamColumn.Name).Value Is DBNull.Value Then
+                    MsgBox("ابتدا ذخیره کنید سپس دسترسی به " & If(ReceiptUtilities.Company.PlaceTitle Is Nothing, "موزه", ReceiptUtilities.Company.PlaceTitle) & "‌ها را تعیین کنید!", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                Else
+                    Dim c = New PlaceAccessGrant
+                    Dim bytes() As Byte
+                    If grid.Rows(e.RowIndex).Cells(MuseumNameColumn.Name).Value IsNot DBNull.Value Then bytes = grid.Rows(e.RowIndex).Cells(MuseumNameColumn.Name).Value
+                    My.Forms.PlaceSelectionDialog.Close()
+                    c.Places = New DataTable
+                    c.Places = DatabaseHelper.ExecuteQuery("SELECT MuseumID AS PlaceID,Topic FROM Museums WHERE Active=1 ORDER BY LayoutIndex", True, 30, True, True)
+                    c.Places.Columns.Add("Select")
+                    If bytes IsNot Nothing Then
+                        With New PlaceAccessGrant.PlaceAccessGrantCursor
+                            .Closure = c
+                            For .RowIndex = 0 To c.Places.Rows.Count - 1
+                                If bytes.ToList.FindIndex(AddressOf .MatchesPlaceId) > -1 Then c.Places.Rows(.RowIndex)("Select") = True
+                            Next
+                        End With
+                    End If
+                    My.Forms.PlaceSelectionDialog.PlacesGrid.DataSource = c.Places
+                    If My.Forms.PlaceSelectionDialog.ShowDialog = Windows.Forms.DialogResult.OK Then grid.Rows(e.RowIndex).Cells(MuseumNameColumn.Name).Value = My.Forms.PlaceSelectionDialog.Bytes.ToArray
+                End If
+            ElseIf grid.Columns(e.ColumnIndex).Name = DetailsColumn.Name Then
+                ' Resetting DataSource below scrolls the grid back to the top, so the position is
+                ' saved here and restored afterwards.
+                _itemCount = grid.FirstDisplayedScrollingRowIndex
+                With My.Forms.PlaceEditForm
+                    .Close()
+                    .AvatarPictureBox.Image = Nothing
+                    .DepartmentTextBox.Text = ""
+                    .Text = "ویرایش " & If(ReceiptUtilities.Company.PlaceTitle Is Nothing, "موزه", ReceiptUtilities.Company.PlaceTitle)
+                    ' LocationColumn, DepartmentColumn, EstimateColumn2, ResolutionColumn2 and
+                    ' ClosedColumn are read without a DBNull check, so these cells must hold
+                    ' values.
+                    .LocationTextBox.Text = grid.Rows(e.RowIndex).Cells(LocationColumn.Name).Value
+                    .DepartmentTextBox.Text = grid.Rows(e.RowIndex).Cells(DepartmentColumn.Name).Value
+                    .SeverityTextBox.Text = If(grid.Rows(e.RowIndex).Cells(SeverityColumn.Name).Value Is DBNull.Value, "", grid.Rows(e.RowIndex).Cells(SeverityColumn.Name).Value)
+                    .VersionTextBox.Text = If(grid.Rows(e.RowIndex).Cells(VersionColumn2.Name).Value Is DBNull.Value, "", grid.Rows(e.RowIndex).Cells(VersionColumn2.Name).Value)
+                    .EstimateTextBox.Text = grid.Rows(e.RowIndex).Cells(EstimateColumn2.Name).Value
+                    .ResolutionTextBox.Text = grid.Rows(e.RowIndex).Cells(ResolutionColumn2.Name).Value
+                    .ClosedCheckBox.Checked = grid.Rows(e.RowIndex).Cells(ClosedColumn.Name).Value
+                    .ReopenedCheckBox.Checked = If(grid.Rows(e.RowIndex).Cells(ReopenedColumn.Name).Value Is DBNull.Value, False, grid.Rows(e.RowIndex).Cells(ReopenedColumn.Name).Value)
+                    .ApprovedCheckBox.Checked = If(grid.Rows(e.RowIndex).Cells(ApprovedColumn.Name).Value Is DBNull.Value, False, grid.Rows(e.RowIndex).Cells(ApprovedColumn.Name).Value)
+                    .BillableCheckBox.Checked = If(grid.Rows(e.RowIndex).Cells(BillableColumn.Name).Value Is DBNull.Value, False, grid.Rows(e.RowIndex).Cells(BillableColumn.Name).Value)
+                    ' FormattedValue gives the image the column renders, not the raw stored value.
+                    .AvatarPictureBox.Image = grid.Rows(e.RowIndex).Cells(AvatarColumn.Name).FormattedValue
+                    .RatingTextBox.Text = If(grid.Rows(e.RowIndex).Cells(RatingColumn.Name).Value Is DBNull.Value, "", grid.Rows(e.RowIndex).Cells(RatingColumn.Name).Value)
+                    .ReferenceTextBox.Text = If(grid.Rows(e.RowIndex).Cells(ReferenceColumn.Name).Value Is DBNull.Value, "", grid.Rows(e.RowIndex).Cells(ReferenceColumn.Name).Value)
+                    .HistoryTextBox.Text = If(grid.Rows(e.RowIndex).Cells(HistoryColumn.Name).Value Is DBNull.Value, "", grid.Rows(e.RowIndex).Cells(HistoryColumn.Name).Value)
+                    ' A missing Archived value is shown as checked, unlike the other check boxes,
+                    ' which default to unchecked.
+                    .ArchivedCheckBox.Checked = If(grid.Rows(e.RowIndex).Cells(ArchivedColumn.Name).Value Is DBNull.Value, True, grid.Rows(e.RowIndex).Cells(ArchivedColumn.Name).Value)
+                    ' NumericUpDown.Value throws ArgumentOutOfRangeException outside
+                    ' Minimum..Maximum, so SubjectNumericUpDown must allow -1.
+                    .SubjectNumericUpDown.Value = If(grid.Rows(e.RowIndex).Cells(SubjectColumn2.Name).Value Is DBNull.Value, -1, grid.Rows(e.RowIndex).Cells(SubjectColumn2.Name).Value)
+                    .ChannelNumericUpDown.Value = If(grid.Rows(e.RowIndex).Cells(ChannelColumn2.Name).Value Is DBNull.Value, 0, grid.Rows(e.RowIndex).Cells(ChannelColumn2.Name).Value)
+                    .ShowDialog(Me)
+                    ' Museums are reloaded whatever the dialog returned.
+                    Dim c As DataTable = DatabaseHelper.ExecuteQuery("SELECT * FROM Museums ORDER BY LayoutIndex", True, 30, True, True)
+                    ItemsGrid.DataSource = c
+                    grid.FirstDisplayedScrollingRowIndex = _itemCount
+                End With
+            ElseIf grid.Columns(e.ColumnIndex).Name = ReopenButtonColumn.Name Then
+                If grid.Rows(e.RowIndex).Cells(TeamColumn.Name).Value Is DBNull.Value Then
+                    MsgBox("ابتدا ذخیره کنید سپس ویرایش کنید!", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                Else
+                    With My.Forms.KioskForm
+                        .Close()
+                        .KioskID = grid.Rows(e.RowIndex).Cells(TeamColumn.Name).Value
+                        ' Kiosks are reloaded only when the dialog returns OK.
+                        If .ShowDialog = Windows.Forms.DialogResult.OK Then
+                            Dim c As DataTable = DatabaseHelper.ExecuteQuery("SELECT * FROM Kiosks", True, 30, True, True)
+                            EntriesGrid.DataSource = c
+                        End If
+                    End With
+                End If
+            ElseIf grid.Columns(e.ColumnIndex).Name = ButtonColumn5.Name Then
+                If grid.Rows(e.RowIndex).Cells(TextColumn3.Name).Value Is DBNull.Value Then
+                    MsgBox("ابتدا ذخیره کنید سپس حذف کنید!", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                ElseIf AuthenticateUser() Then
+                    ' The grid row index is used as the index into the bound table's Rows. This
+                    ' holds only while grid order matches table order, and DataSource must expose
+                    ' rows with Delete. The row is only marked deleted in the table here.
+                    grid.DataSource.rows(e.RowIndex).delete()
+                End If
+            ElseIf grid.Columns(e.ColumnIndex).Name = ActionColumn.Name Then
+                If grid.Rows(e.RowIndex).Cells(OwnerColumn2.Name).Value Is DBNull.Value Then
+                    MsgBox("ابتدا ذخیره کنید سپس تخفیف راویرایش کنید!", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                Else
+                    With My.Forms.PlaceSelectionDialog
+                        .Close()
+                        .Width = 350
+                        .Text = "تخفیف برای گونه بازدید کننده"
+                        ' These column settings and the width stay on the shared dialog instance
+                        ' after it closes.
+                        .PlacesGrid.Columns(.SelectColumn.Name).Visible = False
+                        .PlacesGrid.Columns(.DiscountColumn.Name).Visible = True
+                        .PlacesGrid.Columns(.PriceColumn.Name).Visible = True
+                        Dim whereID As Integer = grid.Rows(e.RowIndex).Cells(OwnerColumn2.Name).Value
+                        ' The LEFT OUTER JOIN lists every museum, inactive ones included, with
+                        ' Discount DBNull where this category has no discount yet.
+                        Dim c As DataTable = DatabaseHelper.ExecuteQuery("SELECT M.MuseumID AS PlaceID,M.Topic,M.Price,CCPD.Discount FROM Museums AS M LEFT OUTER JOIN CustomerCategory_PlaceDiscount AS CCPD ON M.MuseumID=CCPD.PlaceID AND CCPD.CustomerCategoryID=" & whereID, True, 30, True, True)
+                        .PlacesGrid.DataSource = c
+                        If .ShowDialog() = Windows.Forms.DialogResult.OK Then
+                            ' Saving replaces the whole set: all rows of the category are deleted
+                            ' first, then one row is inserted per filled discount. Clearing a
+                            ' discount in the dialog therefore removes it. If an insert fails,
+                            ' that place ends up with no discount, a message is shown and the loop
+                            ' continues.
+                            DatabaseHelper.ExecuteQuery("DELETE FROM CustomerCategory_PlaceDiscount WHERE CustomerCategoryID=" & whereID, False, 30, True, True)
+                            c = .PlacesGrid.DataSource
+                            For Each myrow As DataRow In c.Rows
+                                ' Spaces are removed before checking, so a blank or
+                                ' whitespace-only cell adds no row.
+                                If myrow("Discount") Is DBNull.Value OrElse myrow("Discount").ToString.Replace(" ", "") = "" Then Continue For
+                                Dim discount As Decimal
+                                ' Input is parsed with the current culture but written with
+                                ' InvariantCulture, so the SQL always gets "." as the decimal
+                                ' separator. For example, "12,5" under a comma-decimal culture
+                                ' becomes 12.5 and is written as "12.5". Text that does not parse
+                                ' is skipped without a message.
+                                If Not Decimal.TryParse(myrow("Discount").ToString.Replace(" ", ""), Globalization.NumberStyles.Number, Globalization.CultureInfo.CurrentCulture, discount) Then Continue For
+                                Dim placeID As Integer = Convert.ToInt32(myrow("PlaceID"))
+                                If Not DatabaseHelper.ExecuteQuery("INSERT INTO CustomerCategory_PlaceDiscount (CustomerCategoryID,PlaceID,Discount)VALUES(" & whereID & "," & placeID.ToString(Globalization.CultureInfo.InvariantCulture) & "," & discount.ToString(Globalization.CultureInfo.InvariantCulture) & ")", False, 30, True, True) Then MsgBox(DatabaseHelper.MessageText, MsgBoxStyle.Exclamation, "خطا")
+                            Next
+                            ' This success message is shown even when some inserts reported
+                            ' errors.
+                            MsgBox("با موفقیت ثبت شد.", MsgBoxStyle.MsgBoxRtlReading + MsgBoxStyle.MsgBoxRight, "ثبت")
+                        End If
+                    End With
+                End If
+            ElseIf grid.Columns(e.ColumnIndex).Name = LastResponseColumn.Name Then
+                ' Clicking one of these cells only switches the keyboard input language, English
+                ' or Persian, chosen per column.
+                ReceiptUtilities.SelectEnglishInput()
+            ElseIf grid.Columns(e.ColumnIndex).Name = TextColumn4.Name Then
+                ReceiptUtilities.SelectPersianInput()
+            ElseIf grid.Columns(e.ColumnIndex).Name = ElapsedColumn.Name Then
+                ReceiptUtilities.SelectPersianInput()
+            ElseIf grid.Columns(e.ColumnIndex).Name = DateColumn.Name Then
+                ReceiptUtilities.SelectPersianInput()
+            ElseIf grid.Columns(e.ColumnIndex).Name = CreatedColumn.Name Then
+                ReceiptUtilities.SelectPersianInput()
+            ElseIf grid.Columns(e.ColumnIndex).Name = VersionColumn.Name Then
+                ReceiptUtilities.SelectPersianInput()
+            ElseIf grid.Columns(e.ColumnIndex).Name = NoteColumn.Name Then
+                ReceiptUtilities.SelectPersianInput()
+            ElseIf grid.Columns(e.ColumnIndex).Name = DepartmentColumn.Name Then
+                ReceiptUtilities.SelectPersianInput()
+            ElseIf grid.Columns(e.ColumnIndex).Name = SeverityColumn.Name Then
+                ReceiptUtilities.SelectEnglishInput()
+            End If
+        End If
+    End Sub
+
+End Class

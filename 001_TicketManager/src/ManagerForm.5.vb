@@ -1,0 +1,242 @@
+Imports System.Drawing.Printing
+Imports ThoughtWorks.QRCode.Codec
+Imports System.Drawing
+Imports System.Data.SqlClient
+Imports App
+
+Partial Public Class ManagerForm
+    Inherits System.Windows.Forms.Form
+
+#Region "DataGridView events"
+
+    ''' <summary>
+    ''' Only double-clicks on a data row in the invoice-number column of DetailsGrid open the
+    ''' invoice; header clicks (row -1) and other columns do nothing.
+    ''' </summary>
+    Private Sub FactureRowDoubleClick(ByVal DGV As DataGridView, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+        If e.RowIndex > -1 Then
+            If DGV.Name = DetailsGrid.Name AndAlso DGV.Columns(e.ColumnIndex).Name = FactureNumberColumn.Name Then
+                ' Closes any open copy of the default form so the dialog opens with the new
+                ' FactureID.
+                My.Forms.SelectedFacture.Close()
+                ' The ID must be set before ShowDialog so the form sees it when it loads.
+                My.Forms.SelectedFacture.FactureID = DGV.Rows(e.RowIndex).Cells(FactureIdColumn.Name).Value
+                My.Forms.SelectedFacture.ShowDialog()
+            End If
+        End If
+    End Sub
+
+    Private Sub BrowseImageCell(ByVal DGV As DataGridView, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+        Try
+
+            ' Read-only columns never open a file dialog.
+            If DGV.Columns(e.ColumnIndex).ReadOnly Then Exit Sub
+
+            Dim OFD As New OpenFileDialog
+            Dim CDL As New ColorDialog
+            ' Only columns whose DataPropertyName contains "Ima" open the picker; any other column
+            ' does nothing.
+            If DGV.Columns(e.ColumnIndex).DataPropertyName.Contains("Ima") Then
+                OFD.Filter = "Image Files|*.png"
+                If OFD.ShowDialog = Windows.Forms.DialogResult.OK Then
+                    Dim F As New IO.FileInfo(OFD.FileName)
+                    ' The limit is 500000 bytes; a file of exactly that size is accepted.
+                    If F.Length > 500000.0 Then
+                        MsgBox("حجم فایل مورد نظر بیش از حدمجاز 500kB است!", MsgBoxStyle.Exclamation + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                    Else
+                        Dim FileStream As New System.IO.FileStream(OFD.FileName, System.IO.FileMode.Open, System.IO.FileAccess.Read)
+                        Dim reader As New System.IO.BinaryReader(FileStream)
+                        ' The upper bound is Length - 1, so the array holds the whole file, at
+                        ' most 500000 bytes.
+                        Dim photodata(CInt(FileStream.Length - 1)) As Byte
+                        FileStream.Read(photodata, 0, photodata.Length)
+                        ' GDI+ needs the source stream for the image's whole lifetime, so this
+                        ' MemoryStream is left open.
+                        Dim photoStream As New System.IO.MemoryStream(photodata)
+                        DGV.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = Image.FromStream(photoStream)
+                        FileStream.Close()
+                    End If
+                End If
+                ' LastUpdate is stamped even when the dialog is cancelled or the file is rejected.
+                For Each item As DataGridViewColumn In DGV.Columns
+                    If item.DataPropertyName = "LastUpdate" Then
+                        DGV.Rows(e.RowIndex).Cells(item.Name).Value = DatabaseHelper.LastUpdateStamp
+                    End If
+                Next
+            End If
+        Catch ex As Exception
+            ' Tags the log entry with the handler name.
+            ex.Source = "DGV_CellContentDoubleClick"
+            ReceiptUtilities.LogException(ex, False)
+        End Try
+    End Sub
+
+    Private Sub ValidateCellInput(ByVal DGV As DataGridView, ByVal e As System.Windows.Forms.DataGridViewCellValidatingEventArgs)
+        If e.RowIndex > -1 Then
+            If DGV.Columns(e.ColumnIndex).Name = ClosedAtColumn.Name Then
+                Dim Val As String = e.FormattedValue
+                If (Val.Split(".").Length <> 4 Or (Not IsNumeric(Val.Replace(".", "")))) Then
+                    MsgBox("قالب وارد شده برای IP صحیح نمی‌باشد!", MsgBoxStyle.Exclamation + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                    DGV.CancelEdit()
+                End If
+            ElseIf DGV.Columns(e.ColumnIndex).Name = UpdatedColumn.Name Then
+                ' IsNumeric runs first so the < 0 comparison never sees text; zero is accepted.
+                If Not IsNumeric(e.FormattedValue) Then
+                    MsgBox("درصد باید عدد باشد!", MsgBoxStyle.Exclamation + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                    DGV.CancelEdit()
+                ElseIf e.FormattedValue < 0 Then
+                    MsgBox("درصد باید مثبت باشد!", MsgBoxStyle.Exclamation + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                    DGV.CancelEdit()
+                End If
+            ElseIf DGV.Columns(e.ColumnIndex).Name = EstimateColumn2.Name Then
+                If Not IsNumeric(e.FormattedValue) Then
+                    MsgBox("مبلغ باید عدد باشد!", MsgBoxStyle.Exclamation + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                    DGV.CancelEdit()
+                ElseIf e.FormattedValue < 0 Then
+                    MsgBox("مبلغ باید مثبت باشد!", MsgBoxStyle.Exclamation + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                    DGV.CancelEdit()
+                End If
+            ElseIf DGV.Columns(e.ColumnIndex).Name = ResolutionColumn2.Name Then
+                If Not IsNumeric(e.FormattedValue) Then
+                    MsgBox("مبلغ باید عدد باشد!", MsgBoxStyle.Exclamation + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                    DGV.CancelEdit()
+                ElseIf e.FormattedValue < 0 Then
+                    MsgBox("مبلغ باید مثبت باشد!", MsgBoxStyle.Exclamation + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                    DGV.CancelEdit()
+                End If
+            ElseIf DGV.Columns(e.ColumnIndex).Name = ChannelColumn2.Name Then
+                If Not IsNumeric(e.FormattedValue) Then
+                    MsgBox("مبلغ باید عدد باشد!", MsgBoxStyle.Exclamation + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                    DGV.CancelEdit()
+                ElseIf e.FormattedValue < 0 Then
+                    MsgBox("مبلغ باید مثبت باشد!", MsgBoxStyle.Exclamation + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                    DGV.CancelEdit()
+                End If
+            End If
+        End If
+    End Sub
+
+    Private Sub HandleTotalReportDataError(ByVal DGV As DataGridView, ByVal e As System.Windows.Forms.DataGridViewDataErrorEventArgs)
+        Try
+            ' With CheckBox1 checked, data errors in the cashier column become -1 instead of a
+            ' message.
+            If CheckBox1.Checked AndAlso DGV.Columns(e.ColumnIndex).Name = CashierColumn.Name Then
+                If DGV.Columns.Count > e.ColumnIndex Then
+                    DGV.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = -1
+                End If
+            Else
+                ' If the cell value is Nothing, ToString throws, and the error is logged instead
+                ' of shown.
+                MsgBox(e.RowIndex & "," & e.ColumnIndex & "," & DGV.Rows(e.RowIndex).Cells(e.ColumnIndex).Value.ToString & "," & e.Exception.Message)
+            End If
+        Catch ex As Exception
+            ex.Source = "DGVTotalReport_DataError"
+            ReceiptUtilities.LogException(ex, False)
+        End Try
+    End Sub
+
+    Private Sub ShowCellErrorMessage(ByVal DGV As DataGridView, ByVal e As System.Windows.Forms.DataGridViewDataErrorEventArgs)
+        MsgBox(DGV.Rows(e.RowIndex).Cells(e.ColumnIndex).Value.ToString)
+    End Sub
+
+#End Region
+
+
+#Region "Roll Items Combo Selection Change Event"
+    Private Sub LoadItemsForRoll(ByVal CMB As ComboBox, ByVal e As System.EventArgs)
+
+        ' Only a Byte key above zero with visible text loads items; any other value type skips the
+        ' load.
+        If TypeOf (CMB.SelectedValue) Is Byte AndAlso CMB.SelectedValue > 0 AndAlso CMB.Text <> "" Then
+            ' Lists active items that either have no roll yet or already belong to this roll.
+            Dim DT As DataTable = DatabaseHelper.ExecuteQuery("SELECT ItemID,Topic FROM Items WHERE Active=1 AND (RollID IS NULL OR RollID=" & CMB.SelectedValue & ")", True, 30, True, True)
+            ItemsGrid2.DataSource = DT
+            ItemsGrid2.Visible = True
+            For Each Row As DataRow In _dataTable.Rows
+                If Row("RollID") = CMB.SelectedValue Then
+                    ' A trailing comma, as in "3,7,", yields an empty entry, which the check below
+                    ' skips.
+                    Dim IDs As String() = Row("ItemIDs").ToString.Split(",")
+                    For Each ROW0 As DataGridViewRow In ItemsGrid2.Rows
+                        ' Clears the mark first, so rows not in the list end up unchecked.
+                        ROW0.Cells(ResolvedColumn2.Name).Value = False
+                        For i As Integer = 0 To IDs.Length - 1
+                            ' Only Byte IDs are compared; the string entry is converted for the
+                            ' comparison.
+                            If ROW0.Cells(ItemIdColumn.Name).Value IsNot DBNull.Value AndAlso TypeOf (ROW0.Cells(ItemIdColumn.Name).Value) Is Byte AndAlso IDs(i) <> "" AndAlso ROW0.Cells(ItemIdColumn.Name).Value = IDs(i) Then ROW0.Cells(ResolvedColumn2.Name).Value = True
+                        Next
+                    Next
+                    ' Only the first row for this roll is used; if none matches, the checkboxes
+                    ' are left untouched.
+                    Exit For
+                End If
+            Next
+        End If
+    End Sub
+#End Region
+
+    Private Sub ReloadMuseums(ByVal sender As Object, ByVal e As System.EventArgs) Handles MuseumsButton.Click
+        My.Forms.PlaceEditForm.Close()
+        ' The grid reloads only after the modal editor closes, so edits made there appear in
+        ' LayoutIndex order.
+        My.Forms.PlaceEditForm.ShowDialog(Me)
+        Dim DT As DataTable = DatabaseHelper.ExecuteQuery("SELECT * FROM Museums ORDER BY LayoutIndex", True, 30, True, True)
+        ItemsGrid.DataSource = DT
+    End Sub
+
+    Private Sub ApplyTimeModeSelection(ByVal RB As RadioButton, ByVal e As System.EventArgs)
+        Try
+            Dim FDate As Integer = DatabaseHelper.FactureDate
+            If RB.Checked Then
+                If RB.Name = MonthlyReportRadio.Name Then
+                    ' FactureDate is split as yyyymmdd; 12345678 gives day "78", month "56" and
+                    ' year "1234".
+                    ComboBox04.Text = (DatabaseHelper.FactureDate Mod 100).ToString("00")
+                    ComboBox03.Text = (DatabaseHelper.FactureDate Mod 100).ToString("00")
+                    ComboBox06.Text = (Math.Floor(DatabaseHelper.FactureDate / 100) Mod 100).ToString("00")
+                    ComboBox05.Text = (Math.Floor(DatabaseHelper.FactureDate / 100) Mod 100).ToString("00")
+                    ComboBox02.Text = CStr(Math.Floor(DatabaseHelper.FactureDate / 10000))
+                    ComboBox01.Text = CStr(Math.Floor(DatabaseHelper.FactureDate / 10000))
+                    ' 00:00 to 23:59 covers whole days.
+                    NumericUpDown02.Value = 0
+                    EndHourUpDown2.Value = 23
+                    NumericUpDown01.Value = 0
+                    EndMinuteUpDown.Value = 59
+                    ComboBox03.Visible = False
+                    ComboBox05.Visible = False
+                    ComboBox01.Visible = False
+                    Label14.Visible = False
+                    Label16.Visible = False
+                    Label23.Visible = False
+                    CheckBox07.Visible = True
+                    CheckBox07.Checked = True
+                ElseIf RB.Name = DailyReportRadio.Name Then
+                    ComboBox04.Text = "01"
+                    ' Mod binds tighter than +, so 100 + 78 = 178 and dropping the first character
+                    ' leaves "78", a two-digit pad.
+                    ComboBox03.Text = (100 + FDate Mod 100).ToString.Substring(1)
+                    ComboBox06.Text = (100 + Math.Floor(FDate / 100) Mod 100).ToString.Substring(1)
+                    ComboBox05.Text = (100 + Math.Floor(FDate / 100) Mod 100).ToString.Substring(1)
+                    ComboBox02.Text = CStr(Math.Floor(FDate / 10000))
+                    ComboBox01.Text = CStr(Math.Floor(FDate / 10000))
+                    NumericUpDown02.Value = 0
+                    EndHourUpDown2.Value = 23
+                    NumericUpDown01.Value = 0
+                    EndMinuteUpDown.Value = 59
+                    ComboBox03.Visible = True
+                    ComboBox05.Visible = True
+                    ComboBox01.Visible = True
+                    Label14.Visible = True
+                    Label16.Visible = True
+                    Label23.Visible = True
+                    CheckBox07.Visible = False
+                    CheckBox07.Checked = False
+                End If
+            End If
+        Catch ex As Exception
+            ex.Source = "RButt_CheckedChanged"
+            ReceiptUtilities.LogException(ex, False)
+        End Try
+    End Sub
+
+End Class

@@ -1,0 +1,410 @@
+Imports App
+
+Partial Public Class ManagerForm
+    Inherits Form
+
+#Region "Search"
+    ''' <summary>
+    ''' Handles three buttons that share one filter. BrowseButton lists one row per invoice,
+    ''' SearchButton lists one row per invoice item, and SecondaryButton shows grouped totals split
+    ''' into local and foreign sales. Failures are logged, not shown.
+    ''' </summary>
+    Private Sub SearchClick(sender As Button, e As EventArgs)
+        Try
+            ChartPanel.SendToBack()
+            ' When the end-date combos are hidden, the search covers a single day, so the start
+            ' date is copied into the end date. SecondaryButton is refused here unless at least
+            ' one grouping option is checked.
+            If Not ComboBox01.Visible Then
+                If sender.Name = SecondaryButton.Name And Not (CheckBox01.Checked Or CheckBox02.Checked Or BreakdownCheckBox.Checked) Then
+                    MsgBox("بایستی یک گزینه را برای تفکیک انتخاب کنید!", MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                    Exit Sub
+                Else
+                    ComboBox01.Text = ComboBox02.Text
+                    ComboBox05.Text = ComboBox06.Text
+                    ComboBox03.Text = ComboBox04.Text
+                End If
+            End If
+
+            ' Dates are packed as year*10000 + month*100 + day, so integer order matches date
+            ' order. For example, 1400, 5 and 17 give 14000517.
+            Dim StartIfInt32 As Integer = CDbl(ComboBox02.Text) * 10000 + CDbl(ComboBox06.Text) * 100 + CDbl(ComboBox04.Text)
+            Dim EndIfInt32 As Integer = CDbl(ComboBox01.Text) * 10000 + CDbl(ComboBox05.Text) * 100 + CDbl(ComboBox03.Text)
+            ' Times are packed as hour*100 + minute, so 9:05 becomes 905.
+            Dim TimeStart As Integer = CDec(NumericUpDown02.Value * 100 + NumericUpDown01.Value)
+            Dim TimeEnd As Integer = CDec(EndHourUpDown2.Value * 100 + EndMinuteUpDown.Value)
+            ' All grids are hidden first; each branch below shows only its own grid.
+            DetailsGrid.Visible = False
+            OrdersGrid.Visible = False
+            HistoryGrid2.Visible = False
+            Dim DateFilter As String
+            ' When checked, start and end form one continuous span. Whole days strictly between
+            ' them match at any time, the start day matches from TimeStart on, and the end day
+            ' matches up to TimeEnd. The "Start<End OR" clause makes both time bounds apply when
+            ' start and end fall on the same day. When unchecked, the time window is applied to
+            ' every day in the range.
+            If IfCheckBox.Checked Then
+                ' Filters on WorkDate instead of FactureDate; the time bounds still use
+                ' FactureTime.
+                If DateFilterCheckBox.Checked Then
+                    DateFilter = " ((F.WorkDate>" & StartIfInt32 & " AND F.WorkDate<" & EndIfInt32 & ") OR " &
+                    "(F.WorkDate=" & StartIfInt32 & " AND F.FactureTime>=" & TimeStart & " AND (" & StartIfInt32 & "<" & EndIfInt32 & " OR F.FactureTime<=" & TimeEnd & ")) OR " &
+                    "(F.WorkDate=" & EndIfInt32 & " AND F.FactureTime<=" & TimeEnd & " AND (" & StartIfInt32 & "<" & EndIfInt32 & " OR F.FactureTime>=" & TimeStart & ")))"
+                Else
+                    DateFilter = " ((F.FactureDate>" & StartIfInt32 & " AND F.FactureDate<" & EndIfInt32 & ") OR " &
+                    "(F.FactureDate=" & StartIfInt32 & " AND F.FactureTime>=" & TimeStart & " AND (" & StartIfInt32 & "<" & EndIfInt32 & " OR F.FactureTime<=" & TimeEnd & ")) OR " &
+                    "(F.FactureDate=" & EndIfInt32 & " AND F.FactureTime<=" & TimeEnd & " AND (" & StartIfInt32 & "<" & EndIfInt32 & " OR F.FactureTime>=" & TimeStart & ")))"
+                End If
+            Else
+                If DateFilterCheckBox.Checked Then
+                    DateFilter = " F.WorkDate>=" & StartIfInt32 & " AND F.WorkDate<=" & EndIfInt32 & " AND F.FactureTime>=" & TimeStart & " AND F.FactureTime<=" & TimeEnd
+                Else
+                    DateFilter = " F.FactureDate>=" & StartIfInt32 & " AND F.FactureDate<=" & EndIfInt32 & " AND F.FactureTime>=" & TimeStart & " AND F.FactureTime<=" & TimeEnd
+                End If
+            End If
+
+            ' A NULL flag counts as 0, so an invoice with unset flags is treated as live.
+            Dim DateFilterNotCanceledAndRefundNotRequested As String = "(F.Cancel=0 OR F.Cancel IS NULL) AND (F.CancelRequest=0 OR F.CancelRequest IS NULL)"
+            Dim RefundNotRequested As String = "(F.Refunded=0 OR F.Refunded IS NULL) AND (F.RefundRequest=0 OR F.RefundRequest IS NULL)"
+            Dim Where_Status As String = ""
+            If ArchivedCheckBox.Visible And ArchivedCheckBox.Checked Then
+                If Where_Status = "" Then
+                    Where_Status &= " AND ("
+                End If
+                Where_Status &= "(" & DateFilterNotCanceledAndRefundNotRequested & " AND " & RefundNotRequested & " AND F.PayBillTypeID=" & 3 & ")"
+            End If
+            If CardPaymentCheckBox.Visible And CardPaymentCheckBox.Checked Then
+                If Where_Status = "" Then
+                    Where_Status &= " AND ("
+                Else
+                    Where_Status &= " OR "
+                End If
+                Where_Status &= "(" & DateFilterNotCanceledAndRefundNotRequested & " AND " & RefundNotRequested & " AND F.PayBillTypeID=" & 2 & ")"
+            End If
+            If CashPaymentCheckBox.Visible And CashPaymentCheckBox.Checked Then
+                If Where_Status = "" Then
+                    Where_Status &= " AND ("
+                Else
+                    Where_Status &= " OR "
+                End If
+                Where_Status &= "(" & DateFilterNotCanceledAndRefundNotRequested & " AND " & RefundNotRequested & " AND F.PayBillTypeID=" & 1 & ")"
+            End If
+            If CheckBox6.Checked Then
+                If Where_Status = "" Then
+                    Where_Status &= " AND ("
+                Else
+                    Where_Status &= " OR "
+                End If
+                Where_Status &= "(" & DateFilterNotCanceledAndRefundNotRequested & " AND " & RefundNotRequested & " AND F.PayBillTypeID=" & 0 & ")"
+            End If
+            ' The cancel and refund flags match regardless of payment kind.
+            If CancelledCheckBox.Checked Then
+                If Where_Status = "" Then
+                    Where_Status &= " AND ("
+                Else
+                    Where_Status &= " OR "
+                End If
+                Where_Status &= " F.Cancel=1 "
+            End If
+            If CancelRequestCheckBox.Checked Then
+                If Where_Status = "" Then
+                    Where_Status &= " AND ("
+                Else
+                    Where_Status &= " OR "
+                End If
+                Where_Status &= " F.CancelRequest=1 "
+            End If
+            If CheckBox12.Checked Then
+                If Where_Status = "" Then
+                    Where_Status &= " AND ("
+                Else
+                    Where_Status &= " OR "
+                End If
+                Where_Status &= " F.Refunded=1 "
+            End If
+            If CheckBox13.Checked Then
+                If Where_Status = "" Then
+                    Where_Status &= " AND ("
+                Else
+                    Where_Status &= " OR "
+                End If
+                Where_Status &= " F.RefundRequest=1 "
+            End If
+            If Where_Status <> "" Then Where_Status &= " ) "
+            DateFilter &= Where_Status
+
+            ' Same OR-group pattern as the status boxes, this time on FactureTypeID.
+            Dim Where_TF As String = ""
+            If ExclusiveCheck.Visible And ExclusiveCheck.Checked Then
+                If Where_TF = "" Then
+                    Where_TF &= " AND ("
+                End If
+                Where_TF &= " F.FactureTypeID=" & 3
+            End If
+            If AssignedCheck.Visible And AssignedCheck.Checked Then
+                If Where_TF = "" Then
+                    Where_TF &= " AND ("
+                Else
+                    Where_TF &= " OR "
+                End If
+                Where_TF &= " F.FactureTypeID=" & 2
+            End If
+            If CheckBox4.Visible And CheckBox4.Checked Then
+                If Where_TF = "" Then
+                    Where_TF &= " AND ("
+                Else
+                    Where_TF &= " OR "
+                End If
+                Where_TF &= " F.FactureTypeID=" & 1
+            End If
+            If Where_TF <> "" Then Where_TF &= " ) "
+            DateFilter &= Where_TF
+            ' By default the amount is the whole invoice's Payment. When a venue is chosen, the
+            ' join keeps only that venue's items, so the amount is rebuilt from those items
+            ' instead. For example, Number 3, Price 500 and Discount 100 give 1200. The _S form
+            ' sums for grouped queries; the _F form is per row.
+            Dim PrisePriceSum_S As String = "F.Payment"
+            Dim PrisePriceSum_F As String = "F.Payment"
+            ' The value must be a Byte above 0 with non-empty text; otherwise this filter is
+            ' skipped.
+            If TypeOf CategoryComboBox.SelectedValue Is Byte AndAlso CategoryComboBox.SelectedValue > 0 AndAlso CategoryComboBox.Text <> "" Then
+                DateFilter &= " AND FI.MuseumID=" & CategoryComboBox.SelectedValue
+                PrisePriceSum_S = "SUM(CONVERT(bigint,FI.Number*(FI.Price-ISNULL(FI.Discount,0))))"
+                PrisePriceSum_F = "CONVERT(bigint,FI.Number*(FI.Price-ISNULL(FI.Discount,0)))"
+            End If
+            If ReprintedCheckBox.Checked Then
+                DateFilter &= " AND F.ReprintTimes>0 "
+            End If
+            ' True is -1 in VB, so the sum is -1 only when exactly one box is checked. Checking
+            ' both or neither adds no filter.
+            If CheckBox9.Checked + CheckBox10.Checked = -1 Then
+                DateFilter &= " AND " & If(CheckBox9.Checked, "FI.Used=1", "(FI.Used=0 OR FI.Used IS NULL)")
+            End If
+            If TypeOf ProvinceComboBox.SelectedValue Is Byte AndAlso ProvinceComboBox.SelectedValue > 0 AndAlso ProvinceComboBox.Text <> "" Then
+                DateFilter &= " AND F.ProvinceID=" & ProvinceComboBox.SelectedValue
+            End If
+            If TypeOf ComboBox09.SelectedValue Is Byte AndAlso ComboBox09.SelectedValue > 0 AndAlso ComboBox09.Text <> "" Then
+                DateFilter &= " AND F.CountryID=" & ComboBox09.SelectedValue
+            End If
+            If ReprintedCheckBox.Checked Then
+                DateFilter &= " AND F.ReprintTimes>0 "
+            End If
+            If ComboBox08.Visible AndAlso TypeOf ComboBox08.SelectedValue Is Byte AndAlso ComboBox08.SelectedValue > 0 AndAlso ComboBox08.Text <> "" Then
+                DateFilter &= " AND ISNULL(F.CustomerCategoryID,0)=" & ComboBox08.SelectedValue
+            End If
+            ' Unlike the other combos, value 0 is accepted here and matches PartnerCompanyID 0.
+            If TypeOf FilterComboBox.SelectedValue Is Byte AndAlso FilterComboBox.Text <> "" Then
+                If FilterComboBox.SelectedValue = 0 Then
+                    DateFilter &= " AND F.PartnerCompanyID=0"
+                Else
+                    DateFilter &= " AND F.PartnerCompanyID=" & FilterComboBox.SelectedValue
+                End If
+            End If
+
+            ' Same exactly-one test as above; CheckBox06 selects foreign invoices.
+            If CheckBox05.Checked + CheckBox06.Checked = -1 Then
+                DateFilter &= " AND F.[Foreign]=" & If(CheckBox06.Checked, "1", "0")
+            End If
+
+            ' Keeps only invoices that appear more than once in Facture_Archive.
+            If ActiveCheckBox2.Checked Then
+                DateFilter &= " AND F.FactureID in (select FactureID from Facture_Archive group by FactureID HAVING COUNT(Facture_Archive.FactureID)>1)"
+            End If
+            ' The cashier or kiosk filter applies only when type 1 is the only invoice type
+            ' selected.
+            If CheckBox4.Checked And CheckBox4.Visible And Not (AssignedCheck.Checked And AssignedCheck.Visible) And Not (ExclusiveCheck.Checked And ExclusiveCheck.Visible) Then
+                If DueCombo.Visible And AllTicketsCheck.Checked AndAlso Not DueCombo.Text = "" AndAlso Not DueCombo.SelectedValue Is Nothing AndAlso TypeOf DueCombo.SelectedValue Is Integer Then
+                    DateFilter &= " AND F.FactureTypeID=1 And F.CashierID_KioskID = " & DueCombo.SelectedValue
+                Else
+                    DateFilter &= " AND F.FactureTypeID=1 "
+                End If
+            End If
+            If AssignedCheck.Checked And Not CheckBox4.Checked And Not (ExclusiveCheck.Checked And ExclusiveCheck.Visible) Then
+                If CategoryCombo.Visible AndAlso CheckBox2.Checked AndAlso Not CategoryCombo.Text = "" AndAlso Not CategoryCombo.SelectedValue Is Nothing AndAlso TypeOf CategoryCombo.SelectedValue Is Byte Then
+                    DateFilter &= " AND F.FactureTypeID=2 AND F.CashierID_KioskID =" & CategoryCombo.SelectedValue
+                Else
+                    DateFilter &= " AND F.FactureTypeID=2 "
+                End If
+            End If
+            ' A blank or spaces-only entry means no customer filter. Single quotes are doubled so
+            ' the value stays inside the SQL string literal.
+            If Not CustomerComboBox.SelectedValue Is DBNull.Value AndAlso Not CustomerComboBox.Text.Replace(" ", "") = "" Then
+                DateFilter &= " AND F.CustomerID='" & CustomerComboBox.SelectedValue.ToString.Replace("'", "''") & "'"
+            End If
+            If CustomerTotalCheckBox.Checked Then
+                DateFilter &= " AND NOT F.CustomerID IS NULL"
+            End If
+            Dim dtOffsSale As New DataTable
+            Dim dtOnsSale As New DataTable
+            ' Joining items repeats each invoice once per item. The inner query therefore groups
+            ' back to one row per invoice before the outer query counts invoices and sums Discount
+            ' and Payment, so these are not multiplied by the item count.
+            dtOffsSale = DatabaseHelper.ExecuteQuery("SELECT ISNULL(COUNT(FF.FactureNumber),0) AS FactureNumber,ISNULL(SUM(CONVERT(DECIMAL(10,1),FF.Discount,0)),0) AS Discount,ISNULL(SUM(CONVERT(bigint,FF.Payment,0)),0) AS TotalPrice FROM " &
+                                      "(" &
+                                      "SELECT (F.FactureNumber) AS FactureNumber,(F.Discount) AS Discount," & PrisePriceSum_S & " AS Payment,C.FullName AS CustomerFullName FROM ((Factures AS F LEFT OUTER JOIN Customers AS C ON F.CustomerID=C.CustomerID) INNER JOIN (Facture_Item AS FI INNER JOIN Museums AS M ON M.MuseumID=FI.MuseumID) ON F.FactureID=FI.FactureID) WHERE " & DateFilter &
+                                      " GROUP BY F.FactureNumber,F.FactureDate,F.Discount,F.Payment,C.FullName,F.ReprintTimes" &
+                                      ") AS FF", True, 60, True, True)
+            ' ExecuteQuery returns Nothing on failure and sets MessageText.
+            If dtOffsSale Is Nothing And Not DatabaseHelper.MessageText = "" Then
+                MsgBox(DatabaseHelper.MessageText, DatabaseHelper.MessageStyle, DatabaseHelper.MessageTitle)
+                Exit Sub
+            End If
+            ' Item-level totals: ticket count, gross price, and net amount after the per-item
+            ' discount.
+            dtOnsSale = DatabaseHelper.ExecuteQuery("SELECT ISNULL(SUM(FI.Number),0) AS MuseumNumber,ISNULL(SUM(CONVERT(bigint,FI.Price*FI.Number)),0) AS TotalPrice,ISNULL(SUM(CONVERT(bigint,FI.Number*(FI.Price-ISNULL(FI.Discount,0)))),0) AS TotalCash FROM ((Factures AS F LEFT OUTER JOIN Customers AS C ON F.CustomerID=C.CustomerID) INNER JOIN (Facture_Item AS FI INNER JOIN Museums AS M ON M.MuseumID=FI.MuseumID) ON F.FactureID=FI.FactureID) WHERE " & DateFilter, True, 60, True, True)
+            If dtOnsSale Is Nothing And Not DatabaseHelper.MessageText = "" Then
+                MsgBox(DatabaseHelper.MessageText, DatabaseHelper.MessageStyle, DatabaseHelper.MessageTitle)
+                Exit Sub
+            End If
+            ReferenceTextBox2.Text = (Convert.ToInt64(dtOnsSale.Rows(0).Item("TotalPrice")) / DatabaseHelper.ReservedCount).ToString("###,##0")
+            DiscountSummaryTextBox.Text = (Convert.ToInt64(dtOffsSale.Rows(0).Item("TotalPrice")) / DatabaseHelper.ReservedCount).ToString("###,##0")
+            NumberSummaryTextBox.Text = (Convert.ToInt64(dtOffsSale.Rows(0).Item("Discount")) / DatabaseHelper.ReservedCount).ToString("###,##0")
+            NoteTextBox3.Text = Convert.ToInt64(dtOnsSale.Rows(0).Item("MuseumNumber")).ToString("###,##0")
+            PaymentSummaryTextBox.Text = Convert.ToInt64(dtOffsSale.Rows(0).Item("FactureNumber")).ToString("###,##0")
+            ' Item-only columns are hidden by default; the SearchButton branch turns most of them
+            ' back on.
+            DetailsGrid.Columns.Item(CustomerNameColumn.Name).Visible = False
+            DetailsGrid.Columns.Item(CheckedTimeColumn.Name).Visible = False
+            DetailsGrid.Columns.Item(CheckedDateColumn.Name).Visible = False
+            DetailsGrid.Columns.Item(NumberColumn.Name).Visible = False
+            DetailsGrid.Columns.Item(UsedNumberColumn.Name).Visible = False
+            DetailsGrid.Columns.Item(CountryComboColumn.Name).Visible = False
+            DetailsGrid.Columns.Item(ProvinceComboColumn.Name).Visible = False
+            DetailsGrid.Columns.Item(UsedColumn.Name).Visible = False
+
+            If sender.Name = BrowseButton.Name Then
+                ' The exact-payment filter is added after the summary queries, so the totals above
+                ' do not reflect it.
+                If DurationUpDown.Value > 0 Then DateFilter &= " AND F.Payment=" & DurationUpDown.Value
+                DetailsGrid.Visible = True
+                ' CashierID_KioskID*10+FactureTypeID packs both values into one column; 12 and
+                ' type 1 give 121. Item columns are NULL so the table has the same shape as the
+                ' item listing.
+                dtOffsSale = DatabaseHelper.ExecuteQuery("SELECT F.PayBillTypeID ,F.FactureID,F.FactureNumber,F.FactureDate,F.FactureTime,F.CustomerCategoryID," &
+                                      "SUM(FI.Number) AS Number,SUM(CONVERT(bigint,FI.Number*FI.Price)) AS Prices," & PrisePriceSum_S & " AS TPrice,F.Discount,F.RRN,F.Cancel,F.[Foreign],F.CountryID,F.ProvinceID,F.ReprintTimes" &
+                                      ",(F.CashierID_KioskID*10+F.FactureTypeID) AS CashierID_KioskID,NULL AS MuseumName,NULL AS UsedNumber,NULL AS Used,NULL AS CheckedDate,NULL AS CheckedTime,C.FullName AS CustomerFullName" &
+                                      " FROM (Factures AS F LEFT OUTER JOIN Customers AS C ON F.CustomerID=C.CustomerID) INNER JOIN (Facture_Item AS FI INNER JOIN Museums AS M ON FI.MuseumID=M.MuseumID) ON FI.FactureID=F.FactureID" &
+                                      " WHERE " & DateFilter &
+                                      " GROUP BY F.PayBillTypeID ,F.FactureID,F.FactureNumber,F.FactureDate,F.FactureTime,F.Cancel,F.Payment,C.FullName,F.Discount,F.RRN,F.ReprintTimes" &
+                                      ",F.FactureTypeID,F.CashierID_KioskID,F.[Foreign],F.CountryID,F.ProvinceID,F.CustomerCategoryID" &
+                                      " ORDER BY F.FactureDate,F.FactureTime,F.FactureNumber", True, 60, True, True)
+                If dtOffsSale Is Nothing And Not DatabaseHelper.MessageText = "" Then
+                    MsgBox(DatabaseHelper.MessageText, DatabaseHelper.MessageStyle, DatabaseHelper.MessageTitle)
+                    Exit Sub
+                End If
+                DetailsGrid.DataSource = dtOffsSale
+            ElseIf sender.Name = SearchButton.Name Then
+                DetailsGrid.Columns.Item(CustomerNameColumn.Name).Visible = True
+                DetailsGrid.Columns.Item(CheckedTimeColumn.Name).Visible = True
+                DetailsGrid.Columns.Item(CheckedDateColumn.Name).Visible = True
+                DetailsGrid.Columns.Item(NumberColumn.Name).Visible = True
+                DetailsGrid.Columns.Item(UsedNumberColumn.Name).Visible = True
+                DetailsGrid.Columns.Item(CountryComboColumn.Name).Visible = True
+                DetailsGrid.Columns.Item(UsedColumn.Name).Visible = True
+                UsedColumn.Visible = True
+                If DurationUpDown.Value > 0 Then DateFilter &= " AND F.Payment=" & DurationUpDown.Value
+                DetailsGrid.Visible = True
+                ' No GROUP BY here, so an invoice with several items appears on several rows.
+                dtOffsSale = DatabaseHelper.ExecuteQuery("SELECT F.PayBillTypeID ,F.FactureID,F.FactureNumber,F.FactureDate,F.FactureTime,F.CustomerCategoryID" &
+                                      ",FI.Number,(FI.Number*FI.Price) AS Prices," & PrisePriceSum_F & " AS TPrice,F.Discount,F.RRN,F.Cancel,F.[Foreign],F.CountryID,F.ProvinceID,F.ReprintTimes" &
+                                      ",(F.CashierID_KioskID*10+F.FactureTypeID) AS CashierID_KioskID,M.Topic AS MuseumName,FI.UsedNumber,FI.Used,FI.CheckedDate,FI.CheckedTime,C.FullName AS CustomerFullName" &
+                                      " FROM (Factures AS F LEFT OUTER JOIN Customers AS C ON F.CustomerID=C.CustomerID) INNER JOIN (Facture_Item AS FI INNER JOIN Museums AS M ON FI.MuseumID=M.MuseumID) ON FI.FactureID=F.FactureID" &
+                                      " WHERE " & DateFilter &
+                                      " ORDER BY F.FactureDate,F.FactureTime,F.FactureNumber", True, 60, True, True)
+                If dtOffsSale Is Nothing And Not DatabaseHelper.MessageText = "" Then
+                    MsgBox(DatabaseHelper.MessageText, DatabaseHelper.MessageStyle, DatabaseHelper.MessageTitle)
+                    Exit Sub
+                End If
+                DetailsGrid.DataSource = dtOffsSale
+            ElseIf sender.Name = SecondaryButton.Name Then
+                OrdersGrid.Columns(ItemNameColumn.Name).Visible = BreakdownCheckBox.Checked
+                OrdersGrid.Columns(ChannelColumn.Name).Visible = BreakdownCheckBox.Checked
+                OrdersGrid.Columns(ReferenceColumn2.Name).Visible = BreakdownCheckBox.Checked
+                OrdersGrid.Columns(TagsColumn2.Name).Visible = CheckBox01.Checked
+                OrdersGrid.Columns(HistoryColumn2.Name).Visible = CheckBox02.Checked
+                ' DateFilter0 is the GROUP BY list, DateFilter1 is the ORDER BY list, and
+                ' DateFilter2 is the SELECT prefix. Dimensions that are not chosen are selected as
+                ' constants, so both result tables always have the same columns.
+                Dim DateFilter0 As String = ""
+                Dim DateFilter1 As String = ""
+                Dim DateFilter2 As String = ""
+                If CheckBox01.Checked Then
+                    DateFilter1 &= "F.FactureDate,"
+                    DateFilter0 &= "F.FactureDate,"
+                    DateFilter2 &= "ISNULL(F.FactureDate,0) AS FactureDate,"
+                Else
+                    DateFilter2 &= "0 AS FactureDate,"
+                End If
+                If CheckBox02.Checked Then
+                    ' Groups by hour; a FactureTime of 1435 falls in bucket 14.
+                    DateFilter0 &= "FLOOR(F.FactureTime/100),"
+                    DateFilter1 &= "FLOOR(F.FactureTime/100),"
+                    DateFilter2 &= "ISNULL(FLOOR(F.FactureTime/100),0) AS FactureTime,"
+                Else
+                    DateFilter2 &= "0 AS FactureTime,"
+                End If
+                If BreakdownCheckBox.Checked Then
+                    DateFilter0 &= "M.MuseumID,M.LayoutIndex,M.Price,M.Topic,M.Price_Foreign"
+                    DateFilter1 &= "M.LayoutIndex"
+                    DateFilter2 &= "M.MuseumID,M.Topic,M.Price,M.Price_Foreign,"
+                Else
+                    DateFilter2 &= "0 AS MuseumID,'' AS Topic,0 AS Price,0 AS Price_Foreign,"
+                End If
+                ' Removes the trailing comma. Both lists must be non-empty here, which requires at
+                ' least one grouping option to be checked.
+                If DateFilter0.Substring(DateFilter0.Length - 1) = "," Then DateFilter0 = DateFilter0.Substring(0, DateFilter0.Length - 1)
+                If DateFilter1.Substring(DateFilter1.Length - 1) = "," Then DateFilter1 = DateFilter1.Substring(0, DateFilter1.Length - 1)
+                ' Museums is the outer side of the join and the filter sits in the ON clause, so
+                ' venues with no sales still appear with zero totals. This query takes local sales
+                ' ([Foreign]=0) and the next takes foreign sales.
+                dtOffsSale = DatabaseHelper.ExecuteQuery("SELECT " & DateFilter2 & "SUM(FI.Number) AS Number,0 AS Number_Foreign,ISNULL(SUM(CONVERT(bigint,FI.Price*FI.Number)),0) AS TPrice,CONVERT(bigint,0) AS TPrice_Foreign,0 AS [Percent] FROM (Museums AS M LEFT OUTER JOIN ((Factures AS F LEFT OUTER JOIN Customers AS C ON F.CustomerID=C.CustomerID) INNER JOIN Facture_Item AS FI ON F.FactureID=FI.FactureID AND F.[Foreign]=0) ON FI.MuseumID=M.MuseumID AND " & DateFilter & ") GROUP BY " & DateFilter0 & " ORDER BY " & DateFilter1, True, 60, True, True)
+                dtOnsSale = DatabaseHelper.ExecuteQuery("SELECT " & DateFilter2 & "SUM(FI.Number) AS Number_Foreign,ISNULL(SUM(CONVERT(bigint,FI.Price*FI.Number)),0) AS TPrice_Foreign,0 AS [Percent] FROM (Museums AS M LEFT OUTER JOIN ((Factures AS F LEFT OUTER JOIN Customers AS C ON F.CustomerID=C.CustomerID) INNER JOIN Facture_Item AS FI ON F.FactureID=FI.FactureID AND F.[Foreign]=1) ON FI.MuseumID=M.MuseumID AND " & DateFilter & ") GROUP BY " & DateFilter0 & " ORDER BY " & DateFilter1, True, 60, True, True)
+                If dtOffsSale Is Nothing Then
+                    MsgBox(DatabaseHelper.MessageText, MsgBoxStyle.Exclamation, "Error")
+                    Exit Sub
+                End If
+                ' Rows are collected and removed after the loop, because removing them inside it
+                ' would shift the indexes.
+                Dim removeList As New List(Of DataRow)()
+                For i = 0 To dtOffsSale.Rows.Count - 1
+                    ' With date or hour grouping, the unsold venue rows get a NULL date or hour,
+                    ' which ISNULL turns into 0. Those rows are dropped.
+                    If CheckBox01.Checked AndAlso dtOffsSale.Rows(i).Item("FactureDate") = 0 Then
+                        removeList.Add(dtOffsSale.Rows(i))
+                    ElseIf CheckBox02.Checked AndAlso dtOffsSale.Rows(i).Item("FactureTime") = 0 Then
+                        removeList.Add(dtOffsSale.Rows(i))
+                    End If
+                    ' Copies the foreign totals from the first foreign row with the same grouping
+                    ' keys. Rows with no match keep 0.
+                    For j = 0 To dtOnsSale.Rows.Count - 1
+                        If BreakdownCheckBox.Checked AndAlso Not (dtOffsSale.Rows(i).Item("MuseumID") = dtOnsSale.Rows(j).Item("MuseumID")) Then Continue For
+                        If CheckBox01.Checked AndAlso Not dtOffsSale.Rows(i).Item("FactureDate") = dtOnsSale.Rows(j).Item("FactureDate") Then Continue For
+                        If CheckBox02.Checked AndAlso Not dtOffsSale.Rows(i).Item("FactureTime") = dtOnsSale.Rows(j).Item("FactureTime") Then Continue For
+                        dtOffsSale.Rows(i).Item("Number_Foreign") = dtOnsSale.Rows(j).Item("Number_Foreign")
+                        dtOffsSale.Rows(i).Item("TPrice_Foreign") = dtOnsSale.Rows(j).Item("TPrice_Foreign")
+                        Exit For
+                    Next
+                    ' This is each venue's share of the overall gross, counting local plus
+                    ' foreign; 250 out of 1000 gives 25. It is computed only for a venue-only
+                    ' breakdown, and skipped when the total is 0 to avoid dividing by zero.
+                    If Not CDbl(ReferenceTextBox2.Text) = 0 AndAlso BreakdownCheckBox.Checked AndAlso Not CheckBox01.Checked AndAlso Not CheckBox02.Checked Then
+                        dtOffsSale.Rows(i).Item("Percent") = CInt(100 * (dtOffsSale.Rows(i).Item("TPrice_Foreign") + dtOffsSale.Rows(i).Item("TPrice")) / ReferenceTextBox2.Text)
+                    End If
+                Next
+                For Each dr As DataRow In removeList
+                    dtOffsSale.Rows.Remove(dr)
+                Next
+                OrdersGrid.Columns(EstimateColumn.Name).Visible = BreakdownCheckBox.Checked And Not CheckBox01.Checked And Not CheckBox02.Checked
+                OrdersGrid.Visible = True
+                OrdersGrid.Visible = True
+                OrdersGrid.DataSource = dtOffsSale
+            End If
+        Catch ex As Exception
+            ' Tags the log entry with this handler's name. The exception is not rethrown.
+            ex.Source = "Search_Click"
+            ReceiptUtilities.LogException(ex, False)
+        End Try
+    End Sub
+
+#End Region
+End Class

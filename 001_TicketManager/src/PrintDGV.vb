@@ -1,0 +1,479 @@
+Imports System.Drawing
+Imports System.Drawing.Printing
+Imports OnBarcode.Barcode
+Imports System.IO
+
+
+Partial Public Class PrintDGV
+
+    ''' <summary>
+    ''' One piece of text together with everything needed to draw it: font, brush, target rectangle
+    ''' and format.
+    ''' </summary>
+    Public Structure PrintTex
+        Public Text As String
+        Public Font As Font
+        Public Brushes As Brush
+        Public rect As RectangleF
+        Public TextFormat As StringFormat
+    End Structure
+
+    Public Enum Scale
+
+
+        Small = 0
+        Large = 1
+
+    End Enum
+
+    Public Shared datagrid As DataGridView
+
+    Public Shared WithEvents PrintDoc As New System.Drawing.Printing.PrintDocument()
+
+    Public Shared MyName As String = ""
+
+    Public Shared HeaderText As String = ""
+
+
+    Public Shared HeaderMessage As String = ""
+
+    Public Shared PrintDate As String = ""
+    Public Shared PrintTime As String = ""
+
+    Public Shared PrintBarcode As String = ""
+    Public Shared PrintNumber As String = ""
+    Public Shared DeliveryTime As String = ""
+
+    Public Shared PrintFooter As String = ""
+    Private Shared DoNotPrintHead As List(Of String) = New List(Of String)
+    Private Shared HeadText As List(Of String) = New List(Of String)
+    Private Shared FirstPage As Boolean = True
+    Private Shared CountColumn As Int16 = 0
+    Public Shared NewFontHeader As New System.Drawing.Font("B Mitra", 10, FontStyle.Bold)
+    Public Shared NewFontRows As New System.Drawing.Font("B Mitra", 11, FontStyle.Regular)
+    Public Shared NewFontFooter1 As New System.Drawing.Font("B Mitra", 11, FontStyle.Regular)
+    Public Shared _PrinterName As String
+
+
+    Public Shared TitleRowCount As Integer
+
+    Public Shared ColumnCount As Integer
+
+    Public Shared FillBlack As Boolean
+
+    Private Shared lstTexts As List(Of PrintTex)
+    Public Shared FastPrint As Boolean
+
+    Public Shared Logo As Image
+
+    ''' <summary>
+    ''' Loaded once when the class is first touched, so a missing Image\Hand.png file makes the
+    ''' first use of any shared member throw TypeInitializationException.
+    ''' </summary>
+    Private Shared HandImage As Image = Image.FromFile(AppDomain.CurrentDomain.BaseDirectory & "Image\Hand.png")
+
+
+    Public Shared margins As New System.Drawing.Printing.Margins
+
+    Public Shared theScale As Scale = Scale.Small
+
+
+    Public Shared Seller As String
+    Public Shared CustomerName As String
+    Private Shared HeaderFontSize As Integer = 11
+    Private Shared DGVFontSize As Integer = 14
+    Private Shared AgancyNameFontSize As Integer = 14
+    Private Shared TrackingCodeFontSize As Integer = 16
+    Private Shared DestinationFontSize As Integer = 16
+
+    Private Shared SenderFontSize As Integer = 14
+    Private Shared SenderWidth As Integer = 42
+    Private Shared RecieverFontSize As Integer = 12
+    Private Shared RecieverWidth As Integer = 26
+    Private Shared DestinationCityFontSize As Integer = 12
+    Private Shared GivableCostFontSize As Integer = 8
+    Private Shared SenderMobileFontSize As Integer = 14
+    Private Shared RecieverMobileFontSize As Integer = 12
+    Private Shared GivableCostTitleFontSize As Integer = 8
+    Private Shared TicketHeadFontSize As Integer = 10
+    Private Shared TicketFooterFontSize As Integer = 12
+
+    ''' <summary>
+    ''' Runs at the start of every print job, including the run that feeds the preview. That is why
+    ''' all page and row counters are reset here, so each run starts again at row 1.
+    ''' </summary>
+    Private Shared Sub PrintDoc_BeginPrint(sender As Object, ev As Printing.PrintEventArgs) Handles PrintDoc.BeginPrint
+        Try
+            Dim cellStyle As New DataGridViewCellStyle()
+            cellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
+            cellStyle.ForeColor = System.Drawing.Color.IndianRed
+            cellStyle.BackColor = Color.Ivory
+
+            sfLeftMid = New StringFormat()
+            sfCenterMid = New StringFormat(StringFormatFlags.MeasureTrailingSpaces)
+
+            sfLeftMid.Alignment = StringAlignment.Center
+            sfLeftMid.LineAlignment = StringAlignment.Center
+            sfLeftMid.Trimming = StringTrimming.EllipsisCharacter
+            ' The formats that set DirectionRightToLeft lay out text right to left. This matches
+            ' the grid, which is switched to RightToLeft before printing.
+            sfLeftMid.FormatFlags = StringFormatFlags.DirectionRightToLeft
+
+            sfCenterMid = New StringFormat(StringFormatFlags.LineLimit)
+            sfCenterMid.Alignment = StringAlignment.Center
+            sfCenterMid.LineAlignment = StringAlignment.Near
+            sfCenterMid.Trimming = StringTrimming.EllipsisCharacter
+
+            sfoLeftMid = New StringFormat(StringFormatFlags.LineLimit)
+            sfoLeftMid.Alignment = StringAlignment.Near
+            sfoLeftMid.LineAlignment = StringAlignment.Center
+            sfoLeftMid.Trimming = StringTrimming.EllipsisCharacter
+            sfoLeftMid.FormatFlags = StringFormatFlags.DirectionRightToLeft
+
+            sfoCenterMid = New StringFormat(StringFormatFlags.LineLimit)
+            sfoCenterMid.Alignment = StringAlignment.Far
+            sfoCenterMid.LineAlignment = StringAlignment.Center
+            sfoCenterMid.Trimming = StringTrimming.EllipsisCharacter
+            sfoCenterMid.FormatFlags = StringFormatFlags.DirectionRightToLeft
+
+
+            sf = New StringFormat(StringFormatFlags.LineLimit)
+            sf.Alignment = StringAlignment.Near
+            sf.LineAlignment = StringAlignment.Center
+            sf.Trimming = StringTrimming.EllipsisCharacter
+
+
+            sf_rowText = New StringFormat(StringFormatFlags.LineLimit)
+            sf_rowText.Alignment = StringAlignment.Near
+            sf_rowText.LineAlignment = StringAlignment.Far
+            sf_rowText.Trimming = StringTrimming.EllipsisCharacter
+            sf_rowText.FormatFlags = StringFormatFlags.DirectionRightToLeft
+
+            sf_HeaderDGV = New StringFormat(StringFormatFlags.LineLimit)
+            sf_HeaderDGV.Alignment = StringAlignment.Center
+            sf_HeaderDGV.LineAlignment = StringAlignment.Near
+            sf_HeaderDGV.Trimming = StringTrimming.EllipsisCharacter
+            sf_HeaderDGV.FormatFlags = StringFormatFlags.DirectionRightToLeft
+
+            sf_HeaderDGV1 = New StringFormat()
+            sf_HeaderDGV1.Alignment = StringAlignment.Center
+            sf_HeaderDGV1.LineAlignment = StringAlignment.Near
+            sf_HeaderDGV1.Trimming = StringTrimming.EllipsisCharacter
+            sf_HeaderDGV1.FormatFlags = StringFormatFlags.DirectionRightToLeft
+
+            PrintRows.Clear()
+            PageCounter_Per_Page.Clear()
+            MsgPrint.Clear()
+            ColCounter = 0
+            NextPrintPageCounter = 0
+            tb = New TextBox
+
+            TotalWidth = 0
+            ' Only visible columns whose header text is in DoNotPrintHead add to TotalWidth. If
+            ' the sum goes past the Short range, CShort throws and the Catch below shows the
+            ' message.
+            For Each c As DataGridViewColumn In datagrid.Columns
+                If c.Visible = False Then
+                    Continue For
+                End If
+                If Not DoNotPrintHead.Contains(c.HeaderText) Then
+                    Continue For
+                End If
+                c.HeaderCell.Style = cellStyle
+                TotalWidth = CShort(TotalWidth + c.Width)
+            Next
+            RowIndex = 1
+            First = True
+            ColumnIndex = 0
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
+    End Sub
+
+
+#Region "Private Functions"
+
+
+    'Draw Rounded Corners
+    Private Shared Function DrawRoundedCorners(ByVal x As Single, ByVal y As Single, ByVal Width As Single, ByVal Height As Single, ByVal radius As Single) As Drawing2D.GraphicsPath
+        Dim graphPath As New Drawing2D.GraphicsPath()
+        ' r is the arc diameter, clamped to the shorter side. For example, width 100, height 30
+        ' and radius 20 give r = 40, which is cut to 30.
+        Dim r As Single = radius + radius
+
+        If Height < Width Then
+            If r > Height Then r = Height
+        Else
+            If r > Width Then r = Width
+        End If
+        graphPath.StartFigure()
+        ' Each of these lines has zero length and only marks a point that links the arcs.
+        ' CloseAllFigures then closes the outline.
+        graphPath.AddLine(x, y + radius, x, y + radius)
+        graphPath.AddArc(x, y, r, r, 180, 90)
+        graphPath.AddLine(x + radius, y, x + radius, y)
+        graphPath.AddLine(x + Width - radius, y, x + Width - radius, y)
+        graphPath.AddArc(x + Width - r, y, r, r, 270, 90)
+        graphPath.AddLine(x + Width, y + radius, x + Width, y + radius)
+        graphPath.AddLine(x + Width, y + Height - radius, x + Width, y + Height - radius)
+        graphPath.AddArc(x + Width - r, y + Height - r, r, r, 0, 90)
+        graphPath.AddLine(x + Width - radius, y + Height, x + Width - radius, y + Height)
+        graphPath.AddLine(x + radius, y + Height, x + radius, y + Height)
+        graphPath.AddArc(x, y + Height - r, r, r, 90, 90)
+        graphPath.AddLine(x, y + Height - radius, x, y + Height - radius)
+        graphPath.CloseAllFigures()
+        Return graphPath
+    End Function
+
+    'Get Barcode Image
+    Private Shared Function GetBarcodeImage(ByVal barcodeData As String, ByVal barcodeWidth As Integer, ByVal barcodeHeight As Integer)
+
+        Dim barcode As New Linear()
+        barcode.Data = barcodeData
+        barcode.UOM = UnitOfMeasure.PIXEL
+        barcode.X = 1.0F
+        barcode.Y = barcodeHeight
+        barcode.LeftMargin = 0.0F
+        barcode.RightMargin = 0.0F
+        barcode.TopMargin = 0.0F
+        barcode.BottomMargin = 0.0F
+
+        Dim Width_scale_factor = 2
+        ' The resolution and the bar width are both doubled by the same factor. For example, a
+        ' width of 200 is rendered as 400 at a resolution of 180.
+        barcode.Resolution = 90 * Width_scale_factor
+        barcode.BarcodeWidth = barcodeWidth * Width_scale_factor
+        barcode.BarcodeHeight = barcodeHeight * Width_scale_factor * 2
+        barcode.BarAlignment = AlignmentHori.CENTER
+        barcode.AutoResize = True
+        barcode.Rotate = Rotate.Rotate0
+        barcode.ShowText = False
+
+
+        barcode.TextFont = New Font("B Nazanin", 16, FontStyle.Regular)
+        barcode.TextMargin = 6
+        barcode.Format = Imaging.ImageFormat.Gif
+
+        ' The bars are rendered into a canvas twice the requested height and only the lower half
+        ' is kept. For example, with barcodeHeight 40 the canvas is 80 pixels tall and rows 40 to
+        ' 79 become the result.
+        Dim temp As New Bitmap(barcodeWidth, barcodeHeight * 2)
+        Dim graphic_temp As Graphics = Graphics.FromImage(temp)
+        graphic_temp.Clear(Color.White)
+        barcode.drawBarcode(graphic_temp)
+
+        Dim final As New Bitmap(barcodeWidth, barcodeHeight)
+        Dim graphic_final As Graphics = Graphics.FromImage(final)
+        graphic_final.DrawImage(temp, New Rectangle(0, 0, barcodeWidth, barcodeHeight), New Rectangle(0, barcodeHeight, barcodeWidth, barcodeHeight), GraphicsUnit.Pixel)
+
+        Return final
+    End Function
+
+    Private Shared Function GetBarcodeImage(ByVal barcodeData As String, ByVal barcodeHeight As Integer)
+
+        Dim barcode As New Linear()
+        barcode.Data = barcodeData
+        barcode.X = 1.0F
+        ' The bar height is doubled because only the lower barcodeHeight rows of the rendered
+        ' image are copied out below. The output width is taken from the rendered image, not
+        ' chosen by the caller.
+        barcode.Y = barcodeHeight * 2
+        barcode.ShowText = False
+
+
+        Dim strm As MemoryStream = New MemoryStream()
+        barcode.drawBarcode(strm)
+        Dim temp_Image As System.Drawing.Image = System.Drawing.Image.FromStream(strm)
+
+        Dim final As New Bitmap(temp_Image.Width, barcodeHeight)
+        Dim graphic_final As Graphics = Graphics.FromImage(final)
+        graphic_final.DrawImage(temp_Image, New Rectangle(0, 0, temp_Image.Width, barcodeHeight), New Rectangle(0, barcodeHeight, temp_Image.Width, barcodeHeight), GraphicsUnit.Pixel)
+
+        Return final
+    End Function
+
+
+    ''' <summary>
+    ''' Changes the given bitmap in place and returns that same instance.
+    ''' </summary>
+    Private Shared Function ConvertToBlackAndWhite(ByVal img As Bitmap) As Bitmap
+        For i As Integer = 0 To img.Width - 1
+            For j As Integer = 0 To img.Height - 1
+                Dim keepPixel As Color = img.GetPixel(i, j)
+                Dim redfilter As Integer = keepPixel.R
+                Dim greenfilter As Integer = keepPixel.G
+                Dim bluefilter As Integer = keepPixel.B
+                ' This is a plain average of R, G and B. For example, (200, 100, 90) averages to
+                ' 130, which is above 128 and becomes white. A value of exactly 128 becomes black.
+                Dim gray As Integer = CInt((redfilter + greenfilter + bluefilter) / CDbl(3))
+                'In below if you change 128 to other values you get different shades
+                If gray > 128 Then
+                    img.SetPixel(i, j, Color.White)
+                Else
+                    img.SetPixel(i, j, Color.Black)
+                End If
+            Next
+        Next
+        Return img
+    End Function
+
+#End Region
+
+#Region "Global Variables"
+    Private Shared CurrentCell As DataGridViewCell
+    Private Shared tb As TextBox
+    Private Shared TotalWidth As Short
+    Private Shared RowIndex As Short
+    Private Shared ColumnIndex As Short
+    Private Shared First As Boolean
+    Private Shared MsgPrint As Collections.ArrayList = New Collections.ArrayList
+    Private Shared PageCounter_Per_Page As Collections.ArrayList = New Collections.ArrayList
+    Private Shared PrintRows As Collections.ArrayList = New Collections.ArrayList
+    Private Shared ColCounter As Short = 0
+    Private Shared NextPrintPageCounter As Short = 0
+
+    Private Shared sfLeftMid As StringFormat
+    Private Shared sfCenterMid As StringFormat
+    Private Shared sfoLeftMid As StringFormat
+    Private Shared sfoCenterMid As StringFormat
+    Private Shared sf As StringFormat
+    Private Shared sf_rowText As StringFormat
+    Private Shared sf_HeaderDGV As StringFormat
+    Private Shared sf_HeaderDGV1 As StringFormat
+
+#End Region
+
+#Region "Print"
+
+    Public Shared Sub Print_DataGridView()
+        ' Only Scale.Small sets these sizes. For Large, the fields keep whatever values they
+        ' already hold.
+        If PrintDGV.theScale = Scale.Small Then
+
+
+            NewFontHeader = New System.Drawing.Font("B Mitra", 9, FontStyle.Regular)
+            NewFontRows = New System.Drawing.Font("B Mitra", 10, FontStyle.Regular)
+            NewFontFooter1 = New System.Drawing.Font("B Mitra", 9, FontStyle.Regular)
+
+
+            HeaderFontSize = 11
+            DGVFontSize = 10
+            AgancyNameFontSize = 9
+            TrackingCodeFontSize = 11
+            DestinationFontSize = 12
+
+            SenderFontSize = 9
+            SenderWidth = 22
+            RecieverFontSize = 10
+            RecieverWidth = 22
+            DestinationCityFontSize = 10
+            GivableCostFontSize = 7
+            SenderMobileFontSize = 10
+            RecieverMobileFontSize = 9
+            GivableCostTitleFontSize = 6
+            TicketHeadFontSize = 8
+            TicketFooterFontSize = 9
+        End If
+
+        Try
+            datagrid.RightToLeft = Windows.Forms.RightToLeft.Yes
+
+
+            HeadText.Clear()
+
+            For Each c As DataGridViewColumn In datagrid.Columns
+
+
+                If (Not c.Visible) Then Continue For
+                HeadText.Add(c.HeaderText)
+            Next
+
+
+            ' FirstPage, the row and column positions and the collections are reset before the
+            ' document is used, so a new call does not carry over state from an earlier job.
+            FirstPage = True
+
+
+            Dim r As Integer
+            For r = 0 To HeadText.Count - 1
+                ' Headers are added from the last visible column back to the first. DoNotPrintHead
+                ' is not cleared in this method, so each call adds to it.
+                DoNotPrintHead.Add(HeadText(HeadText.Count - 1 - r))
+            Next
+
+            RowIndex = 1
+            First = True
+            ColumnIndex = 0
+
+            PrintRows.Clear()
+            PageCounter_Per_Page.Clear()
+            MsgPrint.Clear()
+            ColCounter = 0
+            NextPrintPageCounter = 0
+
+
+            Dim printdialog As PrintPreviewDialog
+            printdialog = New PrintPreviewDialog()
+            printdialog.Document = PrintDoc
+            ' This can be overwritten by the A5 branch below.
+            PrintDoc.DefaultPageSettings.Margins = margins
+
+            PrintDoc.PrinterSettings.PrinterName = App.DatabaseHelper.PrinterName
+            ' An empty paper list means the printer settings are not usable. An error is shown and
+            ' nothing is printed.
+            If PrintDoc.PrinterSettings.PaperSizes.Count = 0 Then
+                MsgBox("تنظیمات چاپگر صحیح نیست!", vbMsgBoxRtlReading + vbMsgBoxRight + vbExclamation, "خطا")
+                Return
+            End If
+
+
+            ' Removing the handler before adding it keeps exactly one PrintPage handler attached,
+            ' however many times this method is called.
+            RemoveHandler PrintDoc.PrintPage, AddressOf PrintDoc_PrintPage
+            AddHandler PrintDoc.PrintPage, AddressOf PrintDoc_PrintPage
+
+
+
+            ' This sets a fallback paper size in case no A5 is listed. It needs at least two paper
+            ' sizes; with only one, the index throws and the Catch shows the message.
+            PrintDoc.DefaultPageSettings.PaperSize = PrintDoc.PrinterSettings.PaperSizes(1)
+
+            Dim int As Integer
+            ' The first paper size named exactly "A5" wins. It brings 50-unit margins, which are
+            ' hundredths of an inch, so half an inch on each side.
+            For int = 0 To PrintDoc.PrinterSettings.PaperSizes.Count - 1
+                If PrintDoc.PrinterSettings.PaperSizes(int).PaperName = "A5" Then
+                    ' This replaces the shared margins field, so later calls start with these
+                    ' margins as well.
+                    margins = New Printing.Margins(50, 50, 50, 50)
+                    PrintDoc.DefaultPageSettings.Margins = margins
+                    PrintDoc.DefaultPageSettings.PaperSize = PrintDoc.PrinterSettings.PaperSizes(int)
+                    Exit For
+                End If
+            Next
+
+            ' When FastPrint is set, the job goes straight to the printer without a preview.
+            ' Otherwise, closing the preview with any result other than OK returns without
+            ' printing.
+            If (FastPrint = False) Then
+
+                If printdialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then
+                    Return
+                End If
+
+            Else
+                PrintDoc.Print()
+            End If
+
+
+        Catch myException As Exception
+            MessageBox.Show(myException.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+
+        End Try
+
+    End Sub
+
+#End Region
+
+End Class

@@ -1,0 +1,51 @@
+Partial Class ChangeAppset1
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ActionButton1 As System.Windows.Forms.Button
+    Friend WithEvents ValueTextBox1 As System.Windows.Forms.TextBox
+    Friend WithEvents KeyInputTextBox1 As System.Windows.Forms.TextBox
+    Friend WithEvents ActionButton2 As System.Windows.Forms.Button
+    Friend WithEvents ActionButton3 As System.Windows.Forms.Button
+    Friend WithEvents ValueTextBox2 As System.Windows.Forms.TextBox
+    Friend WithEvents BackupPathTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents ActionButton4 As System.Windows.Forms.Button
+    Friend WithEvents CheckOption1 As System.Windows.Forms.CheckBox
+    Friend WithEvents ActionButton5 As System.Windows.Forms.Button
+    Friend WithEvents CheckOption2 As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckOption3 As System.Windows.Forms.CheckBox
+    Friend WithEvents ActionButton6 As System.Windows.Forms.Button
+    Friend WithEvents CheckOption4 As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckOption5 As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckOption6 As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckOption7 As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckOption8 As System.Windows.Forms.CheckBox
+    Friend WithEvents ActionButton7 As System.Windows.Forms.Button
+    Friend WithEvents ActionButton8 As System.Windows.Forms.Button
+    Friend WithEvents ChoiceBox1 As System.Windows.Forms.ComboBox
+    Friend WithEvents ChoiceBox2 As System.Windows.Forms.ComboBox
+    Friend WithEvents CheckOption9 As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckOption10 As System.Windows.Forms.CheckBox
+    Friend WithEvents ChoiceBox3 As System.Windows.Forms.ComboBox
+    Friend WithEvents ChoiceBox4 As System.Windows.Forms.ComboBox
+    Friend WithEvents ActionButton9 As System.Windows.Forms.Button
+    Friend WithEvents CheckOption11 As System.Windows.Forms.CheckBox
+    Friend WithEvents ActionButton102 As System.Windows.Forms.Button
+    Friend WithEvents CheckOption12 As System.Windows.Forms.CheckBox
+    Friend WithEvents ChoiceBox5 As System.Windows.Forms.ComboBox
+    Friend WithEvents ChoiceBox6 As System.Windows.Forms.ComboBox
+    Friend WithEvents ActionButton112 As System.Windows.Forms.Button
+    Friend WithEvents CheckOption13 As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckOption14 As System.Windows.Forms.CheckBox
+    Friend WithEvents ActionButton12 As System.Windows.Forms.Button
+    Friend WithEvents CheckOption15 As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckOption16 As System.Windows.Forms.CheckBox
+    Friend WithEvents ActionButton13 As System.Windows.Forms.Button
+    Friend WithEvents CheckOption17 As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckOption18 As System.Windows.Forms.CheckBox
+    Friend WithEvents ActionButton14 As System.Windows.Forms.Button
+    Friend WithEvents ActionButton152 As System.Windows.Forms.Button
+    Friend WithEvents CheckOption19 As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckOption20 As System.Windows.Forms.CheckBox
+    Friend WithEvents ChoiceBox7 As System.Windows.Forms.ComboBox
+    Friend WithEvents ChoiceBox8 As System.Windows.Forms.ComboBox
+End Class

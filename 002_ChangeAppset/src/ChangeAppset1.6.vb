@@ -1,0 +1,235 @@
+Imports System.Data.SqlClient
+Imports System.IO
+
+Partial Public Class ChangeAppset1
+    Inherits System.Windows.Forms.Form
+
+    Private Sub InitializeForm()
+
+        ' Each box gets its own getter call. Boxes bound to one shared table object share a
+        ' position and change selection together.
+        ChoiceBox1.DataSource = GetDatabaseTable()
+        ChoiceBox1.ValueMember = "ID"
+        ChoiceBox1.DisplayMember = "Name"
+
+        ChoiceBox2.DataSource = GetDatabaseTable()
+        ChoiceBox2.ValueMember = "ID"
+        ChoiceBox2.DisplayMember = "Name"
+
+        ChoiceBox4.DataSource = GetSecondDatabaseTable()
+        ChoiceBox4.ValueMember = "ID"
+        ChoiceBox4.DisplayMember = "Name"
+
+        ChoiceBox3.DataSource = GetSecondDatabaseTable()
+        ChoiceBox3.ValueMember = "ID"
+        ChoiceBox3.DisplayMember = "Name"
+
+        ChoiceBox6.DataSource = CreateSampleTable()
+        ChoiceBox6.ValueMember = "ID"
+        ChoiceBox6.DisplayMember = "Name"
+
+        ChoiceBox5.DataSource = CreateSampleTable()
+        ChoiceBox5.ValueMember = "ID"
+        ChoiceBox5.DisplayMember = "Name"
+
+        ExportComboBox.DataSource = GetDebsTable()
+        ExportComboBox.ValueMember = "ID"
+        ExportComboBox.DisplayMember = "Name"
+
+        ImportComboBox.DataSource = GetDebsTable()
+        ImportComboBox.ValueMember = "ID"
+        ImportComboBox.DisplayMember = "Name"
+
+        SelectionComboBox06.DataSource = GetDebsTable()
+        SelectionComboBox06.ValueMember = "ID"
+        SelectionComboBox06.DisplayMember = "Name"
+
+        SelectionComboBox05.DataSource = GetDebsTable()
+        SelectionComboBox05.ValueMember = "ID"
+        SelectionComboBox05.DisplayMember = "Name"
+
+        ResourceProtection.LoginHost.LoginWindow.LoadingForm.Close()
+
+        Dim cf As DialogResult = ResourceProtection.LoginHost.LoginWindow.LoadingForm.ShowDialog()
+        With _openFileDialog2
+            .Filter = "Appset (*.Appset*)|*.Appset*"
+            .RestoreDirectory = False
+            FilePathTextBox.Text = .DefaultExt
+            ' With an empty path in the loading form, every control moves up 200 pixels and
+            ' the form shrinks by the same amount. The two values must stay equal or the
+            ' layout leaves a gap or clips controls.
+            If ResourceProtection.LoginHost.LoginWindow.LoadingForm.FilePathTextBox.Text = "" Then
+                For Each ctrl As Control In Me.Controls
+                    ctrl.Location = New Point(ctrl.Location.X, ctrl.Location.Y - 200)
+                Next
+                Me.Size = New Size(Me.Size.Width, Me.Size.Height - 200)
+            End If
+        End With
+
+        ' For the SEP role these options are hidden. They are not disabled, so code can still
+        ' reach them.
+        If theLoginRoll = LoginRoll.SEP Then
+            ActionButton06.Visible = False
+            LegacyFormatComboBox.Visible = False
+            LegacyComboBox.Visible = False
+            ActionButton08.Visible = False
+            LogCheckBox.Visible = False
+            OptionCheckBox09.Visible = False
+            ActionButton07.Visible = False
+            EncryptCheckBox.Visible = False
+            AutoConnectCheckBox.Visible = False
+            ActionButton16.Visible = False
+            BackupCheckBox.Visible = False
+            CompressCheckBox.Visible = False
+            ActionButton17.Visible = False
+
+        End If
+
+    End Sub
+
+    Private Sub OnReverseFileClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button14.Click
+        ' Replace changes every ".Appset" in the path, including any in folder names, not only
+        ' the extension.
+        ReverseFile(_programFilesPath, _programFilesPath.Replace(".Appset", ".xml"))
+        Dim x As MsgBoxResult = MsgBox("Done", MsgBoxStyle.MsgBoxRtlReading, "Robin")
+    End Sub
+
+    Private Sub OnConvertFileClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button15.Click
+        ' The .Appset file is deleted before the .xml exists is checked. If the .xml file is
+        ' missing, the .Appset file is removed and not rebuilt.
+        DeleteOriginalFile(_programFilesPath)
+        BuildTelsarexFormatFile(_programFilesPath.Replace(".Appset", ".xml"), _programFilesPath)
+        ' Removes the intermediate .xml, so only the rebuilt .Appset file remains.
+        DeleteOriginalFile(_programFilesPath.Replace(".Appset", ".xml"))
+        Dim x As MsgBoxResult = MsgBox("Done", MsgBoxStyle.MsgBoxRtlReading, "Robin")
+    End Sub
+
+    Public Sub ReverseFile(ByVal convertedFileAddress As String, ByVal originalFileAddress As String)
+        If FileIO.FileSystem.FileExists(convertedFileAddress) Then
+            Try
+                Dim sR As New FileStream(convertedFileAddress, FileMode.Open)
+                ' FileMode.Create truncates or creates the output before anything is read, so
+                ' on a failure after this line the output file is left empty.
+                Dim sW As New FileStream(originalFileAddress, FileMode.Create)
+                Dim ByteArray(sR.Length - 1) As Byte
+                Dim BytesCount As Integer = sR.Read(ByteArray, 0, sR.Length)
+                sR.Close()
+                ' Drops the first and the last byte, undoing the framing that
+                ' BuildTelsarexFormatFile adds. For example, a 12-byte .Appset file gives a
+                ' 10-byte .xml file. With fewer than two bytes the count is negative, so the
+                ' write throws and the error is shown by the Catch below.
+                sW.Write(ByteArray, 1, ByteArray.Length - 2)
+                sW.Flush()
+                sW.Close()
+            Catch ex As Exception
+                Dim x As MsgBoxResult = MsgBox(ex.ToString, MsgBoxStyle.OkOnly)
+            End Try
+
+        End If
+    End Sub
+
+    Public Sub DeleteOriginalFile(ByVal FileAddress As String)
+        If FileIO.FileSystem.FileExists(FileAddress) Then
+            FileIO.FileSystem.DeleteFile(FileAddress)
+        End If
+    End Sub
+
+    Public Sub BuildTelsarexFormatFile(ByVal originalFileAddress As String, ByVal ConvertedFileName As String)
+        If FileIO.FileSystem.FileExists(originalFileAddress) Then
+            Dim sR As New FileStream(originalFileAddress, FileMode.Open)
+            Dim sW As New FileStream(ConvertedFileName, FileMode.Create)
+            ' Sized at two bytes more than the source. Index 0 holds a leading byte, the read
+            ' fills indices 1 to sR.Length, and the last index stays 0. For example, a 10-byte
+            ' .xml file gives a 12-byte file.
+            Dim ByteArray(sR.Length + 1) As Byte
+            ByteArray(0) = 71
+            ByteArray(1) = 85
+            Dim BytesCount As Integer = sR.Read(ByteArray, 1, sR.Length)
+            sR.Close()
+            sW.Write(ByteArray, 0, ByteArray.Length)
+            sW.Flush()
+            sW.Close()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Compares by Name, so every text box in the chain needs a unique Name. Enter applies the
+    ''' current field through its button, then moves focus to the next field in a fixed order.
+    ''' </summary>
+    Private Sub OnTextBoxKeyDown(ByVal sender As System.Windows.Forms.TextBox, ByVal e As System.Windows.Forms.KeyEventArgs)
+        If e.KeyCode = Keys.Return Then
+            If sender.Name = InputTextBoxTwo.Name Then
+                ' The change is applied before the focus moves, so the next field sees the
+                ' updated settings.
+                ApplyAppsetChangesClick(ActionButton1, Nothing)
+                DatabaseTextBox2.Focus()
+            ElseIf sender.Name = DatabaseTextBox2.Name Then
+                ApplyAppsetChangesClick(ActionButtonOne, Nothing)
+                InputTextBoxFour.Focus()
+            ElseIf sender.Name = InputTextBoxFour.Name Then
+                ApplyAppsetChangesClick(ActionButtonTwo, Nothing)
+                InputTextBoxFive.Focus()
+            ElseIf sender.Name = InputTextBoxFive.Name Then
+                ApplyAppsetChangesClick(ActionButtonThree, Nothing)
+                ConfirmPasswordTextBox.Focus()
+            ElseIf sender.Name = ConfirmPasswordTextBox.Name Then
+                ApplyAppsetChangesClick(ActionButtonNine, Nothing)
+                CheckOption16.Focus()
+            ElseIf sender.Name = InputTextBoxThirteen.Name Then
+                ApplyAppsetChangesClick(ActionButtonTwelve, Nothing)
+                InputTextBoxFifteen.Focus()
+            ElseIf sender.Name = InputTextBoxFifteen.Name Then
+                ApplyAppsetChangesClick(ActionButtonFourteen, Nothing)
+                ChoiceBox6.Focus()
+            ElseIf sender.Name = KeyInputTextBox1.Name Then
+                ApplyAppsetChangesClick(ActionButton2, Nothing)
+                BackupPathTextBox.Focus()
+            ElseIf sender.Name = BackupPathTextBox.Name Then
+                ApplyAppsetChangesClick(ActionButton4, Nothing)
+                ChoiceBox1.Focus()
+            End If
+        End If
+    End Sub
+
+    Private Sub ExecuteSqlScript(ByVal connection As SqlConnectionStringBuilder, ByVal cmdstring As String)
+        Try
+            ' Only the server, user and password are copied, so the batches run against the
+            ' login's default database unless a script selects one.
+            Dim cn As New SqlConnection("Data Source=" & connection.DataSource & ";user id=" & connection.UserID & ";password=" & connection.Password)
+            Try
+                cn.Open()
+                Dim cmd As SqlCommand = New SqlCommand
+                cmd = New SqlCommand()
+                cmd.Connection = cn
+                cmd.CommandType = CommandType.Text
+                Dim strarray As String() = MySplit(cmdstring, "GO")
+                Dim str As String
+                ' Each batch runs in its own Try, so a failing batch is reported and the
+                ' remaining batches still run.
+                For Each str In strarray
+                    Try
+                        cmd.CommandText = str.Replace("GO", "")
+                        Dim x As Integer = cmd.ExecuteNonQuery
+                    Catch ex As Exception
+                        ' This one message is not shown. Every other batch error is displayed
+                        ' together with the batch text.
+                        If ex.Message <> "Cannot drop database "" because it is currently in use." Then
+                            Dim x As MsgBoxResult = MsgBox(str & "," & ex.Message, MsgBoxStyle.OkOnly)
+                        End If
+                    End Try
+
+                Next
+
+            Finally
+                ' Dispose also closes the connection, including when Open or a batch throws.
+                If cn IsNot Nothing Then
+                    CType(cn, IDisposable).Dispose()
+                End If
+
+            End Try
+        Catch ex As Exception
+            Dim x As MsgBoxResult = MsgBox(ex.ToString, MsgBoxStyle.OkOnly)
+        End Try
+    End Sub
+
+End Class
