@@ -8,7 +8,7 @@ Partial Public Class AddCustomer
     ''' argument array.
     ''' </summary>
     Delegate Sub MyLoadCustomer(ByVal ro As DataRow)
-    Private Sub ValidatePhoneCell(ByVal grid As DataGridView, ByVal e As DataGridViewCellEventArgs) Handles c54b27976f4cf4d0ceb1500e2ee41e8d8.CellEndEdit
+    Private Sub ValidatePhoneCell(ByVal grid As DataGridView, ByVal e As DataGridViewCellEventArgs) Handles TelNumbersGrid.CellEndEdit
         ' Runs only for the description column on a committed row, and only when the value has
         ' something other than spaces.
         If e.RowIndex > -1 AndAlso grid.Columns(e.ColumnIndex).Name = DescriptionColumn.Name AndAlso Not grid.Rows(e.RowIndex).IsNewRow AndAlso (grid.Rows(e.RowIndex).Cells(e.ColumnIndex).Value IsNot Nothing AndAlso grid.Rows(e.RowIndex).Cells(e.ColumnIndex).Value.ToString.Replace(" ", "") <> "") Then
@@ -55,7 +55,7 @@ Partial Public Class AddCustomer
         End If
     End Sub
 
-    Private Sub LookupCustomerByPhone(ByVal box As TextBox, ByVal e As EventArgs) Handles MobileTextBox.Validated, c3db43ea499e9c63a6425d164c1fb47cb.Validated, cfac0848e9abbcbcfd9ced9d92407a99b.Validated
+    Private Sub LookupCustomerByPhone(ByVal box As TextBox, ByVal e As EventArgs) Handles MobileTextBox.Validated, PhoneTextBox.Validated
         ' Minimum length before looking up: 5 characters, or 11 for the mobile box. Spaces are not
         ' counted, so "0912 345 6789" counts as 11.
         Dim l As Integer = 5
@@ -94,7 +94,7 @@ Partial Public Class AddCustomer
         Return "-1"
     End Function
 
-    Private Sub FilterNumericKeyPress(ByVal box As TextBox, ByVal e As KeyPressEventArgs) Handles c1b8999fecf137c98426a37445b4d1b96.KeyPress, c3db43ea499e9c63a6425d164c1fb47cb.KeyPress, c64bd4a1fbe1ff78b952a2bb752a2f7f1.KeyPress, cfac0848e9abbcbcfd9ced9d92407a99b.KeyPress, cb54036dcaab60ef2b5c87b37e3bf8a2a.KeyPress, cdd9f46c2b9d2c6e2ca3cc40eafd5e8d7.KeyPress, MobileTextBox.KeyPress, c7ce6da746d2bab32ff727a5d5a014a8f.KeyPress
+    Private Sub FilterNumericKeyPress(ByVal box As TextBox, ByVal e As KeyPressEventArgs) Handles PhoneTextBox.KeyPress, AgeTextBox.KeyPress, DiscountPercentTextBox2.KeyPress, FirstNumberTextBox.KeyPress, DiscountPercentTextBox.KeyPress, InsuranceCodeTextBox.KeyPress, MobileTextBox.KeyPress, PurchaseCeilingTextBox.KeyPress
         ' Control keys such as Backspace pass. Char.IsNumber also accepts non-Latin digits, for
         ' example Persian ones.
         If Char.IsNumber(e.KeyChar) = False AndAlso Char.IsControl(e.KeyChar) = False Then

@@ -9,7 +9,7 @@ Imports OnBarcode.Barcode.ASPNET
 Partial Public Class ManagerForm
     Inherits System.Windows.Forms.Form
 
-    Private Sub BuildDateChart(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DateChartButton.Click
+    Private Sub BuildDateChart(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrimaryButton.Click
         Try
             ChartPanel.BringToFront()
             ChartPanel.Controls.Clear()
@@ -74,7 +74,7 @@ Partial Public Class ManagerForm
         End Try
     End Sub
 
-    Private Sub BuildTotalChart(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TotalChartButton.Click
+    Private Sub BuildTotalChart(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ResetButton.Click
         Try
             ChartPanel.BringToFront()
             ChartPanel.Controls.Clear()
@@ -124,7 +124,7 @@ Partial Public Class ManagerForm
     ''' The three buttons are told apart by name, and any button other than payments or customer
     ''' exports OrdersGrid.
     ''' </summary>
-    Private Sub ExportGridToCsv(ByVal sender As System.Windows.Forms.Button, ByVal e As System.EventArgs) Handles ExportPaymentsButton.Click, ExportOrdersButton.Click, ExportExcelCustomerButton.Click
+    Private Sub ExportGridToCsv(ByVal sender As System.Windows.Forms.Button, ByVal e As System.EventArgs) Handles ExportPaymentsButton.Click, ApplyButton.Click, ExportExcelCustomerButton.Click
         Dim line As String = ""
         Dim Dv As DataGridView
 

@@ -130,11 +130,11 @@ Partial Public Class ManagerForm
         End If
     End Sub
 
-    Private Sub ExportButt_Click(sender As Object, e As EventArgs) Handles ExportButt.Click
+    Private Sub ExportButt_Click(sender As Object, e As EventArgs)
 
     End Sub
 
-    Private Sub ExportGridToCsv(sender As Object, e As EventArgs) Handles ExportDataGridViewToExcelButt.Click, ExportDataGridViewToExcelButt2.Click, ExportButt.Click
+    Private Sub ExportGridToCsv(sender As Object, e As EventArgs)
 
     End Sub
 End Class

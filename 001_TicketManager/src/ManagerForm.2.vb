@@ -259,7 +259,7 @@ Partial Public Class ManagerForm
     ''' Saves the chosen booth as StoreID into the encrypted settings file, then confirms with a
     ''' right-to-left message box.
     ''' </summary>
-    Private Sub SaveStoreSettings(ByVal sender As Object, ByVal e As System.EventArgs) Handles SaveStoreButton.Click
+    Private Sub SaveStoreSettings(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button2.Click
 
         ' CUShort needs the selected TicketboothID to fit 0 to 65535.
         ReceiptUtilities.Company.StoreID = CUShort(ComboBox2.SelectedValue)

@@ -75,7 +75,7 @@ Partial Public Class ManagerForm
 
 #Region "Rolls"
 
-    Private Sub SaveRollItemsClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click
+    Private Sub SaveRollItemsClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RollButton.Click
         If AuthenticateUser() Then
             ' The list starts and ends with a comma, so each id is wrapped in commas. For example,
             ' items 3 and 7 checked give ",3,7," and none checked gives ",".

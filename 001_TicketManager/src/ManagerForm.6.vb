@@ -106,7 +106,7 @@ Partial Public Class ManagerForm
         End If
     End Sub
 
-    Private Sub RestoreBackup_Click(sender As Object, e As EventArgs) Handles RestoreButton.Click
+    Private Sub RestoreBackup_Click(sender As Object, e As EventArgs) Handles PrintButton.Click
         Dim ofd As New OpenFileDialog
         ofd.Filter = "Backup Files|*.bak"
         ofd.FilterIndex = 3

@@ -1,10 +1,6 @@
 Partial Public Class TicketOfficeForm
     Inherits Form
 
-    ''' <summary>
-    ''' Elapsed runs off the UI thread unless SynchronizingObject set.
-    ''' </summary>
-    Private WithEvents PollTimer As Timers.Timer
 #Region "event"
     Private Sub LoadBackgroundImage()
         ' FromFile keeps the file locked; a missing file throws.

@@ -165,11 +165,11 @@ Partial Public Class TicketOfficeForm
     ''' <summary>
     ''' Several amount boxes share the same formatter. Each forwarder only casts the sender.
     ''' </summary>
-    Private Sub ForwardTicketCodeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles AmountTextBox1.TextChanged
+    Private Sub ForwardTicketCodeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles EntryTextBox1.TextChanged
         FormatAmountInput(DirectCast(sender, TextBox), e)
     End Sub
 
-    Private Sub ForwardTicketCodeEntered(ByVal sender As Object, ByVal e As System.EventArgs) Handles AmountTextBox2.TextChanged
+    Private Sub ForwardTicketCodeEntered(ByVal sender As Object, ByVal e As System.EventArgs) Handles EntryTextBox2.TextChanged
         FormatAmountInput(DirectCast(sender, TextBox), e)
     End Sub
 
@@ -177,23 +177,23 @@ Partial Public Class TicketOfficeForm
         RecalculateByCategory(DirectCast(sender, ComboBox), e)
     End Sub
 
-    Private Sub ForwardRadioCheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles LocationRadioButton1.CheckedChanged
+    Private Sub ForwardRadioCheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ChoiceRadioButton1.CheckedChanged
         ReloadLocationOptions(DirectCast(sender, RadioButton), e)
     End Sub
 
-    Private Sub ForwardRadioCheckedEntered(ByVal sender As Object, ByVal e As System.EventArgs) Handles LocationRadioButton2.CheckedChanged
+    Private Sub ForwardRadioCheckedEntered(ByVal sender As Object, ByVal e As System.EventArgs) Handles AmountRadio.CheckedChanged
         ReloadLocationOptions(DirectCast(sender, RadioButton), e)
     End Sub
 
-    Private Sub ForwardTicketCodeValidated(ByVal sender As Object, ByVal e As System.EventArgs) Handles AmountTextBox3.TextChanged
+    Private Sub ForwardTicketCodeValidated(ByVal sender As Object, ByVal e As System.EventArgs) Handles EntryTextBox3.TextChanged
         FormatAmountInput(DirectCast(sender, TextBox), e)
     End Sub
 
-    Private Sub ForwardRefundRadioChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ChoiceRadioButton1.CheckedChanged
+    Private Sub ForwardRefundRadioChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ChoiceRadioButton5.CheckedChanged
         SaveRadioChoices(DirectCast(sender, RadioButton), e)
     End Sub
 
-    Private Sub ForwardRefundRadioEntered(ByVal sender As Object, ByVal e As System.EventArgs) Handles ChoiceRadioButton2.CheckedChanged
+    Private Sub ForwardRefundRadioEntered(ByVal sender As Object, ByVal e As System.EventArgs) Handles ChoiceRadioButton6.CheckedChanged
         SaveRadioChoices(DirectCast(sender, RadioButton), e)
     End Sub
 

@@ -91,7 +91,7 @@ Partial Public Class TicketOfficeForm
     ''' must marshal through Invoke before touching controls. It is created disabled with a 2000 ms
     ''' interval and only ticks once started.
     ''' </summary>
-    Private Property PollTimer As Timers.Timer = New Timers.Timer(2000)
+    Private WithEvents PollTimer As Timers.Timer = New Timers.Timer(2000)
     Private _refreshDelay As Double = 1
 
 End Class
