@@ -18,7 +18,7 @@ Partial Public Class AddCustomer
         If e.KeyCode = Keys.Escape Then Me.Close()
     End Sub
 
-    Private Sub LoadCustomerForm()
+    Private Sub LoadCustomerForm() Handles MyBase.Load
         Try
             ' Without KeyPreview the form would not see KeyDown while a text box has focus, so
             ' Escape would not close it.
@@ -60,6 +60,10 @@ Partial Public Class AddCustomer
             ' Any failure while loading is logged here and does not leave the method.
             App.ReceiptUtilities.LogException(ex, True)
         End Try
+    End Sub
+
+    Private Sub LoadCustomerFromRow(ByVal ro As DataRow)
+        App.ReceiptUtilities.LoadCustomer(ro)
     End Sub
 
 End Class

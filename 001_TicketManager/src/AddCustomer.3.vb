@@ -123,14 +123,14 @@ Partial Public Class AddCustomer
                 ' OwnerName decides what happens after a save. The administrator screen gets
                 ' OK and the form closes, with a message only when an existing code was
                 ' edited.
-                If OwnerName = AppHost.Forms.Administrator.Name Then
+                If OwnerName = AppHost.Forms.SelectCustomer.Name Then
                     DialogResult = Windows.Forms.DialogResult.OK
                     If CustomerCodeTextBox.Text <> "" Then MsgBox("با موفقیت ثبت شد.", MsgBoxStyle.MsgBoxRtlReading, "ثبت")
                     Close()
 
-                ElseIf OwnerName = AppHost.Forms.[Operator].Name Then
-                    ReceiptUtilities.CurrentCustomer.FullName = result.Rows(0)("FullName")
-                    ReceiptUtilities.CurrentCustomer.CustomerCode = result.Rows(0)("CustomerCode")
+                ElseIf OwnerName = AppHost.Forms.TicketOfficeForm.Name Then
+                    ReceiptUtilities.CurrentCustomer.Name = result.Rows(0)("FullName")
+                    ReceiptUtilities.CurrentCustomer.Age = result.Rows(0)("CustomerCode")
                     ' Optional columns are copied only when they hold a value. Otherwise the
                     ' current customer keeps its earlier Address, Description, ValidityTime or
                     ' DiscountPercent.
@@ -141,10 +141,10 @@ Partial Public Class AddCustomer
                         ReceiptUtilities.CurrentCustomer.Description = result.Rows(0)("Description")
                     End If
                     If result.Rows(0)("ValidityTime") IsNot Nothing AndAlso result.Rows(0)("ValidityTime") IsNot DBNull.Value Then
-                        ReceiptUtilities.CurrentCustomer.ValidityTime = result.Rows(0)("ValidityTime")
+                        ReceiptUtilities.CurrentCustomer.Rank = result.Rows(0)("ValidityTime")
                     End If
                     If result.Rows(0)("DiscountPercent") IsNot Nothing AndAlso result.Rows(0)("DiscountPercent") IsNot DBNull.Value Then
-                        ReceiptUtilities.CurrentCustomer.DiscountPercent = result.Rows(0)("DiscountPercent")
+                        ReceiptUtilities.CurrentCustomer.Points = result.Rows(0)("DiscountPercent")
                     End If
                     ' Mobile takes priority. If mobile is empty, the phone number is stored in
                     ' the Mobile field.

@@ -39,11 +39,11 @@ Partial Public Class AddCustomer
                         Case MsgBoxResult.Yes
                             ' Closed first so ShowDialog is never called on an instance that is
                             ' already visible.
-                            AppHost.Forms.Administrator.Close()
-                            AppHost.Forms.Administrator.DataGridView1.DataSource = d
-                            If AppHost.Forms.Administrator.ShowDialog = DialogResult.OK Then
+                            AppHost.Forms.SelectCustomer.Close()
+                            AppHost.Forms.SelectCustomer.CustomerGrid.DataSource = d
+                            If AppHost.Forms.SelectCustomer.ShowDialog = DialogResult.OK Then
                                 grid.EndEdit()
-                                BeginInvoke(New MyLoadCustomer(AddressOf ReceiptUtilities.LoadCustomer), New Object() {AppHost.Forms.Administrator.ro})
+                                BeginInvoke(New MyLoadCustomer(AddressOf ReceiptUtilities.LoadCustomer), New Object() {AppHost.Forms.SelectCustomer.SelectedRow})
                             End If
                     End Select
                 End If
@@ -73,10 +73,10 @@ Partial Public Class AddCustomer
             ElseIf d IsNot Nothing AndAlso d.Rows.Count > 1 Then
                 Select Case MsgBox("این شماره تلفن قبلاً برای چند مشترک ثبت شده است " & Chr(13) & Chr(10) & " آیا باز هم می‌خواهید از بین آنها انتخاب کنید؟", MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.MsgBoxRtlReading, "اخطار")
                     Case MsgBoxResult.Yes
-                        AppHost.Forms.Administrator.Close()
-                        AppHost.Forms.Administrator.DataGridView1.DataSource = d
-                        If AppHost.Forms.Administrator.ShowDialog = DialogResult.OK Then
-                            ReceiptUtilities.LoadCustomer(AppHost.Forms.Administrator.ro, "")
+                        AppHost.Forms.SelectCustomer.Close()
+                        AppHost.Forms.SelectCustomer.CustomerGrid.DataSource = d
+                        If AppHost.Forms.SelectCustomer.ShowDialog = DialogResult.OK Then
+                            ReceiptUtilities.LoadCustomer(AppHost.Forms.SelectCustomer.SelectedRow, "")
                         End If
                 End Select
             End If

@@ -26,7 +26,7 @@ Public Class AddMuseum
         Try
             ' KeyPreview lets Escape close the form even when a child control has focus.
             Me.KeyPreview = True
-            If Not ReceiptUtilities.CurrentUser.ShowEnTopic Then
+            If Not ReceiptUtilities.Company.IsFooterEnabled Then
                 TopicEnTextBox.Visible = False
                 TopicArTextBox.Visible = False
                 TopicArTextBox.Visible = False
@@ -34,7 +34,7 @@ Public Class AddMuseum
                 Label22Control.Visible = False
             End If
 
-            If Not ReceiptUtilities.CurrentUser.ShowEnTopic Then
+            If Not ReceiptUtilities.Company.IsFooterEnabled Then
                 ' With the alternate-language fields hidden, the description box moves up into the
                 ' freed slot beside the name.
                 DescriptionTextBox.Location = TopicEnTextBox.Location
@@ -70,7 +70,7 @@ Public Class AddMuseum
             End If
 
             Label3Control.Text = DatabaseHelper.ReservedLabel
-            Me.Text = "افزودن " & If(ReceiptUtilities.CurrentUser.MuseumsHeaderTitle Is Nothing, "موزه", ReceiptUtilities.CurrentUser.MuseumsHeaderTitle) & " جدید"
+            Me.Text = "افزودن " & If(ReceiptUtilities.Company.MuseumName Is Nothing, "موزه", ReceiptUtilities.Company.MuseumName) & " جدید"
         Catch ex As Exception
             ex.Source = "AddMuseum_Load"
             ReceiptUtilities.LogException(ex, False)
@@ -97,7 +97,7 @@ Public Class AddMuseum
 
     Private Sub SaveButt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveButton.Click
         If TopicTextBox.Text.Replace(" ", "") = "" Then
-            MsgBox("لطفاً نام " & If(ReceiptUtilities.CurrentUser.MuseumsHeaderTitle Is Nothing, "موزه", ReceiptUtilities.CurrentUser.MuseumsHeaderTitle) & " را وارد کنید!", MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
+            MsgBox("لطفاً نام " & If(ReceiptUtilities.Company.MuseumName Is Nothing, "موزه", ReceiptUtilities.Company.MuseumName) & " را وارد کنید!", MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
             Return
         End If
 
@@ -152,14 +152,14 @@ Public Class AddMuseum
             If (DatabaseHelper.SaveMuseum(TopicTextBox.Text, TopicEnTextBox.Text, TopicArTextBox.Text, PriceTextBox.Text.Replace(",", "") * DatabaseHelper.ReservedCount, PriceForeignTextBox.Text.Replace(",", "") * DatabaseHelper.ReservedCount, ProductPictureBox.Image, ActiveCheckBox.Checked, ActiveKioskCheckBox.Checked, BestSellingCheckBox.Checked,
                                          ProPosedCheckBox.Checked, DatabaseHelper.LastUpdateStamp, maxLayOutIndex, DescriptionTextBox.Text, DescriptionEnTextBox.Text, DescriptionArTextBox.Text, SelectableCheckBox.Checked, DiscountPerUpDown.Value, PreparationTimeUpDown.Value,
                           0, IIf(DiscountTextBox.Text Is Nothing OrElse DiscountTextBox.Text.Replace(" ", "") = "", 0, DiscountTextBox.Text), IIf(DiscountForeignTextBox.Text Is Nothing OrElse DiscountForeignTextBox.Text.Replace(" ", "") = "", 0, DiscountForeignTextBox.Text))) Then
-                Dim res As MsgBoxResult = MsgBox("با موفقیت ثبت شد. " & vbCrLf & "آیا می‌خواهید " & If(ReceiptUtilities.CurrentUser.MuseumsHeaderTitle Is Nothing, "موزه", ReceiptUtilities.CurrentUser.MuseumsHeaderTitle) & " جدید دیگری ثبت کنید؟", MsgBoxStyle.Question + MsgBoxStyle.YesNo + +MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "ثبت")
+                Dim res As MsgBoxResult = MsgBox("با موفقیت ثبت شد. " & vbCrLf & "آیا می‌خواهید " & If(ReceiptUtilities.Company.MuseumName Is Nothing, "موزه", ReceiptUtilities.Company.MuseumName) & " جدید دیگری ثبت کنید؟", MsgBoxStyle.Question + MsgBoxStyle.YesNo + +MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "ثبت")
                 ' The list and exported images are refreshed only after a successful save, so they
                 ' include the new record.
                 DatabaseHelper.LoadMuseums()
 
                 DatabaseHelper.ExportMuseumImages()
             
-                ReceiptUtilities.CurrentUser.MuseumsWork = ReceiptUtilities.AppConfig.[Nothing]
+                ReceiptUtilities.Company.Address = ReceiptUtilities.CurrentDate.BarcodeText
                 If res = MsgBoxResult.Yes Then
                     ' Answering Yes reruns Load while the ID is still empty, so the add-mode reset
                     ' runs again for the next entry.
@@ -181,7 +181,7 @@ Public Class AddMuseum
 
                 DatabaseHelper.ExportMuseumImages()
                
-                ReceiptUtilities.CurrentUser.MuseumsWork = ReceiptUtilities.AppConfig.[Nothing]
+                ReceiptUtilities.Company.Address = ReceiptUtilities.CurrentDate.BarcodeText
                 Me.Close()
             Else
                 MsgBox(DatabaseHelper.MessageText, DatabaseHelper.MessageStyle, DatabaseHelper.MessageTitle)

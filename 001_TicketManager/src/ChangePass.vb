@@ -32,7 +32,7 @@ Public Class ChangePass
     Private Sub SavePassword()
         Try
             DatabaseHelper.ReservedFlag = True
-            If OldPasswordBox.Text.Replace(" ", "") = "" And ReceiptUtilities.CurrentService.RolID <> "Full" And PassWord = True Then
+            If OldPasswordBox.Text.Replace(" ", "") = "" And ReceiptUtilities.CurrentService.AllowedIds <> "Full" And PassWord = True Then
                 MsgBox("لطفاً کلمه عبور قدیم را وارد کنید!", 48 + 524288 + 1048576, "خطا") : Exit Sub
             End If
             If NewPasswordBox.Text.Replace(" ", "") = "" Then
@@ -46,15 +46,15 @@ Public Class ChangePass
                 MsgBox("تکرار کلمه عبور صحیح نیست!", 48 + 524288 + 1048576, "خطا") : Exit Sub
             End If
 
-            If ReceiptUtilities.CurrentService.RolID = "Full" Or PassWord = False Then
+            If ReceiptUtilities.CurrentService.AllowedIds = "Full" Or PassWord = False Then
                 If DatabaseHelper.UpdateUserPassword(NewPasswordBox.Text, UserID, RollComboBox.SelectedValue) Then
                     MsgBox("تغییرات با موفقیت ذخیره گردید.", 524288 + 1048576, "ثبت") : Me.Close()
                 Else
                     MsgBox("ثبت نشد!", 48 + 524288 + 1048576, "خطا")
                 End If
             Else
-                Dim SQLDT As DataTable = DatabaseHelper.GetUserByPassword(OldPasswordBox.Text, RollComboBox.SelectedValue)
-                If SQLDT.Rows.Count > 0 Then
+                Dim SQLDT As DataTable = DatabaseHelper.GetUserByPassword(OldPasswordBox.Text, RollID)
+                If SQLDT.Select("UserID=" & UserID).Length > 0 Then
                     If DatabaseHelper.UpdateUserPassword(NewPasswordBox.Text, UserID, RollComboBox.SelectedValue) Then
                         Me.Close() : MsgBox("تغییرات با موفقیت ذخیره گردید.", 524288 + 1048576, "ثبت")
                     Else

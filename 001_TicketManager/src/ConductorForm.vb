@@ -29,7 +29,7 @@ Public Class ConductorForm
                 MuseumComboBox.DataSource = DatabaseHelper.ExecuteQuery("SELECT MuseumID,Topic FROM Museums WHERE Active=1 ORDER BY LayoutIndex", True, 30, True, True)
                 MuseumComboBox.DisplayMember = "Topic"
                 MuseumComboBox.ValueMember = "MuseumID"
-                MuseumComboBox.SelectedValue = ReceiptUtilities.Company.MuseumID
+                MuseumComboBox.SelectedValue = ReceiptUtilities.Company.LeftMargin
                 MuseumComboBox.Visible = True
                 LocationLabel.Visible = True
                 CheckTimer.Enabled = True
@@ -45,12 +45,12 @@ Public Class ConductorForm
         Try
             ' When the selection differs from the stored museum, the button saves the museum and
             ' leaves the typed code unchecked.
-            If MuseumComboBox.Visible AndAlso ReceiptUtilities.Company.MuseumID <> MuseumComboBox.SelectedValue Then
-                ReceiptUtilities.Company.MuseumID = MuseumComboBox.SelectedValue
+            If MuseumComboBox.Visible AndAlso ReceiptUtilities.Company.LeftMargin <> MuseumComboBox.SelectedValue Then
+                ReceiptUtilities.Company.LeftMargin = MuseumComboBox.SelectedValue
                 ' The settings file is copied without its header to a temporary .mdb and saved
                 ' there. The .ASI is then rebuilt from that copy, and the copy is deleted.
                 ReceiptUtilities.CopyWithoutHeader(My.Application.Info.DirectoryPath + "\Appett.ASI", My.Application.Info.DirectoryPath + "\AppSett.mdb")
-                DatabaseHelper.SaveSettings({"StoreID"}, {CStr(ReceiptUtilities.Company.MuseumID)})
+                DatabaseHelper.SaveSettings({"StoreID"}, {CStr(ReceiptUtilities.Company.LeftMargin)})
                 ReceiptUtilities.DeleteFilePermanently(My.Application.Info.DirectoryPath + "\Appett.ASI")
                 ReceiptUtilities.CopyWithHeader(My.Application.Info.DirectoryPath + "\AppSett.mdb", My.Application.Info.DirectoryPath + "\Appett.ASI")
                 ReceiptUtilities.DeleteFilePermanently(My.Application.Info.DirectoryPath + "\AppSett.mdb")
@@ -78,9 +78,9 @@ Public Class ConductorForm
                     End If
                 Next
 
-                ' Only the first 17 digits are used. If fewer remain, Substring throws, the catch
-                ' logs it, and the status label keeps its old text.
-                barcode = barcode.Substring(0, 17)
+                ' At most the first 17 digits are used. The receipt prints the facture number
+                ' unpadded, so its codes are often shorter.
+                barcode = barcode.Substring(0, Math.Min(17, barcode.Length))
                 ' A leading "0" is stripped. It also picks the second query below, which raises
                 ' UsedNumber instead of setting Used.
                 Dim bool As Boolean = (barcode.Substring(0, 1)) <> "0"
@@ -99,11 +99,11 @@ Public Class ConductorForm
                 If FactureDate < 13960000 Or FactureDate > 14100000 Then
                     StatusLabel.Text = "بارکد معتبر نمی‌باشد!"
                     StatusLabel.ForeColor = Color.Red
-                ElseIf Not ReceiptUtilities.IsWithinDateRange(FactureDate, ReceiptUtilities.Company.Timespan) Then
+                ElseIf Not ReceiptUtilities.IsWithinDateRange(FactureDate, ReceiptUtilities.Company.TopMargin) Then
                     StatusLabel.Text = "بلیط منقضی شده است!"
                     StatusLabel.ForeColor = Color.Red
                 Else
-                    My.Forms.DateForm.GetDate()
+                    My.Forms.Main.GetDate()
                     Dim dtest As DataTable = DatabaseHelper.ExecuteQuery("SELECT F.ValidityTime FROM Facture_Item AS FI INNER JOIN Factures AS F ON F.FactureID=FI.FactureID AND ((F.FactureNumber=" & TicketNumber & " AND F.FactureDate=" & FactureDate & ") OR (F.Net_Code=" & barcode & ")) AND (F.Cancel IS NULL OR F.Cancel=0) AND (F.CancelRequest IS NULL OR F.CancelRequest=0)", True, 30, True, True)
                     ' No rows or a null ValidityTime skips this check and goes on to the update.
                     If dtest IsNot Nothing AndAlso dtest.Rows.Count > 0 AndAlso Not dtest.Rows(0)(0) Is DBNull.Value AndAlso Not ReceiptUtilities.IsWithinDateRange(FactureDate, dtest.Rows(0)(0)) Then
@@ -113,7 +113,7 @@ Public Class ConductorForm
                         ' Only items for this museum that are not used and not cancelled are
                         ' updated. The result is one row per updated item, or a single 0 when
                         ' nothing matched.
-                        Dim dt As DataTable = If(bool, DatabaseHelper.ExecuteQuery("DECLARE @Count int;DECLARE @tab table (Number int);UPDATE FI SET FI.CheckedTime=" & DatabaseHelper.ItemCount & ",FI.CheckedDate=" & DatabaseHelper.FactureDate & ",FI.Used=1 OUTPUT INSERTED.Number into @tab FROM Facture_Item AS FI INNER JOIN Factures AS F ON F.FactureID=FI.FactureID AND ((F.FactureNumber=" & TicketNumber & " AND F.FactureDate=" & FactureDate & ") OR (F.Net_Code=" & barcode & ")) AND FI.MuseumID=" & ReceiptUtilities.Company.MuseumID & " AND (FI.Used=0 OR FI.Used IS NULL) AND (F.Cancel IS NULL OR F.Cancel=0) AND (F.CancelRequest IS NULL OR F.CancelRequest=0) SELECT @Count=@@ROWCOUNT;IF @Count=0" & vbTab & "SELECT @Count ELSE" & vbTab & "SELECT Number FROM @tab", True, 30, True, True), DatabaseHelper.ExecuteQuery("DECLARE @Count int;DECLARE @tab table (Number int);UPDATE FI SET FI.UsedNumber=ISNULL(FI.UsedNumber+1,1) OUTPUT 1 into @tab FROM Facture_Item AS FI INNER JOIN Factures AS F ON F.FactureID=FI.FactureID AND ((F.FactureNumber=" & TicketNumber & " AND F.FactureDate=" & FactureDate & ") OR (F.Net_Code=" & barcode & ")) AND FI.MuseumID=" & ReceiptUtilities.Company.MuseumID & " AND (FI.Used=0 OR FI.Used IS NULL) AND (F.Cancel IS NULL OR F.Cancel=0) AND (F.CancelRequest IS NULL OR F.CancelRequest=0) SELECT @Count=@@ROWCOUNT;IF @Count=0" & vbTab & "SELECT @Count ELSE" & vbTab & "SELECT Number FROM @tab", True, 30, True, True))
+                        Dim dt As DataTable = If(bool, DatabaseHelper.ExecuteQuery("DECLARE @Count int;DECLARE @tab table (Number int);UPDATE FI SET FI.CheckedTime=" & DatabaseHelper.ItemCount & ",FI.CheckedDate=" & DatabaseHelper.FactureDate & ",FI.Used=1 OUTPUT INSERTED.Number into @tab FROM Facture_Item AS FI INNER JOIN Factures AS F ON F.FactureID=FI.FactureID AND ((F.FactureNumber=" & TicketNumber & " AND F.FactureDate=" & FactureDate & ") OR (F.Net_Code=" & barcode & ")) AND FI.MuseumID=" & ReceiptUtilities.Company.LeftMargin & " AND (FI.Used=0 OR FI.Used IS NULL) AND (F.Cancel IS NULL OR F.Cancel=0) AND (F.CancelRequest IS NULL OR F.CancelRequest=0) SELECT @Count=@@ROWCOUNT;IF @Count=0" & vbTab & "SELECT @Count ELSE" & vbTab & "SELECT Number FROM @tab", True, 30, True, True), DatabaseHelper.ExecuteQuery("DECLARE @Count int;DECLARE @tab table (Number int);UPDATE FI SET FI.UsedNumber=ISNULL(FI.UsedNumber+1,1) OUTPUT 1 into @tab FROM Facture_Item AS FI INNER JOIN Factures AS F ON F.FactureID=FI.FactureID AND ((F.FactureNumber=" & TicketNumber & " AND F.FactureDate=" & FactureDate & ") OR (F.Net_Code=" & barcode & ")) AND FI.MuseumID=" & ReceiptUtilities.Company.LeftMargin & " AND (FI.Used=0 OR FI.Used IS NULL) AND (F.Cancel IS NULL OR F.Cancel=0) AND (F.CancelRequest IS NULL OR F.CancelRequest=0) SELECT @Count=@@ROWCOUNT;IF @Count=0" & vbTab & "SELECT @Count ELSE" & vbTab & "SELECT Number FROM @tab", True, 30, True, True))
                         ' Nothing was updated, so the lookups below find out why, from the
                         ' broadest cause to the narrowest.
                         If dt.Rows.Count = 0 OrElse dt.Rows(0)(0) = 0 Then
@@ -124,14 +124,14 @@ Public Class ConductorForm
                             Else
                                 ' The ticket is not cancelled and has an item for this museum, so
                                 ' the update failed only because that item was already used.
-                                dt = DatabaseHelper.ExecuteQuery("SELECT F.FactureID FROM Facture_Item AS FI INNER JOIN Factures AS F ON F.FactureID=FI.FactureID AND ((F.FactureNumber=" & TicketNumber & " AND F.FactureDate=" & FactureDate & ") OR (F.Net_Code=" & barcode & ")) AND FI.MuseumID=" & ReceiptUtilities.Company.MuseumID, True, 30, True, True)
+                                dt = DatabaseHelper.ExecuteQuery("SELECT F.FactureID FROM Facture_Item AS FI INNER JOIN Factures AS F ON F.FactureID=FI.FactureID AND ((F.FactureNumber=" & TicketNumber & " AND F.FactureDate=" & FactureDate & ") OR (F.Net_Code=" & barcode & ")) AND FI.MuseumID=" & ReceiptUtilities.Company.LeftMargin, True, 30, True, True)
                                 If dt.Rows.Count = 0 Then
                                     dt = DatabaseHelper.ExecuteQuery("SELECT F.FactureID FROM Factures AS F WHERE ((F.FactureNumber=" & TicketNumber & " AND F.FactureDate=" & FactureDate & ") OR (F.Net_Code=" & barcode & "))", True, 30, True, True)
                                     If dt.Rows.Count = 0 Then
                                         StatusLabel.Text = "این بلیط معتبر نمی‌باشد!"
                                         StatusLabel.ForeColor = Color.Red
                                     Else
-                                        StatusLabel.Text = "این بلیط برای این " + If(ReceiptUtilities.Company.Museum, "موزه") + " نیست!"
+                                        StatusLabel.Text = "این بلیط برای این " + If(ReceiptUtilities.Company.MuseumName, "موزه") + " نیست!"
                                         StatusLabel.ForeColor = Color.Red
                                     End If
                                 Else
@@ -169,7 +169,7 @@ Public Class ConductorForm
             StatusLabel.Text = ""
             ' The flag makes the background load and panel move happen only on the first tick.
             If Not st Then
-                MainPanel.BackgroundImage = System.Drawing.Image.FromFile(AppDomain.CurrentDomain.BaseDirectory + "Image\Background.jpg")
+                MainPanel.BackgroundImage = System.Drawing.Image.FromFile(AppDomain.CurrentDomain.BaseDirectory + "Image/Background.jpg")
                 StatusPanel.Location = New Point((ReceiptUtilities.LastInvoiceId / 2) - (StatusPanel.Width / 2), StatusPanel.Location.Y)
             End If
             st = True

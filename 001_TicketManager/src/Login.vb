@@ -61,7 +61,7 @@ Public Class Login
                             ' make a list of UserPlaceIDs by converting byte array to list
                             If Not NoErr OrElse CloseButton.Visible OrElse Not (ReceiptUtilities.CurrentService.Status = ReceiptUtilities.ServiceStatus.Active _
                                 Or ReceiptUtilities.CurrentService.Status = ReceiptUtilities.ServiceStatus.Blocked Or ReceiptUtilities.CurrentService.Status = ReceiptUtilities.ServiceStatus.Suspended) _
-                                OrElse ReceiptUtilities.CurrentService.Payload IsNot Nothing AndAlso ReceiptUtilities.CurrentService.Payload.ToList().FindIndex(Function(ByVal iii As Byte) iii = ReceiptUtilities.CurrentUser.General) <> -1 Then
+                                OrElse ReceiptUtilities.CurrentService.Payload IsNot Nothing AndAlso ReceiptUtilities.CurrentService.Payload.ToList().FindIndex(Function(ByVal iii As Byte) iii = ReceiptUtilities.Company.LeftMargin) <> -1 Then
                             Else
                                 ErrorLabel.Text = "عدم دسترسی به این مکان"
                                 ReceiptUtilities.CurrentService.AllowedIds = "0"
@@ -83,7 +83,7 @@ Public Class Login
                 ErrorLabel.Visible = True
             Else
                 Me.DialogResult = Windows.Forms.DialogResult.OK
-                If Not CloseButton.Visible Then AppHost.Forms.FrmFirst.LoadFirstPage()
+                If Not CloseButton.Visible Then AppHost.Forms.Main.LoadFirstPage()
             End If
         Catch ex As Exception
             ex.Source = "LoginButt_Click"
@@ -104,7 +104,7 @@ Public Class Login
     Private Sub Login_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             Me.StartPosition = FormStartPosition.CenterScreen
-            Me.Location = New Point((AppHost.Forms.FrmFirst.Width - Me.Width) / 2, (AppHost.Forms.FrmFirst.Height - Me.Height) / 2)
+            Me.Location = New Point((AppHost.Forms.Main.Width - Me.Width) / 2, (AppHost.Forms.Main.Height - Me.Height) / 2)
 
             DatabaseHelper.ReservedFlag = False
             RollComboBox.DataSource = DatabaseHelper.ExecuteQuery("SELECT * FROM Rolls WHERE Active=1", True, 30, True, True)

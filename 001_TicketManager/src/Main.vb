@@ -10,7 +10,6 @@ Public Class Main
     Public toolTip1 As New ToolTip()
     Public Sub New()
         InitializeComponent()
-        AddHandler RectangleShape1.MouseDown, AddressOf StartMoveForm
     End Sub
     Private Sub Main_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         File.WriteAllText(AppDomain.CurrentDomain.BaseDirectory & "\" & "LastUD.Valtetec", ReceiptUtilities.CurrentDate.BarcodeText)
@@ -35,9 +34,9 @@ Public Class Main
             ' first run.
             Dim FS As New FileStream(AppDomain.CurrentDomain.BaseDirectory & "\" & "LastUD.Valtetec", FileMode.OpenOrCreate, FileAccess.ReadWrite)
             FS.Close()
-            ReceiptUtilities.Company.LastUpdate = File.ReadAllText(AppDomain.CurrentDomain.BaseDirectory & "\" & "LastUD.Valtetec")
+            ReceiptUtilities.Company.Address = File.ReadAllText(AppDomain.CurrentDomain.BaseDirectory & "\" & "LastUD.Valtetec")
             ' An empty file means no earlier run; "0" stands in for it.
-            If ReceiptUtilities.Company.LastUpdate = "" Then ReceiptUtilities.Company.LastUpdate = CStr(0)
+            If ReceiptUtilities.Company.Address = "" Then ReceiptUtilities.Company.Address = CStr(0)
             File.WriteAllText(AppDomain.CurrentDomain.BaseDirectory & "\" & "LastUD.Valtetec", ReceiptUtilities.CurrentDate.BarcodeText)
             If Not DatabaseHelper.LoadAppSettings() And DatabaseHelper.MessageText <> "" Then
                 MsgBox(DatabaseHelper.MessageText, MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading Or MsgBoxStyle.Question, "خطا")
@@ -55,7 +54,7 @@ Public Class Main
             DisplayInterop.ResolutionChanges = Screen.PrimaryScreen.Bounds.Width
             ' LastInvoiceId and SessionCount hold the width and height used for layout, whether or
             ' not the change succeeded.
-            If ReceiptUtilities.Company.ResolutionMode = ReceiptUtilities.PrinterMode.On AndAlso Not DisplayInterop.ResolutionChanges = 1024 Then
+            If ReceiptUtilities.Company.PageLimit = ReceiptUtilities.PrinterMode.On AndAlso Not DisplayInterop.ResolutionChanges = 1024 Then
                 If DisplayInterop.ChangeResolution(1024, 768) Then
                     ReceiptUtilities.LastInvoiceId = 1024
                     ReceiptUtilities.SessionCount = 768
@@ -85,7 +84,7 @@ Public Class Main
             OpenForm(Main2)
             Main2.TabFormControl1.Visible = False
             ' A missing Image\Background.jpg throws to the outer catch and is only logged.
-            Main2.BackgroundImage = Image.FromFile(AppDomain.CurrentDomain.BaseDirectory & "Image\Background.jpg")
+            Main2.BackgroundImage = Image.FromFile(AppDomain.CurrentDomain.BaseDirectory & "Image/Background.jpg")
 
             ' Throwing and catching here only writes the work day and time to the log under Source
             ' "Start".
@@ -109,35 +108,35 @@ Public Class Main
         DatabaseHelper.LoadUsers()
         DatabaseHelper.ExportMuseumImages()
         DatabaseHelper.ExecuteQuery("UPDATE STATISTICS Factures;UPDATE STATISTICS Facture_Item;", False, 30, True, True)
-        ReceiptUtilities.Company.LastUpdate = ReceiptUtilities.CurrentDate.BarcodeText
-        UserNameLabel.Text = "نام کاربر: " & ReceiptUtilities.CurrentService.FullName
+        ReceiptUtilities.Company.Address = ReceiptUtilities.CurrentDate.BarcodeText
+        UserNameLabel.Text = "نام کاربر: " & ReceiptUtilities.CurrentService.Title
         
         ' ReservedCount is the factor for the unit shown: 1 for rial, 10 for toman, 1000 and 10000
         ' for the thousand units; an unmatched PriceUnit leaves the previous values in place.
-        If ReceiptUtilities.Company.PriceUnit = ReceiptUtilities.SaleChannel.Unknown Then
+        If ReceiptUtilities.Company.Channel = ReceiptUtilities.SaleChannel.Unknown Then
             DatabaseHelper.ReservedLabel = "ریال"
             DatabaseHelper.ReservedValue = "Rial"
             DatabaseHelper.ReservedCount = 1
-        ElseIf ReceiptUtilities.Company.PriceUnit = ReceiptUtilities.SaleChannel.Counter Then
+        ElseIf ReceiptUtilities.Company.Channel = ReceiptUtilities.SaleChannel.Counter Then
             DatabaseHelper.ReservedLabel = "تومان"
             DatabaseHelper.ReservedValue = "Toman"
             DatabaseHelper.ReservedCount = 10
-        ElseIf ReceiptUtilities.Company.PriceUnit = ReceiptUtilities.SaleChannel.Online Then
+        ElseIf ReceiptUtilities.Company.Channel = ReceiptUtilities.SaleChannel.Online Then
             DatabaseHelper.ReservedLabel = "هزارریال"
             DatabaseHelper.ReservedValue = "kRial"
             DatabaseHelper.ReservedCount = 1000
-        ElseIf ReceiptUtilities.Company.PriceUnit = ReceiptUtilities.SaleChannel.Kiosk Then
+        ElseIf ReceiptUtilities.Company.Channel = ReceiptUtilities.SaleChannel.Kiosk Then
             DatabaseHelper.ReservedLabel = "هزارتومان"
             DatabaseHelper.ReservedValue = "kToman"
             DatabaseHelper.ReservedCount = 10000
         End If
         ' Statuses not listed here open no form, yet the timer still starts.
         If ReceiptUtilities.CurrentService.Status = ReceiptUtilities.ServiceStatus.Active Then
-            OpenForm(Entry)
+            OpenForm(ConductorForm)
         ElseIf ReceiptUtilities.CurrentService.Status = ReceiptUtilities.ServiceStatus.Suspended Or ReceiptUtilities.CurrentService.Status = ReceiptUtilities.ServiceStatus.Blocked Then
-            OpenForm([Operator])
+            OpenForm(TicketOfficeForm)
         ElseIf ReceiptUtilities.CurrentService.Status = ReceiptUtilities.ServiceStatus.Pending Or ReceiptUtilities.CurrentService.Status = ReceiptUtilities.ServiceStatus.Expired Or ReceiptUtilities.CurrentService.Status = ReceiptUtilities.ServiceStatus.Closed Then
-            OpenForm(Pay)
+            OpenForm(ManagerForm)
         End If
         TickTimer.Enabled = True
     End Sub
@@ -312,11 +311,11 @@ Public Class Main
             If ReceiptUtilities.Company.IsConnected AndAlso secLast Mod 10 = 0 Then
                 secLast = 0
                 secLast = secLast + 1
-                If ReceiptUtilities.Company.HasInternet Then
+                If ReceiptUtilities.Company.ShowLogo Then
                     Dim _dt As ReceiptUtilities.DateInfo = DatabaseHelper.GetPersianDate()
                     ' Days are (Year - 1395) * 365 + Checksum minus the number stored as UTF-8
                     ' text in InstallStamp; going past AllowedDays only sets MessageText.
-                    If ((CDbl(_dt.Year) - 1395) * 365 + _dt.Checksum - CDbl(System.Text.Encoding.UTF8.GetString(ReceiptUtilities.Company.InstallStamp))) > ReceiptUtilities.Company.AllowedDays Then
+                    If ((CDbl(_dt.Year) - 1395) * 365 + _dt.Checksum - CDbl(System.Text.Encoding.UTF8.GetString(ReceiptUtilities.Company.LogoBytes))) > ReceiptUtilities.Company.LineSpacing Then
                         DatabaseHelper.MessageText = "نرم افزار غیر فعال شده است."
                     End If
                 Else
@@ -347,6 +346,10 @@ Public Class Main
             ex.Source = "Tim_Tick"
             ReceiptUtilities.LogException(ex, False)
         End Try
+    End Sub
+    Private Sub StartMoveForm(ByVal sender As Object, ByVal e As MouseEventArgs) Handles RectangleShape1.MouseDown
+        Moving = True
+        StartPoint = New Point(MousePosition.X - Me.Location.X, MousePosition.Y - Me.Location.Y)
     End Sub
     Private Sub MoveForm(ByVal sender As Object, ByVal e As EventArgs) Handles RectangleShape1.MouseMove
         If Moving Then

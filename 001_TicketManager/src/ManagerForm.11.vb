@@ -3,7 +3,7 @@ Imports App
 Partial Public Class ManagerForm
     Inherits Form
 
-    Private Sub PrintButt_Click(sender As Object, e As EventArgs) Handles PrintButt.Click
+    Private Sub PrintButt_Click(sender As Object, e As EventArgs) Handles Button1.Click
         Try
             ' Any visible grid that has no rows stops the print, even if another visible grid has
             ' rows.
@@ -59,42 +59,42 @@ Partial Public Class ManagerForm
                    & Label12.Text & "                 " & NoteTextBox3.Text & " عدد"
                 End If
 
-                ' These checks make sure an item is selected before column 1 of the selected item
-                ' is read as the cashier name.
+                ' These checks make sure an item is selected before column 0 (FullName) of the
+                ' selected item is read as the cashier name.
                 If AllTicketsCheck.Checked AndAlso DueCombo.Text <> "" AndAlso DueCombo.SelectedValue IsNot Nothing AndAlso TypeOf DueCombo.SelectedValue Is Integer Then
-                    newTextCLeft &= (vbNewLine & "صندوق‌دار: " & DueCombo.SelectedItem(1))
+                    newTextCLeft &= (vbNewLine & "صندوق‌دار: " & DueCombo.SelectedItem(0))
                 End If
             End If
 
             ' Every box is assigned below, so text edited in an earlier run is replaced each time.
-            PrintOptionsForm.Close()
-            PrintOptionsForm.Txt_Title.Text = newTitle
-            PrintOptionsForm.Txt_CTextArea.Text = newTextCRight
+            PrintText.Close()
+            PrintText.TitleBox.Text = newTitle
+            PrintText.HeaderCenterBox.Text = newTextCRight
             ' The date and time block goes into the right text area, and the summary rows go into
             ' the right footer. The other boxes get empty strings.
-            PrintOptionsForm.Txt_RTextArea.Text = newTextCLeft
-            PrintOptionsForm.Txt_LTextArea.Text = newTextRLeft
-            PrintOptionsForm.Txt_CTextArea_.Text = newTextRRight
-            PrintOptionsForm.Txt_RTextArea_.Text = newFooterLeft
-            PrintOptionsForm.Txt_LTextArea_.Text = newFooterCenrer
-            PrintOptionsForm.Txt_CFooter.Text = newFooterRight
-            PrintOptionsForm.Txt_RFooter.Text = newContRows
-            PrintOptionsForm.Txt_LFooter.Text = newTextLLeft
-            PrintOptionsForm.Txt_Footer.Text = newTextLRight
+            PrintText.HeaderRightBox.Text = newTextCLeft
+            PrintText.HeaderLeftBox.Text = newTextRLeft
+            PrintText.TitleCenterNoteBox.Text = newTextRRight
+            PrintText.TitleRightNoteBox.Text = newFooterLeft
+            PrintText.TitleLeftNoteBox.Text = newFooterCenrer
+            PrintText.FooterCenterBox.Text = newFooterRight
+            PrintText.FooterRightBox.Text = newContRows
+            PrintText.FooterLeftBox.Text = newTextLLeft
+            PrintText.FooterTextBox.Text = newTextLRight
 
             ' Cancelling the dialog prints nothing.
-            If PrintOptionsForm.ShowDialog = System.Windows.Forms.DialogResult.OK Then
-                tmpPDGV.PrintTitle = PrintOptionsForm.Txt_Title.Text
-                tmpPDGV.PrintTextCenter = PrintOptionsForm.Txt_CTextArea.Text
-                tmpPDGV.PrintTextRight = PrintOptionsForm.Txt_RTextArea.Text
-                tmpPDGV.PrintTextLeft = PrintOptionsForm.Txt_LTextArea.Text
-                tmpPDGV.PrintTextCenter_ = PrintOptionsForm.Txt_CTextArea_.Text
-                tmpPDGV.PrintTextRight_ = PrintOptionsForm.Txt_RTextArea_.Text
-                tmpPDGV.PrintTextLeft_ = PrintOptionsForm.Txt_LTextArea_.Text
-                tmpPDGV.PrintFooterCenter = PrintOptionsForm.Txt_CFooter.Text
-                tmpPDGV.PrintFooterRight = PrintOptionsForm.Txt_RFooter.Text
-                tmpPDGV.PrintFooterLeft = PrintOptionsForm.Txt_LFooter.Text
-                tmpPDGV.PrintFooter = PrintOptionsForm.Txt_Footer.Text
+            If PrintText.ShowDialog = System.Windows.Forms.DialogResult.OK Then
+                tmpPDGV.PrintTitle = PrintText.TitleBox.Text
+                tmpPDGV.PrintTextCenter = PrintText.HeaderCenterBox.Text
+                tmpPDGV.PrintTextRight = PrintText.HeaderRightBox.Text
+                tmpPDGV.PrintTextLeft = PrintText.HeaderLeftBox.Text
+                tmpPDGV.PrintTextCenter_ = PrintText.TitleCenterNoteBox.Text
+                tmpPDGV.PrintTextRight_ = PrintText.TitleRightNoteBox.Text
+                tmpPDGV.PrintTextLeft_ = PrintText.TitleLeftNoteBox.Text
+                tmpPDGV.PrintFooterCenter = PrintText.FooterCenterBox.Text
+                tmpPDGV.PrintFooterRight = PrintText.FooterRightBox.Text
+                tmpPDGV.PrintFooterLeft = PrintText.FooterLeftBox.Text
+                tmpPDGV.PrintFooter = PrintText.FooterTextBox.Text
                 tmpPDGV.NewFontRows = New Font("B Mitra", 11, FontStyle.Regular)
                 tmpPDGV.FastPrint = DatabaseHelper.FastPrint
                 ' ColumnCount always comes from DetailsGrid, whichever grid is printed.
@@ -118,15 +118,15 @@ Partial Public Class ManagerForm
 
     Private Sub CustomerComboBox_Click(sender As Object, e As EventArgs) Handles CustomerComboBox.Click
         ' The lookup is reloaded from the Customers table on each click.
-        Administrator.Close()
+        SelectCustomer.Close()
         Dim tmpTable As DataTable = DatabaseHelper.ExecuteQuery("SELECT CustomerCode,CustomerID,FullName,Phone,Mobile,Address,0 AS SelectVal FROM Customers ", True, 30, True, True)
-        Administrator.DataGridView_.DataSource = tmpTable
-        Administrator.ShowDialog()
+        SelectCustomer.CustomerGrid.DataSource = tmpTable
+        SelectCustomer.ShowDialog()
         ' ro stays Nothing when the lookup closes without a selection, and then the current
         ' customer is kept.
-        If Administrator.ro IsNot Nothing Then
-            Dim SelectedID As String = Administrator.ro.Item("CustomerID").ToString
-            CustomerComboBox.SelectedValue = Administrator.ro.Item("CustomerID")
+        If SelectCustomer.SelectedRow IsNot Nothing Then
+            Dim SelectedID As String = SelectCustomer.SelectedRow.Item("CustomerID").ToString
+            CustomerComboBox.SelectedValue = SelectCustomer.SelectedRow.Item("CustomerID")
         End If
     End Sub
 

@@ -176,49 +176,49 @@ Partial Public Class ManagerForm
                 DatabaseHelper.LoadAppSettings()
                 ' Times are stored as minutes since midnight. For example, 510 gives 8 hours and
                 ' 30 minutes.
-                EstimateUpDown.Value = ReceiptUtilities.Company.StartMinutes \ 60
-                StartMinuteUpDown.Value = ReceiptUtilities.Company.StartMinutes Mod 60
-                EndHourUpDown.Value = ReceiptUtilities.Company.EndMinutes \ 60
-                EndMinuteUpDown2.Value = ReceiptUtilities.Company.EndMinutes Mod 60
-                NoteTextBox2.Text = ReceiptUtilities.Company.Note
-                DescriptionTextBox4.Text = ReceiptUtilities.Company.Description
-                ReferenceTextBox.Text = ReceiptUtilities.Company.Reference
-                CodeTextBox.Text = ReceiptUtilities.Company.Code
-                TitleTextBox.Text = ReceiptUtilities.Company.Title
-                DescriptionTextBox.Text = ReceiptUtilities.Company.Subtitle
-                SecondValueTextBox.Text = ReceiptUtilities.Company.SecondValue
-                FirstValueTextBox.Text = ReceiptUtilities.Company.FirstValue
-                EmailTextBox.Text = ReceiptUtilities.Company.Email
-                DescriptionTextBox3.Text = ReceiptUtilities.Company.Footer
-                If ReceiptUtilities.Company.UseClosedMode = True Then
+                EstimateUpDown.Value = ReceiptUtilities.Company.Copies \ 60
+                StartMinuteUpDown.Value = ReceiptUtilities.Company.Copies Mod 60
+                EndHourUpDown.Value = ReceiptUtilities.Company.Margin \ 60
+                EndMinuteUpDown2.Value = ReceiptUtilities.Company.Margin Mod 60
+                NoteTextBox2.Text = ReceiptUtilities.Company.HeaderMessage
+                DescriptionTextBox4.Text = ReceiptUtilities.Company.EnglishHeaderMessage
+                ReferenceTextBox.Text = ReceiptUtilities.Company.FooterMessage
+                CodeTextBox.Text = ReceiptUtilities.Company.EnglishFooterMessage
+                TitleTextBox.Text = ReceiptUtilities.Company.OwnerName
+                DescriptionTextBox.Text = ReceiptUtilities.Company.EnglishOwnerName
+                SecondValueTextBox.Text = ReceiptUtilities.Company.MuseumName
+                FirstValueTextBox.Text = ReceiptUtilities.Company.EnglishMuseumName
+                EmailTextBox.Text = ReceiptUtilities.Company.Website
+                DescriptionTextBox3.Text = ReceiptUtilities.Company.Email
+                If ReceiptUtilities.Company.ShowCustomer = True Then
                     ClosedRadioButton2.Checked = True
                 Else
                     OpenRadioButton2.Checked = True
                 End If
-                If ReceiptUtilities.Company.ShowClosedOnly = True Then
+                If ReceiptUtilities.Company.ShowSellerName = True Then
                     ClosedRadioButton.Checked = True
                 Else
                     AllRadioButton.Checked = True
                 End If
                 ' Only Large checks OpenRadioButton; every other paper size checks
                 ' PendingRadioButton.
-                If ReceiptUtilities.Company.PaperSize = ReceiptUtilities.PaperScale.Large Then
+                If ReceiptUtilities.Company.PaperScale = ReceiptUtilities.PaperScale.Large Then
                     OpenRadioButton.Checked = True
                 Else
                     PendingRadioButton.Checked = True
                 End If
-                ActiveCheckBox.Checked = ReceiptUtilities.Company.IsActive
-                MinCountUpDown.Value = ReceiptUtilities.Company.MinCount
-                MaxCountUpDown.Value = ReceiptUtilities.Company.MaxCount
-                PageSizeUpDown.Value = ReceiptUtilities.Company.PageSize
-                FirstPictureBox.Image = ReceiptUtilities.Company.FirstImage
-                IconPictureBox.Image = ReceiptUtilities.Company.Icon
+                ActiveCheckBox.Checked = ReceiptUtilities.Company.HasSeller
+                MinCountUpDown.Value = ReceiptUtilities.Company.TopMargin
+                MaxCountUpDown.Value = ReceiptUtilities.Company.BottomMargin
+                PageSizeUpDown.Value = ReceiptUtilities.Company.Sequence
+                FirstPictureBox.Image = ReceiptUtilities.Company.LogoImage
+                IconPictureBox.Image = ReceiptUtilities.Company.SecondaryLogo
 
                 ComboBox2.DataSource = DatabaseHelper.ExecuteQuery("SELECT TicketboothID,Topic FROM Ticketbooths", True, 30, True, True)
                 ComboBox2.DisplayMember = "Topic"
                 ComboBox2.ValueMember = "TicketboothID"
                 ' Preselects the booth saved in the settings store.
-                ComboBox2.SelectedValue = ReceiptUtilities.Company.StoreID
+                ComboBox2.SelectedValue = ReceiptUtilities.Company.LeftMargin
 
             ElseIf sender.SelectedTab.Name = AdvancedSettingsTab.Name Then
 
@@ -262,12 +262,12 @@ Partial Public Class ManagerForm
     Private Sub SaveStoreSettings(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button2.Click
 
         ' CUShort needs the selected TicketboothID to fit 0 to 65535.
-        ReceiptUtilities.Company.StoreID = CUShort(ComboBox2.SelectedValue)
+        ReceiptUtilities.Company.LeftMargin = CUShort(ComboBox2.SelectedValue)
         ' The settings store is only edited as a plain .mdb. Strip the header into AppSett.mdb,
         ' save, replace Appett.ASI with a headered copy, then delete the plain file. The order
         ' matters: saving before this copy would write to the wrong file.
         ReceiptUtilities.CopyWithoutHeader(AppHost.Application.Info.DirectoryPath & "\Appett.ASI", AppHost.Application.Info.DirectoryPath & "\AppSett.mdb")
-        DatabaseHelper.SaveSettings(New String() {"StoreID"}, New String() {CStr(ReceiptUtilities.Company.StoreID)})
+        DatabaseHelper.SaveSettings(New String() {"StoreID"}, New String() {CStr(ReceiptUtilities.Company.LeftMargin)})
         ReceiptUtilities.DeleteFilePermanently(AppHost.Application.Info.DirectoryPath & "\Appett.ASI")
         ReceiptUtilities.CopyWithHeader(AppHost.Application.Info.DirectoryPath & "\AppSett.mdb", AppHost.Application.Info.DirectoryPath & "\Appett.ASI")
         ReceiptUtilities.DeleteFilePermanently(AppHost.Application.Info.DirectoryPath & "\AppSett.mdb")

@@ -139,9 +139,9 @@ Partial Public Class ManagerForm
     ''' </summary>
     Private Function AuthenticateUser()
         Dim savedService As ReceiptUtilities.ServiceInfo = ReceiptUtilities.CurrentService
-        AppHost.Forms.frmVerificationCode.Close()
-        AppHost.Forms.frmVerificationCode.BackgroundImage = Nothing
-        AppHost.Forms.frmVerificationCode.ShowDialog()
+        AppHost.Forms.Login.Close()
+        AppHost.Forms.Login.BackgroundImage = Nothing
+        AppHost.Forms.Login.ShowDialog()
         If (ReceiptUtilities.CurrentService.AllowedIds Is Nothing) Then
             ReceiptUtilities.CurrentService = savedService
             Return False

@@ -18,27 +18,27 @@ Partial Public Class ManagerForm
                 ' My.Forms hands out one shared instance per form. ShowDialog throws if that
                 ' instance is already visible, so it is closed before its properties are set and
                 ' it is shown again.
-                My.Forms.CustomerForm.Close()
-                My.Forms.CustomerForm.CustomerCode = grid.Rows(e.RowIndex).Cells(CustomerCodeColumn.Name).Value
-                My.Forms.CustomerForm.CustomerCodeTextBox.Text = grid.Rows(e.RowIndex).Cells(CustomerCodeColumn.Name).Value
-                My.Forms.CustomerForm.ShowDialog()
+                My.Forms.AddCustomer.Close()
+                My.Forms.AddCustomer.CustomerCode = grid.Rows(e.RowIndex).Cells(CustomerCodeColumn.Name).Value
+                My.Forms.AddCustomer.CustomerCodeTextBox.Text = grid.Rows(e.RowIndex).Cells(CustomerCodeColumn.Name).Value
+                My.Forms.AddCustomer.ShowDialog()
             ElseIf grid.Columns(e.ColumnIndex).Name = FacturesButtonColumn.Name Then
-                My.Forms.CustomerSummaryForm.Close()
-                My.Forms.CustomerSummaryForm.CustomerCode = grid.Rows(e.RowIndex).Cells(CustomerCodeColumn.Name).Value
-                My.Forms.CustomerSummaryForm.ShowDialog()
+                My.Forms.SelectFactures.Close()
+                My.Forms.SelectFactures.CustomerCode = grid.Rows(e.RowIndex).Cells(CustomerCodeColumn.Name).Value
+                My.Forms.SelectFactures.ShowDialog()
             ElseIf grid.Columns(e.ColumnIndex).Name = ButtonColumn6.Name Then
                 ' A DBNull key means the row has not been saved yet, so there is no ID to attach
                 ' the password to. The message is shown and nothing opens.
                 If grid.Rows(e.RowIndex).Cells(TextColumn3.Name).Value Is DBNull.Value Then
                     MsgBox("ابتدا ذخیره کنید سپس رمز عبور را تعیین کنید!", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRtlReading, "خطا")
                 ElseIf AuthenticateUser() Then
-                    My.Forms.UserForm.Close()
-                    My.Forms.UserForm.UserID = grid.Rows(e.RowIndex).Cells(TextColumn3.Name).Value
-                    My.Forms.UserForm.RollID = grid.Rows(e.RowIndex).Cells(ComboColumn1.Name).Value
+                    My.Forms.ChangePass.Close()
+                    My.Forms.ChangePass.UserID = grid.Rows(e.RowIndex).Cells(TextColumn3.Name).Value
+                    My.Forms.ChangePass.RollID = grid.Rows(e.RowIndex).Cells(ComboColumn1.Name).Value
                     ' Only a flag reaches UserForm: 0 when no password is stored and 1 when one
                     ' exists. The stored value itself is not passed.
-                    My.Forms.UserForm.PassWord = If(grid.Rows(e.RowIndex).Cells(TextColumn6.Name).Value Is DBNull.Value, 0, 1)
-                    My.Forms.UserForm.ShowDialog()
+                    My.Forms.ChangePass.PassWord = If(grid.Rows(e.RowIndex).Cells(TextColumn6.Name).Value Is DBNull.Value, 0, 1)
+                    My.Forms.ChangePass.ShowDialog()
                 End If
             ElseIf grid.Columns(e.ColumnIndex).Name = ButtonColumn4.Name Then
                 If grid.Rows(e.RowIndex).Cells(TextColumn3.Name).Value Is DBNull.Value Then
@@ -49,7 +49,7 @@ Partial Public Class ManagerForm
                     ' bytes stays Nothing for a DBNull cell, and then no place is pre-checked.
                     If grid.Rows(e.RowIndex).Cells(ButtonColumn3.Name).Value IsNot DBNull.Value Then bytes = grid.Rows(e.RowIndex).Cells(ButtonColumn3.Name).Value
                     With My.Forms
-                        .PlaceSelectionDialog.Close()
+                        .SelectedPlace.Close()
                         ' This keeps Places non-Nothing when the status is neither Active,
                         ' Suspended nor Blocked. The dialog then opens with an empty list instead
                         ' of failing on Columns.Add.
@@ -76,10 +76,10 @@ Partial Public Class ManagerForm
                                 Next
                             End With
                         End If
-                        .PlaceSelectionDialog.PlacesGrid.DataSource = c.Places
+                        .SelectedPlace.PlaceGrid.DataSource = c.Places
                         ' The cell is overwritten only on OK, so Cancel keeps the previous
                         ' selection bytes.
-                        If .PlaceSelectionDialog.ShowDialog = Windows.Forms.DialogResult.OK Then grid.Rows(e.RowIndex).Cells(ButtonColumn3.Name).Value = .PlaceSelectionDialog.Bytes.ToArray
+                        If .SelectedPlace.ShowDialog = Windows.Forms.DialogResult.OK Then grid.Rows(e.RowIndex).Cells(ButtonColumn3.Name).Value = .SelectedPlace.Bytes.ToArray
                     End With
                 End If
             ElseIf grid.Columns(e.ColumnIndex).Name = ButtonColumn1.Name Then
@@ -89,7 +89,7 @@ Partial Public Class ManagerForm
                     Dim c = New CategoryGrant
                     Dim bytes() As Byte
                     If grid.Rows(e.RowIndex).Cells(TextColumn1.Name).Value IsNot DBNull.Value Then bytes = grid.Rows(e.RowIndex).Cells(TextColumn1.Name).Value
-                    My.Forms.PlaceSelectionDialog.Close()
+                    My.Forms.SelectedPlace.Close()
                     c.Places = New DataTable
                     c.Places = DatabaseHelper.ExecuteQuery("SELECT CustomerCategoryID AS PlaceID,Topic FROM CustomerCategories WHERE Active=1", True, 30, True, True)
                     c.Places.Columns.Add("Select")
@@ -101,17 +101,17 @@ Partial Public Class ManagerForm
                             Next
                         End With
                     End If
-                    My.Forms.PlaceSelectionDialog.PlacesGrid.DataSource = c.Places
-                    If My.Forms.PlaceSelectionDialog.ShowDialog = Windows.Forms.DialogResult.OK Then grid.Rows(e.RowIndex).Cells(TextColumn1.Name).Value = My.Forms.PlaceSelectionDialog.Bytes.ToArray
+                    My.Forms.SelectedPlace.PlaceGrid.DataSource = c.Places
+                    If My.Forms.SelectedPlace.ShowDialog = Windows.Forms.DialogResult.OK Then grid.Rows(e.RowIndex).Cells(TextColumn1.Name).Value = My.Forms.SelectedPlace.Bytes.ToArray
                 End If
             ElseIf grid.Columns(e.ColumnIndex).Name = ButtonColumn2.Name Then
                 If grid.Rows(e.RowIndex).Cells(DescriptionColumn.Name).Value Is DBNull.Value Then
-                    MsgBox("ابتدا ذخیره کنید سپس دسترسی به " & If(ReceiptUtilities.Company.PlaceTitle Is Nothing, "موزه", ReceiptUtilities.Company.PlaceTitle) & "‌ها را تعیین کنید!", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                    MsgBox("ابتدا ذخیره کنید سپس دسترسی به " & If(ReceiptUtilities.Company.MuseumName Is Nothing, "موزه", ReceiptUtilities.Company.MuseumName) & "‌ها را تعیین کنید!", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRtlReading, "خطا")
                 Else
                     Dim c = New MuseumGrant
                     Dim bytes() As Byte
                     If grid.Rows(e.RowIndex).Cells(MuseumColumn.Name).Value IsNot DBNull.Value Then bytes = grid.Rows(e.RowIndex).Cells(MuseumColumn.Name).Value
-                    My.Forms.PlaceSelectionDialog.Close()
+                    My.Forms.SelectedPlace.Close()
                     c.Places = New DataTable
                     c.Places = DatabaseHelper.ExecuteQuery("SELECT MuseumID AS PlaceID,Topic FROM Museums WHERE Active=1 ORDER BY LayoutIndex", True, 30, True, True)
                     c.Places.Columns.Add("Select")
@@ -123,17 +123,17 @@ Partial Public Class ManagerForm
                             Next
                         End With
                     End If
-                    My.Forms.PlaceSelectionDialog.PlacesGrid.DataSource = c.Places
-                    If My.Forms.PlaceSelectionDialog.ShowDialog = Windows.Forms.DialogResult.OK Then grid.Rows(e.RowIndex).Cells(MuseumColumn.Name).Value = My.Forms.PlaceSelectionDialog.Bytes.ToArray
+                    My.Forms.SelectedPlace.PlaceGrid.DataSource = c.Places
+                    If My.Forms.SelectedPlace.ShowDialog = Windows.Forms.DialogResult.OK Then grid.Rows(e.RowIndex).Cells(MuseumColumn.Name).Value = My.Forms.SelectedPlace.Bytes.ToArray
                 End If
             ElseIf grid.Columns(e.ColumnIndex).Name = MuseumButtonColumn.Name Then
                 If grid.Rows(e.RowIndex).Cells(TeamColumn.Name).Value Is DBNull.Value Then
-                    MsgBox("ابتدا ذخیره کنید سپس دسترسی به " & If(ReceiptUtilities.Company.PlaceTitle Is Nothing, "موزه", ReceiptUtilities.Company.PlaceTitle) & "‌ها را تعیین کنید!", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                    MsgBox("ابتدا ذخیره کنید سپس دسترسی به " & If(ReceiptUtilities.Company.MuseumName Is Nothing, "موزه", ReceiptUtilities.Company.MuseumName) & "‌ها را تعیین کنید!", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRtlReading, "خطا")
                 Else
                     Dim c = New PlaceAccessGrant
                     Dim bytes() As Byte
                     If grid.Rows(e.RowIndex).Cells(MuseumNameColumn.Name).Value IsNot DBNull.Value Then bytes = grid.Rows(e.RowIndex).Cells(MuseumNameColumn.Name).Value
-                    My.Forms.PlaceSelectionDialog.Close()
+                    My.Forms.SelectedPlace.Close()
                     c.Places = New DataTable
                     c.Places = DatabaseHelper.ExecuteQuery("SELECT MuseumID AS PlaceID,Topic FROM Museums WHERE Active=1 ORDER BY LayoutIndex", True, 30, True, True)
                     c.Places.Columns.Add("Select")
@@ -145,43 +145,43 @@ Partial Public Class ManagerForm
                             Next
                         End With
                     End If
-                    My.Forms.PlaceSelectionDialog.PlacesGrid.DataSource = c.Places
-                    If My.Forms.PlaceSelectionDialog.ShowDialog = Windows.Forms.DialogResult.OK Then grid.Rows(e.RowIndex).Cells(MuseumNameColumn.Name).Value = My.Forms.PlaceSelectionDialog.Bytes.ToArray
+                    My.Forms.SelectedPlace.PlaceGrid.DataSource = c.Places
+                    If My.Forms.SelectedPlace.ShowDialog = Windows.Forms.DialogResult.OK Then grid.Rows(e.RowIndex).Cells(MuseumNameColumn.Name).Value = My.Forms.SelectedPlace.Bytes.ToArray
                 End If
             ElseIf grid.Columns(e.ColumnIndex).Name = DetailsColumn.Name Then
                 ' Resetting DataSource below scrolls the grid back to the top, so the position is
                 ' saved here and restored afterwards.
                 _itemCount = grid.FirstDisplayedScrollingRowIndex
-                With My.Forms.PlaceEditForm
-                    .Close()
-                    .AvatarPictureBox.Image = Nothing
-                    .DepartmentTextBox.Text = ""
-                    .Text = "ویرایش " & If(ReceiptUtilities.Company.PlaceTitle Is Nothing, "موزه", ReceiptUtilities.Company.PlaceTitle)
+                My.Forms.AddMuseum.Close()
+                With My.Forms.AddMuseum
+                    .ProductPictureBox.Image = Nothing
+                    .TopicTextBox.Text = ""
+                    .Text = "ویرایش " & If(ReceiptUtilities.Company.MuseumName Is Nothing, "موزه", ReceiptUtilities.Company.MuseumName)
                     ' LocationColumn, DepartmentColumn, EstimateColumn2, ResolutionColumn2 and
                     ' ClosedColumn are read without a DBNull check, so these cells must hold
                     ' values.
-                    .LocationTextBox.Text = grid.Rows(e.RowIndex).Cells(LocationColumn.Name).Value
-                    .DepartmentTextBox.Text = grid.Rows(e.RowIndex).Cells(DepartmentColumn.Name).Value
-                    .SeverityTextBox.Text = If(grid.Rows(e.RowIndex).Cells(SeverityColumn.Name).Value Is DBNull.Value, "", grid.Rows(e.RowIndex).Cells(SeverityColumn.Name).Value)
-                    .VersionTextBox.Text = If(grid.Rows(e.RowIndex).Cells(VersionColumn2.Name).Value Is DBNull.Value, "", grid.Rows(e.RowIndex).Cells(VersionColumn2.Name).Value)
-                    .EstimateTextBox.Text = grid.Rows(e.RowIndex).Cells(EstimateColumn2.Name).Value
-                    .ResolutionTextBox.Text = grid.Rows(e.RowIndex).Cells(ResolutionColumn2.Name).Value
-                    .ClosedCheckBox.Checked = grid.Rows(e.RowIndex).Cells(ClosedColumn.Name).Value
-                    .ReopenedCheckBox.Checked = If(grid.Rows(e.RowIndex).Cells(ReopenedColumn.Name).Value Is DBNull.Value, False, grid.Rows(e.RowIndex).Cells(ReopenedColumn.Name).Value)
-                    .ApprovedCheckBox.Checked = If(grid.Rows(e.RowIndex).Cells(ApprovedColumn.Name).Value Is DBNull.Value, False, grid.Rows(e.RowIndex).Cells(ApprovedColumn.Name).Value)
-                    .BillableCheckBox.Checked = If(grid.Rows(e.RowIndex).Cells(BillableColumn.Name).Value Is DBNull.Value, False, grid.Rows(e.RowIndex).Cells(BillableColumn.Name).Value)
+                    .MuseumIDTextBox.Text = grid.Rows(e.RowIndex).Cells(LocationColumn.Name).Value
+                    .TopicTextBox.Text = grid.Rows(e.RowIndex).Cells(DepartmentColumn.Name).Value
+                    .TopicEnTextBox.Text = If(grid.Rows(e.RowIndex).Cells(SeverityColumn.Name).Value Is DBNull.Value, "", grid.Rows(e.RowIndex).Cells(SeverityColumn.Name).Value)
+                    .TopicArTextBox.Text = If(grid.Rows(e.RowIndex).Cells(VersionColumn2.Name).Value Is DBNull.Value, "", grid.Rows(e.RowIndex).Cells(VersionColumn2.Name).Value)
+                    .PriceTextBox.Text = grid.Rows(e.RowIndex).Cells(EstimateColumn2.Name).Value
+                    .PriceForeignTextBox.Text = grid.Rows(e.RowIndex).Cells(ResolutionColumn2.Name).Value
+                    .ActiveCheckBox.Checked = grid.Rows(e.RowIndex).Cells(ClosedColumn.Name).Value
+                    .ActiveKioskCheckBox.Checked = If(grid.Rows(e.RowIndex).Cells(ReopenedColumn.Name).Value Is DBNull.Value, False, grid.Rows(e.RowIndex).Cells(ReopenedColumn.Name).Value)
+                    .ProPosedCheckBox.Checked = If(grid.Rows(e.RowIndex).Cells(ApprovedColumn.Name).Value Is DBNull.Value, False, grid.Rows(e.RowIndex).Cells(ApprovedColumn.Name).Value)
+                    .BestSellingCheckBox.Checked = If(grid.Rows(e.RowIndex).Cells(BillableColumn.Name).Value Is DBNull.Value, False, grid.Rows(e.RowIndex).Cells(BillableColumn.Name).Value)
                     ' FormattedValue gives the image the column renders, not the raw stored value.
-                    .AvatarPictureBox.Image = grid.Rows(e.RowIndex).Cells(AvatarColumn.Name).FormattedValue
-                    .RatingTextBox.Text = If(grid.Rows(e.RowIndex).Cells(RatingColumn.Name).Value Is DBNull.Value, "", grid.Rows(e.RowIndex).Cells(RatingColumn.Name).Value)
-                    .ReferenceTextBox.Text = If(grid.Rows(e.RowIndex).Cells(ReferenceColumn.Name).Value Is DBNull.Value, "", grid.Rows(e.RowIndex).Cells(ReferenceColumn.Name).Value)
-                    .HistoryTextBox.Text = If(grid.Rows(e.RowIndex).Cells(HistoryColumn.Name).Value Is DBNull.Value, "", grid.Rows(e.RowIndex).Cells(HistoryColumn.Name).Value)
+                    .ProductPictureBox.Image = grid.Rows(e.RowIndex).Cells(AvatarColumn.Name).FormattedValue
+                    .DescriptionTextBox.Text = If(grid.Rows(e.RowIndex).Cells(RatingColumn.Name).Value Is DBNull.Value, "", grid.Rows(e.RowIndex).Cells(RatingColumn.Name).Value)
+                    .DescriptionEnTextBox.Text = If(grid.Rows(e.RowIndex).Cells(ReferenceColumn.Name).Value Is DBNull.Value, "", grid.Rows(e.RowIndex).Cells(ReferenceColumn.Name).Value)
+                    .DescriptionArTextBox.Text = If(grid.Rows(e.RowIndex).Cells(HistoryColumn.Name).Value Is DBNull.Value, "", grid.Rows(e.RowIndex).Cells(HistoryColumn.Name).Value)
                     ' A missing Archived value is shown as checked, unlike the other check boxes,
                     ' which default to unchecked.
-                    .ArchivedCheckBox.Checked = If(grid.Rows(e.RowIndex).Cells(ArchivedColumn.Name).Value Is DBNull.Value, True, grid.Rows(e.RowIndex).Cells(ArchivedColumn.Name).Value)
+                    .SelectableCheckBox.Checked = If(grid.Rows(e.RowIndex).Cells(ArchivedColumn.Name).Value Is DBNull.Value, True, grid.Rows(e.RowIndex).Cells(ArchivedColumn.Name).Value)
                     ' NumericUpDown.Value throws ArgumentOutOfRangeException outside
                     ' Minimum..Maximum, so SubjectNumericUpDown must allow -1.
-                    .SubjectNumericUpDown.Value = If(grid.Rows(e.RowIndex).Cells(SubjectColumn2.Name).Value Is DBNull.Value, -1, grid.Rows(e.RowIndex).Cells(SubjectColumn2.Name).Value)
-                    .ChannelNumericUpDown.Value = If(grid.Rows(e.RowIndex).Cells(ChannelColumn2.Name).Value Is DBNull.Value, 0, grid.Rows(e.RowIndex).Cells(ChannelColumn2.Name).Value)
+                    .DiscountPerUpDown.Value = If(grid.Rows(e.RowIndex).Cells(SubjectColumn2.Name).Value Is DBNull.Value, -1, grid.Rows(e.RowIndex).Cells(SubjectColumn2.Name).Value)
+                    .PreparationTimeUpDown.Value = If(grid.Rows(e.RowIndex).Cells(ChannelColumn2.Name).Value Is DBNull.Value, 0, grid.Rows(e.RowIndex).Cells(ChannelColumn2.Name).Value)
                     .ShowDialog(Me)
                     ' Museums are reloaded whatever the dialog returned.
                     Dim c As DataTable = DatabaseHelper.ExecuteQuery("SELECT * FROM Museums ORDER BY LayoutIndex", True, 30, True, True)
@@ -192,9 +192,9 @@ Partial Public Class ManagerForm
                 If grid.Rows(e.RowIndex).Cells(TeamColumn.Name).Value Is DBNull.Value Then
                     MsgBox("ابتدا ذخیره کنید سپس ویرایش کنید!", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRtlReading, "خطا")
                 Else
-                    With My.Forms.KioskForm
-                        .Close()
-                        .KioskID = grid.Rows(e.RowIndex).Cells(TeamColumn.Name).Value
+                    My.Forms.AddSubscriber.Close()
+                    With My.Forms.AddSubscriber
+                        .SubscriberID = grid.Rows(e.RowIndex).Cells(TeamColumn.Name).Value
                         ' Kiosks are reloaded only when the dialog returns OK.
                         If .ShowDialog = Windows.Forms.DialogResult.OK Then
                             Dim c As DataTable = DatabaseHelper.ExecuteQuery("SELECT * FROM Kiosks", True, 30, True, True)
@@ -215,20 +215,20 @@ Partial Public Class ManagerForm
                 If grid.Rows(e.RowIndex).Cells(OwnerColumn2.Name).Value Is DBNull.Value Then
                     MsgBox("ابتدا ذخیره کنید سپس تخفیف راویرایش کنید!", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRtlReading, "خطا")
                 Else
-                    With My.Forms.PlaceSelectionDialog
-                        .Close()
+                    My.Forms.SelectedPlace.Close()
+                    With My.Forms.SelectedPlace
                         .Width = 350
                         .Text = "تخفیف برای گونه بازدید کننده"
                         ' These column settings and the width stay on the shared dialog instance
                         ' after it closes.
-                        .PlacesGrid.Columns(.SelectColumn.Name).Visible = False
-                        .PlacesGrid.Columns(.DiscountColumn.Name).Visible = True
-                        .PlacesGrid.Columns(.PriceColumn.Name).Visible = True
+                        .PlaceGrid.Columns(.SelectColumn.Name).Visible = False
+                        .PlaceGrid.Columns(.DiscountColumn.Name).Visible = True
+                        .PlaceGrid.Columns(.PriceColumn.Name).Visible = True
                         Dim whereID As Integer = grid.Rows(e.RowIndex).Cells(OwnerColumn2.Name).Value
                         ' The LEFT OUTER JOIN lists every museum, inactive ones included, with
                         ' Discount DBNull where this category has no discount yet.
                         Dim c As DataTable = DatabaseHelper.ExecuteQuery("SELECT M.MuseumID AS PlaceID,M.Topic,M.Price,CCPD.Discount FROM Museums AS M LEFT OUTER JOIN CustomerCategory_PlaceDiscount AS CCPD ON M.MuseumID=CCPD.PlaceID AND CCPD.CustomerCategoryID=" & whereID, True, 30, True, True)
-                        .PlacesGrid.DataSource = c
+                        .PlaceGrid.DataSource = c
                         If .ShowDialog() = Windows.Forms.DialogResult.OK Then
                             ' Saving replaces the whole set: all rows of the category are deleted
                             ' first, then one row is inserted per filled discount. Clearing a
@@ -236,7 +236,7 @@ Partial Public Class ManagerForm
                             ' that place ends up with no discount, a message is shown and the loop
                             ' continues.
                             DatabaseHelper.ExecuteQuery("DELETE FROM CustomerCategory_PlaceDiscount WHERE CustomerCategoryID=" & whereID, False, 30, True, True)
-                            c = .PlacesGrid.DataSource
+                            c = .PlaceGrid.DataSource
                             For Each myrow As DataRow In c.Rows
                                 ' Spaces are removed before checking, so a blank or
                                 ' whitespace-only cell adds no row.

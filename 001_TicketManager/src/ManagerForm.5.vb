@@ -13,7 +13,7 @@ Partial Public Class ManagerForm
     ''' Only double-clicks on a data row in the invoice-number column of DetailsGrid open the
     ''' invoice; header clicks (row -1) and other columns do nothing.
     ''' </summary>
-    Private Sub FactureRowDoubleClick(ByVal DGV As DataGridView, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub FactureRowDoubleClick(ByVal DGV As DataGridView, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DetailsGrid.CellDoubleClick
         If e.RowIndex > -1 Then
             If DGV.Name = DetailsGrid.Name AndAlso DGV.Columns(e.ColumnIndex).Name = FactureNumberColumn.Name Then
                 ' Closes any open copy of the default form so the dialog opens with the new
@@ -26,7 +26,7 @@ Partial Public Class ManagerForm
         End If
     End Sub
 
-    Private Sub BrowseImageCell(ByVal DGV As DataGridView, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub BrowseImageCell(ByVal DGV As DataGridView, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles ItemsGrid.CellContentDoubleClick, DataGridView1.CellContentDoubleClick, CountriesGrid.CellContentDoubleClick
         Try
 
             ' Read-only columns never open a file dialog.
@@ -71,7 +71,7 @@ Partial Public Class ManagerForm
         End Try
     End Sub
 
-    Private Sub ValidateCellInput(ByVal DGV As DataGridView, ByVal e As System.Windows.Forms.DataGridViewCellValidatingEventArgs)
+    Private Sub ValidateCellInput(ByVal DGV As DataGridView, ByVal e As System.Windows.Forms.DataGridViewCellValidatingEventArgs) Handles EntriesGrid.CellValidating, CustomerCategoriesGrid.CellValidating, ItemsGrid.CellValidating
         If e.RowIndex > -1 Then
             If DGV.Columns(e.ColumnIndex).Name = ClosedAtColumn.Name Then
                 Dim Val As String = e.FormattedValue
@@ -116,7 +116,7 @@ Partial Public Class ManagerForm
         End If
     End Sub
 
-    Private Sub HandleTotalReportDataError(ByVal DGV As DataGridView, ByVal e As System.Windows.Forms.DataGridViewDataErrorEventArgs)
+    Private Sub HandleTotalReportDataError(ByVal DGV As DataGridView, ByVal e As System.Windows.Forms.DataGridViewDataErrorEventArgs) Handles HistoryGrid2.DataError
         Try
             ' With CheckBox1 checked, data errors in the cashier column become -1 instead of a
             ' message.
@@ -135,7 +135,7 @@ Partial Public Class ManagerForm
         End Try
     End Sub
 
-    Private Sub ShowCellErrorMessage(ByVal DGV As DataGridView, ByVal e As System.Windows.Forms.DataGridViewDataErrorEventArgs)
+    Private Sub ShowCellErrorMessage(ByVal DGV As DataGridView, ByVal e As System.Windows.Forms.DataGridViewDataErrorEventArgs) Handles DetailsGrid.DataError, OrdersGrid.DataError
         MsgBox(DGV.Rows(e.RowIndex).Cells(e.ColumnIndex).Value.ToString)
     End Sub
 
@@ -143,7 +143,7 @@ Partial Public Class ManagerForm
 
 
 #Region "Roll Items Combo Selection Change Event"
-    Private Sub LoadItemsForRoll(ByVal CMB As ComboBox, ByVal e As System.EventArgs)
+    Private Sub LoadItemsForRoll(ByVal CMB As ComboBox, ByVal e As System.EventArgs) Handles RollComboBox.SelectedIndexChanged
 
         ' Only a Byte key above zero with visible text loads items; any other value type skips the
         ' load.
@@ -176,15 +176,15 @@ Partial Public Class ManagerForm
 #End Region
 
     Private Sub ReloadMuseums(ByVal sender As Object, ByVal e As System.EventArgs) Handles MuseumsButton.Click
-        My.Forms.PlaceEditForm.Close()
+        My.Forms.AddMuseum.Close()
         ' The grid reloads only after the modal editor closes, so edits made there appear in
         ' LayoutIndex order.
-        My.Forms.PlaceEditForm.ShowDialog(Me)
+        My.Forms.AddMuseum.ShowDialog(Me)
         Dim DT As DataTable = DatabaseHelper.ExecuteQuery("SELECT * FROM Museums ORDER BY LayoutIndex", True, 30, True, True)
         ItemsGrid.DataSource = DT
     End Sub
 
-    Private Sub ApplyTimeModeSelection(ByVal RB As RadioButton, ByVal e As System.EventArgs)
+    Private Sub ApplyTimeModeSelection(ByVal RB As RadioButton, ByVal e As System.EventArgs) Handles MonthlyReportRadio.CheckedChanged, DailyReportRadio.CheckedChanged
         Try
             Dim FDate As Integer = DatabaseHelper.FactureDate
             If RB.Checked Then

@@ -9,31 +9,31 @@ Partial Public Class ManagerForm
     Inherits System.Windows.Forms.Form
 
     Private Sub SaveTicket_Click(sender As Object, e As EventArgs) Handles SaveButton.Click
-        ReceiptUtilities.Company.Logo = FirstPictureBox.Image
-        ReceiptUtilities.Company.IconImage = IconPictureBox.Image
-        ReceiptUtilities.Company.Title = TitleTextBox.Text
-        ReceiptUtilities.Company.Description = DescriptionTextBox.Text
-        ReceiptUtilities.Company.SecondValue = SecondValueTextBox.Text
-        ReceiptUtilities.Company.FirstValue = FirstValueTextBox.Text
-        ReceiptUtilities.Company.Email = EmailTextBox.Text
-        ReceiptUtilities.Company.Description3 = DescriptionTextBox3.Text
-        ReceiptUtilities.Company.Note2 = NoteTextBox2.Text
-        ReceiptUtilities.Company.Description4 = DescriptionTextBox4.Text
+        ReceiptUtilities.Company.LogoImage = FirstPictureBox.Image
+        ReceiptUtilities.Company.SecondaryLogo = IconPictureBox.Image
+        ReceiptUtilities.Company.OwnerName = TitleTextBox.Text
+        ReceiptUtilities.Company.EnglishOwnerName = DescriptionTextBox.Text
+        ReceiptUtilities.Company.MuseumName = SecondValueTextBox.Text
+        ReceiptUtilities.Company.EnglishMuseumName = FirstValueTextBox.Text
+        ReceiptUtilities.Company.Website = EmailTextBox.Text
+        ReceiptUtilities.Company.Email = DescriptionTextBox3.Text
+        ReceiptUtilities.Company.HeaderMessage = NoteTextBox2.Text
+        ReceiptUtilities.Company.EnglishHeaderMessage = DescriptionTextBox4.Text
         ' CUShort throws OverflowException if the control allows a negative value.
-        ReceiptUtilities.Company.MinCount = CUShort(MinCountUpDown.Value)
-        ReceiptUtilities.Company.MaxCount = CUShort(MaxCountUpDown.Value)
-        ReceiptUtilities.Company.Reference = ReferenceTextBox.Text
-        ReceiptUtilities.Company.Code = CodeTextBox.Text
+        ReceiptUtilities.Company.TopMargin = CUShort(MinCountUpDown.Value)
+        ReceiptUtilities.Company.BottomMargin = CUShort(MaxCountUpDown.Value)
+        ReceiptUtilities.Company.FooterMessage = ReferenceTextBox.Text
+        ReceiptUtilities.Company.EnglishFooterMessage = CodeTextBox.Text
         ' Stored as minutes since midnight, e.g. 8 and 30 give 510.
-        ReceiptUtilities.Company.StartMinutes = CInt(EstimateUpDown.Value * 60 + StartMinuteUpDown.Value)
+        ReceiptUtilities.Company.Copies = CInt(EstimateUpDown.Value * 60 + StartMinuteUpDown.Value)
         ' E.g. 17 and 45 give 1065. CShort throws OverflowException above 32767.
-        ReceiptUtilities.Company.EndMinutes = CShort(EndHourUpDown.Value * 60 + EndMinuteUpDown2.Value)
-        ReceiptUtilities.Company.Closed2 = ClosedRadioButton2.Checked
-        ReceiptUtilities.Company.Closed = ClosedRadioButton.Checked
-        ReceiptUtilities.Company.Active = ActiveCheckBox.Checked
+        ReceiptUtilities.Company.Margin = CShort(EndHourUpDown.Value * 60 + EndMinuteUpDown2.Value)
+        ReceiptUtilities.Company.ShowCustomer = ClosedRadioButton2.Checked
+        ReceiptUtilities.Company.ShowSellerName = ClosedRadioButton.Checked
+        ReceiptUtilities.Company.HasSeller = ActiveCheckBox.Checked
         ' Small paper only when PendingRadioButton is checked, otherwise Large.
-        ReceiptUtilities.Company.PaperSize = If(PendingRadioButton.Checked, ReceiptUtilities.PaperScale.Small, ReceiptUtilities.PaperScale.Large)
-        ReceiptUtilities.Company.PageSize = CInt(PageSizeUpDown.Value)
+        ReceiptUtilities.Company.PaperScale = If(PendingRadioButton.Checked, ReceiptUtilities.PaperScale.Small, ReceiptUtilities.PaperScale.Large)
+        ReceiptUtilities.Company.Sequence = CInt(PageSizeUpDown.Value)
         If DatabaseHelper.SaveAppSettings() Then
             MsgBox("تغییرات با موفقیت ثبت شد.", MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "ثبت")
         Else
@@ -134,7 +134,7 @@ Partial Public Class ManagerForm
                         DatabaseHelper.LoadItems()
                         DatabaseHelper.LoadUsers()
                         DatabaseHelper.ExportMuseumImages()
-                        ReceiptUtilities.Company.LastUpdateStamp = ReceiptUtilities.CurrentDate.BarcodeText
+                        ReceiptUtilities.Company.Address = ReceiptUtilities.CurrentDate.BarcodeText
                     End If
                 End If
             Catch ex As Exception

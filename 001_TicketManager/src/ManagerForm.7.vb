@@ -9,7 +9,7 @@ Partial Public Class ManagerForm
     ''' SearchButton lists one row per invoice item, and SecondaryButton shows grouped totals split
     ''' into local and foreign sales. Failures are logged, not shown.
     ''' </summary>
-    Private Sub SearchClick(sender As Button, e As EventArgs)
+    Private Sub SearchClick(sender As Button, e As EventArgs) Handles BrowseButton.Click, SearchButton.Click, SecondaryButton.Click
         Try
             ChartPanel.SendToBack()
             ' When the end-date combos are hidden, the search covers a single day, so the start

@@ -7,7 +7,7 @@ Partial Public Class ManagerForm
     ''' Routes a CheckBox change by the sender's Name and then recomputes the payment options. Any
     ''' exception is logged under the source "CB_CheckedChanged" and is not rethrown.
     ''' </summary>
-    Private Sub HandleCheckChanged(ByVal CB As CheckBox, ByVal e As System.EventArgs)
+    Private Sub HandleCheckChanged(ByVal CB As CheckBox, ByVal e As System.EventArgs) Handles MasterCheck.CheckedChanged, CheckBox07.CheckedChanged, AllTicketsCheck.CheckedChanged, CheckBox2.CheckedChanged, CheckBox4.CheckedChanged, AssignedCheck.CheckedChanged, ExclusiveCheck.CheckedChanged, CheckBox1.CheckedChanged, ArchivedCheck.CheckedChanged
         Try
             If CB.Name = "" Then Exit Sub
 
@@ -18,8 +18,8 @@ Partial Public Class ManagerForm
                 If CB.Checked Then
                     ' LastPlayTime must be "hour:minute". A missing part, a non-number or a value
                     ' outside the up-down's range throws, and the error is logged below.
-                    EndHourUpDown2.Value = ReceiptUtilities.AppConfig.LastPlayTime.Split(":")(0)
-                    EndMinuteUpDown.Value = ReceiptUtilities.AppConfig.LastPlayTime.Split(":")(1)
+                    EndHourUpDown2.Value = ReceiptUtilities.CurrentDate.Sequence.Split(":")(0)
+                    EndMinuteUpDown.Value = ReceiptUtilities.CurrentDate.Sequence.Split(":")(1)
                     ' FactureDate is split by digits into the last two, the next two and the rest.
                     ' For example, 12345678 gives "78", "56" and "1234". Each pair of combos
                     ' receives the same value.
@@ -89,7 +89,7 @@ Partial Public Class ManagerForm
                 MainTabs2.Visible = CB.Checked = False
                 HistoryGrid2.Visible = CB.Checked
                 LeftPanel.Visible = CB.Checked = False
-                Panel3.Visible = CB.Checked = False
+                ButtonPanel.Visible = CB.Checked = False
                 ComboBox08.Visible = True
                 Label25.Visible = True
                 HistoryGrid2.BringToFront()
@@ -106,7 +106,7 @@ Partial Public Class ManagerForm
                 MainTabs2.Visible = CB.Checked = False
                 HistoryGrid2.Visible = CB.Checked
                 LeftPanel.Visible = CB.Checked = False
-                Panel3.Visible = CB.Checked = False
+                ButtonPanel.Visible = CB.Checked = False
                 ' Unlike the CheckBox1 report, this view hides ComboBox08 and Label25.
                 ComboBox08.Visible = CB.Checked = False
                 Label25.Visible = CB.Checked = False

@@ -246,7 +246,7 @@ Partial Public Class ManagerForm
     ''' Ticks CheckBox07 only when it is visible and the packed start date equals
     ''' DatabaseHelper.FactureDate.
     ''' </summary>
-    Private Sub UpdateSameDayCheck(ByVal sender As ComboBox, ByVal e As EventArgs)
+    Private Sub UpdateSameDayCheck(ByVal sender As ComboBox, ByVal e As EventArgs) Handles ComboBox02.SelectedIndexChanged, ComboBox06.SelectedIndexChanged, ComboBox04.SelectedIndexChanged
         ' Returns early when any part is blank, because CDbl throws on an empty string.
         If ComboBox02.Text = "" Or ComboBox06.Text = "" Or ComboBox04.Text = "" Then Return
         Try

@@ -49,23 +49,23 @@ Partial Class ManagerForm
             ChartTypeComboBox.Items.Add(chartType)
         Next
 
-        ' If() uses "موزه" only when MuseumTitle is Nothing; an empty title is used as is.
+        ' If() uses "موزه" only when MuseumName is Nothing; an empty title is used as is.
         ' ChrW(&H200C) is a zero-width non-joiner: it joins the plural suffix "ها" to the noun
         ' without a visible space, e.g. "موزه" + ZWNJ + "ها".
-        MuseumColumn.HeaderText = If(App.ReceiptUtilities.Company.MuseumTitle, "موزه") & ChrW(&H200C) & "ها"
-        ButtonColumn2.HeaderText = If(App.ReceiptUtilities.Company.MuseumTitle, "موزه") & ChrW(&H200C) & "ها"
-        ButtonColumn2.Text = If(App.ReceiptUtilities.Company.MuseumTitle, "موزه") & ChrW(&H200C) & "ها"
-        MuseumNameColumn.HeaderText = If(App.ReceiptUtilities.Company.MuseumTitle, "موزه") & ChrW(&H200C) & "ها"
-        MuseumButtonColumn.HeaderText = If(App.ReceiptUtilities.Company.MuseumTitle, "موزه") & ChrW(&H200C) & "ها"
-        MuseumButtonColumn.Text = If(App.ReceiptUtilities.Company.MuseumTitle, "موزه") & ChrW(&H200C) & "ها"
-        Label12.Text = "نفر " & If(App.ReceiptUtilities.Company.MuseumTitle, "موزه") & ":"
-        DateReportTab.Text = "تاریخ و " & If(App.ReceiptUtilities.Company.MuseumTitle, "موزه")
-        BreakdownCheckBox.Text = "به تفکیک " & If(App.ReceiptUtilities.Company.MuseumTitle, "موزه")
-        MuseumLabel.Text = If(App.ReceiptUtilities.Company.MuseumTitle, "موزه") & ":"
-        ItemNameColumn.HeaderText = "نام " & If(App.ReceiptUtilities.Company.MuseumTitle, "موزه")
-        CustomerNameColumn.HeaderText = "نام " & If(App.ReceiptUtilities.Company.MuseumTitle, "موزه")
-        MuseumTab.Text = "مدیریت " & If(App.ReceiptUtilities.Company.MuseumTitle, "موزه") & ChrW(&H200C) & "ها"
-        PersonCountColumn.HeaderText = "نفر" & If(App.ReceiptUtilities.Company.MuseumTitle, "موزه")
+        MuseumColumn.HeaderText = If(App.ReceiptUtilities.Company.MuseumName, "موزه") & ChrW(&H200C) & "ها"
+        ButtonColumn2.HeaderText = If(App.ReceiptUtilities.Company.MuseumName, "موزه") & ChrW(&H200C) & "ها"
+        ButtonColumn2.Text = If(App.ReceiptUtilities.Company.MuseumName, "موزه") & ChrW(&H200C) & "ها"
+        MuseumNameColumn.HeaderText = If(App.ReceiptUtilities.Company.MuseumName, "موزه") & ChrW(&H200C) & "ها"
+        MuseumButtonColumn.HeaderText = If(App.ReceiptUtilities.Company.MuseumName, "موزه") & ChrW(&H200C) & "ها"
+        MuseumButtonColumn.Text = If(App.ReceiptUtilities.Company.MuseumName, "موزه") & ChrW(&H200C) & "ها"
+        Label12.Text = "نفر " & If(App.ReceiptUtilities.Company.MuseumName, "موزه") & ":"
+        DateReportTab.Text = "تاریخ و " & If(App.ReceiptUtilities.Company.MuseumName, "موزه")
+        BreakdownCheckBox.Text = "به تفکیک " & If(App.ReceiptUtilities.Company.MuseumName, "موزه")
+        MuseumLabel.Text = If(App.ReceiptUtilities.Company.MuseumName, "موزه") & ":"
+        ItemNameColumn.HeaderText = "نام " & If(App.ReceiptUtilities.Company.MuseumName, "موزه")
+        CustomerNameColumn.HeaderText = "نام " & If(App.ReceiptUtilities.Company.MuseumName, "موزه")
+        MuseumTab.Text = "مدیریت " & If(App.ReceiptUtilities.Company.MuseumName, "موزه") & ChrW(&H200C) & "ها"
+        PersonCountColumn.HeaderText = "نفر" & If(App.ReceiptUtilities.Company.MuseumName, "موزه")
         ' This must come after the combo is filled, or setting index 4 throws
         ' ArgumentOutOfRangeException. It selects the fifth name in enum-value order.
         ChartTypeComboBox.SelectedIndex = 4

@@ -101,8 +101,8 @@ Public Class ParsianPOS
         A.AddEntry("SV", "")
         A.AddEntry("SG", "")
         A.AddEntry("AD", "")
-        A.AddEntry("BI", ReceiptUtilities.Company.ShipID)
-        A.AddEntry("PI", ReceiptUtilities.Company.PassID)
+        A.AddEntry("BI", ReceiptUtilities.Company.MaxAmount)
+        A.AddEntry("PI", ReceiptUtilities.Company.MinAmount)
         A.AddEntry("PD", "1")
 
         Dim _Cmd As String = A.ToString

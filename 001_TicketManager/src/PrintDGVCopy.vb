@@ -284,6 +284,113 @@ Partial Public Class PrintDGVCopy
             ReceiptUtilities.LogException(ex, True)
         End Try
     End Sub
+    ''' <summary>
+    ''' Draws one page. The first page starts with the logo, the title and the two lines of
+    ''' right/centre/left texts. Then the header row and as many rows of the copy as fit, the columns
+    ''' left to right as the mirrored copy holds them, shrunk to the margin width when wider. The
+    ''' footer texts follow the last row; every page ends with DrawPageFooter's page line.
+    ''' </summary>
+    Private Sub PrintDoc_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
+        Try
+            Dim m As Rectangle = e.MarginBounds
+            Dim g As Graphics = e.Graphics
+            Dim y As Single = m.Top
+            Dim third As Single = m.Width / 3.0F
+            lstPrintTex = New List(Of PrintTex)
+            ' Queues three texts side by side (right, centre, left) and moves y below the tallest.
+            Dim AddLine = Sub(tRight As String, tCenter As String, tLeft As String, fnt As Font)
+                              Dim h As Single = 0
+                              For Each t As String In {tRight, tCenter, tLeft}
+                                  h = Math.Max(h, g.MeasureString(t, fnt, CInt(third)).Height)
+                              Next
+                              If h = 0 Then Return
+                              lstPrintTex.Add(New PrintTex With {.Text = tRight, .Font = fnt, .Brushes = Brushes.Black, .rect = New RectangleF(m.Right - third, y, third, h), .TextFormat = sfNormal_F})
+                              lstPrintTex.Add(New PrintTex With {.Text = tCenter, .Font = fnt, .Brushes = Brushes.Black, .rect = New RectangleF(m.Left + third, y, third, h), .TextFormat = sfNormalLeft_H1})
+                              lstPrintTex.Add(New PrintTex With {.Text = tLeft, .Font = fnt, .Brushes = Brushes.Black, .rect = New RectangleF(m.Left, y, third, h), .TextFormat = sfNormalLeft_D})
+                              y += h + 5
+                          End Sub
+            If CounterPage = 1 Then
+                If _Imag Then
+                    g.DrawImage(_LogoPic, New Rectangle(m.Right - 100, m.Top, 100, 70))
+                    y += 75
+                End If
+                If PrintTitle.Trim <> "" Then
+                    Dim h As Single = g.MeasureString(PrintTitle, NewFontTitle, m.Width).Height
+                    lstPrintTex.Add(New PrintTex With {.Text = PrintTitle, .Font = NewFontTitle, .Brushes = Brushes.Black, .rect = New RectangleF(m.Left, y, m.Width, h), .TextFormat = sfNormalLeft_H1})
+                    y += h + 5
+                End If
+                AddLine(PrintTextRight, PrintTextCenter, PrintTextLeft, NewFontText)
+                AddLine(PrintTextRight_, PrintTextCenter_, PrintTextLeft_, NewFontText)
+            End If
+
+            ' Only the columns BeginPrint counted into ct are drawn.
+            Dim cols As New List(Of DataGridViewColumn)
+            For Each c As DataGridViewColumn In _DGV.Columns
+                If c.Visible AndAlso isColumnsInvisibleReverse.Contains(c.HeaderText) Then cols.Add(c)
+            Next
+            Dim scale As Single = If(ct > m.Width, m.Width / CSng(ct), 1.0F)
+            Dim x0 As Single = m.Right - Math.Min(ct, m.Width)
+            Dim rowH As Single = NewFontRows.GetHeight(g) + 6
+            Dim lastRow As Integer = _DGV.Rows.Count - 1
+            If lastRow >= 0 AndAlso _DGV.Rows(lastRow).IsNewRow Then lastRow -= 1
+            If row_ind <= lastRow Then
+                Dim headH As Single = 0
+                For Each c As DataGridViewColumn In cols
+                    headH = Math.Max(headH, g.MeasureString(c.HeaderText, NewFontHeader, CInt(c.Width * scale)).Height + 6)
+                Next
+                Dim x As Single = x0
+                For Each c As DataGridViewColumn In cols
+                    Dim r As New RectangleF(x, y, c.Width * scale, headH)
+                    g.FillRectangle(New SolidBrush(c.HeaderCell.Style.BackColor), r)
+                    g.DrawRectangle(Pens.Black, r.X, r.Y, r.Width, r.Height)
+                    g.DrawString(c.HeaderText, NewFontHeader, New SolidBrush(c.HeaderCell.Style.ForeColor), r, sfNormalLeft_H1)
+                    x += r.Width
+                Next
+                y += headH
+                Do While row_ind <= lastRow AndAlso y + rowH <= m.Bottom
+                    x = x0
+                    For Each c As DataGridViewColumn In cols
+                        Dim r As New RectangleF(x, y, c.Width * scale, rowH)
+                        Dim v As Object = _DGV(c.Index, row_ind).Value
+                        If TypeOf v Is Image Then
+                            g.DrawImage(CType(v, Image), r)
+                        ElseIf v IsNot Nothing AndAlso v IsNot DBNull.Value Then
+                            g.DrawString(v.ToString, NewFontRows, Brushes.Black, r, sfNormalLeft_H1)
+                        End If
+                        g.DrawRectangle(Pens.Black, r.X, r.Y, r.Width, r.Height)
+                        x += r.Width
+                    Next
+                    lstRowalreadyprinted.Add(row_ind)
+                    row_ind += 1S
+                    y += rowH
+                Loop
+            End If
+
+            ' The footer texts follow the last row; when they do not fit, they go on a page of their own.
+            e.HasMorePages = row_ind <= lastRow
+            If Not e.HasMorePages Then
+                Dim footerH As Single = g.MeasureString(PrintFooterRight & vbNewLine & PrintFooterCenter & vbNewLine & PrintFooterLeft, NewFontFooter, CInt(third)).Height + g.MeasureString(PrintFooter, NewFontFooter, m.Width).Height + 15
+                If y + footerH > m.Bottom AndAlso y > m.Top + 100 Then
+                    e.HasMorePages = True
+                Else
+                    y += 10
+                    AddLine(PrintFooterRight, PrintFooterCenter, PrintFooterLeft, NewFontFooter)
+                    If PrintFooter.Trim <> "" Then lstPrintTex.Add(New PrintTex With {.Text = PrintFooter, .Font = NewFontFooter, .Brushes = Brushes.Black, .rect = New RectangleF(m.Left, y, m.Width, m.Bottom - y), .TextFormat = sfNormal_F})
+                    If ShowHand Then g.DrawImage(HandImage, New Rectangle(m.Left, m.Bottom - 60, 60, 60))
+                End If
+            End If
+            For Each p As PrintTex In lstPrintTex
+                g.DrawString(p.Text, p.Font, p.Brushes, p.rect, p.TextFormat)
+            Next
+            DrawPageFooter(e, row_ind)
+            If e.HasMorePages Then CounterPage += 1S
+        Catch ex As Exception
+            ' A failure ends the job after this page.
+            e.HasMorePages = False
+            ReceiptUtilities.LogException(ex, True)
+        End Try
+    End Sub
+
     Private Sub DrawPageFooter(ByVal e As System.Drawing.Printing.PrintPageEventArgs, ByVal i3 As Integer)
 
         Dim Kk As String

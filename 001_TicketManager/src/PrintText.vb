@@ -339,15 +339,15 @@ Public Class PrintText
                     EndY = CShort(EndY + e.Graphics.MeasureString(PrintTitle, NewFontTitle, e.MarginBounds.Width).Height)
                 End If
 
-                If Not ReceiptUtilities.Company.Logo Is Nothing And CheckDraw Then
+                If Not ReceiptUtilities.Company.LogoImage Is Nothing And CheckDraw Then
 
                     ' Centers the fixed 150 by 100 logo box between the margins. With Left 100 and
                     ' Right 750, ImageLeft is 350 and the logo spans 350 to 500. The logo is
                     ' scaled into that box regardless of its aspect ratio.
                     Dim ImageLeft As Int32 = CInt((e.MarginBounds.Right + e.MarginBounds.Left - 150) / 2)
                     Dim RectStringImage As Rectangle = New Rectangle(ImageLeft, EndY, 150, 100)
-                    Dim altura_original As Size = ReceiptUtilities.Company.Logo.Size
-                    e.Graphics.DrawImage(ReceiptUtilities.Company.Logo, RectStringImage)
+                    Dim altura_original As Size = ReceiptUtilities.Company.LogoImage.Size
+                    e.Graphics.DrawImage(ReceiptUtilities.Company.LogoImage, RectStringImage)
                     EndY = CShort(EndY + RectStringImage.Height)
                 End If
             End If

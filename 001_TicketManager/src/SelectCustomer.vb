@@ -54,7 +54,7 @@ Public Class SelectCustomer
                                       & "%' OR Phone LIKE N'%" & SearchText _
                                       & "%' OR CustomerCode LIKE N'%" & SearchText & "%'"
 
-            Dim Dt As DataTable = App.DatabaseHelper.ExecuteQuery("SELECT CustomerCode,CustomerID,FullName,Phone,Mobile,Address,0 AS SelectVal,ValidityTime" & _
+            Dim Dt As DataTable = App.DatabaseHelper.ExecuteQuery("SELECT CustomerCode,CustomerID,FullName,Phone,Mobile,Address,DiscountPercent,0 AS SelectVal,ValidityTime" & _
                                                        " FROM Customers" & _
                                                        " WHERE " & Condition & _
                                                        " ORDER BY CustomerCode",
@@ -66,18 +66,18 @@ Public Class SelectCustomer
     End Sub
 
     Private Sub SetUpCustomerButt_Click(sender As Object, e As EventArgs) Handles AddButton.Click
-        App.AppHost.Forms.CustomerForm.Close()
+        AppHost.Forms.AddCustomer.Close()
+        AppHost.Forms.AddCustomer.OwnerName = Me.Name
 
-        If App.AppHost.Forms.CustomerForm.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
+        If AppHost.Forms.AddCustomer.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
             SearchCustomerTextBox.Text = ""
 
-            ' This row also carries DiscountPercent, which search results lack, so SelectedRow's
-            ' columns depend on how the customer was chosen.
+            ' This row carries DiscountPercent, as search results do, for callers that read it from SelectedRow.
             Dim Dt As DataTable = App.DatabaseHelper.ExecuteQuery("SELECT CustomerCode,CustomerID,FullName,Phone,Mobile,Address,DiscountPercent,0 AS SelectVal,ValidityTime" & _
                                                        " FROM Customers" & _
-                                                       " WHERE CustomerCode=" & App.AppHost.Forms.CustomerForm.CustomerCode,
+                                                       " WHERE CustomerCode=" & AppHost.Forms.AddCustomer.CustomerCode,
                                        True, 30, True, True)
-            Me.CustomerCode = App.AppHost.Forms.CustomerForm.CustomerCode
+            Me.CustomerCode = AppHost.Forms.AddCustomer.CustomerCode
             ' Throws if the new code finds no row.
             Me.SelectedRow = Dt.Rows(0)
 

@@ -60,9 +60,9 @@ Public Class SelectFactures
     Private Sub CustomerGrid_CellClick(ByVal sender As System.Windows.Forms.DataGridView, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles CustomerGrid.CellClick
         ' Header clicks have row index -1.
         If e.RowIndex > -1 AndAlso sender.Columns(e.ColumnIndex).Name = FactureNumberColumn.Name Then
-            App.AppHost.Forms.SelectedFacture.Close()
-            App.AppHost.Forms.SelectedFacture.FactureID = CType(sender.Rows(e.RowIndex).Cells(FactureIdColumn.Name).Value, System.Guid)
-            App.AppHost.Forms.SelectedFacture.ShowDialog()
+            AppHost.Forms.SelectedFacture.Close()
+            AppHost.Forms.SelectedFacture.FactureID = CType(sender.Rows(e.RowIndex).Cells(FactureIdColumn.Name).Value, System.Guid)
+            AppHost.Forms.SelectedFacture.ShowDialog()
         End If
     End Sub
 

@@ -35,7 +35,7 @@ Public Class SetPayBill
             ' The confirmation prompt appears unless POSType contains both "Saman" and "SSP" and
             ' WaitVal is false. Only in that last case is thePos dereferenced, and it was created
             ' by PayCard_Func.
-            If Not ReceiptUtilities.Company.POSType.Contains("Saman") OrElse Not ReceiptUtilities.Company.POSType.Contains("SSP") OrElse thePos.theSamanPOS.WaitVal Then
+            If Not ReceiptUtilities.Company.Phone.Contains("Saman") OrElse Not ReceiptUtilities.Company.Phone.Contains("SSP") OrElse thePos.theSamanPOS.WaitVal Then
                 Dim result As MsgBoxResult = MsgBox("دستگاه کارتخوان مشغول است درصورت خروج نرم‌افزار بسته خواهد شد." & vbCrLf & "آیا مطمئن هستید که می‌خواهید از نرم‌افزار خارح شوید؟", CType(MsgBoxStyle.YesNo + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading + MsgBoxStyle.Critical + MsgBoxStyle.Question, MsgBoxStyle), "اخطار")
                 If result = MsgBoxResult.Yes Then
                     ' Closing proceeds with Abort so the caller can tell a terminal was abandoned.
@@ -67,7 +67,7 @@ Public Class SetPayBill
 
             ' Method code 2 is the card payment the terminal handlers write. An invoice already
             ' paid by card gets no second card button.
-            PayCardButton.Visible = ReceiptUtilities.Company.HasPOS AndAlso ReceiptUtilities.CurrentInvoice.Payment.MethodCode <> 2
+            PayCardButton.Visible = ReceiptUtilities.Company.ShowPrices AndAlso ReceiptUtilities.CurrentInvoice.Payment.MethodCode <> 2
             ' Without the card button, the save button moves up and the form shrinks by the freed
             ' 36 pixels.
             If Not PayCardButton.Visible Then SaveButton.Location = New Point(SaveButton.Location.X, SaveButton.Location.Y - 36) : Me.Height -= 36
@@ -82,9 +82,9 @@ Public Class SetPayBill
             Me.Text = "پرداخت به‌صورت  "
 
 
-            Discount = ReceiptUtilities.CurrentInvoice.ReduceValue
-            DiscountPercent = CInt(ReceiptUtilities.CurrentInvoice.ReduceNumber)
-            TotalPrice = ReceiptUtilities.CurrentInvoice.TotalPrice
+            Discount = ReceiptUtilities.CurrentInvoice.TotalDiscount
+            DiscountPercent = CInt(ReceiptUtilities.CurrentInvoice.Amount)
+            TotalPrice = ReceiptUtilities.CurrentInvoice.TotalAmount
 
 
             ' Stored amounts are divided by ReservedCount for display and multiplied back on save.
@@ -99,12 +99,12 @@ Public Class SetPayBill
                 DiscountTextBox.Text = (Discount / DatabaseHelper.ReservedCount).ToString("###,##0")
                 ' The percentage is rounded to two decimals. For example, 1234 of 10000 gives
                 ' 12.34.
-                DiscountPercentUpDown.Value = CDec(CInt(Discount / ReceiptUtilities.CurrentInvoice.TotalPrice * 10000) / 100)
+                DiscountPercentUpDown.Value = CDec(CInt(Discount / ReceiptUtilities.CurrentInvoice.TotalAmount * 10000) / 100)
 
             Else
                 If DiscountPercent <> 0 Then
                     ' For example, 10 percent of 200000 gives 20000.
-                    Discount = CInt(DiscountPercent * ReceiptUtilities.CurrentInvoice.TotalPrice / 100)
+                    Discount = CInt(DiscountPercent * ReceiptUtilities.CurrentInvoice.TotalAmount / 100)
                     DiscountPercentUpDown.Value = DiscountPercent
                     DiscountTextBox.Text = (Discount / DatabaseHelper.ReservedCount).ToString("###,##0")
                 Else
@@ -125,7 +125,7 @@ Public Class SetPayBill
             ' values only.
             DiscountPer_ValueChanged(DiscountPercentUpDown, Nothing)
 
-            If Not ReceiptUtilities.Company.HasPOS Then
+            If Not ReceiptUtilities.Company.ShowPrices Then
                 ' Without a terminal, the dialog settles in cash at once. A Nothing sender selects
                 ' the cash branch.
                 SaveButt_Click(Nothing, Nothing)
@@ -142,7 +142,7 @@ Public Class SetPayBill
     Private Sub SaveButt_Click(ByVal sender As System.Windows.Forms.Button, ByVal e As System.EventArgs) Handles SaveButton.Click, PayCardButton.Click
         Try
             If POSBusy Then
-                If Not ReceiptUtilities.Company.POSType.Contains("Saman") OrElse Not ReceiptUtilities.Company.POSType.Contains("SSP") OrElse thePos.theSamanPOS.WaitVal Then
+                If Not ReceiptUtilities.Company.Phone.Contains("Saman") OrElse Not ReceiptUtilities.Company.Phone.Contains("SSP") OrElse thePos.theSamanPOS.WaitVal Then
                     MsgBox("دستگاه کارتخوان مشغول است!", CType(MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, MsgBoxStyle), "خطا")
                     Exit Sub
                 Else
@@ -164,7 +164,7 @@ Public Class SetPayBill
 
                 ReceiptUtilities.CurrentInvoice.UseCredit = AppHost.Forms.Operator.CreditCard.Checked
                 ReceiptUtilities.CurrentInvoice.Discount = ReceiptUtilities.CurrentDiscount
-                ReceiptUtilities.CurrentInvoice.CreditTime = CInt(ValidityDaysUpDown.Value)
+                ReceiptUtilities.CurrentInvoice.Credit = CInt(ValidityDaysUpDown.Value)
                 ReceiptUtilities.CurrentInvoice.Lines = ReceiptUtilities.OrderLines.ToArray()
 
                 Dim ERR As String
@@ -172,7 +172,7 @@ Public Class SetPayBill
                 ' thePos_OnDone deletes this row again.
                 ERR = CStr(DatabaseHelper.SaveInvoice(ReceiptUtilities.CurrentInvoice))
                 If ERR Is Nothing Then
-                    PayCard_Func(CInt(PayPriceTextBox.Text * DatabaseHelper.ReservedCount), ReceiptUtilities.CurrentInvoice.InvoiceCode)
+                    PayCard_Func(CInt(PayPriceTextBox.Text * DatabaseHelper.ReservedCount), ReceiptUtilities.CurrentInvoice.Number)
                 Else
                     MsgBox(ERR & vbCrLf & "مجدداً تلاش کنید.", CType(MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, MsgBoxStyle), "خطا")
                 End If
@@ -210,55 +210,55 @@ Public Class SetPayBill
         POSBusy = True
         Dim TerminalID As String
 
-        Dim IsMyGood As Boolean = ReceiptUtilities.Company.SortDirection = ReceiptUtilities.SortOrder.Ascending
+        Dim IsMyGood As Boolean = ReceiptUtilities.Company.SortOrder = ReceiptUtilities.SortOrder.Ascending
         ' Nothing when both settings are zero. Otherwise it is two 15-digit zero-padded numbers
         ' joined together. For example, 5 and 1000 give "000000000000005000000000001000".
-        Dim StrWord As String = If(ReceiptUtilities.Company.CustomerChargeSuccess = 0 And ReceiptUtilities.Company.ChargeMinValue = 0, Nothing, ReceiptUtilities.Company.CustomerChargeSuccess.ToString("000000000000000") & ReceiptUtilities.Company.ChargeMinValue.ToString("000000000000000"))
-        If ReceiptUtilities.Company.AutoIncarantTerminal Then
+        Dim StrWord As String = If(ReceiptUtilities.Company.MaxAmount = 0 And ReceiptUtilities.Company.MinAmount = 0, Nothing, ReceiptUtilities.Company.MaxAmount.ToString("000000000000000") & ReceiptUtilities.Company.MinAmount.ToString("000000000000000"))
+        If ReceiptUtilities.Company.ShowCustomer Then
             ' For example, TerminalNo "12", InvoiceNumber 7 and SequenceNumber 35 give
             ' "12000700035" here and "01200070035" in the other branch.
-            TerminalID = ReceiptUtilities.CurrentInvoice.TerminalNo & ReceiptUtilities.CurrentInvoice.InvoiceNumber.ToString("0000") & ReceiptUtilities.CurrentInvoice.SequenceNumber.ToString("00000")
+            TerminalID = ReceiptUtilities.CurrentInvoice.DateCode & ReceiptUtilities.CurrentInvoice.TimeCode.ToString("0000") & ReceiptUtilities.CurrentInvoice.Number.ToString("00000")
         Else
-            TerminalID = "0" & ReceiptUtilities.CurrentInvoice.TerminalNo & ReceiptUtilities.CurrentInvoice.InvoiceNumber.ToString("0000") & ReceiptUtilities.CurrentInvoice.SequenceNumber.ToString("0000")
+            TerminalID = "0" & ReceiptUtilities.CurrentInvoice.DateCode & ReceiptUtilities.CurrentInvoice.TimeCode.ToString("0000") & ReceiptUtilities.CurrentInvoice.Number.ToString("0000")
         End If
         ' POSType is comma-separated, and the checks below match substrings. Field 2 is the
         ' address or port name. Field 3 is the port number or baud rate, except for Saman and Asan
         ' over COM, where it is fixed at 115200.
-        If ReceiptUtilities.Company.POSType.Contains("Mellat") Then
-            If ReceiptUtilities.Company.POSType.Contains("LAN") Then
-                thePos = New POS.POS("LAN", ReceiptUtilities.Company.POSType.Split(",")(2), CInt(ReceiptUtilities.Company.POSType.Split(",")(3)), "Mellat", Nothing, ReceiptUtilities.Company.CustomerPassword, IsMyGood, StrWord)
+        If ReceiptUtilities.Company.Phone.Contains("Mellat") Then
+            If ReceiptUtilities.Company.Phone.Contains("LAN") Then
+                thePos = New POS.POS("LAN", ReceiptUtilities.Company.Phone.Split(",")(2), CInt(ReceiptUtilities.Company.Phone.Split(",")(3)), "Mellat", Nothing, ReceiptUtilities.Company.ShowCounter, IsMyGood, StrWord)
             Else
-                thePos = New POS.POS("COM", ReceiptUtilities.Company.POSType.Split(",")(2), CInt(ReceiptUtilities.Company.POSType.Split(",")(3)), "Mellat", Nothing, ReceiptUtilities.Company.CustomerPassword, IsMyGood, StrWord)
+                thePos = New POS.POS("COM", ReceiptUtilities.Company.Phone.Split(",")(2), CInt(ReceiptUtilities.Company.Phone.Split(",")(3)), "Mellat", Nothing, ReceiptUtilities.Company.ShowCounter, IsMyGood, StrWord)
             End If
-        ElseIf ReceiptUtilities.Company.POSType.Contains("Pasargad") Then
-            If ReceiptUtilities.Company.POSType.Contains("LAN") Then
-                thePos = New POS.POS("LAN", ReceiptUtilities.Company.POSType.Split(",")(2), CInt(ReceiptUtilities.Company.POSType.Split(",")(3)), "Pasargad", Nothing, ReceiptUtilities.Company.CustomerPassword, IsMyGood, StrWord)
+        ElseIf ReceiptUtilities.Company.Phone.Contains("Pasargad") Then
+            If ReceiptUtilities.Company.Phone.Contains("LAN") Then
+                thePos = New POS.POS("LAN", ReceiptUtilities.Company.Phone.Split(",")(2), CInt(ReceiptUtilities.Company.Phone.Split(",")(3)), "Pasargad", Nothing, ReceiptUtilities.Company.ShowCounter, IsMyGood, StrWord)
             Else
-                thePos = New POS.POS("COM", ReceiptUtilities.Company.POSType.Split(",")(2), CInt(ReceiptUtilities.Company.POSType.Split(",")(3)), "Pasargad", Nothing, ReceiptUtilities.Company.CustomerPassword, IsMyGood, StrWord)
+                thePos = New POS.POS("COM", ReceiptUtilities.Company.Phone.Split(",")(2), CInt(ReceiptUtilities.Company.Phone.Split(",")(3)), "Pasargad", Nothing, ReceiptUtilities.Company.ShowCounter, IsMyGood, StrWord)
             End If
-        ElseIf ReceiptUtilities.Company.POSType.Contains("Saman") Then
-            If ReceiptUtilities.Company.POSType.Contains("LAN") Then
-                thePos = New POS.POS("LAN", ReceiptUtilities.Company.POSType.Split(",")(2), CInt(ReceiptUtilities.Company.POSType.Split(",")(3)), "Saman", If(ReceiptUtilities.Company.POSType.Split(",").Length >= 5, ReceiptUtilities.Company.POSType.Split(",")(4), Nothing), ReceiptUtilities.Company.CustomerPassword, IsMyGood, StrWord)
+        ElseIf ReceiptUtilities.Company.Phone.Contains("Saman") Then
+            If ReceiptUtilities.Company.Phone.Contains("LAN") Then
+                thePos = New POS.POS("LAN", ReceiptUtilities.Company.Phone.Split(",")(2), CInt(ReceiptUtilities.Company.Phone.Split(",")(3)), "Saman", If(ReceiptUtilities.Company.Phone.Split(",").Length >= 5, ReceiptUtilities.Company.Phone.Split(",")(4), Nothing), ReceiptUtilities.Company.ShowCounter, IsMyGood, StrWord)
             Else
-                thePos = New POS.POS("COM", ReceiptUtilities.Company.POSType.Split(",")(2), 115200, "Saman", If(ReceiptUtilities.Company.POSType.Split(",").Length >= 4, ReceiptUtilities.Company.POSType.Split(",")(3), Nothing), ReceiptUtilities.Company.CustomerPassword, IsMyGood, StrWord)
+                thePos = New POS.POS("COM", ReceiptUtilities.Company.Phone.Split(",")(2), 115200, "Saman", If(ReceiptUtilities.Company.Phone.Split(",").Length >= 4, ReceiptUtilities.Company.Phone.Split(",")(3), Nothing), ReceiptUtilities.Company.ShowCounter, IsMyGood, StrWord)
             End If
-        ElseIf ReceiptUtilities.Company.POSType.Contains("Asan") Then
-            If ReceiptUtilities.Company.POSType.Contains("LAN") Then
-                thePos = New POS.POS("LAN", ReceiptUtilities.Company.POSType.Split(",")(2), CInt(ReceiptUtilities.Company.POSType.Split(",")(3)), "Asan", ReceiptUtilities.Company.POSType.Split(",")(4), ReceiptUtilities.Company.CustomerPassword, IsMyGood, StrWord)
+        ElseIf ReceiptUtilities.Company.Phone.Contains("Asan") Then
+            If ReceiptUtilities.Company.Phone.Contains("LAN") Then
+                thePos = New POS.POS("LAN", ReceiptUtilities.Company.Phone.Split(",")(2), CInt(ReceiptUtilities.Company.Phone.Split(",")(3)), "Asan", ReceiptUtilities.Company.Phone.Split(",")(4), ReceiptUtilities.Company.ShowCounter, IsMyGood, StrWord)
             Else
-                thePos = New POS.POS("COM", ReceiptUtilities.Company.POSType.Split(",")(2), 115200, "Asan", Nothing, ReceiptUtilities.Company.CustomerPassword, IsMyGood, StrWord)
+                thePos = New POS.POS("COM", ReceiptUtilities.Company.Phone.Split(",")(2), 115200, "Asan", Nothing, ReceiptUtilities.Company.ShowCounter, IsMyGood, StrWord)
             End If
         Else
             ' Without a known bank name, the whole POSType is the address. A "." marks it as a LAN
             ' host.
-            If ReceiptUtilities.Company.POSType.Contains(".") Then
-                thePos = New POS.POS("LAN", ReceiptUtilities.Company.POSType, 17000, "Else", Nothing, ReceiptUtilities.Company.CustomerPassword, IsMyGood, StrWord)
+            If ReceiptUtilities.Company.Phone.Contains(".") Then
+                thePos = New POS.POS("LAN", ReceiptUtilities.Company.Phone, 17000, "Else", Nothing, ReceiptUtilities.Company.ShowCounter, IsMyGood, StrWord)
             Else
-                thePos = New POS.POS("COM", ReceiptUtilities.Company.POSType, 17000, "Else", Nothing, ReceiptUtilities.Company.CustomerPassword, IsMyGood, StrWord)
+                thePos = New POS.POS("COM", ReceiptUtilities.Company.Phone, 17000, "Else", Nothing, ReceiptUtilities.Company.ShowCounter, IsMyGood, StrWord)
             End If
         End If
         ' With a descending sort, an empty identifier is sent instead of TerminalID.
-        thePos.btbDoSyncPayment_Click(New Long() {_Price}, New String() {_InvoiceNumber}, New String() {"شماره"}, If(ReceiptUtilities.Company.SortDirection = ReceiptUtilities.SortOrder.Descending, "", TerminalID))
+        thePos.btbDoSyncPayment_Click(New Long() {_Price}, New String() {_InvoiceNumber}, New String() {"شماره"}, If(ReceiptUtilities.Company.SortOrder = ReceiptUtilities.SortOrder.Descending, "", TerminalID))
         ' Always returns True.
         Return True
     End Function
@@ -289,7 +289,7 @@ Public Class SetPayBill
 
                 Try
                     tmp = CInt(sender.Text.Replace(",", "").Replace(",", ""))
-                    If tmp > (TotalPrice) And sender.Name = DiscountTextBox.Name Then
+                    If tmp * DatabaseHelper.ReservedCount > TotalPrice And sender.Name = DiscountTextBox.Name Then
                         MsgBox("تخفیف باید کمتر از مبلغ کل باشد!", CType(MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading + MsgBoxStyle.Critical + MsgBoxStyle.Question, MsgBoxStyle), "خطا")
                         sender.Text = 0
                         tmp = 0
@@ -369,15 +369,15 @@ Public Class SetPayBill
                 ' The terminal can charge less than requested. The shortfall is added to the
                 ' invoice discount, both as an amount and as a percentage. For example, Amount
                 ' 100000 and AffectedAmount 90000 add 10000 and 10.
-                ReceiptUtilities.CurrentInvoice.ReduceValue += NewSaleData.Amount - NewSaleData.AffectedAmount
-                ReceiptUtilities.CurrentInvoice.ReduceNumber += 100.0 - (100 * NewSaleData.AffectedAmount) / NewSaleData.Amount
+                ReceiptUtilities.CurrentInvoice.TotalDiscount += NewSaleData.Amount - NewSaleData.AffectedAmount
+                ReceiptUtilities.CurrentInvoice.Amount += 100.0 - (100 * NewSaleData.AffectedAmount) / NewSaleData.Amount
 
                 Me.DialogResult = Windows.Forms.DialogResult.OK
             Else
                 Message = NewSaleData.ResponseFa
                 ' Removes the invoice saved in SaveButt_Click, so a failed card payment leaves no
                 ' invoice behind.
-                DatabaseHelper.ExecuteQuery("DELETE Factures WHERE CONVERT(VARCHAR(60),FactureID)='" & ReceiptUtilities.CurrentInvoice.FactureID.ToString().Replace("'", "''") & "'", False, 30, True, True)
+                DatabaseHelper.ExecuteQuery("DELETE Factures WHERE CONVERT(VARCHAR(60),FactureID)='" & ReceiptUtilities.CurrentInvoice.Token.ToString().Replace("'", "''") & "'", False, 30, True, True)
                 MsgBox(NewSaleData.ResponseFa, CType(MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, MsgBoxStyle), "خطا")
             End If
         Catch ex As Exception
@@ -395,8 +395,8 @@ Public Class SetPayBill
         _Cart2.Timestamp = CLng(NewSaleData.CardNumber.Replace("-", "").Replace("#", ""))
         ReceiptUtilities.CurrentInvoice.Payment = _Cart2
         ReceiptUtilities.CurrentInvoice.UseSCard = True
-        ReceiptUtilities.CurrentInvoice.ReduceValue += NewSaleData.Amount - NewSaleData.AffectedAmount
-        ReceiptUtilities.CurrentInvoice.ReduceNumber += 100.0 - (100 * NewSaleData.AffectedAmount) / NewSaleData.Amount
+        ReceiptUtilities.CurrentInvoice.TotalDiscount += NewSaleData.Amount - NewSaleData.AffectedAmount
+        ReceiptUtilities.CurrentInvoice.Amount += 100.0 - (100 * NewSaleData.AffectedAmount) / NewSaleData.Amount
         Dim str As String = CStr(DatabaseHelper.SaveInvoice(ReceiptUtilities.CurrentInvoice))
         ' Set only after SaveInvoice has returned, so the terminal side receives the save result.
         ' A Nothing result means the save succeeded, as in SaveButt_Click.

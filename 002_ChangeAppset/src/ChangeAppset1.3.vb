@@ -4,30 +4,6 @@ Partial Class ChangeAppset1
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' WithEvents lets handlers bind to these fields with Handles clauses, so renaming a field also
-    ''' means updating every Handles clause that names it.
-    ''' </summary>
-    Friend WithEvents IncludeDataCheckBox As System.Windows.Forms.CheckBox
-    Friend WithEvents IncludeSchemaCheckBox As System.Windows.Forms.CheckBox
-    Friend WithEvents OptionCheckBox3 As System.Windows.Forms.CheckBox
-    Friend WithEvents OptionCheckBox4 As System.Windows.Forms.CheckBox
-    Friend WithEvents OptionCheckBox5 As System.Windows.Forms.CheckBox
-    Friend WithEvents OptionCheckBox6 As System.Windows.Forms.CheckBox
-    Friend WithEvents OptionCheckBox7 As System.Windows.Forms.CheckBox
-    Friend WithEvents OptionCheckBox8 As System.Windows.Forms.CheckBox
-    Friend WithEvents OptionCheckBox9 As System.Windows.Forms.CheckBox
-    Friend WithEvents OptionCheckBox10 As System.Windows.Forms.CheckBox
-    Friend WithEvents OptionCheckBox11 As System.Windows.Forms.CheckBox
-    Friend WithEvents OptionCheckBox122 As System.Windows.Forms.CheckBox
-    Friend WithEvents OptionCheckBox13 As System.Windows.Forms.CheckBox
-    Friend WithEvents OptionCheckBox14 As System.Windows.Forms.CheckBox
-    Friend WithEvents ActionButton As System.Windows.Forms.Button
-    Friend WithEvents DropExistingCheckBox As System.Windows.Forms.CheckBox
-    Friend WithEvents OptionCheckBox16 As System.Windows.Forms.CheckBox
-    Friend WithEvents OptionCheckBox17 As System.Windows.Forms.CheckBox
-    Friend WithEvents OptionCheckBox182 As System.Windows.Forms.CheckBox
-
-    ''' <summary>
     ''' Builds a two-column lookup of labels and numeric values for a drop-down. The return type is
     ''' Object, so callers must treat the result as a DataTable. Values run 0 to 4 in insertion
     ''' order, so a row's position equals its value.

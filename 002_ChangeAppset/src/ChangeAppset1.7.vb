@@ -4,7 +4,7 @@ Imports System.IO
 Partial Public Class ChangeAppset1
     Inherits System.Windows.Forms.Form
 
-    Private Sub RunSetupScripts(sender As System.Object, e As System.EventArgs) Handles Button178.Click
+    Private Sub RunSetupScripts(sender As System.Object, e As System.EventArgs) Handles ActionButton122.Click
         If InputTextBoxNine.Text <> "" Then
             Dim StartupPath As String = Application.StartupPath
             Dim FilePaths As String() = {"" _
@@ -97,7 +97,7 @@ Partial Public Class ChangeAppset1
         Return RetuenStr
     End Function
 
-    Private Sub BrowseScriptClick(sender As System.Object, e As System.EventArgs) Handles Button179.Click
+    Private Sub BrowseScriptClick(sender As System.Object, e As System.EventArgs) Handles ActionButton15.Click
 
         Try
 

@@ -189,7 +189,7 @@ Partial Public Class ChangeAppset1
     End Sub
 
 
-    Private Sub LoadRecords(sender As System.Object, e As System.EventArgs) Handles Button180.Click
+    Private Sub LoadRecords(sender As System.Object, e As System.EventArgs) Handles ActionButton17.Click
 
         ' Errors reaching this level are discarded without any message.
         Try
@@ -272,12 +272,8 @@ Partial Public Class ChangeAppset1
     End Sub
 
     Private Sub SaveSelection(sender As System.Object, e As System.EventArgs) _
-     Handles IncludeDataCheckBox.CheckedChanged, IncludeSchemaCheckBox.CheckedChanged, _
-   OptionCheckBox3.CheckedChanged, OptionCheckBox4.CheckedChanged, OptionCheckBox5.CheckedChanged, _
-   OptionCheckBox6.CheckedChanged, OptionCheckBox7.CheckedChanged, OptionCheckBox8.CheckedChanged, _
-   OptionCheckBox9.CheckedChanged, OptionCheckBox10.CheckedChanged, OptionCheckBox11.CheckedChanged, _
-   OptionCheckBox122.CheckedChanged, DropExistingCheckBox.CheckedChanged, OptionCheckBox16.CheckedChanged, _
-   OptionCheckBox17.CheckedChanged, OptionCheckBox182.CheckedChanged
-
+     Handles OptionCheckBox11.CheckedChanged, OptionCheckBox122.CheckedChanged, DropExistingCheckBox.CheckedChanged, _
+   OptionCheckBox16.CheckedChanged, OptionCheckBox17.CheckedChanged, OptionCheckBox182.CheckedChanged
+        SaveSelection(CType(sender, System.Windows.Forms.CheckBox), e)
     End Sub
 End Class

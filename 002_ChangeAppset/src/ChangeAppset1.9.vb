@@ -6,48 +6,44 @@ Partial Public Class ChangeAppset1
     ''' them again. Handler numbers do not follow the control numbers, so match them by the Handles
     ''' clause.
     ''' </summary>
-    Private Sub HandleCheckBox1Changed(sender As Object, e As EventArgs) Handles CheckBox186.CheckedChanged
+    Private Sub HandleCheckBox1Changed(sender As Object, e As EventArgs) Handles IncludeDataCheckBox.CheckedChanged
         ' The cast throws if a control of another type is added to a Handles clause.
         SaveSelection(CType(sender, CheckBox), e)
     End Sub
 
-    Private Sub HandleCheckBox2Changed(sender As Object, e As EventArgs) Handles CheckBox188.CheckedChanged
+    Private Sub HandleCheckBox2Changed(sender As Object, e As EventArgs) Handles IncludeSchemaCheckBox.CheckedChanged
         SaveSelection(CType(sender, CheckBox), e)
     End Sub
 
-    Private Sub HandleCheckBox3Changed(sender As Object, e As EventArgs) Handles CheckBox189.CheckedChanged
+    Private Sub HandleCheckBox3Changed(sender As Object, e As EventArgs) Handles OptionCheckBox3.CheckedChanged
         SaveSelection(CType(sender, CheckBox), e)
     End Sub
 
-    Private Sub HandleCheckBox4Changed(sender As Object, e As EventArgs) Handles CheckBox190.CheckedChanged
+    Private Sub HandleCheckBox4Changed(sender As Object, e As EventArgs) Handles OptionCheckBox4.CheckedChanged
         SaveSelection(CType(sender, CheckBox), e)
     End Sub
 
-    Private Sub HandleCheckBox5Changed(sender As Object, e As EventArgs) Handles CheckBox191.CheckedChanged
+    Private Sub HandleCheckBox5Changed(sender As Object, e As EventArgs) Handles OptionCheckBox5.CheckedChanged
         SaveSelection(CType(sender, CheckBox), e)
     End Sub
 
-    Private Sub HandleCheckBox6Changed(sender As Object, e As EventArgs) Handles CheckBox192.CheckedChanged
+    Private Sub HandleCheckBox6Changed(sender As Object, e As EventArgs) Handles OptionCheckBox6.CheckedChanged
         SaveSelection(CType(sender, CheckBox), e)
     End Sub
 
-    Private Sub HandleButton1Click(sender As Object, e As EventArgs) Handles Button194.Click
-        ApplyAppsetChangesClick(CType(sender, Button), e)
-    End Sub
-
-    Private Sub HandleCheckBox7Changed(sender As Object, e As EventArgs) Handles CheckBox196.CheckedChanged
+    Private Sub HandleCheckBox7Changed(sender As Object, e As EventArgs) Handles OptionCheckBox7.CheckedChanged
         SaveSelection(CType(sender, CheckBox), e)
     End Sub
 
-    Private Sub HandleCheckBox8Changed(sender As Object, e As EventArgs) Handles CheckBox197.CheckedChanged
+    Private Sub HandleCheckBox8Changed(sender As Object, e As EventArgs) Handles OptionCheckBox8.CheckedChanged
         SaveSelection(CType(sender, CheckBox), e)
     End Sub
 
-    Private Sub HandleCheckBox9Changed(sender As Object, e As EventArgs) Handles CheckBox198.CheckedChanged
+    Private Sub HandleCheckBox9Changed(sender As Object, e As EventArgs) Handles OptionCheckBox9.CheckedChanged
         SaveSelection(CType(sender, CheckBox), e)
     End Sub
 
-    Private Sub HandleCheckBox10Changed(sender As Object, e As EventArgs) Handles CheckBox199.CheckedChanged
+    Private Sub HandleCheckBox10Changed(sender As Object, e As EventArgs) Handles OptionCheckBox10.CheckedChanged
         SaveSelection(CType(sender, CheckBox), e)
     End Sub
 

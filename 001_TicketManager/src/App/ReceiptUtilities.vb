@@ -913,44 +913,44 @@ Module ReceiptUtilities
             ' An unknown CustomerCode leaves no rows, so Rows(0) throws. The form is left partly
             ' unfilled, and the error is shown.
             Dim customer As DataRow = table.Rows(0)
-            My.Forms.CustomerForm.txtCustomerCode.Text = CStr(customer("CustomerCode"))
-            My.Forms.CustomerForm.txtNationalCode.Text = CStr(If(customer("MelliCode") Is DBNull.Value, "", customer("MelliCode")))
-            My.Forms.CustomerForm.txtFullName.Text = CStr(If(customer("FullName") Is DBNull.Value, "", customer("FullName")))
+            My.Forms.AddCustomer.CustomerCodeTextBox.Text = CStr(customer("CustomerCode"))
+            My.Forms.AddCustomer.AgeTextBox.Text = CStr(If(customer("MelliCode") Is DBNull.Value, "", customer("MelliCode")))
+            My.Forms.AddCustomer.FirstNameTextBox.Text = CStr(If(customer("FullName") Is DBNull.Value, "", customer("FullName")))
             ' A 10-digit mobile number gets a leading zero: 9121234567 becomes 09121234567.
-            My.Forms.CustomerForm.txtMobile.Text = CStr(If(customer("Mobile") Is DBNull.Value, "", If(customer("Mobile").ToString().Length = 10, "0", "") & customer("Mobile")))
-            My.Forms.CustomerForm.txtPhone.Text = CStr(If(customer("Phone") Is DBNull.Value, "", customer("Phone")))
-            My.Forms.CustomerForm.txtPostalCode.Text = CStr(If(customer("PostalCode") Is DBNull.Value, "", customer("PostalCode")))
-            My.Forms.CustomerForm.txtAddress.Text = CStr(If(customer("Address") Is DBNull.Value, "", customer("Address")))
-            My.Forms.CustomerForm.txtDescription.Text = CStr(If(customer("Description") Is DBNull.Value, "", customer("Description")))
-            My.Forms.CustomerForm.txtCharacterType.Text = CStr(If(customer("CharacterType") Is DBNull.Value, "", customer("CharacterType")))
-            My.Forms.CustomerForm.txtEconomicBrigade.Text = CStr(If(customer("EconomicBrigade") Is DBNull.Value, "", customer("EconomicBrigade")))
-            My.Forms.CustomerForm.txtCulturalBrigade.Text = CStr(If(customer("CulturalBrigade") Is DBNull.Value, "", customer("CulturalBrigade")))
-            My.Forms.CustomerForm.chkSex.Checked = CBool(If(customer("Sex") Is DBNull.Value, False, customer("Sex")))
-            My.Forms.CustomerForm.chkMarried.Checked = CBool(If(customer("Married") Is DBNull.Value, False, customer("Married")))
-            My.Forms.CustomerForm.chkInfant.Checked = CBool(If(customer("Infant") Is DBNull.Value, False, customer("Infant")))
-            My.Forms.CustomerForm.chkChild.Checked = CBool(If(customer("Child") Is DBNull.Value, False, customer("Child")))
+            My.Forms.AddCustomer.MobileTextBox.Text = CStr(If(customer("Mobile") Is DBNull.Value, "", If(customer("Mobile").ToString().Length = 10, "0", "") & customer("Mobile")))
+            My.Forms.AddCustomer.PhoneTextBox.Text = CStr(If(customer("Phone") Is DBNull.Value, "", customer("Phone")))
+            My.Forms.AddCustomer.DiscountPercentTextBox2.Text = CStr(If(customer("PostalCode") Is DBNull.Value, "", customer("PostalCode")))
+            My.Forms.AddCustomer.AddressTextBox.Text = CStr(If(customer("Address") Is DBNull.Value, "", customer("Address")))
+            My.Forms.AddCustomer.NoteTextBox.Text = CStr(If(customer("Description") Is DBNull.Value, "", customer("Description")))
+            My.Forms.AddCustomer.CityTextBox.Text = CStr(If(customer("CharacterType") Is DBNull.Value, "", customer("CharacterType")))
+            My.Forms.AddCustomer.CountryTextBox.Text = CStr(If(customer("EconomicBrigade") Is DBNull.Value, "", customer("EconomicBrigade")))
+            My.Forms.AddCustomer.StateTextBox.Text = CStr(If(customer("CulturalBrigade") Is DBNull.Value, "", customer("CulturalBrigade")))
+            My.Forms.AddCustomer.ActiveCheckBox.Checked = CBool(If(customer("Sex") Is DBNull.Value, False, customer("Sex")))
+            My.Forms.AddCustomer.OptionOneCheckBox.Checked = CBool(If(customer("Married") Is DBNull.Value, False, customer("Married")))
+            My.Forms.AddCustomer.OptionThreeCheckBox.Checked = CBool(If(customer("Infant") Is DBNull.Value, False, customer("Infant")))
+            My.Forms.AddCustomer.ConsentCheckBox.Checked = CBool(If(customer("Child") Is DBNull.Value, False, customer("Child")))
             ' BirthDate and MarriageDate hold month*100 + day. Example: 215 selects month index 1
             ' and day index 14. DBNull clears the selection with -1.
-            My.Forms.CustomerForm.cmbBirthMonth.SelectedIndex = CInt(If(customer("BirthDate") Is DBNull.Value, -1, customer("BirthDate") \ 100 - 1))
-            My.Forms.CustomerForm.cmbBirthDay.SelectedIndex = CInt(If(customer("BirthDate") Is DBNull.Value, -1, customer("BirthDate") Mod 100 - 1))
-            My.Forms.CustomerForm.cmbMarriageMonth.SelectedIndex = CInt(If(customer("MarriageDate") Is DBNull.Value, -1, customer("MarriageDate") \ 100 - 1))
-            My.Forms.CustomerForm.cmbMarriageDay.SelectedIndex = CInt(If(customer("MarriageDate") Is DBNull.Value, -1, customer("MarriageDate") Mod 100 - 1))
-            My.Forms.CustomerForm.nudDiscountPercent.Value = CDec(If(customer("DiscountPercent") Is DBNull.Value, -1, customer("DiscountPercent")))
-            My.Forms.CustomerForm.nudAge.Value = CDec(If(customer("Age") Is DBNull.Value, 63, customer("Age")))
-            My.Forms.CustomerForm.txtBirthCertificateNo.Text = CStr(If(customer("BirthCertificateNo") Is DBNull.Value, "", customer("BirthCertificateNo")))
-            My.Forms.CustomerForm.txtBirthCertificateSerial.Text = CStr(If(customer("BirthCertificateSerial") Is DBNull.Value, "", customer("BirthCertificateSerial")))
-            My.Forms.CustomerForm.txtFatherName.Text = CStr(If(customer("FatherName") Is DBNull.Value, "", customer("FatherName")))
-            My.Forms.CustomerForm.txtBirthCertificateIssuePlace.Text = CStr(If(customer("BirthCertificateIssuePlace") Is DBNull.Value, "", customer("BirthCertificateIssuePlace")))
-            My.Forms.CustomerForm.nudValidityTime.Value = CDec(If(customer("ValidityTime") Is DBNull.Value, 0, customer("ValidityTime")))
-            My.Forms.CustomerForm.cmbCustomerCategory.SelectedValue = customer("CustomerCategoryID")
-            My.Forms.CustomerForm.txtPurchaseCeiling.Text = CStr(If(customer("PurchaseCeiling") Is DBNull.Value, "", customer("PurchaseCeiling")))
+            My.Forms.AddCustomer.FirstIndexComboBox.SelectedIndex = CInt(If(customer("BirthDate") Is DBNull.Value, -1, customer("BirthDate") \ 100 - 1))
+            My.Forms.AddCustomer.FirstItemComboBox.SelectedIndex = CInt(If(customer("BirthDate") Is DBNull.Value, -1, customer("BirthDate") Mod 100 - 1))
+            My.Forms.AddCustomer.GenderComboBox.SelectedIndex = CInt(If(customer("MarriageDate") Is DBNull.Value, -1, customer("MarriageDate") \ 100 - 1))
+            My.Forms.AddCustomer.SecondItemComboBox.SelectedIndex = CInt(If(customer("MarriageDate") Is DBNull.Value, -1, customer("MarriageDate") Mod 100 - 1))
+            My.Forms.AddCustomer.DiscountNumeric.Value = CDec(If(customer("DiscountPercent") Is DBNull.Value, -1, customer("DiscountPercent")))
+            My.Forms.AddCustomer.DiscountUpDown.Value = CDec(If(customer("Age") Is DBNull.Value, 63, customer("Age")))
+            My.Forms.AddCustomer.FirstNumberTextBox.Text = CStr(If(customer("BirthCertificateNo") Is DBNull.Value, "", customer("BirthCertificateNo")))
+            My.Forms.AddCustomer.DiscountPercentTextBox.Text = CStr(If(customer("BirthCertificateSerial") Is DBNull.Value, "", customer("BirthCertificateSerial")))
+            My.Forms.AddCustomer.CommentTextBox.Text = CStr(If(customer("FatherName") Is DBNull.Value, "", customer("FatherName")))
+            My.Forms.AddCustomer.DescriptionTextBox.Text = CStr(If(customer("BirthCertificateIssuePlace") Is DBNull.Value, "", customer("BirthCertificateIssuePlace")))
+            My.Forms.AddCustomer.RankNumeric.Value = CDec(If(customer("ValidityTime") Is DBNull.Value, 0, customer("ValidityTime")))
+            My.Forms.AddCustomer.CustomerCategoryComboBox.SelectedValue = customer("CustomerCategoryID")
+            My.Forms.AddCustomer.PurchaseCeilingTextBox.Text = CStr(If(customer("PurchaseCeiling") Is DBNull.Value, "", customer("PurchaseCeiling")))
             ' A searched phone that is neither the main phone nor the mobile is appended to
             ' ElseTels, comma-separated. Only the in-memory row changes; nothing here writes it
             ' back.
-            If searchPhone <> "" AndAlso My.Forms.CustomerForm.txtPhone.Text <> searchPhone AndAlso My.Forms.CustomerForm.txtMobile.Text <> searchPhone Then
+            If searchPhone <> "" AndAlso My.Forms.AddCustomer.PhoneTextBox.Text <> searchPhone AndAlso My.Forms.AddCustomer.MobileTextBox.Text <> searchPhone Then
                 customer("ElseTels") &= If(customer("ElseTels") Is DBNull.Value Or customer("ElseTels") = "", searchPhone, "," & searchPhone)
             End If
-            My.Forms.CustomerForm.ElseTels = CStr(If(customer("ElseTels") Is DBNull.Value, Nothing, customer("ElseTels")))
+            My.Forms.AddCustomer.ElseTels = CStr(If(customer("ElseTels") Is DBNull.Value, Nothing, customer("ElseTels")))
             Dim phones As New DataTable
             phones.Columns.Add("TelNumber")
             If customer("ElseTels") IsNot Nothing AndAlso customer("ElseTels") IsNot DBNull.Value AndAlso customer("ElseTels").Replace(" ", "") <> "" Then
@@ -965,7 +965,7 @@ Module ReceiptUtilities
                     End If
                 Next
             End If
-            My.Forms.CustomerForm.dgvOtherPhones.DataSource = phones
+            My.Forms.AddCustomer.TelNumbersGrid.DataSource = phones
         Catch ex As Exception
             ex.Source = "LoadCustomer"
             LogException(ex, True)
@@ -999,6 +999,7 @@ Module ReceiptUtilities
         Public Address As String
         Public PostalCode As String
         Public Rank As Integer
+        Public Description As String
     End Class
 
     Public Structure ServiceInfo
@@ -1075,6 +1076,13 @@ Module ReceiptUtilities
         Public SortOrder As ReceiptUtilities.SortOrder
         Public Sequence As Integer
         Public IsActive As Boolean
+        Public ThermalPrintAllowed As Boolean
+        Public AllowMultipleInstances As Boolean
+        Public IsConnected As Boolean
+        Public IsTicketBoothStarted As Boolean
+        Public MuseumIDs As Byte()
+        Public CustomerCategoryIDs As Byte()
+        Public UsePartnersCategories As Boolean
     End Structure
 
     Public Structure DateInfo
@@ -1181,6 +1189,16 @@ Module ReceiptUtilities
         Public Discount As DiscountRule
         Public Buyer As Customer
         Public Rank As Integer
+        Public TotalAmount As Long
+        Public OptionId As Integer
+        Public Credit As Integer
+        Public IsForeign As Boolean
+        Public IsDeliveryInside As Boolean
+        Public IsTakeAway As Boolean
+        Public UseSCard As Boolean
+        Public UseBCard As Boolean
+        Public UseECard As Boolean
+        Public UseCredit As Boolean
     End Structure
 
     Public Enum ServiceStatus As Integer
@@ -1206,6 +1224,10 @@ Module ReceiptUtilities
         Public CanDiscount As Boolean
         Public CanAdmin As Boolean
         Public CanCreateQr As Boolean
+        Public CashEnabled As Boolean
+        Public CardEnabled As Boolean
+        Public SettingsLoaded As Boolean
+        Public IsLocked As Boolean
     End Structure
 
     Public Structure Category

@@ -53,6 +53,11 @@ Namespace POS
         Public Raised As Boolean
 
         Dim PurchaseID As String
+        ''' <summary>
+        ''' The thread that created this object (the payment dialog's). The events are raised on it,
+        ''' so the dialog's handlers run on its own thread.
+        ''' </summary>
+        Private ReadOnly UiContext As SynchronizationContext = SynchronizationContext.Current
 
 #End Region
 
@@ -95,7 +100,7 @@ Namespace POS
                     th.Abort()
                 End If
 
-                If ReceiptUtilities.Company.Debug_Mode Then
+                If ReceiptUtilities.Company.ShowTime Then
                     ' This writes into the caller's array. With three rows the total becomes 1000
                     ' + 500 + the third amount.
                     PaymentAmount(0) = 1000
@@ -224,7 +229,7 @@ Namespace POS
                     ' timeout comes first. Each new payment sets Raised back to False.
                     If Not Raised Then
                         Raised = True
-                        RaiseEvent OnDone(SamanDate)
+                        If UiContext Is Nothing Then RaiseEvent OnDone(SamanDate) Else UiContext.Send(Sub(o) RaiseEvent OnDone(SamanDate), Nothing)
                     End If
                 End If
             Catch ex As Exception
@@ -247,7 +252,7 @@ Namespace POS
                 ' but Raised stops a second OnDone.
                 If Not Raised Then
                     Raised = True
-                    RaiseEvent OnDone(SamanDate)
+                    If UiContext Is Nothing Then RaiseEvent OnDone(SamanDate) Else UiContext.Send(Sub(o) RaiseEvent OnDone(SamanDate), Nothing)
                 End If
             Catch ex As Exception
                 ex.Source = "theSamanPOS_POSResponse"
@@ -256,7 +261,7 @@ Namespace POS
         End Sub
 
         Private Sub theSamanPOS_POSWaitforAck(ByVal Response As SamanData) Handles theSamanPOS.POSWaitforAck
-            RaiseEvent WaiteforAck(Response)
+            If UiContext Is Nothing Then RaiseEvent WaiteforAck(Response) Else UiContext.Send(Sub(o) RaiseEvent WaiteforAck(Response), Nothing)
 
         End Sub
 

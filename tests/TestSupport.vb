@@ -1,0 +1,134 @@
+' Shared test setup: the database and settings file the program reads, one UI thread for every
+' form, and answers to the modal dialogs (MsgBox, ShowDialog) the program opens while a test runs.
+Imports System.IO
+Imports System.Reflection
+Imports System.Threading
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+Public Module TestSupport
+    ''' <summary>The checkout holding 001_TicketManager: above the test binaries, else above the current folder.</summary>
+    Public ReadOnly RepoRoot As String = If(FindRoot(AppDomain.CurrentDomain.BaseDirectory), FindRoot(Environment.CurrentDirectory))
+    Public ReadOnly BinDir As String = AppDomain.CurrentDomain.BaseDirectory
+
+    Private Function FindRoot(dir As String) As String
+        Do Until Directory.Exists(Path.Combine(dir, "001_TicketManager"))
+            dir = dir.TrimEnd(Path.DirectorySeparatorChar)
+            If dir = "" Then Return Nothing
+            dir = Path.GetDirectoryName(dir)
+        Loop
+        Return dir
+    End Function
+
+    ''' <summary>Runs a shell command from the repository root; fails the test on a non-zero exit.</summary>
+    Public Function Shell(command As String) As String
+        Dim psi As New ProcessStartInfo("bash", "-c """ & command.Replace("""", "\""") & """") With {
+            .WorkingDirectory = RepoRoot, .UseShellExecute = False,
+            .RedirectStandardOutput = True, .RedirectStandardError = True}
+        Using p = Process.Start(psi)
+            Dim err = p.StandardError.ReadToEndAsync()
+            Dim out = p.StandardOutput.ReadToEnd()
+            p.WaitForExit()
+            If p.ExitCode <> 0 Then Throw New Exception(command & " failed: " & out & err.Result)
+            Return out
+        End Using
+    End Function
+
+    ''' <summary>A fresh database with the schema, seed and sample rows, and a fresh settings file beside the program.</summary>
+    Public Sub ResetAll()
+        Shell("bash 001_TicketManager/db/create-db.sh")
+        Shell("bash 001_TicketManager/db/make-settings.sh '" & BinDir & "'")
+    End Sub
+
+    Private _ui As Control
+    Private ReadOnly _uiReady As New ManualResetEventSlim()
+
+    ''' <summary>Runs the body on the one UI thread that holds every form (My.Forms is per thread).</summary>
+    Public Sub OnUi(body As Action)
+        If _ui Is Nothing Then
+            Dim t As New Thread(Sub()
+                                    _ui = New Control()
+                                    _ui.CreateControl()
+                                    Dim h = _ui.Handle
+                                    _uiReady.Set()
+                                    Application.Run()
+                                End Sub)
+            t.SetApartmentState(ApartmentState.STA)
+            t.IsBackground = True
+            t.Start()
+            _uiReady.Wait()
+        End If
+        Dim failure As Exception = Nothing
+        _ui.Invoke(Sub()
+                       Try
+                           body()
+                       Catch ex As Exception
+                           failure = ex
+                       End Try
+                   End Sub)
+        If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
+    End Sub
+
+    ''' <summary>Text of a message box form, as Mono's MessageBox keeps it.</summary>
+    Public Function MessageText(f As Form) As String
+        Dim fi = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Return If(fi Is Nothing, f.Text, CStr(fi.GetValue(f)))
+    End Function
+
+    ''' <summary>An answer that clicks the button with this text (MsgBox buttons: OK, Yes, No, Cancel).</summary>
+    Public Function Press(buttonText As String) As Action(Of Form)
+        Return Sub(f)
+                   For Each b In AllControls(f).OfType(Of Button)()
+                       If b.Text.Replace("&", "") = buttonText Then b.PerformClick() : Return
+                   Next
+                   Throw New Exception("no button " & buttonText & " on " & MessageText(f))
+               End Sub
+    End Function
+
+    Public Iterator Function AllControls(parent As Control) As IEnumerable(Of Control)
+        For Each c As Control In parent.Controls
+            Yield c
+            For Each child In AllControls(c)
+                Yield child
+            Next
+        Next
+    End Function
+
+    ''' <summary>
+    ''' While in use, answers each modal form the program opens on the UI thread: the next queued
+    ''' answer if any, else a message box gets its first button and any other dialog is cancelled.
+    ''' Shown records each message box's text and each other dialog's type name.
+    ''' </summary>
+    Public Class Dialogs
+        Implements IDisposable
+        Public ReadOnly Shown As New List(Of String)
+        Private ReadOnly _answers As Queue(Of Action(Of Form))
+        Private ReadOnly _timer As New Windows.Forms.Timer With {.Interval = 150}
+        Private ReadOnly _seen As New HashSet(Of Form)
+
+        Public Sub New(ParamArray answers() As Action(Of Form))
+            _answers = New Queue(Of Action(Of Form))(answers)
+            AddHandler _timer.Tick, AddressOf Answer
+            _timer.Start()
+        End Sub
+
+        Private Sub Answer(sender As Object, e As EventArgs)
+            Dim modal = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Modal AndAlso f.Visible AndAlso Not _seen.Contains(f))
+            If modal Is Nothing Then Return
+            _seen.Add(modal)
+            Dim isBox = modal.GetType().Name = "MessageBoxForm"
+            Shown.Add(If(isBox, MessageText(modal), modal.GetType().Name))
+            If _answers.Count > 0 Then
+                _answers.Dequeue()(modal)
+            ElseIf isBox Then
+                AllControls(modal).OfType(Of Button)().First().PerformClick()
+            Else
+                modal.DialogResult = DialogResult.Cancel
+            End If
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            _timer.Dispose()
+        End Sub
+    End Class
+End Module
