@@ -7,6 +7,7 @@ export MONO_IOMAP=all
 dotnet build tests/Tests.vbproj -nologo -v q || exit 1
 out=tests/bin/Debug/net48
 runner=$(ls -d ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
+rm -f "$out/results.xml"
 xvfb-run -a -s "-screen 0 1024x768x24" mono "$runner" "$out/Tests.dll" -xml "$out/results.xml" -parallel none
 rc=$?
 if [ -f "$out/results.xml" ]; then
@@ -14,5 +15,8 @@ if [ -f "$out/results.xml" ]; then
   failed=$(grep -o 'failed="[0-9]*"' "$out/results.xml" | head -1 | grep -o '[0-9]*')
   skipped=$(grep -o 'skipped="[0-9]*"' "$out/results.xml" | head -1 | grep -o '[0-9]*')
   echo "$((total - failed - skipped)) passed, $failed failed"
+else
+  echo "the test runner ended without writing its results"
+  exit 1
 fi
 exit $rc

@@ -194,12 +194,18 @@ Partial Public Class AddCustomer
 
     End Sub
 
-    Private Sub GridCellContentClick(sender As DataGridView, e As DataGridViewCellEventArgs)
+    Private Sub GridCellContentClick(sender As DataGridView, e As DataGridViewCellEventArgs) Handles TelNumbersGrid.CellContentClick
 
         ' RowIndex -1 is a header click. The uncommitted new row is excluded because
         ' DataGridView cannot remove it.
         If e.RowIndex > -1 AndAlso sender.Columns(e.ColumnIndex).Name = DeleteButtonColumn.Name AndAlso Not sender.Rows(e.RowIndex).IsNewRow Then
-            sender.Rows.RemoveAt(e.RowIndex)
+            ' Rows of a loaded customer are bound to LoadCustomer's phone table; Mono's RemoveAt adds a
+            ' blank row there instead of removing one, so a bound row is deleted from its table.
+            If TypeOf sender.Rows(e.RowIndex).DataBoundItem Is DataRowView Then
+                DirectCast(sender.Rows(e.RowIndex).DataBoundItem, DataRowView).Delete()
+            Else
+                sender.Rows.RemoveAt(e.RowIndex)
+            End If
         End If
 
     End Sub

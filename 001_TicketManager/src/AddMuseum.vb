@@ -70,7 +70,8 @@ Public Class AddMuseum
             End If
 
             Label3Control.Text = DatabaseHelper.ReservedLabel
-            Me.Text = "افزودن " & If(ReceiptUtilities.Company.MuseumName Is Nothing, "موزه", ReceiptUtilities.Company.MuseumName) & " جدید"
+            ' The edit caller sets its own caption and fills the ID.
+            If MuseumIDTextBox.Text = "" Then Me.Text = "افزودن " & If(ReceiptUtilities.Company.MuseumName Is Nothing, "موزه", ReceiptUtilities.Company.MuseumName) & " جدید"
         Catch ex As Exception
             ex.Source = "AddMuseum_Load"
             ReceiptUtilities.LogException(ex, False)

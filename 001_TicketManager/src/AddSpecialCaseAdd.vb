@@ -23,7 +23,7 @@ Public Class AddSpecialCaseAdd
             ' Lets the form see Escape before the focused text box does.
             Me.KeyPreview = True
             ReceiptUtilities.SelectPersianInput()
-            Me.Text = "افزودن " & (If(ReceiptUtilities.Company.Museum Is Nothing, "موزه", ReceiptUtilities.Company.Museum)) & " جدید"
+            Me.Text = "افزودن " & (If(ReceiptUtilities.Company.MuseumName Is Nothing, "موزه", ReceiptUtilities.Company.MuseumName)) & " جدید"
         Catch ex As Exception
             ex.Source = "AddSpecialCase_Load"
             ReceiptUtilities.LogException(ex, False)
@@ -103,7 +103,7 @@ Public Class AddSpecialCaseAdd
                 sql.Parameters("@OrderID").Value = FactureID
                 sql.Parameters.AddWithValue("@RequestDate", CStr(DatabaseHelper.FactureDate))
                 sql.Parameters.AddWithValue("@RequestTime", CStr(DatabaseHelper.ItemCount))
-                sql.Parameters.AddWithValue("@ApplicantID", CStr(ReceiptUtilities.CurrentService.PrivateSectorID))
+                sql.Parameters.AddWithValue("@ApplicantID", CStr(ReceiptUtilities.CurrentService.Id))
                 sql.Parameters.AddWithValue("@VisitorFullName", FullNameTextBox.Text)
                 sql.Parameters.AddWithValue("@VisitorFatherName", FatherNameTextBox.Text)
                 sql.Parameters.AddWithValue("@VisitorMelliCode", NationalCodeTextBox.Text)

@@ -61,7 +61,7 @@ Partial Public Class ManagerForm
                         DT.Rows.Add(NewDR)
                     Next
 
-                    ChartPanel.Controls.Add(App.ReceiptUtilities.BuildChart(DT, ChartPanel.Width, ChartPanel.Height, "Wight", ChartTypeComboBox.SelectedIndex, "خرید", "زمان", "هزار تومان", False))
+                    ChartPanel.Controls.Add(App.ReceiptUtilities.BuildChart(DT, ChartPanel.Width, ChartPanel.Height, "White", ChartTypeComboBox.SelectedIndex, "خرید", "زمان", "هزار تومان", False))
                 End If
             End If
         Catch ex As Exception
@@ -84,32 +84,33 @@ Partial Public Class ManagerForm
             DT.Columns.Add("Val:4:نقد")
             DT.Columns.Add("Title:4")
             ' The discount series exists only while the grid shows its discount column.
-            If OrdersGrid.Columns(DiscountColumn.Name).Visible = True Then
+            If DetailsGrid.Columns(DiscountColumn.Name).Visible = True Then
                 DT.Columns.Add("Val:5:تخفیف")
                 DT.Columns.Add("Title:5")
             End If
-            If OrdersGrid.DataSource IsNot Nothing Then
+            If DetailsGrid.DataSource IsNot Nothing Then
 
                 For Each dr As DataRow In DetailsGrid.DataSource.rows
                     Dim NewDR As DataRow = DT.NewRow
-                    NewDR("Val:1:کل") = dr("PayPrice") / 10000
-                    NewDR("Title:1") = dr("OrderDate")
-                    NewDR("Val:4:نقد") = dr("Cash") / 10000
-                    NewDR("Title:4") = dr("OrderDate")
+                    NewDR("Val:1:کل") = dr("TPrice") / 10000
+                    NewDR("Title:1") = dr("FactureDate")
+                    ' Cash is the amount of the invoices paid in cash (PayBillTypeID 1).
+                    NewDR("Val:4:نقد") = If(dr("PayBillTypeID") = 1, dr("TPrice"), 0) / 10000
+                    NewDR("Title:4") = dr("FactureDate")
 
 
                     ' This must use the same test as the column creation above. Writing to a
                     ' column that was never added throws.
-                    If OrdersGrid.Columns(DiscountColumn.Name).Visible = True Then
+                    If DetailsGrid.Columns(DiscountColumn.Name).Visible = True Then
                         NewDR("Val:5:تخفیف") = dr("Discount") / 10000
-                        NewDR("Title:5") = dr("OrderDate")
+                        NewDR("Title:5") = dr("FactureDate")
                     End If
 
                     DT.Rows.Add(NewDR)
 
                 Next
 
-                ChartPanel.Controls.Add(App.ReceiptUtilities.BuildChart(DT, ChartPanel.Width, ChartPanel.Height, "Wight", ChartTypeComboBox.SelectedIndex, "خرید", "زمان", "هزار تومان", False))
+                ChartPanel.Controls.Add(App.ReceiptUtilities.BuildChart(DT, ChartPanel.Width, ChartPanel.Height, "White", ChartTypeComboBox.SelectedIndex, "خرید", "زمان", "هزار تومان", False))
 
             End If
         Catch ex As Exception

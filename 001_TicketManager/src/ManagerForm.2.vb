@@ -7,7 +7,7 @@ Partial Public Class ManagerForm
     ''' Loads data for the newly selected tab each time the selection changes, so the grids are
     ''' requeried on every visit. Any exception is logged rather than shown.
     ''' </summary>
-    Private Sub OnMainTabIndexChanged(ByVal sender As TabControl, ByVal e As System.EventArgs)
+    Private Sub OnMainTabIndexChanged(ByVal sender As TabControl, ByVal e As System.EventArgs) Handles MainTabs.SelectedIndexChanged
         Try
             ' A tab with an empty name is handled like the overview tab.
             If sender.SelectedTab.Name = OverviewTab.Name Or sender.SelectedTab.Name = "" Then
@@ -217,8 +217,9 @@ Partial Public Class ManagerForm
                 ComboBox2.DataSource = DatabaseHelper.ExecuteQuery("SELECT TicketboothID,Topic FROM Ticketbooths", True, 30, True, True)
                 ComboBox2.DisplayMember = "Topic"
                 ComboBox2.ValueMember = "TicketboothID"
-                ' Preselects the booth saved in the settings store.
-                ComboBox2.SelectedValue = ReceiptUtilities.Company.LeftMargin
+                ' Preselects the booth saved in the settings store; the IDs are tinyint (Byte) and the
+                ' lookup compares values of one type.
+                ComboBox2.SelectedValue = CByte(ReceiptUtilities.Company.LeftMargin)
 
             ElseIf sender.SelectedTab.Name = AdvancedSettingsTab.Name Then
 

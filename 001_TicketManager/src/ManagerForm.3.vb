@@ -6,7 +6,7 @@ Partial Public Class ManagerForm
     ''' <summary>
     ''' The clicked button is matched by Name to choose which grid and table to save.
     ''' </summary>
-    Private Sub SaveSelectedTableClick(ByVal sender As Button, ByVal e As System.EventArgs)
+    Private Sub SaveSelectedTableClick(ByVal sender As Button, ByVal e As System.EventArgs) Handles DeleteButton2.Click, CloseButton.Click, KiosksButton.Click, CustomerCategoriesButton.Click, MuseumsButton.Click, Button3.Click, Button4.Click, ConfirmButton.Click
         Dim grid As New DataGridView
         Dim tableName As String = ""
 

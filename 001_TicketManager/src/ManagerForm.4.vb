@@ -11,7 +11,7 @@ Partial Public Class ManagerForm
     ''' name. Each button column opens a dialog for its row, and the text columns in the last
     ''' branches only switch the input language.
     ''' </summary>
-    Private Sub HandleGridCellContentClick(ByVal grid As System.Windows.Forms.DataGridView, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub HandleGridCellContentClick(ByVal grid As System.Windows.Forms.DataGridView, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles AttachmentsGrid.CellContentClick, HistoryGrid.CellContentClick, EntriesGrid.CellContentClick, CustomerCategoriesGrid.CellContentClick, ItemsGrid.CellContentClick, AttachmentGrid.CellContentClick
         ' Header clicks arrive with RowIndex -1, and grid.Rows(-1) would throw.
         If e.RowIndex > -1 Then
             If grid.Columns(e.ColumnIndex).Name = EditCustomerButtonColumn.Name Then
@@ -164,8 +164,11 @@ Partial Public Class ManagerForm
                     .TopicTextBox.Text = grid.Rows(e.RowIndex).Cells(DepartmentColumn.Name).Value
                     .TopicEnTextBox.Text = If(grid.Rows(e.RowIndex).Cells(SeverityColumn.Name).Value Is DBNull.Value, "", grid.Rows(e.RowIndex).Cells(SeverityColumn.Name).Value)
                     .TopicArTextBox.Text = If(grid.Rows(e.RowIndex).Cells(VersionColumn2.Name).Value Is DBNull.Value, "", grid.Rows(e.RowIndex).Cells(VersionColumn2.Name).Value)
-                    .PriceTextBox.Text = grid.Rows(e.RowIndex).Cells(EstimateColumn2.Name).Value
-                    .PriceForeignTextBox.Text = grid.Rows(e.RowIndex).Cells(ResolutionColumn2.Name).Value
+                    ' Prices are stored times ReservedCount and AddMuseum saves them so again.
+                    .PriceTextBox.Text = grid.Rows(e.RowIndex).Cells(EstimateColumn2.Name).Value / DatabaseHelper.ReservedCount
+                    .PriceForeignTextBox.Text = grid.Rows(e.RowIndex).Cells(ResolutionColumn2.Name).Value / DatabaseHelper.ReservedCount
+                    .DiscountTextBox.Text = If(grid.Rows(e.RowIndex).Cells(AttachmentColumn.Name).Value Is DBNull.Value, "0", grid.Rows(e.RowIndex).Cells(AttachmentColumn.Name).Value)
+                    .DiscountForeignTextBox.Text = If(grid.Rows(e.RowIndex).Cells(SlaColumn.Name).Value Is DBNull.Value, "0", grid.Rows(e.RowIndex).Cells(SlaColumn.Name).Value)
                     .ActiveCheckBox.Checked = grid.Rows(e.RowIndex).Cells(ClosedColumn.Name).Value
                     .ActiveKioskCheckBox.Checked = If(grid.Rows(e.RowIndex).Cells(ReopenedColumn.Name).Value Is DBNull.Value, False, grid.Rows(e.RowIndex).Cells(ReopenedColumn.Name).Value)
                     .ProPosedCheckBox.Checked = If(grid.Rows(e.RowIndex).Cells(ApprovedColumn.Name).Value Is DBNull.Value, False, grid.Rows(e.RowIndex).Cells(ApprovedColumn.Name).Value)

@@ -175,7 +175,7 @@ Partial Public Class ManagerForm
     End Sub
 #End Region
 
-    Private Sub ReloadMuseums(ByVal sender As Object, ByVal e As System.EventArgs) Handles MuseumsButton.Click
+    Private Sub ReloadMuseums(ByVal sender As Object, ByVal e As System.EventArgs) Handles AddMuseumButton.Click
         My.Forms.AddMuseum.Close()
         ' The grid reloads only after the modal editor closes, so edits made there appear in
         ' LayoutIndex order.

@@ -43,7 +43,7 @@ Partial Public Class ManagerForm
         DatabaseHelper.LoadAppSettings()
     End Sub
 
-    Private Sub ChoosePicture_Click(sender As Button, e As EventArgs)
+    Private Sub ChoosePicture_Click(sender As Button, e As EventArgs) Handles DeleteButton.Click, ExportButton.Click
         Dim ofd As New OpenFileDialog
         ofd.InitialDirectory = My.Computer.FileSystem.SpecialDirectories.MyPictures
         ofd.Filter = "PNG Files|*.png"
@@ -68,7 +68,7 @@ Partial Public Class ManagerForm
         End If
     End Sub
 
-    Private Sub ClearPicture_Click(sender As Button, e As EventArgs)
+    Private Sub ClearPicture_Click(sender As Button, e As EventArgs) Handles CancelButton.Click, RefreshButton.Click
         ' The button named like CancelButton clears the logo, any other sender clears the icon.
         If sender.Name = CancelButton.Name Then
             FirstPictureBox.Image = Nothing
@@ -77,7 +77,7 @@ Partial Public Class ManagerForm
         End If
     End Sub
 
-    Public Sub BackupBut_Click()
+    Public Sub BackupBut_Click() Handles CloseButton2.Click
         Dim fbd As New FolderBrowserDialog
         If fbd.ShowDialog = Windows.Forms.DialogResult.OK Then
             Dim PathStr As String = fbd.SelectedPath

@@ -89,7 +89,7 @@ Partial Public Class ManagerForm
                 MainTabs2.Visible = CB.Checked = False
                 HistoryGrid2.Visible = CB.Checked
                 LeftPanel.Visible = CB.Checked = False
-                ButtonPanel.Visible = CB.Checked = False
+                Panel3.Visible = CB.Checked = False
                 ComboBox08.Visible = True
                 Label25.Visible = True
                 HistoryGrid2.BringToFront()
@@ -106,7 +106,7 @@ Partial Public Class ManagerForm
                 MainTabs2.Visible = CB.Checked = False
                 HistoryGrid2.Visible = CB.Checked
                 LeftPanel.Visible = CB.Checked = False
-                ButtonPanel.Visible = CB.Checked = False
+                Panel3.Visible = CB.Checked = False
                 ' Unlike the CheckBox1 report, this view hides ComboBox08 and Label25.
                 ComboBox08.Visible = CB.Checked = False
                 Label25.Visible = CB.Checked = False

@@ -49,7 +49,7 @@ Partial Public Class ManagerForm
         If DateFilterCheckBox.Checked Then
             dateFilter = " F.WorkDate>=" & startDate & " AND F.WorkDate<=" & endDate & " AND F.FactureTime>=" & startTime & " AND F.FactureTime<=" & endTime
         Else
-            dateFilter = " F.WorkDate>=" & startDate & " AND F.WorkDate<=" & endDate & " AND F.FactureTime>=" & startTime & " AND F.FactureTime<=" & endTime
+            dateFilter = " F.FactureDate>=" & startDate & " AND F.FactureDate<=" & endDate & " AND F.FactureTime>=" & startTime & " AND F.FactureTime<=" & endTime
         End If
         whereClause = dateFilter
         statusFilter = ""
@@ -119,7 +119,6 @@ Partial Public Class ManagerForm
         ' Closes the OR group, only if one was opened.
         If statusFilter <> "" Then statusFilter &= " ) "
         whereClause &= statusFilter
-        If ReprintedCheckBox.Checked Then whereClause &= " AND F.CountryID=" & ComboBox09.SelectedValue
         paymentColumn = "F.Payment"
         ' The museum filter applies only when SelectedValue is a Byte above 0. Payment then
         ' becomes the sum of that museum's items instead of the invoice payment, so other museums'

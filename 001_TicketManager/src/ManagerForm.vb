@@ -6,10 +6,10 @@ Partial Class ManagerForm
     ''' remaining captions get the company's term for "museum".
     ''' </summary>
     Private Sub ManagerForm_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
-        If Not App.ReceiptUtilities.Company.ShowDetails Then
+        If Not App.ReceiptUtilities.Company.UsePartnersCategories Then
             FilterLabel.Visible = False
             FilterComboBox.Visible = False
-            MainTabs2.TabPages.Remove(DetailsTabPage)
+            MainTabs.TabPages.Remove(DetailsTabPage)
         End If
         If Not App.ReceiptUtilities.IsCategoryAllowed("MonthyReport") Then
             ' Monthly is checked before Daily is disabled, so the only selectable mode is already
@@ -69,5 +69,7 @@ Partial Class ManagerForm
         ' This must come after the combo is filled, or setting index 4 throws
         ' ArgumentOutOfRangeException. It selects the fifth name in enum-value order.
         ChartTypeComboBox.SelectedIndex = 4
+        ' The tab shown first raises no SelectedIndexChanged, so its data is loaded here.
+        OnMainTabIndexChanged(MainTabs, e)
     End Sub
 End Class

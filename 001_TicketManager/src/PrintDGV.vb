@@ -67,10 +67,10 @@ Partial Public Class PrintDGV
     Public Shared Logo As Image
 
     ''' <summary>
-    ''' Loaded once when the class is first touched, so a missing Image\Hand.png file makes the
+    ''' Loaded once when the class is first touched, so a missing Image/Hand.png file makes the
     ''' first use of any shared member throw TypeInitializationException.
     ''' </summary>
-    Private Shared HandImage As Image = Image.FromFile(AppDomain.CurrentDomain.BaseDirectory & "Image\Hand.png")
+    Private Shared HandImage As Image = Image.FromFile(AppDomain.CurrentDomain.BaseDirectory & "Image/Hand.png")
 
 
     Public Shared margins As New System.Drawing.Printing.Margins
@@ -473,6 +473,146 @@ Partial Public Class PrintDGV
         End Try
 
     End Sub
+
+    ''' <summary>
+    ''' Lays out the receipt: logo and name, header messages, number/date/time, visit time, seller
+    ''' and customer, the grid (right to left, the last TitleRowCount rows as summary rows), the
+    ''' barcode with its digits (and a QR of it on large paper), then the footer. Rows that do not
+    ''' fit go on the next page from RowIndex.
+    ''' </summary>
+    Private Shared Sub PrintDoc_PrintPage(ByVal sender As Object, ByVal e As PrintPageEventArgs)
+        Try
+            Dim g As Graphics = e.Graphics
+            ' The page is drawn in points scaled to hundredths of an inch, the unit of MarginBounds,
+            ' with the fonts enlarged by the same factor (OnPage): text and shapes then share one
+            ' scale, also on Mono's print surface, which places text in points.
+            g.PageUnit = GraphicsUnit.Point
+            g.ScaleTransform(PageScale, PageScale)
+            Dim b As Rectangle = e.MarginBounds
+            Dim HeaderFont As Font = OnPage(NewFontHeader), RowFont As Font = OnPage(NewFontRows), FooterFont As Font = OnPage(NewFontFooter1)
+            Dim y As Single = b.Top
+            Dim table As DataTable = CType(datagrid.DataSource, DataTable)
+            lstTexts = New List(Of PrintTex)
+            If FirstPage Then
+                Dim TitleFont As Font = OnPage(New Font(NewFontHeader.FontFamily, HeaderFontSize + 3, FontStyle.Bold))
+                If Logo IsNot Nothing Then
+                    g.DrawImage(ConvertToBlackAndWhite(New Bitmap(Logo)), b.Right - 60, y, 60, 60)
+                End If
+                lstTexts.Add(New PrintTex With {.Text = MyName, .Font = TitleFont, .Brushes = Brushes.Black, .rect = New RectangleF(b.Left, y + 10, b.Width - 70, LineHeight(TitleFont) * 2), .TextFormat = sf_HeaderDGV})
+                y += If(Logo IsNot Nothing, 65, LineHeight(TitleFont) * 2 + 10)
+                If HeaderMessage <> "" Then
+                    Dim HeadFont As Font = OnPage(New Font(NewFontRows.FontFamily, TicketHeadFontSize))
+                    lstTexts.Add(New PrintTex With {.Text = HeaderMessage, .Font = HeadFont, .Brushes = Brushes.Black, .rect = New RectangleF(b.Left, y, b.Width, LineHeight(HeadFont) * 2), .TextFormat = sf_HeaderDGV})
+                    y += LineHeight(HeadFont) * 2
+                End If
+                If HeaderText <> "" Then
+                    Dim Box As New RectangleF(b.Left + b.Width / 4, y, b.Width / 2, LineHeight(HeaderFont) * HeaderText.Split(vbLf).Length + 6)
+                    If FillBlack Then g.FillPath(Brushes.Black, DrawRoundedCorners(Box.X, Box.Y, Box.Width, Box.Height, 6)) Else g.DrawPath(Pens.Black, DrawRoundedCorners(Box.X, Box.Y, Box.Width, Box.Height, 6))
+                    lstTexts.Add(New PrintTex With {.Text = HeaderText, .Font = HeaderFont, .Brushes = If(FillBlack, Brushes.White, Brushes.Black), .rect = New RectangleF(Box.X, Box.Y + 3, Box.Width, Box.Height - 3), .TextFormat = sf_HeaderDGV})
+                    y += Box.Height + 6
+                End If
+                Dim InfoFont As Font = OnPage(New Font(NewFontRows.FontFamily, TrackingCodeFontSize, FontStyle.Bold))
+                Dim InfoHeight As Single = LineHeight(InfoFont) + 4
+                lstTexts.Add(New PrintTex With {.Text = "شماره: " & PrintNumber, .Font = InfoFont, .Brushes = Brushes.Black, .rect = New RectangleF(b.Left + b.Width * 2 / 3, y, b.Width / 3, InfoHeight), .TextFormat = sfoLeftMid})
+                lstTexts.Add(New PrintTex With {.Text = PrintDate & "  ساعت " & PrintTime, .Font = RowFont, .Brushes = Brushes.Black, .rect = New RectangleF(b.Left, y, b.Width * 2 / 3, InfoHeight), .TextFormat = sfoCenterMid})
+                y += InfoHeight
+                For Each Line As String In {If(DeliveryTime <> "", "مدت بازدید: " & DeliveryTime, ""), Seller, CustomerName}
+                    If Line Is Nothing OrElse Line = "" Then Continue For
+                    lstTexts.Add(New PrintTex With {.Text = Line, .Font = RowFont, .Brushes = Brushes.Black, .rect = New RectangleF(b.Left, y, b.Width, LineHeight(RowFont) + 2), .TextFormat = sfoLeftMid})
+                    y += LineHeight(RowFont) + 2
+                Next
+                y += 4
+            End If
+            For Each t As PrintTex In lstTexts
+                g.DrawString(t.Text, t.Font, t.Brushes, t.rect, t.TextFormat)
+            Next
+
+            ' Columns run right to left: the grid's last visible column (the topic) sits at the right
+            ' edge. Widths keep the grid's proportions over the page width.
+            Dim Lefts As New Dictionary(Of String, Single)
+            Dim Widths As New Dictionary(Of String, Single)
+            Dim x As Single = b.Right
+            For i As Integer = datagrid.Columns.Count - 1 To 0 Step -1
+                Dim c As DataGridViewColumn = datagrid.Columns(i)
+                If Not c.Visible OrElse Not DoNotPrintHead.Contains(c.HeaderText) Then Continue For
+                Widths(c.Name) = CSng(c.Width * b.Width / TotalWidth)
+                x -= Widths(c.Name)
+                Lefts(c.Name) = x
+            Next
+            Dim RowHeight As Single = LineHeight(RowFont) + 6
+            Dim HeadHeight As Single = LineHeight(HeaderFont) + 6
+            Dim GridTop As Single = y
+            g.FillPath(Brushes.LightGray, DrawRoundedCorners(b.Left, y, b.Width, HeadHeight, 4))
+            For Each name As String In Lefts.Keys
+                g.DrawString(datagrid.Columns(name).HeaderText, HeaderFont, Brushes.Black, New RectangleF(Lefts(name), y, Widths(name), HeadHeight), sfLeftMid)
+            Next
+            y += HeadHeight
+            ' The footer block (barcode, QR, footer text) must fit under the last row.
+            Dim FooterHeight As Single = 110 + If(theScale = Scale.Large, 90, 0) + LineHeight(FooterFont) * (PrintFooter.Split(vbLf).Length + 1)
+            Dim SummaryStart As Integer = table.Rows.Count - TitleRowCount
+            While RowIndex <= table.Rows.Count
+                If y + RowHeight > b.Bottom - If(RowIndex = table.Rows.Count, FooterHeight, 0) Then
+                    g.DrawPath(Pens.Black, DrawRoundedCorners(b.Left, GridTop, b.Width, y - GridTop, 4))
+                    FirstPage = False
+                    e.HasMorePages = True
+                    Exit Sub
+                End If
+                Dim Row As DataRow = table.Rows(RowIndex - 1)
+                If RowIndex - 1 >= SummaryStart Then
+                    ' A summary row: the amount (with its unit) over the amount column and the one
+                    ' beside it, the title over the rest.
+                    g.DrawLine(Pens.Black, b.Left, y, b.Right, y)
+                    g.DrawString(CStr(Row("Topic")), HeaderFont, Brushes.Black, New RectangleF(Lefts("TPrice") + 2 * Widths("TPrice"), y, b.Right - Lefts("TPrice") - 2 * Widths("TPrice") - 4, RowHeight), sfoLeftMid)
+                    g.DrawString(CStr(Row("TPrice")), HeaderFont, Brushes.Black, New RectangleF(Lefts("TPrice") + 4, y, 2 * Widths("TPrice") - 4, RowHeight), sfoCenterMid)
+                Else
+                    For Each name As String In Lefts.Keys
+                        g.DrawString(If(Row(name) Is DBNull.Value, "", CStr(Row(name))), RowFont, Brushes.Black, New RectangleF(Lefts(name), y, Widths(name), RowHeight), sfLeftMid)
+                    Next
+                End If
+                y += RowHeight
+                RowIndex += 1S
+            End While
+            g.DrawPath(Pens.Black, DrawRoundedCorners(b.Left, GridTop, b.Width, y - GridTop, 4))
+
+            ' The barcode the gate and the booth read back: date, time and number digits.
+            y += 10
+            Dim Barcode As Bitmap = CType(GetBarcodeImage(PrintBarcode, 300, 50), Bitmap)
+            g.InterpolationMode = Drawing2D.InterpolationMode.NearestNeighbor
+            g.DrawImage(Barcode, New RectangleF(b.Left + (b.Width - 300) / 2, y, 300, 50))
+            y += 52
+            g.DrawString(PrintBarcode, RowFont, Brushes.Black, New RectangleF(b.Left, y, b.Width, LineHeight(RowFont) * 2), sfCenterMid)
+            y += LineHeight(RowFont) + 4
+            If theScale = Scale.Large Then
+                Dim QR As Image = App.ReceiptUtilities.CreateQrCode(PrintBarcode, "Numeric", 0, "M", 3)
+                If QR IsNot Nothing Then g.DrawImage(QR, New RectangleF(b.Left + (b.Width - 80) / 2, y, 80, 80))
+                y += 86
+            End If
+            If PrintFooter.Trim() <> "" Then
+                g.DrawImage(HandImage, b.Right - 24, y, 24, 24)
+                g.DrawString(PrintFooter, FooterFont, Brushes.Black, New RectangleF(b.Left, y, b.Width - 28, b.Bottom - y), sf_HeaderDGV)
+            End If
+            e.HasMorePages = False
+            FirstPage = True
+        Catch ex As Exception
+            ex.Source = "PrintDGV.PrintPage"
+            App.ReceiptUtilities.LogException(ex, False)
+        End Try
+    End Sub
+
+    Private Const PageScale As Single = 0.72F
+
+    ''' <summary>The font that prints at f's size on the page PrintDoc_PrintPage scales by PageScale.</summary>
+    Private Shared Function OnPage(ByVal f As Font) As Font
+        Return New Font(f.FontFamily, f.SizeInPoints / PageScale, f.Style, GraphicsUnit.Point)
+    End Function
+
+    ''' <summary>
+    ''' Room for one line of an OnPage font, in hundredths of an inch: its height at the enlarged
+    ''' size, the height a line-limited layout asks for.
+    ''' </summary>
+    Private Shared Function LineHeight(ByVal f As Font) As Single
+        Return f.GetHeight(100)
+    End Function
 
 #End Region
 

@@ -129,6 +129,138 @@ Partial Public Class PrintDGVEn
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Lays out the English receipt: logo and name, header messages, number/date/time, visit time,
+    ''' the grid (topic at the left, the last TitleRowCount rows as summary rows), the barcode with
+    ''' its digits, then the footer. Rows that do not fit go on the next page from rowStart.
+    ''' </summary>
+    Private Shared Sub PrintDoc_PrintPage(ByVal sender As Object, ByVal e As PrintPageEventArgs)
+        Try
+            Dim g As Graphics = e.Graphics
+            ' The page is drawn in points scaled to hundredths of an inch, the unit of MarginBounds,
+            ' with the fonts enlarged by the same factor (OnPage): text and shapes then share one
+            ' scale, also on Mono's print surface, which places text in points.
+            g.PageUnit = GraphicsUnit.Point
+            g.ScaleTransform(PageScale, PageScale)
+            Dim b As Rectangle = e.MarginBounds
+            Dim HeaderFont As Font = OnPage(NewFontHeader), RowFont As Font = OnPage(NewFontRows), FooterFont As Font = OnPage(NewFontFooter1)
+            Dim y As Single = b.Top
+            Dim table As DataTable = CType(datagrid.DataSource, DataTable)
+            pr = New List(Of PrintTex)
+            If FooterFinished Then
+                Dim TitleFont As Font = OnPage(New Font(NewFontHeader.FontFamily, NewFontHeader.Size + 2, FontStyle.Bold))
+                If Logo IsNot Nothing Then g.DrawImage(Logo, b.Left, y, 60, 60)
+                pr.Add(New PrintTex With {.Text = MyName, .Font = TitleFont, .Brushes = Brushes.Black, .rect = New RectangleF(b.Left + 70, y + 10, b.Width - 70, LineHeight(TitleFont) * 2), .TextFormat = BGRowTopic1})
+                y += If(Logo IsNot Nothing, 65, LineHeight(TitleFont) * 2 + 10)
+                For Each Message As String In {HeaderMessage, HeaderText}
+                    If Message Is Nothing OrElse Message = "" Then Continue For
+                    Dim Lines As Integer = Message.Split(vbLf).Length
+                    MardGapTitle = CShort(LineHeight(RowFont) * Lines + 6)
+                    pr.Add(New PrintTex With {.Text = Message, .Font = RowFont, .Brushes = Brushes.Black, .rect = New RectangleF(b.Left, y, b.Width, MardGapTitle), .TextFormat = BGRowTopic1})
+                    y += MardGapTitle
+                Next
+                Dim InfoHeight As Single = LineHeight(HeaderFont) + 4
+                pr.Add(New PrintTex With {.Text = "No. " & PrintNumber, .Font = HeaderFont, .Brushes = Brushes.Black, .rect = New RectangleF(b.Left, y, b.Width / 3, InfoHeight), .TextFormat = BGRowTopic5})
+                pr.Add(New PrintTex With {.Text = PrintDate & "  " & PrintTime, .Font = RowFont, .Brushes = Brushes.Black, .rect = New RectangleF(b.Left + b.Width / 3, y, b.Width * 2 / 3, InfoHeight), .TextFormat = BGRowTopic6})
+                y += InfoHeight
+                If DeliveryTime <> "" Then
+                    pr.Add(New PrintTex With {.Text = "Visit time: " & DeliveryTime, .Font = RowFont, .Brushes = Brushes.Black, .rect = New RectangleF(b.Left, y, b.Width, LineHeight(RowFont) + 2), .TextFormat = BGRowTopic5})
+                    y += LineHeight(RowFont) + 2
+                End If
+                y += 4
+            End If
+            For Each t As PrintTex In pr
+                g.DrawString(t.Text, t.Font, t.Brushes, t.rect, t.TextFormat)
+            Next
+
+            ' FinalColumns lists the columns last to first; they are placed from the right edge, so
+            ' the topic ends at the left. Widths keep the grid's proportions over the page width.
+            ColumnLefts.Clear()
+            ColumnWidths.Clear()
+            ColumnTitles.Clear()
+            Dim x As Single = b.Right
+            For i As Integer = datagrid.Columns.Count - 1 To 0 Step -1
+                Dim col As DataGridViewColumn = datagrid.Columns(i)
+                If Not col.Visible OrElse Not FinalColumns.Contains(col.HeaderText) Then Continue For
+                ColumnWidths.Add(CSng(col.Width * b.Width / FirstColumRightMargin))
+                x -= CSng(ColumnWidths(ColumnWidths.Count - 1))
+                ColumnLefts.Add(x)
+                ColumnTitles.Add(col.Name)
+            Next
+            Dim RowHeight As Single = LineHeight(RowFont) + 6
+            Dim HeadHeight As Single = LineHeight(HeaderFont) + 6
+            Dim GridTop As Single = y
+            Dim Amount As Integer = ColumnTitles.IndexOf("TPrice")
+            g.FillPath(Brushes.LightGray, GetRoundedRectangle(b.Left, y, b.Width, HeadHeight, 4))
+            For c As Integer = 0 To ColumnTitles.Count - 1
+                g.DrawString(datagrid.Columns(CStr(ColumnTitles(c))).HeaderText, HeaderFont, Brushes.Black, New RectangleF(ColumnLefts(c), y, ColumnWidths(c), HeadHeight), BGRowTopic4)
+            Next
+            y += HeadHeight
+            ' The footer block (barcode and footer text) must fit under the last row.
+            Dim FooterHeight As Single = 110 + LineHeight(FooterFont) * (PrintFooter.Split(vbLf).Length + 1)
+            Dim SummaryStart As Integer = table.Rows.Count - TitleRowCount
+            CurrentRow = rowStart
+            While CurrentRow <= table.Rows.Count
+                If y + RowHeight > b.Bottom - If(CurrentRow = table.Rows.Count, FooterHeight, 0) Then
+                    g.DrawPath(Pens.Black, GetRoundedRectangle(b.Left, GridTop, b.Width, y - GridTop, 4))
+                    rowStart = CurrentRow
+                    FooterFinished = False
+                    e.HasMorePages = True
+                    Exit Sub
+                End If
+                Dim Row As DataRow = table.Rows(CurrentRow - 1)
+                If CurrentRow - 1 >= SummaryStart Then
+                    ' A summary row: the amount (with its unit) over the amount column and the one
+                    ' beside it, the title over the rest.
+                    g.DrawLine(Pens.Black, b.Left, y, b.Right, y)
+                    g.DrawString(CStr(Row("Topic")), HeaderFont, Brushes.Black, New RectangleF(b.Left + 4, y, ColumnLefts(Amount) - ColumnWidths(Amount) - b.Left - 4, RowHeight), BGRowTopic5)
+                    g.DrawString(CStr(Row("TPrice")), HeaderFont, Brushes.Black, New RectangleF(ColumnLefts(Amount) - ColumnWidths(Amount), y, 2 * ColumnWidths(Amount) - 4, RowHeight), BGRowTopic6)
+                Else
+                    For c As Integer = 0 To ColumnTitles.Count - 1
+                        g.DrawString(If(Row(CStr(ColumnTitles(c))) Is DBNull.Value, "", CStr(Row(CStr(ColumnTitles(c))))), RowFont, Brushes.Black, New RectangleF(ColumnLefts(c), y, ColumnWidths(c), RowHeight), BGRowTopic4)
+                    Next
+                End If
+                y += RowHeight
+                CurrentRow += 1S
+            End While
+            g.DrawPath(Pens.Black, GetRoundedRectangle(b.Left, GridTop, b.Width, y - GridTop, 4))
+
+            ' The barcode the gate and the booth read back: date, time and number digits.
+            y += 10
+            Dim Barcode As Bitmap = CType(BarcodeImage(PrintBarcode, 300, 50), Bitmap)
+            g.InterpolationMode = InterpolationMode.NearestNeighbor
+            g.DrawImage(Barcode, New RectangleF(b.Left + (b.Width - 300) / 2, y, 300, 50))
+            y += 52
+            g.DrawString(PrintBarcode, RowFont, Brushes.Black, New RectangleF(b.Left, y, b.Width, LineHeight(RowFont) * 2), BGRowCenter)
+            y += LineHeight(RowFont) + 4
+            If PrintFooter.Trim() <> "" Then
+                g.DrawImage(_LogoHand, b.Left, y, 24, 24)
+                g.DrawString(PrintFooter, FooterFont, Brushes.Black, New RectangleF(b.Left + 28, y, b.Width - 28, b.Bottom - y), BGRowCenter)
+            End If
+            rowStart = 1
+            FooterFinished = True
+            e.HasMorePages = False
+        Catch ex As Exception
+            ex.Source = "PrintDGVEn.PrintPage"
+            App.ReceiptUtilities.LogException(ex, False)
+        End Try
+    End Sub
+
+    Private Const PageScale As Single = 0.72F
+
+    ''' <summary>The font that prints at f's size on the page PrintDoc_PrintPage scales by PageScale.</summary>
+    Private Shared Function OnPage(ByVal f As Font) As Font
+        Return New Font(f.FontFamily, f.SizeInPoints / PageScale, f.Style, GraphicsUnit.Point)
+    End Function
+
+    ''' <summary>
+    ''' Room for one line of an OnPage font, in hundredths of an inch: its height at the enlarged
+    ''' size, the height a line-limited layout asks for.
+    ''' </summary>
+    Private Shared Function LineHeight(ByVal f As Font) As Single
+        Return f.GetHeight(100)
+    End Function
+
     Private Shared FinalColumns As New List(Of String)
     Private Shared VisibleColumns As New List(Of String)
 
@@ -372,10 +504,10 @@ Partial Public Class PrintDGVEn
     Public Shared FastPrint As Boolean
     Public Shared Logo As Image
     ''' <summary>
-    ''' Loaded when the class is first used. If Image\Hand.png is missing under the application
+    ''' Loaded when the class is first used. If Image/Hand.png is missing under the application
     ''' folder, that first use fails.
     ''' </summary>
-    Private Shared _LogoHand As Image = Image.FromFile(System.AppDomain.CurrentDomain.BaseDirectory + "Image\Hand.png")
+    Private Shared _LogoHand As Image = Image.FromFile(System.AppDomain.CurrentDomain.BaseDirectory + "Image/Hand.png")
     Public Shared margins As New Margins
 
     Public Shared NewFontHeader As New Font("Myriad Pro", 12, FontStyle.Bold)

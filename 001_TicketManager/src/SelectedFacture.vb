@@ -116,6 +116,8 @@ Public Class SelectedFacture
             Dt = DatabaseHelper.ExecuteQuery("SELECT F.Number FROM Factures AS F WHERE CONVERT(varchar(50),FactureID)='" & FactureID.ToString & "'", True, 30, True, True)
             If Dt.Rows.Count = 0 Then MsgBox("بلیطی با این مشخصات ثبت نشده است!", MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.MsgBoxRtlReading Or MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.OkOnly, "خطا") Else MsgBox("استرداد این بلیط قبلاً تأیید شده است!", MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.MsgBoxRtlReading Or MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.OkOnly, "خطا")
         Else
+            ' Like the other prints, the letters go straight to the printer when FastPrint is set.
+            PrintText.FastPrint = DatabaseHelper.FastPrint
             If MsgBox("آیا مایل به گرفتن چاپ رسید تعهد از بازدیدکننده هستید؟", MsgBoxStyle.Question Or MsgBoxStyle.MsgBoxRtlReading Or MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.YesNo Or MsgBoxStyle.OkOnly, "تأیید") = MsgBoxResult.Yes Then
                 PrintText.PrintTitle = "بسمه تعالی"
                 ' Cells are looked up by column name, so user column reordering does not change

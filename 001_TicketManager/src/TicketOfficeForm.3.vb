@@ -12,7 +12,7 @@ Partial Public Class TicketOfficeForm
         Try
             Dim dt As DataTable
 
-            dt = DatabaseHelper.ExecuteQuery("SELECT * FROM Ticketbooths WHERE TicketboothID=" & Company.TicketboothID, True, 30, True, True)
+            dt = DatabaseHelper.ExecuteQuery("SELECT * FROM Ticketbooths WHERE TicketboothID=" & Company.LeftMargin, True, 30, True, True)
             ' This reset means a missing booth row or a null Active value counts as inactive, so
             ' the check below closes the application.
             Company.IsTicketBoothStarted = False
@@ -36,11 +36,11 @@ Partial Public Class TicketOfficeForm
             ' "14:35:20" becomes 143520 \ 100 = 1435. The next line turns that into minutes since
             ' midnight: 14 * 60 + 35 = 875. Those minutes are compared with OpenTime and
             ' CloseTime.
-            Dim timeValue As Integer = CInt(CLng(CurrentDate.TimeCode.Replace(":", "")) \ 100)
+            Dim timeValue As Integer = CInt(CLng(CurrentDate.Sequence.Replace(":", "")) \ 100)
             ' The booth closes if the time is before opening, after closing, or the booth is not
             ' started. Application.Exit returns to this method, so the rest of the load still runs
             ' until the message loop ends.
-            If ((timeValue \ 100) * 60 + timeValue Mod 100 < Company.OpenTime Or (timeValue \ 100) * 60 + timeValue Mod 100 > Company.CloseTime) Or Company.IsTicketBoothStarted = False Then
+            If ((timeValue \ 100) * 60 + timeValue Mod 100 < Company.Copies Or (timeValue \ 100) * 60 + timeValue Mod 100 > Company.Margin) Or Company.IsTicketBoothStarted = False Then
                 MsgBox("درحال حاضر گیشه غیرفعال است!", MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "پیغام")
                 Application.Exit()
             End If
@@ -75,10 +75,10 @@ Partial Public Class TicketOfficeForm
             If IsCategoryAllowed("TicketType") Then
                 ContentPanel3.Visible = True
                 ContentPanel4.Visible = True
-                ChoiceRadioButton4.Checked = Company.DepartureTicket
-                ChoiceRadioButton6.Checked = Company.ReturnTicket
-                ChoiceRadioButton3.Checked = Not Company.DepartureTicket
-                ChoiceRadioButton5.Checked = Not Company.ReturnTicket
+                ChoiceRadioButton4.Checked = Company.ShowCustomer
+                ChoiceRadioButton6.Checked = Company.ShowSellerName
+                ChoiceRadioButton3.Checked = Not Company.ShowCustomer
+                ChoiceRadioButton5.Checked = Not Company.ShowSellerName
             End If
 
             CancelTicketButton.Visible = IsCategoryAllowed("RequestDeleteTicket")
@@ -88,7 +88,7 @@ Partial Public Class TicketOfficeForm
             DatabaseHelper.LoadMuseums()
             DatabaseHelper.ExportMuseumImages()
 
-            Company.LastUpdateStamp = CurrentDate.DateStamp
+            Company.Address = CurrentDate.BarcodeText
             Dim selectedMuseums As New List(Of Product)
             If IsNothing(Company.MuseumIDs) = False Then
                 Dim mus As Product
@@ -214,7 +214,7 @@ Partial Public Class TicketOfficeForm
                 OptionComboBox2.DataSource = DatabaseHelper.ExecuteQuery("SELECT TicketboothID,Topic FROM Ticketbooths WHERE Active=1", True, 30, True, True)
                 OptionComboBox2.DisplayMember = "Topic"
                 OptionComboBox2.ValueMember = "TicketboothID"
-                OptionComboBox2.SelectedValue = Company.TicketboothID
+                OptionComboBox2.SelectedValue = Company.LeftMargin
                 OptionComboBox2.Visible = True
                 InfoLabel10.Visible = True
                 CommandButton7.Visible = True
@@ -224,12 +224,13 @@ Partial Public Class TicketOfficeForm
             ' The first active product becomes the starting order line, but only if this booth
             ' allows that museum.
             IceIndex = Products.ToList().FindIndex(AddressOf IsActiveEntry)
-            If IceIndex > -1 AndAlso Company.MuseumIDs.ToList.FindIndex(Function(id) id = Products(IceIndex).Id) > -1 Then
+            If IceIndex > -1 AndAlso Company.MuseumIDs IsNot Nothing AndAlso Company.MuseumIDs.ToList.FindIndex(Function(id) id = Products(IceIndex).Id) > -1 Then
                 Dim t As New OrderLine
                 t.Id = Products(IceIndex).Id
                 Dim l As Integer = Products.ToList().FindIndex(Function(p) p.Id = t.Id)
                 If l > -1 Then
                     t.Discount = Products(l).MinQuantity
+                    t.FinalPrice = Products(l).MaxQuantity
                 End If
                 OrderLines.Add(t)
             End If
@@ -262,5 +263,13 @@ Partial Public Class TicketOfficeForm
         End Try
     End Sub
 
+    Private Sub ForwardButtonMouseDown(ByVal sender As Object, ByVal e As MouseEventArgs)
+        ToggleTicketButton(DirectCast(sender, Button), e)
+    End Sub
+
+    ''' <summary>The entrance museum (Museums.Primary, active): it gets no button and starts every order.</summary>
+    Private Function IsActiveEntry(ByVal p As Product) As Boolean
+        Return p.IsFree AndAlso p.IsAvailable
+    End Function
 
 End Class

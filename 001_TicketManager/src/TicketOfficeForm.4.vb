@@ -32,8 +32,8 @@ Partial Public Class TicketOfficeForm
 
                 vpi.Id = butt.CategoryId
                 Dim indexofvisibleite As Integer = ReceiptUtilities.Products.ToList.FindIndex(AddressOf butt.MatchesCategoryIdentity)
-                ' When no product matches, Discount stays at its default of zero.
-                If indexofvisibleite > -1 Then vpi.Discount = CDec(ReceiptUtilities.Products(indexofvisibleite).MinQuantity)
+                ' When no product matches, Discount and FinalPrice (the foreign discount) stay at zero.
+                If indexofvisibleite > -1 Then vpi.Discount = CDec(ReceiptUtilities.Products(indexofvisibleite).MinQuantity) : vpi.FinalPrice = CDec(ReceiptUtilities.Products(indexofvisibleite).MaxQuantity)
                 ReceiptUtilities.OrderLines.Add(vpi)
             End If
             _lastRefreshTicks = ReceiptUtilities.ApplyDiscounts(ReceiptUtilities.OrderLines.ToArray, CInt(QuantityBox.Value), _booth, ReceiptUtilities.CurrentDiscount, ReceiptUtilities.OrderLines, Nothing, Nothing)
@@ -48,8 +48,8 @@ Partial Public Class TicketOfficeForm
     Private Sub SaveRadioChoices(ByVal sender As System.Windows.Forms.RadioButton, ByVal e As System.EventArgs)
         ' A value is written only when the sender belongs to that pair and its panel is visible.
         ' The stored Boolean is True exactly when the first-named button is checked.
-        If (sender.Name = ChoiceRadioButton4.Name Or sender.Name = ChoiceRadioButton3.Name) AndAlso ContentPanel3.Visible = True Then ReceiptUtilities.Company.CustomerCategoryType = ChoiceRadioButton4.Checked
-        If (sender.Name = ChoiceRadioButton6.Name Or sender.Name = ChoiceRadioButton5.Name) AndAlso ContentPanel4.Visible = True Then ReceiptUtilities.Company.IsNotForeign = ChoiceRadioButton6.Checked
+        If (sender.Name = ChoiceRadioButton4.Name Or sender.Name = ChoiceRadioButton3.Name) AndAlso ContentPanel3.Visible = True Then ReceiptUtilities.Company.ShowCustomer = ChoiceRadioButton4.Checked
+        If (sender.Name = ChoiceRadioButton6.Name Or sender.Name = ChoiceRadioButton5.Name) AndAlso ContentPanel4.Visible = True Then ReceiptUtilities.Company.ShowSellerName = ChoiceRadioButton6.Checked
     End Sub
 
     Private Sub ReloadLocationOptions(ByVal sender As System.Windows.Forms.RadioButton, ByVal e As System.EventArgs)
@@ -93,7 +93,7 @@ Partial Public Class TicketOfficeForm
                 For Each dr As DataRow In customers.Rows
                     rowScope.CategoryRow = dr
                     ' When AllowedCustomerCategories is Nothing, every category row is dropped.
-                    If IsNothing(ReceiptUtilities.Company.AllowedCustomerCategories) OrElse ReceiptUtilities.Company.AllowedCustomerCategories.ToList.FindIndex(AddressOf rowScope.MatchesCategoryRow) = -1 Then
+                    If IsNothing(ReceiptUtilities.Company.CustomerCategoryIDs) OrElse ReceiptUtilities.Company.CustomerCategoryIDs.ToList.FindIndex(AddressOf rowScope.MatchesCategoryRow) = -1 Then
                         ANTI_ROWS_TYPELIST.Add(rowScope.CategoryRow)
                     End If
                 Next
@@ -167,7 +167,7 @@ Partial Public Class TicketOfficeForm
                 loadContext.RowIndex = ReceiptUtilities.Products.ToList.FindIndex(AddressOf IsEnabledEntry)
                 ' A price is shown only for the enabled entry whose code is in the company's
                 ' ProductIds. Exact mode shows Price and the other mode shows SalePrice.
-                If loadContext.RowIndex > -1 AndAlso ReceiptUtilities.Company.ProductIds.ToList.FindIndex(AddressOf loadContext.MatchesRowCode) > -1 Then
+                If loadContext.RowIndex > -1 AndAlso ReceiptUtilities.Company.MuseumIDs.ToList.FindIndex(AddressOf loadContext.MatchesRowCode) > -1 Then
                     If _booth = ReceiptUtilities.MatchMode.Exact Then
                         EntryTextBox3.Text = CStr(ReceiptUtilities.Products(loadContext.RowIndex).Price)
                     Else
@@ -222,5 +222,52 @@ Partial Public Class TicketOfficeForm
 
 
     End Sub
+
+    ''' <summary>The entrance museum whose price the entrance-fee box shows.</summary>
+    Private Function IsEnabledEntry(ByVal p As ReceiptUtilities.Product) As Boolean
+        Return p.IsFree AndAlso p.IsAvailable
+    End Function
+
+    Private Function MatchesSelectedCategory(ByVal rule As ReceiptUtilities.DiscountRule) As Boolean
+        Return Not IsDBNull(CategoryComboBox.SelectedValue) AndAlso CategoryComboBox.SelectedValue IsNot Nothing AndAlso rule.Id = CInt(CategoryComboBox.SelectedValue)
+    End Function
+
+    Private Class CategoryIdScope
+        Public CategoryId As Integer
+
+        Public Function MatchesCategoryId(ByVal p As ReceiptUtilities.Product) As Boolean
+            Return p.Id = CategoryId
+        End Function
+
+        Public Function MatchesCategoryIdentity(ByVal p As ReceiptUtilities.Product) As Boolean
+            Return p.Id = CategoryId
+        End Function
+    End Class
+
+    Private Class CategoryLoadContext
+        Public RowIndex As Integer
+
+        ''' <summary>True when the booth's museum id is the product at RowIndex.</summary>
+        Public Function MatchesRowCode(ByVal id As Byte) As Boolean
+            Return id = ReceiptUtilities.Products(RowIndex).Id
+        End Function
+
+        Public Class CategoryRowFilterScope
+            Public CategoryRow As DataRow
+
+            ''' <summary>True when the booth allows this row's category.</summary>
+            Public Function MatchesCategoryRow(ByVal id As Byte) As Boolean
+                Return Not IsDBNull(CategoryRow("CustomerCategoryID")) AndAlso id = CInt(CategoryRow("CustomerCategoryID"))
+            End Function
+        End Class
+
+        Public Class ControlFilterScope
+            Public TargetControl As Control
+
+            Public Function MatchesControlTag(ByVal p As ReceiptUtilities.Product) As Boolean
+                Return p.Id = CInt(TargetControl.Tag)
+            End Function
+        End Class
+    End Class
 
 End Class

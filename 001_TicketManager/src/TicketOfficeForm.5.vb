@@ -12,7 +12,7 @@ Partial Public Class TicketOfficeForm
                 ' text. DBNull means no category; any other value leaves the price unchanged.
                 If TypeOf .SelectedValue Is Byte AndAlso (.SelectedValue > 0) AndAlso .Text <> "" Then
                     ' FindIndex gives -1 when no rule has this category ID.
-                    Dim CustomerCategoryItemsIndex As Integer = ReceiptUtilities.DiscountRules.ToList.FindIndex(Function(TP As ReceiptUtilities.DiscountRule) TP.CustomerCategoryID = .SelectedValue)
+                    Dim CustomerCategoryItemsIndex As Integer = ReceiptUtilities.DiscountRules.ToList.FindIndex(Function(TP As ReceiptUtilities.DiscountRule) TP.Id = .SelectedValue)
                     ReceiptUtilities.CurrentDiscount = ReceiptUtilities.DiscountRules(CustomerCategoryItemsIndex)
 
                     Me._lastRefreshTicks = ReceiptUtilities.ApplyDiscounts(ReceiptUtilities.OrderLines.ToArray, Me.QuantityBox.Value, _booth, ReceiptUtilities.CurrentDiscount, ReceiptUtilities.OrderLines, 0, 0)
@@ -27,6 +27,7 @@ Partial Public Class TicketOfficeForm
                             ' Lines whose product is not found keep their current Discount but are
                             ' still priced.
                             CustomerCategoryItemsItem.Discount = ReceiptUtilities.Products(CustomerCategoriesIndex).MinQuantity
+                            CustomerCategoryItemsItem.FinalPrice = ReceiptUtilities.Products(CustomerCategoriesIndex).MaxQuantity
                         End If
                         TagAdvancedReservation.Add(CustomerCategoryItemsItem)
                     Next

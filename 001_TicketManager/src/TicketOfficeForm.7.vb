@@ -3,16 +3,16 @@ Imports App
 Partial Public Class TicketOfficeForm
     Inherits Form
 
-    Private Sub LoadTicketButtonClick(sender As Object, e As System.EventArgs) Handles LoadTicketButt.Click
+    Private Sub LoadTicketButtonClick(sender As Object, e As System.EventArgs) Handles CommandButton3.Click
         Try
-            AppHost.Forms.BarcodeInputForm.Close()
-            AppHost.Forms.BarcodeInputForm.Text = "بازخوانی بلیط قبلی"
-            AppHost.Forms.BarcodeInputForm.TitleLabel.Text = "بارکد بلیط یا شماره کارت بازدید کننده:"
-            AppHost.Forms.BarcodeInputForm.CodeTextBox.MaxLength = 22
-            AppHost.Forms.BarcodeInputForm.EnterActive = True
-            AppHost.Forms.BarcodeInputForm.CodeTextBox.TextAlign = HorizontalAlignment.Center
-            If AppHost.Forms.BarcodeInputForm.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                Dim TicketSerialCode As String = AppHost.Forms.BarcodeInputForm.CodeTextBox.Text
+            AppHost.Forms.theInputBox.Close()
+            AppHost.Forms.theInputBox.Text = "بازخوانی بلیط قبلی"
+            AppHost.Forms.theInputBox.LabelTextBox.Text = "بارکد بلیط یا شماره کارت بازدید کننده:"
+            AppHost.Forms.theInputBox.InputTextBox.MaxLength = 22
+            AppHost.Forms.theInputBox.EnterActive = True
+            AppHost.Forms.theInputBox.InputTextBox.TextAlign = HorizontalAlignment.Center
+            If AppHost.Forms.theInputBox.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                Dim TicketSerialCode As String = AppHost.Forms.theInputBox.InputTextBox.Text
                 ' Walks backwards so that removing a character does not shift the positions still
                 ' to be checked. Only digits survive.
                 For i As Integer = TicketSerialCode.Length - 1 To 0 Step -1
@@ -65,12 +65,20 @@ Partial Public Class TicketOfficeForm
                         MsgBox("برای این بلیط ورودیه ثبت نشده است!", MsgBoxStyle.Exclamation + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
                     End If
                 ElseIf TicketResult.Rows.Count >= 1 Then
+                    ' The radio is set first: its change reloads the categories of that kind (checked
+                    ' below) and the buttons, before the ticket's museums are hidden.
+                    ' A null Foreign value counts as not foreign.
+                    If TicketResult.Rows(0).Item(4) IsNot DBNull.Value AndAlso TicketResult.Rows(0).Item(4) Then
+                        AmountRadio.Checked = True
+                    Else
+                        ChoiceRadioButton1.Checked = True
+                    End If
                     ' Holds every MuseumID on the ticket, with no product filter.
                     _dataTable = DatabaseHelper.ExecuteQuery("SELECT FI.MuseumID FROM (Factures AS F INNER JOIN Facture_Item AS FI ON FI.FactureID=F.FactureID) WHERE (CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & TicketSerialCode & "' OR CONVERT(varchar(22),F.CustomerPan)='" & TicketSerialCode & "' OR F.Net_Code=" & TicketSerialCode & ") AND (F.Cancel IS NULL OR F.Cancel=0) AND (F.CancelRequest IS NULL OR F.CancelRequest=0)", True, 30, True, True)
                     OnFormLoad()
                     ' A null or zero ValidityTime falls back to the company default. Only the
                     ' first row is used for date, category, quantity and foreign flag.
-                    If ReceiptUtilities.IsWithinDateRange(CInt(TicketResult.Rows(0).Item(3)), CInt(If(TicketResult.Rows(0).Item("ValidityTime") Is DBNull.Value OrElse TicketResult.Rows(0).Item("ValidityTime") = 0, ReceiptUtilities.Company.DefaultValidityTime, TicketResult.Rows(0).Item("ValidityTime")))) Then
+                    If ReceiptUtilities.IsWithinDateRange(CInt(TicketResult.Rows(0).Item(3)), CInt(If(TicketResult.Rows(0).Item("ValidityTime") Is DBNull.Value OrElse TicketResult.Rows(0).Item("ValidityTime") = 0, ReceiptUtilities.Company.TopMargin, TicketResult.Rows(0).Item("ValidityTime")))) Then
                         Dim bBreak As Boolean
                         ' The booth may sell the ticket only if its category is listed in the
                         ' combo box. A null category there counts as 0, matching ISNULL(...,0) in
@@ -82,12 +90,6 @@ Partial Public Class TicketOfficeForm
                             End If
                         Next
                         If bBreak Then
-                            ' A null Foreign value counts as not foreign.
-                            If TicketResult.Rows(0).Item(4) IsNot DBNull.Value AndAlso TicketResult.Rows(0).Item(4) Then
-                                AmountRadio.Checked = True
-                            Else
-                                ChoiceRadioButton1.Checked = True
-                            End If
                             QuantityBox.Value = TicketResult.Rows(0).Item(0)
                             ' Turns 0 back into DBNull, reversing the ISNULL in the query.
                             CategoryComboBox.SelectedValue = If(TicketResult.Rows(0).Item(1) = 0, DBNull.Value, TicketResult.Rows(0).Item(1))
@@ -118,5 +120,10 @@ Partial Public Class TicketOfficeForm
         End Try
 
     End Sub
+
+    ''' <summary>The entrance museum, which every ticket that can take more museums holds.</summary>
+    Private Function IsVisibleEntry(ByVal p As ReceiptUtilities.Product) As Boolean
+        Return p.IsFree AndAlso p.IsAvailable
+    End Function
 
 End Class

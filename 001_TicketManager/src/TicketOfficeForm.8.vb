@@ -12,25 +12,25 @@ Partial Public Class TicketOfficeForm
     ''' eligibility and raises the reprint count. If it matches nothing, a chain of SELECTs finds
     ''' which rule failed so the clerk sees a specific message.
     ''' </summary>
-    Private Sub ReprintButtonClick(ByVal senderObject As Object, ByVal e As System.EventArgs) Handles RePrintButt.Click
+    Private Sub ReprintButtonClick(ByVal senderObject As Object, ByVal e As System.EventArgs) Handles CommandButton4.Click
         Try
             ' A limit of 0 turns reprinting off, so the input dialog is never opened.
-            If ReceiptUtilities.Company.ReprintLimit = 0 Then
+            If ReceiptUtilities.Company.BottomMargin = 0 Then
                 MsgBox("اجازه چاپ مجدد داده نشده است!", CType(MsgBoxStyle.Exclamation + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, MsgBoxStyle), "خطا")
                 Exit Sub
             End If
 
             ' The input form is shared, so it is closed before it is set up again, because
             ' ShowDialog throws on a form that is already visible.
-            AppHost.Forms.BarcodeInputForm.Close()
-            AppHost.Forms.BarcodeInputForm.Text = "بازخوانی بلیط قبلی"
-            AppHost.Forms.BarcodeInputForm.Label2.Text = "بارکد بلیط یا شماره کارت بازدید کننده:"
+            AppHost.Forms.theInputBox.Close()
+            AppHost.Forms.theInputBox.Text = "بازخوانی بلیط قبلی"
+            AppHost.Forms.theInputBox.LabelTextBox.Text = "بارکد بلیط یا شماره کارت بازدید کننده:"
             ' 22 matches the varchar(22) that CustomerPan is converted to in the queries below.
-            AppHost.Forms.BarcodeInputForm.InputNumber22.MaxLength = 22
-            AppHost.Forms.BarcodeInputForm.EnterActive = True
-            AppHost.Forms.BarcodeInputForm.InputNumber22.TextAlign = HorizontalAlignment.Center
-            If AppHost.Forms.BarcodeInputForm.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                Dim Str1 As String = AppHost.Forms.BarcodeInputForm.InputNumber22.Text
+            AppHost.Forms.theInputBox.InputTextBox.MaxLength = 22
+            AppHost.Forms.theInputBox.EnterActive = True
+            AppHost.Forms.theInputBox.InputTextBox.TextAlign = HorizontalAlignment.Center
+            If AppHost.Forms.theInputBox.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                Dim Str1 As String = AppHost.Forms.theInputBox.InputTextBox.Text
 
                 Dim i As Integer
                 ' Walks backwards so that removing a character does not shift the ones still to be
@@ -57,11 +57,11 @@ Partial Public Class TicketOfficeForm
                 ' 14020315093042.
                 Str1 = Str1.Substring(0, 12) + CStr(CInt(Str1.Substring(12)))
 
-                Dim FactureDataTable As DataTable = DatabaseHelper.ExecuteQuery("SELECT F.* FROM (Factures AS F INNER JOIN Facture_Item AS FI ON FI.FactureID=F.FactureID) WHERE (CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & Str1 & "' OR CONVERT(varchar(22),F.CustomerPan)='" & Str1 & "' OR F.Net_Code='" & Str1 & "') AND (F.Cancel IS NULL OR F.Cancel=0) AND (F.CancelRequest IS NULL OR F.CancelRequest=0)  AND (F.Refunded IS NULL OR F.Refunded=0) AND (F.RefundRequest IS NULL OR F.RefundRequest=0) AND (F.ReprintTimes IS NULL OR F.ReprintTimes<" & ReceiptUtilities.Company.ReprintLimit & ")", True, 30, True, True)
+                Dim FactureDataTable As DataTable = DatabaseHelper.ExecuteQuery("SELECT F.* FROM (Factures AS F INNER JOIN Facture_Item AS FI ON FI.FactureID=F.FactureID) WHERE (CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & Str1 & "' OR CONVERT(varchar(22),F.CustomerPan)='" & Str1 & "' OR F.Net_Code='" & Str1 & "') AND (F.Cancel IS NULL OR F.Cancel=0) AND (F.CancelRequest IS NULL OR F.CancelRequest=0)  AND (F.Refunded IS NULL OR F.Refunded=0) AND (F.RefundRequest IS NULL OR F.RefundRequest=0) AND (F.ReprintTimes IS NULL OR F.ReprintTimes<" & ReceiptUtilities.Company.BottomMargin & ")", True, 30, True, True)
                 ' Raises ReprintTimes and returns the updated rows through OUTPUT in one
                 ' statement. Only factures with at least one unused item match. A returned row
                 ' means the reprint is already counted before anything is printed.
-                FactureDataTable = DatabaseHelper.ExecuteQuery("UPDATE F SET F.ReprintTimes=ISNULL(F.ReprintTimes,0)+1 OUTPUT @@ROWCOUNT,INSERTED.* FROM Factures AS F INNER JOIN Facture_Item AS FI ON F.FactureID=FI.FactureID AND (FI.Used IS NULL OR FI.Used=0) WHERE (CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & Str1 & "' OR CONVERT(varchar(22),F.CustomerPan)='" & Str1 & "' OR F.Net_Code='" & Str1 & "') AND (F.Cancel IS NULL OR F.Cancel=0) AND (F.CancelRequest IS NULL OR F.CancelRequest=0)  AND (F.Refunded IS NULL OR F.Refunded=0) AND (F.RefundRequest IS NULL OR F.RefundRequest=0) AND (F.ReprintTimes IS NULL OR F.ReprintTimes<" & ReceiptUtilities.Company.ReprintLimit & ")", True, 30, True, True)
+                FactureDataTable = DatabaseHelper.ExecuteQuery("UPDATE F SET F.ReprintTimes=ISNULL(F.ReprintTimes,0)+1 OUTPUT @@ROWCOUNT,INSERTED.* FROM Factures AS F INNER JOIN Facture_Item AS FI ON F.FactureID=FI.FactureID AND (FI.Used IS NULL OR FI.Used=0) WHERE (CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & Str1 & "' OR CONVERT(varchar(22),F.CustomerPan)='" & Str1 & "' OR F.Net_Code='" & Str1 & "') AND (F.Cancel IS NULL OR F.Cancel=0) AND (F.CancelRequest IS NULL OR F.CancelRequest=0)  AND (F.Refunded IS NULL OR F.Refunded=0) AND (F.RefundRequest IS NULL OR F.RefundRequest=0) AND (F.ReprintTimes IS NULL OR F.ReprintTimes<" & ReceiptUtilities.Company.BottomMargin & ")", True, 30, True, True)
                 If FactureDataTable.Rows.Count = 0 Then
                     ' From here each query tests one reason in a fixed order, and the first match
                     ' picks the message. For example, a cancelled ticket that is also over the
@@ -70,13 +70,13 @@ Partial Public Class TicketOfficeForm
                     If FactureDataTable.Rows.Count = 0 Then
                         MsgBox("بلیطی با این مشخصات ثبت نشده است!", CType(MsgBoxStyle.Exclamation + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, MsgBoxStyle), "خطا")
                     Else
-                        ' This UPDATE has no item join and requires PayBillTypeID>0. Like the
-                        ' first UPDATE, a match raises ReprintTimes as it runs.
-                        FactureDataTable = DatabaseHelper.ExecuteQuery("UPDATE F SET F.ReprintTimes=ISNULL(F.ReprintTimes,0)+1 OUTPUT @@ROWCOUNT,INSERTED.* FROM Factures AS F WHERE (CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & Str1 & "' OR CONVERT(varchar(22),F.CustomerPan)='" & Str1 & "' OR F.Net_Code='" & Str1 & "') AND F.PayBillTypeID>0 AND (F.Cancel IS NULL OR F.Cancel=0) AND (F.CancelRequest IS NULL OR F.CancelRequest=0)  AND (F.Refunded IS NULL OR F.Refunded=0) AND (F.RefundRequest IS NULL OR F.RefundRequest=0) AND (F.ReprintTimes IS NULL OR F.ReprintTimes<" & ReceiptUtilities.Company.ReprintLimit & ")", True, 30, True, True)
+                        ' This SELECT has no item join and requires PayBillTypeID>0: a match is a paid
+                        ' ticket whose items are all used. Nothing printed, so nothing is counted.
+                        FactureDataTable = DatabaseHelper.ExecuteQuery("SELECT F.* FROM Factures AS F WHERE (CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & Str1 & "' OR CONVERT(varchar(22),F.CustomerPan)='" & Str1 & "' OR F.Net_Code='" & Str1 & "') AND F.PayBillTypeID>0 AND (F.Cancel IS NULL OR F.Cancel=0) AND (F.CancelRequest IS NULL OR F.CancelRequest=0)  AND (F.Refunded IS NULL OR F.Refunded=0) AND (F.RefundRequest IS NULL OR F.RefundRequest=0) AND (F.ReprintTimes IS NULL OR F.ReprintTimes<" & ReceiptUtilities.Company.BottomMargin & ")", True, 30, True, True)
                         If FactureDataTable.Rows.Count = 0 Then
                             ' Finds factures that would be eligible except that PayBillTypeID is
                             ' 0.
-                            FactureDataTable = DatabaseHelper.ExecuteQuery("SELECT F.* FROM Factures AS F WHERE (CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & Str1 & "' OR CONVERT(varchar(22),F.CustomerPan)='" & Str1 & "' OR F.Net_Code='" & Str1 & "') AND F.PayBillTypeID=0 AND (F.Cancel IS NULL OR F.Cancel=0) AND (F.CancelRequest IS NULL OR F.CancelRequest=0)  AND (F.Refunded IS NULL OR F.Refunded=0) AND (F.RefundRequest IS NULL OR F.RefundRequest=0) AND (F.ReprintTimes IS NULL OR F.ReprintTimes<" & ReceiptUtilities.Company.ReprintLimit & ")", True, 30, True, True)
+                            FactureDataTable = DatabaseHelper.ExecuteQuery("SELECT F.* FROM Factures AS F WHERE (CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & Str1 & "' OR CONVERT(varchar(22),F.CustomerPan)='" & Str1 & "' OR F.Net_Code='" & Str1 & "') AND F.PayBillTypeID=0 AND (F.Cancel IS NULL OR F.Cancel=0) AND (F.CancelRequest IS NULL OR F.CancelRequest=0)  AND (F.Refunded IS NULL OR F.Refunded=0) AND (F.RefundRequest IS NULL OR F.RefundRequest=0) AND (F.ReprintTimes IS NULL OR F.ReprintTimes<" & ReceiptUtilities.Company.BottomMargin & ")", True, 30, True, True)
                             If FactureDataTable.Rows.Count = 0 Then
                                 ' The queries from here on join Facture_Item, so a facture with no
                                 ' items cannot match them.
@@ -91,7 +91,7 @@ Partial Public Class TicketOfficeForm
                                                 ' A NULL ReprintTimes never compares true here, so
                                                 ' such a ticket falls through to the not-found
                                                 ' message.
-                                                FactureDataTable = DatabaseHelper.ExecuteQuery("SELECT F.* FROM (Factures AS F INNER JOIN Facture_Item AS FI ON FI.FactureID=F.FactureID) WHERE (CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & Str1 & "' OR CONVERT(varchar(22),F.CustomerPan)='" & Str1 & "' OR F.Net_Code='" & Str1 & "')AND F.ReprintTimes>=" & ReceiptUtilities.Company.ReprintLimit, True, 30, True, True)
+                                                FactureDataTable = DatabaseHelper.ExecuteQuery("SELECT F.* FROM (Factures AS F INNER JOIN Facture_Item AS FI ON FI.FactureID=F.FactureID) WHERE (CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & Str1 & "' OR CONVERT(varchar(22),F.CustomerPan)='" & Str1 & "' OR F.Net_Code='" & Str1 & "')AND F.ReprintTimes>=" & ReceiptUtilities.Company.BottomMargin, True, 30, True, True)
                                                 If FactureDataTable.Rows.Count = 0 Then
                                                     ' Same message as the one shown when nothing matches
                                                     ' at all.
@@ -112,17 +112,17 @@ Partial Public Class TicketOfficeForm
                                     MsgBox("این بلیط لغو شده است!", CType(MsgBoxStyle.Exclamation + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, MsgBoxStyle), "خطا")
                                 End If
                             Else
-                                MsgBox("این بلیط باطل شده است!", CType(MsgBoxStyle.Exclamation + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, MsgBoxStyle), "خطا")
+                                MsgBox("این بلیط پرداخت نشده است!", CType(MsgBoxStyle.Exclamation + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, MsgBoxStyle), "خطا")
                             End If
                         Else
-                            MsgBox("این بلیط پرداخت نشده است!", CType(MsgBoxStyle.Exclamation + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, MsgBoxStyle), "خطا")
+                            MsgBox("این بلیط باطل شده است!", CType(MsgBoxStyle.Exclamation + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, MsgBoxStyle), "خطا")
                         End If
                     End If
                 ElseIf FactureDataTable.Rows.Count > 0 Then
                     OnFormLoad()
                     ' A ValidityTime of NULL or 0 on the facture means the company-wide
                     ' ValidityTime applies.
-                    If ReceiptUtilities.IsWithinDateRange(FactureDataTable.Rows(0).Item("FactureDate"), If(FactureDataTable.Rows(0).Item("ValidityTime") IsNot DBNull.Value AndAlso FactureDataTable.Rows(0).Item("ValidityTime") <> 0, FactureDataTable.Rows(0).Item("ValidityTime"), ReceiptUtilities.Company.ValidityTime)) Then
+                    If ReceiptUtilities.IsWithinDateRange(FactureDataTable.Rows(0).Item("FactureDate"), If(FactureDataTable.Rows(0).Item("ValidityTime") IsNot DBNull.Value AndAlso FactureDataTable.Rows(0).Item("ValidityTime") <> 0, FactureDataTable.Rows(0).Item("ValidityTime"), ReceiptUtilities.Company.TopMargin)) Then
                         Dim FactureScope As New FactureContext()
                         With FactureScope
                             ' Only the first returned facture is printed, although the update
@@ -131,7 +131,7 @@ Partial Public Class TicketOfficeForm
 
                             Dim PayValue As ReceiptUtilities.PaymentInfo
                             PayValue.Serial = .MuseumRow.Item("FactureNumber")
-                            PayValue.Description = .MuseumRow.Item("RRN")
+                            PayValue.Description = If(.MuseumRow.Item("RRN") Is DBNull.Value, Nothing, .MuseumRow.Item("RRN").ToString)
                             PayValue.MethodCode = .MuseumRow.Item("PayBillTypeID")
 
                             ' FactureDataTable is reused for the items. The facture row lives on
@@ -205,7 +205,7 @@ Partial Public Class TicketOfficeForm
                             ' CashierID_KioskID holds a user id when FactureTypeID is 1 and a
                             ' kiosk id when it is 2. Any other type, a disabled setting or an
                             ' empty lookup leaves CashierNameText as Nothing.
-                            If ReceiptUtilities.Company.ShowCashierName AndAlso .MuseumRow.Item("FactureTypeID") IsNot DBNull.Value Then
+                            If ReceiptUtilities.Company.HasSeller AndAlso .MuseumRow.Item("FactureTypeID") IsNot DBNull.Value Then
                                 If .MuseumRow.Item("FactureTypeID") = 1 Then
                                     Dim CashierDataTable As DataTable = DatabaseHelper.ExecuteQuery("SELECT FullName FROM Users WHERE UserID=" & .MuseumRow.Item("CashierID_KioskID"), True, 30, True, True)
                                     If CashierDataTable IsNot Nothing AndAlso CashierDataTable.Rows.Count > 0 Then
@@ -231,20 +231,20 @@ Partial Public Class TicketOfficeForm
                                 .TotalDiscount = 0}
                             ' With GroupTicket, SingleReceipt prints one receipt holding all
                             ' lines. Without SingleReceipt, each line gets its own receipt.
-                            If ReceiptUtilities.Company.GroupTicket Then
-                                If ReceiptUtilities.Company.SingleReceipt Then
+                            If ReceiptUtilities.Company.ShowCustomer Then
+                                If ReceiptUtilities.Company.ShowSellerName Then
                                     ' A NULL or 0 Foreign flag prints in Persian.
                                     If .MuseumRow.Item("Foreign") Is DBNull.Value OrElse .MuseumRow.Item("Foreign") = 0 Then
-                                        ReceiptUtilities.PrintPersianInvoice(PrintedFacture, FactureGroupArray, False, ReceiptUtilities.Company.GroupTicket, ReceiptUtilities.Company.PrintQRCode, CashierNameText)
+                                        ReceiptUtilities.PrintPersianInvoice(PrintedFacture, FactureGroupArray, True, ReceiptUtilities.Company.ShowCustomer, ReceiptUtilities.Company.PaperScale, CashierNameText)
                                     Else
-                                        ReceiptUtilities.PrintEnglishInvoice(.MuseumRow.Item("FactureNumber"), .MuseumRow.Item("FactureTypeID"), ReprintFacDateTime, .MuseumRow.Item("FactureTime"), PayValue, FactureGroupArray, 0, True, False, CustomerCategory.Name, ReceiptUtilities.Company.GroupTicket)
+                                        ReceiptUtilities.PrintEnglishInvoice(.MuseumRow.Item("FactureNumber"), .MuseumRow.Item("FactureTypeID"), ReprintFacDateTime, .MuseumRow.Item("FactureTime"), PayValue, FactureGroupArray, 0, True, False, CustomerCategory.Name, ReceiptUtilities.Company.ShowCustomer)
                                     End If
                                 Else
                                     For x As Integer = 0 To FactureGroupArray.Length - 1
                                         If .MuseumRow.Item("Foreign") Is DBNull.Value OrElse .MuseumRow.Item("Foreign") = 0 Then
-                                            ReceiptUtilities.PrintPersianInvoice(PrintedFacture, {FactureGroupArray(x)}, False, ReceiptUtilities.Company.GroupTicket, ReceiptUtilities.Company.PrintQRCode, CashierNameText)
+                                            ReceiptUtilities.PrintPersianInvoice(PrintedFacture, {FactureGroupArray(x)}, True, ReceiptUtilities.Company.ShowCustomer, ReceiptUtilities.Company.PaperScale, CashierNameText)
                                         Else
-                                            ReceiptUtilities.PrintEnglishInvoice(.MuseumRow.Item("FactureNumber"), .MuseumRow.Item("FactureTypeID"), ReprintFacDateTime, .MuseumRow.Item("FactureTime"), PayValue, {FactureGroupArray(x)}, 0, True, False, CustomerCategory.Name, ReceiptUtilities.Company.GroupTicket)
+                                            ReceiptUtilities.PrintEnglishInvoice(.MuseumRow.Item("FactureNumber"), .MuseumRow.Item("FactureTypeID"), ReprintFacDateTime, .MuseumRow.Item("FactureTime"), PayValue, {FactureGroupArray(x)}, 0, True, False, CustomerCategory.Name, ReceiptUtilities.Company.ShowCustomer)
                                         End If
                                     Next
                                 End If
@@ -262,18 +262,18 @@ Partial Public Class TicketOfficeForm
                                         PayItemArray(p) = FactureGroupArray(p)
                                         PayItemArray(p).Quantity = 1
                                     Next
-                                    If ReceiptUtilities.Company.SingleReceipt Then
+                                    If ReceiptUtilities.Company.ShowSellerName Then
                                         If .MuseumRow.Item("Foreign") Is DBNull.Value OrElse .MuseumRow.Item("Foreign") = 0 Then
-                                            ReceiptUtilities.PrintPersianInvoice(PrintedFacture, PayItemArray, False, ReceiptUtilities.Company.GroupTicket, ReceiptUtilities.Company.PrintQRCode, CashierNameText)
+                                            ReceiptUtilities.PrintPersianInvoice(PrintedFacture, PayItemArray, True, ReceiptUtilities.Company.ShowCustomer, ReceiptUtilities.Company.PaperScale, CashierNameText)
                                         Else
-                                            ReceiptUtilities.PrintEnglishInvoice(.MuseumRow.Item("FactureNumber"), .MuseumRow.Item("FactureTypeID"), ReprintFacDateTime, .MuseumRow.Item("FactureTime"), PayValue, PayItemArray, 0, True, False, CustomerCategory.Name, ReceiptUtilities.Company.GroupTicket)
+                                            ReceiptUtilities.PrintEnglishInvoice(.MuseumRow.Item("FactureNumber"), .MuseumRow.Item("FactureTypeID"), ReprintFacDateTime, .MuseumRow.Item("FactureTime"), PayValue, PayItemArray, 0, True, False, CustomerCategory.Name, ReceiptUtilities.Company.ShowCustomer)
                                         End If
                                     Else
                                         For j As Integer = 0 To FactureGroupArray.Length - 1
                                             If .MuseumRow.Item("Foreign") Is DBNull.Value OrElse .MuseumRow.Item("Foreign") = 0 Then
-                                                ReceiptUtilities.PrintPersianInvoice(PrintedFacture, {PayItemArray(j)}, False, ReceiptUtilities.Company.GroupTicket, ReceiptUtilities.Company.PrintQRCode, CashierNameText)
+                                                ReceiptUtilities.PrintPersianInvoice(PrintedFacture, {PayItemArray(j)}, True, ReceiptUtilities.Company.ShowCustomer, ReceiptUtilities.Company.PaperScale, CashierNameText)
                                             Else
-                                                ReceiptUtilities.PrintEnglishInvoice(.MuseumRow.Item("FactureNumber"), .MuseumRow.Item("FactureTypeID"), ReprintFacDateTime, .MuseumRow.Item("FactureTime"), PayValue, {PayItemArray(j)}, 0, True, False, CustomerCategory.Name, ReceiptUtilities.Company.GroupTicket)
+                                                ReceiptUtilities.PrintEnglishInvoice(.MuseumRow.Item("FactureNumber"), .MuseumRow.Item("FactureTypeID"), ReprintFacDateTime, .MuseumRow.Item("FactureTime"), PayValue, {PayItemArray(j)}, 0, True, False, CustomerCategory.Name, ReceiptUtilities.Company.ShowCustomer)
                                             End If
                                         Next
                                     End If
@@ -295,4 +295,25 @@ Partial Public Class TicketOfficeForm
             ReceiptUtilities.LogException(ex, False)
         End Try
     End Sub
+
+    ''' <summary>Receipt lines in order of their museum names.</summary>
+    Private Function CompareCategoryNames(ByVal x As ReceiptUtilities.OrderLine, ByVal y As ReceiptUtilities.OrderLine) As Integer
+        Return String.Compare(x.Topic, y.Topic)
+    End Function
+
+    Private Class FactureContext
+        Public MuseumRow As DataRow
+
+        Public Function MatchesMuseumCategory(ByVal rule As ReceiptUtilities.DiscountRule) As Boolean
+            Return rule.Id = CInt(MuseumRow.Item("CustomerCategoryID"))
+        End Function
+
+        Public Class ItemContext
+            Public MuseumEntryRow As DataRow
+
+            Public Function MatchesMuseumId(ByVal p As ReceiptUtilities.Product) As Boolean
+                Return p.Id = CInt(MuseumEntryRow.Item("MuseumID"))
+            End Function
+        End Class
+    End Class
 End Class

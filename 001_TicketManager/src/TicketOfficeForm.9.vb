@@ -4,15 +4,15 @@ Partial Public Class TicketOfficeForm
 
     Private Sub DeleteTicketClick(ByVal sender As Button, ByVal e As System.EventArgs) Handles CancelTicketButton.Click, CommandButton8.Click
         Try
-            BarcodeInputForm.Close()
-            BarcodeInputForm.Text = "بازخوانی بلیط قبلی"
-            BarcodeInputForm.Label1.Text = "بارکد بلیط یا شماره کارت بازدید کننده:"
+            theInputBox.Close()
+            theInputBox.Text = "بازخوانی بلیط قبلی"
+            theInputBox.LabelTextBox.Text = "بارکد بلیط یا شماره کارت بازدید کننده:"
             ' 22 characters matches the varchar(22) used to compare CustomerPan.
-            BarcodeInputForm.TextMskBx.MaxLength = 22
-            BarcodeInputForm.EnterActive = True
-            BarcodeInputForm.TextMskBx.TextAlign = HorizontalAlignment.Center
-            If BarcodeInputForm.ShowDialog = Windows.Forms.DialogResult.OK Then
-                Dim FacNum As String = BarcodeInputForm.TextMskBx.Text
+            theInputBox.InputTextBox.MaxLength = 22
+            theInputBox.EnterActive = True
+            theInputBox.InputTextBox.TextAlign = HorizontalAlignment.Center
+            If theInputBox.ShowDialog = Windows.Forms.DialogResult.OK Then
+                Dim FacNum As String = theInputBox.InputTextBox.Text
                 Dim dt As DataTable
                 ' Walks backwards so that removing a non-digit does not shift the characters still
                 ' to be checked.
@@ -117,36 +117,36 @@ Partial Public Class TicketOfficeForm
     Private Sub HandleCustomerActions(ByVal sender As Button, ByVal e As System.EventArgs) Handles CommandButton11.Click, CommandButton10.Click, CommandButton9.Click
         Dim dt As DataTable
         If sender.Name = CommandButton11.Name Then
-            CustomerForm.Close()
-            CustomerForm.OwnerName = Me.Name
-            If CustomerForm.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
+            AddCustomer.Close()
+            AddCustomer.OwnerName = Me.Name
+            If AddCustomer.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
                 ReceiptUtilities.CurrentCustomer = New ReceiptUtilities.Customer
-                ReceiptUtilities.CurrentCustomer.Age = CustomerForm.CustomerCode
-                ReceiptUtilities.CurrentCustomer.Rank = CInt(CustomerForm.ValidateGrp.Value)
-                ReceiptUtilities.CurrentCustomer.Name = CustomerForm.FullNameTxt.Text
+                ReceiptUtilities.CurrentCustomer.Age = AddCustomer.CustomerCode
+                ReceiptUtilities.CurrentCustomer.Rank = CInt(AddCustomer.RankNumeric.Value)
+                ReceiptUtilities.CurrentCustomer.Name = AddCustomer.FirstNameTextBox.Text
                 ' A discount value of -1 is stored as 0 points.
-                ReceiptUtilities.CurrentCustomer.Points = If(CustomerForm.DiscountNumr.Value = -1, 0, CustomerForm.DiscountNumr.Value)
+                ReceiptUtilities.CurrentCustomer.Points = If(AddCustomer.DiscountNumeric.Value = -1, 0, AddCustomer.DiscountNumeric.Value)
             End If
         ElseIf sender.Name = CommandButton9.Name Then
-            Administrator.Close()
+            SelectCustomer.Close()
             dt = DatabaseHelper.ExecuteQuery("SELECT CustomerCode,FullName,Phone,Mobile,Address,DiscountPercent,0 AS SelectVal,ValidityTime FROM Customers ", True, 30, True, True)
-            Administrator.CustomerGrdView.DataSource = dt
-            Administrator.ShowDialog()
+            SelectCustomer.CustomerGrid.DataSource = dt
+            SelectCustomer.ShowDialog()
             ' Nothing means no row was chosen, so the current customer is left as it was.
-            If Administrator.ro IsNot Nothing Then
+            If SelectCustomer.SelectedRow IsNot Nothing Then
                 ReceiptUtilities.CurrentCustomer = New ReceiptUtilities.Customer
-                ReceiptUtilities.CurrentCustomer.Age = Administrator.CustomerCode
+                ReceiptUtilities.CurrentCustomer.Age = SelectCustomer.CustomerCode
                 ' DBNull columns fall back to 0. The name falls back to the mobile number.
-                ReceiptUtilities.CurrentCustomer.Rank = CInt(If(Administrator.ro.Item("ValidityTime") Is DBNull.Value, 0, Administrator.ro.Item("ValidityTime")))
-                ReceiptUtilities.CurrentCustomer.Name = If(Administrator.ro.Item("FullName") Is DBNull.Value, Administrator.ro.Item("Mobile"), Administrator.ro.Item("FullName"))
-                ReceiptUtilities.CurrentCustomer.Points = If(Administrator.ro.Item("DiscountPercent") Is DBNull.Value, 0, Administrator.ro.Item("DiscountPercent"))
+                ReceiptUtilities.CurrentCustomer.Rank = CInt(If(SelectCustomer.SelectedRow.Item("ValidityTime") Is DBNull.Value, 0, SelectCustomer.SelectedRow.Item("ValidityTime")))
+                ReceiptUtilities.CurrentCustomer.Name = If(SelectCustomer.SelectedRow.Item("FullName") Is DBNull.Value, SelectCustomer.SelectedRow.Item("Mobile"), SelectCustomer.SelectedRow.Item("FullName"))
+                ReceiptUtilities.CurrentCustomer.Points = If(SelectCustomer.SelectedRow.Item("DiscountPercent") Is DBNull.Value, 0, SelectCustomer.SelectedRow.Item("DiscountPercent"))
             End If
         ElseIf sender.Name = CommandButton10.Name Then
             ' The summary opens only for a customer with a positive code.
             If ReceiptUtilities.CurrentCustomer IsNot Nothing AndAlso ReceiptUtilities.CurrentCustomer.Age > 0 Then
-                CustomerSummaryForm.Close()
-                CustomerSummaryForm.CustomerCode = ReceiptUtilities.CurrentCustomer.Age
-                CustomerSummaryForm.ShowDialog()
+                SelectFactures.Close()
+                SelectFactures.CustomerCode = ReceiptUtilities.CurrentCustomer.Age
+                SelectFactures.ShowDialog()
             End If
         End If
         ' Runs after every branch, so the label also reflects a customer set earlier. It is blank

@@ -46,7 +46,7 @@ Partial Public Class ChangeAppset1
                     ConnectXMLFile.InitialCatalog = DatabaseTextBox.Text
                     ConnectXMLFile.UserID = InputTextBoxNine.Text
                     ConnectXMLFile.Password = InputTextBoxEight.Text
-                    ExecuteSqlScript(ConnectXMLFile, ScriptReader.ReadToEnd.Replace("", DatabaseTextBox.Text))
+                    ExecuteSqlScript(ConnectXMLFile, ScriptReader.ReadToEnd)
                     ScriptReader.Close()
                 End If
             Next
@@ -130,7 +130,7 @@ Partial Public Class ChangeAppset1
                         ElseIf _openFileDialog.FileName.Split("."c).Last = "txt" Then
 
                             Dim ScriptReader As New System.IO.StreamReader(SelectedFilePath)
-                            ExecuteSqlScript(ConnectXMLFile, ScriptReader.ReadToEnd.Replace("", DatabaseTextBox.Text))
+                            ExecuteSqlScript(ConnectXMLFile, ScriptReader.ReadToEnd)
 
                         End If
 

@@ -238,7 +238,7 @@ Partial Public Class ChangeAppset1
 
 
                     cmd.Parameters.Clear()
-                    Dim param As System.Data.SqlClient.SqlParameter = cmd.Parameters.Add("@myParameter", System.Data.SqlDbType.VarBinary) 'No need to force the @ sign, but it's good practice
+                    Dim param As SqlParameter = cmd.Parameters.Add("@myParameter", System.Data.SqlDbType.VarBinary) 'No need to force the @ sign, but it's good practice
                     ' Whole years since 1395 count 365 days each. For "14020815" that is (1402 -
                     ' 1395) * 365 + 231 = 2786. The number's text "2786" is stored as UTF-8 bytes,
                     ' not as a numeric value.

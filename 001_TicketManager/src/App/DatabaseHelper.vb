@@ -74,6 +74,7 @@ Module DatabaseHelper
                 com.CommandText = "SELECT SettingValue,SettingName FROM Settings"
                 Combo = New DataTable
                 adp.Fill(Combo)
+                ReceiptUtilities.Company.Channel = SaleChannel.Unknown
                 For Each Row As DataRow In Combo.Rows
                     If Row(1) = "SecurityLevel" Then
                         ReceiptUtilities.Company.LineSpacing = CInt(Row(0))
@@ -144,7 +145,6 @@ Module DatabaseHelper
                             ReceiptUtilities.CurrentPermissions.CardEnabled = True
                         End Try
                     End If
-                    ReceiptUtilities.Company.Channel = SaleChannel.Unknown
 
                     'چاپگر
                     If Row(1) = "PrinterName" AndAlso Row(0) IsNot DBNull.Value Then
@@ -859,11 +859,11 @@ Optional ByVal reserved As Integer = -1) As DataTable
                 If R("DiscountPer") IsNot DBNull.Value AndAlso R("DiscountPer") <> 0 AndAlso ReceiptUtilities.Products(i).MaxQuantity = 0 Then
                     ReceiptUtilities.Products(i).MaxQuantity = 250 * CInt(ReceiptUtilities.Products(i).SalePrice * R("DiscountPer") / 100 / 250)
                 End If
-                i += 1
             Catch ex As Exception
                 ex.Source = "ReadMuseum"
                 ReceiptUtilities.LogException(ex, False)
             End Try
+            i += 1
         Next
     End Sub
 
@@ -1198,6 +1198,79 @@ Optional ByVal reserved As Integer = -1) As DataTable
             ex.Source = "InsertCustomer"
             ReceiptUtilities.LogException(ex, True)
             Return False
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Saves the invoice through SaveFacture under its Token (a new one on the first save; a later
+    ''' save under the same Token replaces that facture) and fills Number, DateCode and TimeCode
+    ''' from the saved row. Returns Nothing when saved, else the error text.
+    ''' </summary>
+    Public Function SaveInvoice(ByRef inv As Invoice) As Object
+        If inv.Token = Guid.Empty Then inv.Token = Guid.NewGuid()
+        Dim IsForeign As Boolean = inv.IsForeign
+        Dim Lines As OrderLine() = If(inv.Lines, New OrderLine() {})
+        ' The four lists run in parallel, one Facture_Item per line. A foreign line carries its
+        ' per-unit discount in FinalPrice (ApplyDiscounts), a domestic one in Discount.
+        Dim Saved As DataTable = SaveFacture(inv.Token, String.Join(",", Lines.Select(Function(l) CLng(l.Quantity))),
+                                             String.Join(",", Lines.Select(Function(l) l.Id)),
+                                             String.Join(",", Lines.Select(Function(l) l.UnitPrice)),
+                                             String.Join(",", Lines.Select(Function(l) CLng(If(IsForeign, l.FinalPrice, l.Discount)))),
+                                             inv.Payment, ReservedCount, inv.Method, inv.Amount, CurrentService.Id, inv.Discount.Id, IsForeign,
+                                             inv.Width, inv.Height, inv.OptionId, If(inv.Buyer Is Nothing, 0, inv.Buyer.Age),
+                                             If(inv.Buyer IsNot Nothing AndAlso IsNumeric(inv.Buyer.Mobile), CLng(inv.Buyer.Mobile), 0), inv.Credit)
+        If Saved Is Nothing OrElse Saved.Rows.Count = 0 Then Return If(MessageText <> "", MessageText, "فاکتور ثبت نشد!")
+        inv.Number = CInt(Saved.Rows(0)("FactureNumber"))
+        inv.DateCode = CInt(Saved.Rows(0)("FactureDate"))
+        inv.TimeCode = CInt(Saved.Rows(0)("FactureTime"))
+        Return Nothing
+    End Function
+
+    ''' <summary>
+    ''' Saves a paid sale (a facture SetPayBill saved before the card charge is saved again under
+    ''' the same Token) and prints it as the reprint does: Persian, or English for a foreign sale;
+    ''' with GroupTicket one receipt for all lines (SingleReceipt) or one per line, without it the
+    ''' same once per visitor with each line counted once. Returns Nothing when saved, else the
+    ''' error text.
+    ''' </summary>
+    Public Function SaveOrder(ByRef inv As Invoice) As String
+        Try
+            Dim Err As Object = SaveInvoice(inv)
+            If Err IsNot Nothing Then Return CStr(Err)
+            Dim Sale As Invoice = inv
+            Dim Lines As OrderLine() = CType(Sale.Lines.Clone(), OrderLine())
+            If Sale.IsForeign Then
+                For i As Integer = 0 To Lines.Length - 1
+                    Lines(i).Discount = Lines(i).FinalPrice
+                Next
+            End If
+            Dim Receipts As New List(Of OrderLine())
+            If Company.ShowCustomer Then
+                If Company.ShowSellerName Then Receipts.Add(Lines) Else Receipts.AddRange(Lines.Select(Function(l) New OrderLine() {l}))
+            Else
+                For CopyIndex As Decimal = 0 To Lines(0).Quantity - 1
+                    Dim PerVisitor As OrderLine() = CType(Lines.Clone(), OrderLine())
+                    For p As Integer = 0 To PerVisitor.Length - 1
+                        PerVisitor(p).Quantity = 1
+                    Next
+                    If Company.ShowSellerName Then Receipts.Add(PerVisitor) Else Receipts.AddRange(PerVisitor.Select(Function(l) New OrderLine() {l}))
+                Next
+            End If
+            Dim SaleDate As DateInfo
+            SaleDate.BarcodeText = Sale.DateCode & Sale.TimeCode.ToString("0000")
+            SaleDate.Date = New Globalization.PersianCalendar().ToDateTime(Sale.DateCode \ 10000, Sale.DateCode \ 100 Mod 100, Sale.DateCode Mod 100, 0, 0, 0, 0)
+            For Each Receipt As OrderLine() In Receipts
+                If Sale.IsForeign Then
+                    PrintEnglishInvoice(Sale.Number, Sale.Method, SaleDate, Sale.TimeCode, Sale.Payment, Receipt, CInt(Receipt.Sum(Function(l) l.Quantity * l.Discount)), False, False, Sale.Discount.Name, Company.ShowCustomer)
+                Else
+                    PrintPersianInvoice(Sale, Receipt, False, Company.ShowCustomer, Company.PaperScale, If(Company.HasSeller, CurrentService.Title, Nothing))
+                End If
+            Next
+            Return Nothing
+        Catch ex As Exception
+            ex.Source = "SaveOrder"
+            ReceiptUtilities.LogException(ex, False)
+            Return ex.Message
         End Try
     End Function
 

@@ -446,6 +446,7 @@ Module ReceiptUtilities
 
 
                 invoiceDate.MonthName = DatabaseHelper.PersianMonthNames(CDbl(invoiceDate.Month) - 1)
+                invoiceDate.DayName = DatabaseHelper.PersianWeekDayNames((CInt(New System.Globalization.PersianCalendar().ToDateTime(invoiceDate.Year, invoiceDate.Month, invoiceDate.Day, 0, 0, 0, 0).DayOfWeek) + 1) Mod 7)
                 invoiceDate.BarcodeText = CStr(Facture.DateCode) & Facture.TimeCode.ToString("0000")
                 ' PersonCount totals are treated as minutes and shown as hour:minute without
                 ' padding. Example: d = 125 gives "2:5", and a total of 0 prints no time.
@@ -468,12 +469,13 @@ Module ReceiptUtilities
                 PrintDGV.HeaderText = header
                 PrintDGV.HeaderMessage = Company.HeaderMessage
                 If isOwnCopy = True Then
-                    ' Barcode is DateCode, the four-digit TimeCode and Number. Example: 14000215,
-                    ' 930 and 12 give "14000215093012". When isOwnCopy is False, a leading "0" is
-                    ' added.
-                    PrintDGV.PrintBarcode = CStr(Facture.DateCode) & Facture.TimeCode.ToString("0000") & Facture.Number
+                    ' Barcode is DateCode, the four-digit TimeCode and the five-digit Number, the 17
+                    ' digits the readers take. Example: 14000215, 930 and 12 give
+                    ' "14000215093000012". When isOwnCopy is False, a leading "0" is added and
+                    ' Number has four digits.
+                    PrintDGV.PrintBarcode = CStr(Facture.DateCode) & Facture.TimeCode.ToString("0000") & Facture.Number.ToString("00000")
                 Else
-                    PrintDGV.PrintBarcode = "0" & CStr(Facture.DateCode) & Facture.TimeCode.ToString("0000") & Facture.Number
+                    PrintDGV.PrintBarcode = "0" & CStr(Facture.DateCode) & Facture.TimeCode.ToString("0000") & Facture.Number.ToString("0000")
                 End If
                 PrintDGV.Logo = Company.LogoImage
                 PrintDGV.PrintFooter = ""
@@ -681,10 +683,10 @@ Module ReceiptUtilities
                 If isOwnCopy = True Then
                     ' The barcode text comes ready-made from the caller's invoiceDate.BarcodeText.
                     ' When isOwnCopy is False, a leading "0" is added, as on the Persian receipt.
-                    PrintDGVEn.PrintBarcode = invoiceDate.BarcodeText & number
+                    PrintDGVEn.PrintBarcode = invoiceDate.BarcodeText & number.ToString("00000")
 
                 Else
-                    PrintDGVEn.PrintBarcode = "0" & invoiceDate.BarcodeText & number
+                    PrintDGVEn.PrintBarcode = "0" & invoiceDate.BarcodeText & number.ToString("0000")
 
                 End If
                 PrintDGVEn.Logo = Company.LogoImage

@@ -1,0 +1,318 @@
+' The ticket booth (TicketOfficeForm) reached the program's way: Main starts, the booth clerk logs
+' in (role 2, password 2222) and LoadFirstPage opens the booth. Rows are checked in PostgreSQL.
+Imports System.IO
+Imports System.Reflection
+Imports TicketManager
+Imports App
+
+Public Class BoothTests
+    Private Shared ReadOnly Property Forms As TicketManager.My.MyProject.MyForms
+        Get
+            Return TicketManager.My.MyProject.Forms          ' per thread: read on the UI thread
+        End Get
+    End Property
+
+    ' Booth 1 sells the entrance museum 2 (Primary) and museums 1 and 3; booth 2 sells 1 and 2.
+    ' Category 1 (domestic) gives 50000 off museum 3; category 2 is foreign. Open 00:00-23:59,
+    ' tickets valid 30 days, 3 reprints (the SQL Settings blob).
+    Private Const Fixture As String = "
+INSERT INTO ""Museums"" (""MuseumID"",""Topic"",""Topic_En"",""Price"",""Price_Foreign"",""Active"",""Primary"",""Discount"",""DiscountForeign"",""LayOutIndex"",""Interval_Time"") VALUES
+ (2,'ورودیه','Entrance',100000,400000,1,1,0,0,2,0), (3,'گنجینه','Treasury',200000,800000,1,0,20000,50000,3,0);
+UPDATE ""Ticketbooths"" SET ""MuseumIDs""='\x010203'::bytea, ""CustomerCategoryIDs""='\x0102'::bytea;
+INSERT INTO ""Ticketbooths"" (""TicketboothID"",""Topic"",""Active"",""MuseumIDs"",""CustomerCategoryIDs"") VALUES (2,'باجه ۲',1,'\x0102'::bytea,'\x01'::bytea);
+INSERT INTO ""CustomerCategories"" (""CustomerCategoryID"",""Topic"",""Active"",""Foreign"") VALUES (2,'Foreign student',1,1);
+INSERT INTO ""CustomerCategory_PlaceDiscount"" VALUES (1,3,50000);
+INSERT INTO ""Provinces"" VALUES (1,'تهران',1); INSERT INTO ""Countries"" (""CountryID"",""Topic"",""Active"") VALUES (1,'Germany',1);
+UPDATE ""Settings"" SET ""Settings""='\x011e03059f0000'::bytea;"
+
+    Public Sub New()
+        ResetAll()
+        Sql(Fixture)
+    End Sub
+
+    Private Shared Function Sql(text As String) As String
+        Dim file = Path.GetTempFileName()
+        IO.File.WriteAllText(file, text)
+        Return Shell("PGPASSWORD=ticket psql -q -tA -v ON_ERROR_STOP=1 -h localhost -U ticket -d TicketManager -f " & file).Trim()
+    End Function
+
+    ''' <summary>A sold ticket (3 visitors, category 1) holding the given museums; returns its 17-digit code.</summary>
+    Private Function Sell(museums As String, Optional foreign As Integer = 0, Optional category As Integer = 1, Optional extra As String = "") As String
+        Dim n = CInt(Sql("SELECT count(*) FROM ""Factures""")) + 42
+        Sql("INSERT INTO ""Factures"" (""FactureID"",""FactureNumber"",""FactureDate"",""FactureTime"",""FactureTypeID"",""CashierID_KioskID"",""CustomerCategoryID"",""PayBillTypeID"",""Payment"",""Foreign"",""Number"") " &
+            "VALUES ('00000000-0000-0000-0000-0000000000" & n & "'," & n & "," & DatabaseHelper.FactureDate & ",930,1,2," & category & ",1,600000," & foreign & ",3);" &
+            String.Join("", museums.Split(","c).Select(Function(m) "INSERT INTO ""Facture_Item"" (""FactureID"",""MuseumID"",""Price"",""Discount"",""Number"") VALUES ('00000000-0000-0000-0000-0000000000" & n & "'," & m & ",100000,0,3);")) &
+            If(extra = "", "", "UPDATE ""Factures"" SET " & extra & " WHERE ""FactureNumber""=" & n & ";"))
+        Return DatabaseHelper.FactureDate & "0930" & n.ToString("00000")
+    End Function
+
+    ''' <summary>The program's start: Main, then Login in start mode as the booth clerk.</summary>
+    Private Function OpenBooth() As TicketOfficeForm
+        Forms.Main.Show()
+        Forms.Login.CloseButton.Visible = False
+        Using New Dialogs(Sub(f)
+                              Dim l = DirectCast(f, Login)
+                              l.RollComboBox.SelectedIndex = l.RollComboBox.Items.Cast(Of DataRowView)().ToList().FindIndex(Function(r) CInt(r("RollID")) = 2)
+                              l.PasswordTextBox.Text = "2222"
+                              l.LoginButton.PerformClick()
+                          End Sub)
+            Forms.Login.ShowDialog(Forms.Main)
+        End Using
+        Return Forms.TicketOfficeForm
+    End Function
+
+    Private Shared Sub CloseAll()
+        Forms.Main.Close()
+        Forms.Login.Dispose()
+    End Sub
+
+    Private Shared Function Buttons(f As TicketOfficeForm) As List(Of Button)
+        Return f.ContentPanel2.Controls.OfType(Of Button)().Where(Function(b) b.Name.StartsWith("Ice_")).ToList()
+    End Function
+
+    Private Shared Sub Press(b As Button)
+        GetType(Control).GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(b, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+    End Sub
+
+    ''' <summary>Clicks a booth button that asks for a ticket code; the input box gets the code, then the queued answers follow.</summary>
+    Private Function WithCode(button As Button, code As String, ParamArray more() As Action(Of Form)) As List(Of String)
+        Dim answers As New List(Of Action(Of Form)) From {
+            Sub(f)
+                DirectCast(f, theInputBox).InputTextBox.Text = code
+                DirectCast(f, theInputBox).OkButton.PerformClick()
+            End Sub}
+        answers.AddRange(more)
+        Using d As New Dialogs(answers.ToArray())
+            button.PerformClick()
+            Return d.Shown
+        End Using
+    End Function
+
+    Private Shared Function PdfCount() As Integer
+        Dim dir = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
+        Return If(Directory.Exists(dir), Directory.GetFiles(dir, "*.pdf").Length, 0)
+    End Function
+
+    <Fact>
+    Public Sub BoothScreenOpensWithItsMuseumsCategoriesAndTheEntranceMuseumPriced()
+        OnUi(Sub()
+                 Dim f = OpenBooth()
+                 Try
+                     Assert.True(f.Visible)
+                     Assert.Equal({"1", "3"}, Buttons(f).Select(Function(b) CStr(b.Tag)).OrderBy(Function(t) t).ToArray())
+                     Assert.All(Buttons(f), Sub(b) Assert.NotNull(b.Image))
+                     Assert.StartsWith("گنجینه (", Buttons(f).First(Function(b) CInt(b.Tag) = 3).Text)
+                     Assert.Equal({2}, ReceiptUtilities.OrderLines.Select(Function(l) l.Id).ToArray())
+                     Assert.Equal("100,000", f.EntryTextBox3.Text)
+                     Assert.Equal("100,000", f.EntryTextBox2.Text)
+                     ' Domestic categories the booth allows, plus "normal"; provinces with the blank row.
+                     Assert.Equal({"دانشجو", "عادی"}, f.CategoryComboBox.Items.Cast(Of DataRowView)().Select(Function(r) CStr(r("Topic"))).ToArray())
+                     Assert.Equal({"تهران", "خالی"}, f.DiscountCombo.Items.Cast(Of DataRowView)().Select(Function(r) CStr(r("Topic"))).ToArray())
+                     Assert.Equal(2, f.OptionComboBox2.Items.Count)
+                 Finally
+                     CloseAll()
+                 End Try
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TogglingMuseumsQuantityCategoryAndForeignRecomputesTheTotal()
+        OnUi(Sub()
+                 Dim f = OpenBooth()
+                 Try
+                     Dim treasury = Buttons(f).First(Function(b) CInt(b.Tag) = 3)
+                     Press(treasury)
+                     Assert.Equal("280,000", f.EntryTextBox2.Text)          ' 100000 + 200000 - 20000
+                     f.QuantityBox.Value = 3
+                     Assert.Equal("840,000", f.EntryTextBox2.Text)
+                     f.CategoryComboBox.SelectedIndex = 0                     ' category 1: 50000 off museum 3
+                     Assert.Equal("750,000", f.EntryTextBox2.Text)
+                     Press(treasury)
+                     Assert.Equal("300,000", f.EntryTextBox2.Text)
+                     ' Foreign: foreign prices and the museum's foreign discount.
+                     f.AmountRadio.Checked = True
+                     Assert.Equal({"Foreign student"}, f.CategoryComboBox.Items.Cast(Of DataRowView)().Select(Function(r) CStr(r("Topic"))).Take(1).ToArray())
+                     Assert.Equal("400,000", f.EntryTextBox3.Text)
+                     Press(Buttons(f).First(Function(b) CInt(b.Tag) = 3))
+                     Assert.Equal("1,150,000", f.EntryTextBox2.Text)         ' 400000 + 800000 - 50000
+                 Finally
+                     CloseAll()
+                 End Try
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ResetDropsTheChosenMuseums()
+        OnUi(Sub()
+                 Dim f = OpenBooth()
+                 Try
+                     Press(Buttons(f).First(Function(b) CInt(b.Tag) = 3))
+                     f.QuantityBox.Value = 2
+                     f.CommandButton6.PerformClick()
+                     Assert.Equal("100,000", f.EntryTextBox2.Text)
+                     Assert.Equal(1D, f.QuantityBox.Value)
+                     Assert.Equal({2}, ReceiptUtilities.OrderLines.Select(Function(l) l.Id).ToArray())
+                     Assert.All(Buttons(f), Sub(b) Assert.Equal(Color.FromArgb(200, 215, 215, 215), b.BackColor))
+                 Finally
+                     CloseAll()
+                 End Try
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ChangedBoothIsSavedInTheSettingsFileAndReadBackOnRestart()
+        OnUi(Sub()
+                 Dim f = OpenBooth()
+                 Try
+                     f.OptionComboBox2.SelectedIndex = f.OptionComboBox2.Items.Cast(Of DataRowView)().ToList().FindIndex(Function(r) CInt(r("TicketboothID")) = 2)
+                     Using d As New Dialogs()
+                         f.CommandButton7.PerformClick()
+                         Assert.Equal({"با موفقیت ثبت شد. "}, d.Shown)
+                     End Using
+                 Finally
+                     CloseAll()
+                 End Try
+                 ReceiptUtilities.Company.LeftMargin = 0
+                 f = OpenBooth()
+                 Try
+                     Assert.Equal(2US, ReceiptUtilities.Company.LeftMargin)
+                     Assert.Equal({"1"}, Buttons(f).Select(Function(b) CStr(b.Tag)).ToArray())
+                 Finally
+                     CloseAll()
+                 End Try
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ReloadingATicketHidesItsMuseumsAndCopiesCountAndCategory()
+        OnUi(Sub()
+                 Dim f = OpenBooth()
+                 Try
+                     Dim shown = WithCode(f.CommandButton3, Sell("2,3"))
+                     Assert.Empty(shown.Where(Function(s) s <> "theInputBox"))
+                     Assert.Equal({"1"}, Buttons(f).Select(Function(b) CStr(b.Tag)).ToArray())
+                     Assert.Equal(3D, f.QuantityBox.Maximum)
+                     Assert.Equal(1, CInt(f.CategoryComboBox.SelectedValue))
+                     Assert.False(f.CategoryComboBox.Enabled)
+                     Assert.False(f.AmountRadio.Enabled)
+                     Assert.Empty(ReceiptUtilities.OrderLines)
+                 Finally
+                     CloseAll()
+                 End Try
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ReloadingAForeignTicketSwitchesToForeignAndKeepsItsCategory()
+        OnUi(Sub()
+                 Dim f = OpenBooth()
+                 Try
+                     Dim shown = WithCode(f.CommandButton3, Sell("2", foreign:=1, category:=2))
+                     Assert.Empty(shown.Where(Function(s) s <> "theInputBox"))
+                     Assert.True(f.AmountRadio.Checked)
+                     Assert.Equal(2, CInt(f.CategoryComboBox.SelectedValue))
+                 Finally
+                     CloseAll()
+                 End Try
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ReloadRefusesUnknownCancelledEntranceLessAndExpiredTickets()
+        OnUi(Sub()
+                 Dim f = OpenBooth()
+                 Try
+                     Assert.Contains("بلیطی با این مشخصات ثبت نشده است!", WithCode(f.CommandButton3, "14000101093099999"))
+                     Assert.Contains("این بلیط لغو شده است!", WithCode(f.CommandButton3, Sell("2", extra:="""Cancel""=1")))
+                     Assert.Contains("برای این بلیط ورودیه ثبت نشده است!", WithCode(f.CommandButton3, Sell("3")))
+                     Dim old = Sell("2", extra:="""ValidityTime""=1")
+                     Sql("UPDATE ""Factures"" SET ""FactureDate""=" & (DatabaseHelper.FactureDate - 100) & " WHERE ""ValidityTime""=1")
+                     Assert.Contains("بلیط منقضی شده است!", WithCode(f.CommandButton3, (DatabaseHelper.FactureDate - 100) & old.Substring(8)))
+                 Finally
+                     CloseAll()
+                 End Try
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ReprintCountsTheReprintAndPrintsTheTicketAgain()
+        OnUi(Sub()
+                 Dim f = OpenBooth()
+                 Try
+                     Dim before = PdfCount()
+                     Dim shown = WithCode(f.CommandButton4, Sell("2,3"))
+                     Assert.Empty(shown.Where(Function(s) s <> "theInputBox"))
+                     Assert.Equal("1", Sql("SELECT ""ReprintTimes"" FROM ""Factures"""))
+                     Dim deadline = Now.AddSeconds(20)
+                     Do While PdfCount() = before AndAlso Now < deadline
+                         Threading.Thread.Sleep(200)
+                     Loop
+                     Assert.True(PdfCount() > before)
+                 Finally
+                     CloseAll()
+                 End Try
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ReprintRefusesOverLimitRefundedUsedAndUnpaidTicketsWithoutCounting()
+        OnUi(Sub()
+                 Dim f = OpenBooth()
+                 Try
+                     Assert.Contains("تعداد چاپهای مجدد از حد مجاز گذشته است!", WithCode(f.CommandButton4, Sell("2", extra:="""ReprintTimes""=3")))
+                     Assert.Contains("این بلیط مسترد شده است!", WithCode(f.CommandButton4, Sell("2", extra:="""Refunded""=1")))
+                     Dim used = Sell("2", extra:="""ReprintTimes""=0")
+                     Dim unpaid = Sell("2", extra:="""PayBillTypeID""=0,""ReprintTimes""=1")
+                     Sql("UPDATE ""Facture_Item"" SET ""Used""=1")
+                     Assert.Contains("این بلیط باطل شده است!", WithCode(f.CommandButton4, used))
+                     Assert.Contains("این بلیط پرداخت نشده است!", WithCode(f.CommandButton4, unpaid))
+                     Assert.Equal("3,0,0,1", Sql("SELECT string_agg(COALESCE(""ReprintTimes"",0)::text, ',' ORDER BY ""FactureNumber"") FROM ""Factures"""))
+                     Assert.Contains("بلیطی با این مشخصات ثبت نشده است!", WithCode(f.CommandButton4, "14000101093099999"))
+                 Finally
+                     CloseAll()
+                 End Try
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CancelRequestMarksTheTicketOnceAndRefusesUnknownCodes()
+        OnUi(Sub()
+                 Dim f = OpenBooth()
+                 Try
+                     Dim code = Sell("2,3")
+                     Assert.Contains("با موفقیت ثبت شد. ", WithCode(f.CancelTicketButton, code))
+                     Assert.Equal("1", Sql("SELECT ""CancelRequest"" FROM ""Factures"""))
+                     Assert.Contains("درخواست لغو این بلیط قبلاً ثبت شده است!", WithCode(f.CancelTicketButton, code))
+                     Assert.Contains("بلیطی با این مشخصات ثبت نشده است!", WithCode(f.CancelTicketButton, "14000101093099999"))
+                 Finally
+                     CloseAll()
+                 End Try
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub RefundRequestStoresTheVisitorDetailsAndCancellingClearsTheRequest()
+        Dim details As Action(Of Form) = Sub(d)
+                                             Dim s = DirectCast(d, AddSpecialCaseAdd)
+                                             s.FullNameTextBox.Text = "علی رضایی" : s.FatherNameTextBox.Text = "حسن"
+                                             s.MobileNumberTextBox.Text = "09121234567" : s.PhoneNumberTextBox.Text = "02188776655"
+                                             s.NationalCodeTextBox.Text = "0012345678" : s.VisitorIdTextBox.Text = "1234"
+                                             s.CardNumberTextBox.Text = "6037991234567890"
+                                             s.SaveButton.PerformClick()
+                                         End Sub
+        OnUi(Sub()
+                 Dim f = OpenBooth()
+                 Try
+                     Dim code = Sell("2,3")
+                     Assert.Contains("با موفقیت ثبت شد. ", WithCode(f.CommandButton8, code, details))
+                     Assert.Equal("1|2|علی رضایی|0012345678|6037991234567890", Sql("SELECT F.""RefundRequest"" || '|' || S.""RequestTypeID"" || '|' || S.""VisitorFullName"" || '|' || S.""VisitorMelliCode"" || '|' || S.""CardNumber"" FROM ""Factures"" F JOIN ""Facture_SpecialCase"" S USING (""FactureID"")"))
+                     Assert.Contains("درخواست استرداد این بلیط قبلاً ثبت شده است!", WithCode(f.CommandButton8, code))
+                     Dim other = Sell("2")
+                     WithCode(f.CommandButton8, other, Sub(d) d.Close())
+                     Assert.Equal("0|1", Sql("SELECT ""RefundRequest"" || '|' || (SELECT count(*) FROM ""Facture_SpecialCase"") FROM ""Factures"" WHERE ""FactureNumber""=" & CInt(other.Substring(12))))
+                 Finally
+                     CloseAll()
+                 End Try
+             End Sub)
+    End Sub
+End Class

@@ -1,0 +1,355 @@
+' Manager screen administration (issue 10): users, role permissions, booths, kiosks, customer
+' categories and their museum discounts, museums, provinces and countries, partners, customers,
+' receipt settings and this PC's booth. Each test starts the program as Main does, logs in as the
+' sample manager (3333) and drives ManagerForm and its dialogs, then reads the database back.
+Imports System.Reflection
+Imports App
+Imports TicketManager
+
+Public Class ManagerTests
+    ''' <summary>The default form instances of the calling thread (My.Forms is per thread): use on the UI thread.</summary>
+    Private Shared ReadOnly Property Forms As TicketManager.My.MyProject.MyForms
+        Get
+            Return TicketManager.My.MyProject.Forms
+        End Get
+    End Property
+    Private Const Hidden As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+
+    Private Shared Function Psql(sql As String) As String
+        Return Shell("PGPASSWORD=ticket psql -h localhost -U ticket -d TicketManager -tA -c '" & sql.Replace("'", "'\''") & "'").Trim()
+    End Function
+
+    ''' <summary>Main started, Login in start mode as role/password; returns the manager screen.</summary>
+    Private Shared Function StartAsManager(Optional password As String = "3333", Optional reset As Boolean = True) As ManagerForm
+        If reset Then ResetAll()
+        Dim mf As ManagerForm = Nothing
+        OnUi(Sub()
+                 If Not Forms.Main.Visible Then Forms.Main.Show()
+                 Forms.Login.Close()
+                 Forms.Login.CloseButton.Visible = False
+                 Using New Dialogs(Login(password))
+                     Forms.Login.ShowDialog(Forms.Main)
+                 End Using
+                 mf = Forms.ManagerForm
+             End Sub)
+        Assert.True(mf.Visible, "manager screen not open")
+        Return mf
+    End Function
+
+    ''' <summary>Answers Login (start or verification mode) as role 3 with this password.</summary>
+    Private Shared Function Login(Optional password As String = "3333") As Action(Of Form)
+        Return Sub(f)
+                   Dim l = CType(f, Login)
+                   l.RollComboBox.SelectedValue = CByte(3)
+                   l.PasswordTextBox.Text = password
+                   l.LoginButton.PerformClick()
+               End Sub
+    End Function
+
+    ''' <summary>Clicks a grid cell's content (a button cell) as the user does.</summary>
+    Private Shared Sub ClickCell(g As DataGridView, column As DataGridViewColumn, row As Integer)
+        GetType(DataGridView).GetMethod("OnCellContentClick", Hidden).Invoke(g, {New DataGridViewCellEventArgs(column.Index, row)})
+    End Sub
+
+    ''' <summary>Types a value into a grid cell and leaves it; returns the message boxes shown.</summary>
+    Private Shared Function TypeCell(g As DataGridView, column As DataGridViewColumn, row As Integer, text As String) As List(Of String)
+        Using d As New Dialogs()
+            g.CurrentCell = g.Rows(row).Cells(column.Index)
+            g.BeginEdit(True)
+            g.EditingControl.Text = text
+            g.EndEdit()
+            Return d.Shown
+        End Using
+    End Function
+
+    Private Shared Function Table(g As DataGridView) As DataTable
+        Return CType(g.DataSource, DataTable)
+    End Function
+
+    ''' <summary>Ticks the place rows of SelectedPlace whose PlaceID is listed, then saves.</summary>
+    Private Shared Function Tick(ParamArray ids As Integer()) As Action(Of Form)
+        Return Sub(f)
+                   Dim d = CType(f, SelectedPlace)
+                   For Each r As DataGridViewRow In d.PlaceGrid.Rows
+                       r.Cells(d.SelectColumn.Index).Value = ids.Contains(CInt(r.Cells(d.PlaceIdColumn.Index).Value))
+                   Next
+                   d.SaveButton.PerformClick()
+               End Sub
+    End Function
+
+    Private Shared Function RowOf(g As DataGridView, column As DataGridViewColumn, value As Object) As Integer
+        Return g.Rows.Cast(Of DataGridViewRow).First(Function(r) Equals(CStr(r.Cells(column.Index).Value), CStr(value))).Index
+    End Function
+
+    <Fact>
+    Public Sub EachTabLoadsItsData()
+        ResetAll()
+        Psql("INSERT INTO ""Provinces"" VALUES (1,'تهران',1,NULL,0,0,NULL);INSERT INTO ""Countries"" VALUES (1,'ایران',1,'IR',NULL,1,NULL);INSERT INTO ""PartnerCompanies"" (""Topic"") VALUES ('همکار');INSERT INTO ""Kiosks"" (""InstanceName"",""IP"",""Active"") VALUES ('کیوسک','127.0.0.1',1);INSERT INTO ""Customers"" (""FullName"",""Mobile"") VALUES ('رضا','0912')")
+        ' No settings row fills this flag yet; it shows the partner tab.
+        ReceiptUtilities.Company.UsePartnersCategories = True
+        Dim mf = StartAsManager(reset:=False)
+        ReceiptUtilities.Company.UsePartnersCategories = False
+        OnUi(Sub()
+                 Assert.Equal({"کنترل‌چی", "فروشنده", "مدیر"}, Table(mf.AttachmentsGrid).Rows.Cast(Of DataRow).Select(Function(r) r("FullName")))
+                 For Each t As TabPage In mf.MainTabs.TabPages
+                     mf.MainTabs.SelectedTab = t
+                 Next
+                 Assert.Equal("باجه ۱", mf.HistoryGrid.Rows(0).Cells(mf.NoteColumn.Index).Value)
+                 Assert.Equal("کیوسک", mf.EntriesGrid.Rows(0).Cells(mf.VersionColumn.Index).Value)
+                 Assert.Equal("دانشجو", mf.CustomerCategoriesGrid.Rows(0).Cells(mf.CreatedColumn.Index).Value)
+                 Assert.Equal("موزه ملی", mf.ItemsGrid.Rows(0).Cells(mf.DepartmentColumn.Index).Value)
+                 Assert.Equal("تهران", mf.DataGridView1.Rows(0).Cells(mf.CategoryColumn.Index).Value)
+                 Assert.Equal("IR", mf.CountriesGrid.Rows(0).Cells(mf.CreatedColumn2.Index).Value)
+                 Assert.Equal("همکار", mf.PartnerCompaniesGrid.Rows(0).Cells(mf.TitleColumn.Index).Value)
+                 Assert.Equal("0912", mf.AttachmentGrid.Rows(0).Cells(mf.MobileColumn.Index).Value)
+                 Assert.Equal("باجه ۱", mf.ComboBox2.Text)
+                 ' The customer screens open from their button cells.
+                 Using d As New Dialogs()
+                     ClickCell(mf.AttachmentGrid, mf.EditCustomerButtonColumn, 0)
+                     ClickCell(mf.AttachmentGrid, mf.FacturesButtonColumn, 0)
+                     Assert.Equal({"AddCustomer", "SelectFactures"}, d.Shown)
+                 End Using
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub UserIsAddedSavedAndReadBackAfterReopening()
+        Dim mf = StartAsManager()
+        OnUi(Sub()
+                 Dim row = Table(mf.AttachmentsGrid).Rows.Add()
+                 row("RollID") = CByte(2)
+                 Using d As New Dialogs()
+                     mf.DeleteButton2.PerformClick()
+                     Assert.Equal({"نام کامل را وارد کنید!"}, d.Shown)
+                 End Using
+                 row("FullName") = "فروشنده دوم"
+                 Using d As New Dialogs()
+                     mf.DeleteButton2.PerformClick()
+                     Assert.Equal({"تغییرات با موفقیت ثبت شد."}, d.Shown)
+                 End Using
+             End Sub)
+        Assert.Equal("4|2", Psql("SELECT ""UserID"",""RollID"" FROM ""Users"" WHERE ""FullName""='فروشنده دوم'"))
+        mf = StartAsManager(reset:=False)
+        OnUi(Sub() Assert.Equal(3, RowOf(mf.AttachmentsGrid, mf.TextColumn4, "فروشنده دوم")))
+    End Sub
+
+    <Fact>
+    Public Sub PasswordIsSetThroughChangePassAfterVerification()
+        Dim mf = StartAsManager()
+        OnUi(Sub()
+                 Using d As New Dialogs(Login(), Sub(f)
+                                                     Dim c = CType(f, ChangePass)
+                                                     c.OldPasswordBox.Text = "2222"
+                                                     c.NewPasswordBox.Text = "5555"
+                                                     c.RepeatPasswordBox.Text = "5555"
+                                                     c.SaveButton.PerformClick()
+                                                 End Sub)
+                     ClickCell(mf.AttachmentsGrid, mf.ButtonColumn6, RowOf(mf.AttachmentsGrid, mf.TextColumn3, 2))
+                     Assert.Equal({"Login", "ChangePass", "تغییرات با موفقیت ذخیره گردید."}, d.Shown)
+                 End Using
+             End Sub)
+        Assert.Equal(Shell("printf 5555 | iconv -t UTF-16LE | md5sum").Substring(0, 32), Psql("SELECT encode(""PassWord"",'hex') FROM ""Users"" WHERE ""UserID""=2"))
+    End Sub
+
+    <Fact>
+    Public Sub PlaceAccessIsChosenThroughSelectedPlaceAndAUserIsDeleted()
+        ResetAll()
+        Psql("INSERT INTO ""Ticketbooths"" (""Topic"",""Active"") VALUES ('باجه ۲',1)")
+        Dim mf = StartAsManager(reset:=False)
+        OnUi(Sub()
+                 Using d As New Dialogs(Sub(f)
+                                            Dim p = CType(f, SelectedPlace)
+                                            ' The seller's stored access (booth 1) comes ticked.
+                                            Assert.Equal({"True", ""}, p.PlaceGrid.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(p.SelectColumn.Index).Value)))
+                                            Tick(1, 2)(f)
+                                        End Sub)
+                     ClickCell(mf.AttachmentsGrid, mf.ButtonColumn4, RowOf(mf.AttachmentsGrid, mf.TextColumn3, 2))
+                 End Using
+                 Using New Dialogs(Login())
+                     ClickCell(mf.AttachmentsGrid, mf.ButtonColumn5, RowOf(mf.AttachmentsGrid, mf.TextColumn3, 1))
+                 End Using
+                 Using New Dialogs()
+                     mf.DeleteButton2.PerformClick()
+                 End Using
+             End Sub)
+        Assert.Equal("2|\x0102" & vbLf & "3|", Psql("SELECT ""UserID"",""PlaceAccessIDs"" FROM ""Users"" ORDER BY 1"))
+    End Sub
+
+    <Fact>
+    Public Sub RolePermissionsChangeWhatTheRolesUserSees()
+        Dim mf = StartAsManager()
+        OnUi(Sub()
+                 mf.RollComboBox.SelectedValue = CByte(3)
+                 Assert.True(mf.ItemsGrid2.Visible)
+                 Dim kiosks = RowOf(mf.ItemsGrid2, mf.ItemIdColumn, 5)
+                 Assert.Equal(True, mf.ItemsGrid2.Rows(kiosks).Cells(mf.ResolvedColumn2.Index).Value)
+                 mf.ItemsGrid2.Rows(kiosks).Cells(mf.ResolvedColumn2.Index).Value = False
+                 Using New Dialogs(Login())
+                     mf.RollButton.PerformClick()
+                 End Using
+             End Sub)
+        Assert.Equal(",1,2,3,4,6,7,8,9,10,11,12,13,14,15,16,17,18,", Psql("SELECT ""ItemIDs"" FROM ""Rolls"" WHERE ""RollID""=3"))
+        mf = StartAsManager(reset:=False)
+        OnUi(Sub()
+                 Assert.DoesNotContain(mf.DetailsTab, mf.MainTabs.TabPages.Cast(Of TabPage))
+                 Assert.Contains(mf.MuseumTab, mf.MainTabs.TabPages.Cast(Of TabPage))
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub BoothIsAddedWithItsCategoriesAndMuseums()
+        Dim mf = StartAsManager()
+        OnUi(Sub()
+                 mf.MainTabs.SelectedTab = mf.DetailsTab2
+                 Table(mf.HistoryGrid).Rows.Add(Nothing, "باجه ۲", "در شمالی", True)
+                 Using New Dialogs()
+                     mf.CloseButton.PerformClick()
+                 End Using
+                 Dim row = RowOf(mf.HistoryGrid, mf.NoteColumn, "باجه ۲")
+                 Using New Dialogs(Tick(1))
+                     ClickCell(mf.HistoryGrid, mf.ButtonColumn1, row)
+                 End Using
+                 Using New Dialogs(Tick(1))
+                     ClickCell(mf.HistoryGrid, mf.ButtonColumn2, row)
+                 End Using
+                 Using New Dialogs()
+                     mf.CloseButton.PerformClick()
+                 End Using
+             End Sub)
+        Assert.Equal("در شمالی|\x01|\x01", Psql("SELECT ""Place"",""CustomerCategoryIDs"",""MuseumIDs"" FROM ""Ticketbooths"" WHERE ""TicketboothID""=2"))
+    End Sub
+
+    <Fact>
+    Public Sub KioskIsEditedThroughAddSubscriberAndABadIpIsRefused()
+        ResetAll()
+        Psql("INSERT INTO ""Kiosks"" (""InstanceName"",""PC_Name"",""IP"",""Active"") VALUES ('کیوسک','PC1','127.0.0.1',1)")
+        Dim mf = StartAsManager(reset:=False)
+        OnUi(Sub()
+                 mf.MainTabs.SelectedTab = mf.DetailsTab
+                 Assert.Equal({"قالب وارد شده برای IP صحیح نمی‌باشد!"}, TypeCell(mf.EntriesGrid, mf.ClosedAtColumn, 0, "10.0.1"))
+                 Using d As New Dialogs(Sub(f)
+                                            Dim k = CType(f, AddSubscriber)
+                                            Assert.Equal("PC1", k.PCNameTxt.Text)
+                                            k.InstanceNameTxt.Text = "کیوسک ورودی"
+                                            k.IPTxt.Text = "10.0.0.2"
+                                            k.SaveButt.PerformClick()
+                                        End Sub)
+                     ClickCell(mf.EntriesGrid, mf.ReopenButtonColumn, 0)
+                 End Using
+                 Assert.Equal("کیوسک ورودی", mf.EntriesGrid.Rows(0).Cells(mf.VersionColumn.Index).Value)
+             End Sub)
+        Assert.Equal("کیوسک ورودی|10.0.0.2", Psql("SELECT ""InstanceName"",""IP"" FROM ""Kiosks"""))
+    End Sub
+
+    <Fact>
+    Public Sub CategoryIsAddedWithAMuseumDiscount()
+        Dim mf = StartAsManager()
+        OnUi(Sub()
+                 mf.MainTabs.SelectedTab = mf.CustomerCategoryTab
+                 Assert.Equal({"درصد باید مثبت باشد!"}, TypeCell(mf.CustomerCategoriesGrid, mf.UpdatedColumn, 0, "-5"))
+                 Dim row = Table(mf.CustomerCategoriesGrid).Rows.Add()
+                 row("Topic") = "سرباز" : row("DiscountPer") = 10 : row("Active") = True
+                 Using New Dialogs()
+                     mf.CustomerCategoriesButton.PerformClick()
+                 End Using
+                 Using d As New Dialogs(Sub(f)
+                                            Dim p = CType(f, SelectedPlace)
+                                            p.PlaceGrid.Rows(0).Cells(p.DiscountColumn.Index).Value = 100000
+                                            p.SaveButton.PerformClick()
+                                        End Sub)
+                     ClickCell(mf.CustomerCategoriesGrid, mf.ActionColumn, RowOf(mf.CustomerCategoriesGrid, mf.CreatedColumn, "سرباز"))
+                     Assert.Equal({"SelectedPlace", "با موفقیت ثبت شد."}, d.Shown)
+                 End Using
+             End Sub)
+        Assert.Equal("10.00", Psql("SELECT ""DiscountPer"" FROM ""CustomerCategories"" WHERE ""Topic""='سرباز'"))
+        Assert.Equal("2|1|100000", Psql("SELECT * FROM ""CustomerCategory_PlaceDiscount"""))
+    End Sub
+
+    <Fact>
+    Public Sub MuseumWithAnImageIsAddedEditedAndANegativePriceRefused()
+        Dim mf = StartAsManager()
+        OnUi(Sub()
+                 mf.MainTabs.SelectedTab = mf.MuseumTab
+                 Assert.Equal({"مبلغ باید مثبت باشد!"}, TypeCell(mf.ItemsGrid, mf.EstimateColumn2, 0, "-1"))
+                 Using d As New Dialogs(Sub(f)
+                                            Dim m = CType(f, AddMuseum)
+                                            m.TopicTextBox.Text = "کاخ"
+                                            m.PriceTextBox.Text = "300000"
+                                            m.PriceForeignTextBox.Text = "900000"
+                                            m.DiscountTextBox.Text = "0"
+                                            m.DiscountForeignTextBox.Text = "0"
+                                            m.ActiveCheckBox.Checked = True
+                                            m.ProductPictureBox.Image = New Bitmap(8, 8)
+                                            m.SaveButton.PerformClick()
+                                        End Sub, Press("No"))
+                     mf.AddMuseumButton.PerformClick()
+                 End Using
+                 Dim row = RowOf(mf.ItemsGrid, mf.DepartmentColumn, "کاخ")
+                 Assert.NotNull(mf.ItemsGrid.Rows(row).Cells(mf.AvatarColumn.Index).FormattedValue)
+                 Using New Dialogs(Sub(f)
+                                       Dim m = CType(f, AddMuseum)
+                                       Assert.Equal("300,000", m.PriceTextBox.Text)
+                                       m.PriceTextBox.Text = "350000"
+                                       m.SaveButton.PerformClick()
+                                   End Sub)
+                     ClickCell(mf.ItemsGrid, mf.DetailsColumn, row)
+                 End Using
+             End Sub)
+        Assert.Equal("350000|900000|t|2", Psql("SELECT ""Price"",""Price_Foreign"",""Image"" IS NOT NULL,""LayOutIndex"" FROM ""Museums"" WHERE ""Topic""='کاخ'"))
+    End Sub
+
+    <Fact>
+    Public Sub ProvincesCountriesAndPartnersAreSaved()
+        ReceiptUtilities.Company.UsePartnersCategories = True
+        Dim mf = StartAsManager()
+        ReceiptUtilities.Company.UsePartnersCategories = False
+        OnUi(Sub()
+                 mf.MainTabs.SelectedTab = mf.AdvancedSettingsTab
+                 Table(mf.DataGridView1).Rows.Add(CByte(1), "تهران", True)
+                 Table(mf.CountriesGrid).Rows.Add(CByte(1), "ایران", True, "IR")
+                 mf.MainTabs.SelectedTab = mf.DetailsTabPage
+                 Table(mf.PartnerCompaniesGrid).Rows.Add(Nothing, "همکار")
+                 Using d As New Dialogs()
+                     mf.Button3.PerformClick()
+                     mf.Button4.PerformClick()
+                     mf.ConfirmButton.PerformClick()
+                     Assert.Equal(3, d.Shown.Where(Function(m) m = "تغییرات با موفقیت ثبت شد.").Count())
+                 End Using
+             End Sub)
+        Assert.Equal("تهران|ایران|همکار", Psql("SELECT p.""Topic"",c.""Topic"",h.""Topic"" FROM ""Provinces"" p,""Countries"" c,""PartnerCompanies"" h"))
+    End Sub
+
+    <Fact>
+    Public Sub ReceiptSettingsSurviveARestartAndThisPcIsBoundToABooth()
+        Dim mf = StartAsManager()
+        OnUi(Sub()
+                 mf.MainTabs.SelectedTab = mf.GeneralSettingsTab
+                 mf.TitleTextBox.Text = "موزه‌های ملی" : mf.DescriptionTextBox.Text = "National Museums"
+                 mf.EmailTextBox.Text = "museum.ir" : mf.DescriptionTextBox3.Text = "info@museum.ir"
+                 mf.NoteTextBox2.Text = "خوش آمدید" : mf.ReferenceTextBox.Text = "بدرود"
+                 mf.EstimateUpDown.Value = 8 : mf.StartMinuteUpDown.Value = 30 : mf.EndHourUpDown.Value = 17 : mf.EndMinuteUpDown2.Value = 45
+                 mf.ClosedRadioButton2.Checked = True : mf.ActiveCheckBox.Checked = True : mf.OpenRadioButton.Checked = True
+                 mf.MinCountUpDown.Value = 7 : mf.PageSizeUpDown.Value = 15
+                 mf.FirstPictureBox.Image = New Bitmap(8, 8)
+                 Using d As New Dialogs()
+                     mf.SaveButton.PerformClick()
+                     mf.ComboBox2.SelectedIndex = 0
+                     mf.Button2.PerformClick()
+                     Assert.Equal({"تغییرات با موفقیت ثبت شد.", "با موفقیت ثبت شد. "}, d.Shown)
+                 End Using
+             End Sub)
+        Assert.Equal("موزه‌های ملی" & vbTab & vbTab & "museum.ir|خوش آمدید|15|t", Psql("SELECT ""HeritageName"",""HeaderTxt"",""AddedTime"",""Ima1"" IS NOT NULL FROM ""Settings"""))
+        ' A restart starts from an empty profile and reads the settings back.
+        ReceiptUtilities.Company = New ReceiptUtilities.CompanyProfile
+        mf = StartAsManager(reset:=False)
+        OnUi(Sub()
+                 mf.MainTabs.SelectedTab = mf.GeneralSettingsTab
+                 Assert.Equal({"موزه‌های ملی", "National Museums", "museum.ir", "info@museum.ir", "خوش آمدید", "بدرود"}, {mf.TitleTextBox.Text, mf.DescriptionTextBox.Text, mf.EmailTextBox.Text, mf.DescriptionTextBox3.Text, mf.NoteTextBox2.Text, mf.ReferenceTextBox.Text})
+                 Assert.Equal({8D, 30D, 17D, 45D, 7D, 15D}, {mf.EstimateUpDown.Value, mf.StartMinuteUpDown.Value, mf.EndHourUpDown.Value, mf.EndMinuteUpDown2.Value, mf.MinCountUpDown.Value, mf.PageSizeUpDown.Value})
+                 Assert.True(mf.ClosedRadioButton2.Checked And mf.ActiveCheckBox.Checked And mf.OpenRadioButton.Checked And mf.FirstPictureBox.Image IsNot Nothing)
+             End Sub)
+        Dim mdb = IO.Path.Combine(BinDir, "bound.mdb")
+        ReceiptUtilities.CopyWithoutHeader(IO.Path.Combine(BinDir, "Appett.ASI"), mdb)
+        Assert.Equal("1", Shell("sqlite3 '" & mdb & "' ""SELECT SettingValue FROM Settings WHERE SettingName='StoreID'""").Trim())
+    End Sub
+End Class

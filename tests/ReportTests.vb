@@ -1,0 +1,274 @@
+' Manager screen reports (issue 11): sales search and totals, ticket details and refund approval with
+' its letter, charts, CSV export, the printed report, backup and restore. Each test starts the
+' program as Main does, logs in as the sample manager (3333) and works over sales saved through the
+' booth's own save path (DatabaseHelper.SaveFacture).
+Imports System.IO
+Imports System.Reflection
+Imports System.Text
+Imports System.Windows.Forms.DataVisualization.Charting
+Imports App
+Imports TicketManager
+
+Public Class ReportTests
+    Private Shared ReadOnly Forms As Global.TicketManager.My.MyProject.MyForms = Global.TicketManager.My.MyProject.Forms
+    Private Shared ReadOnly PdfDir As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
+    Private Const Hidden As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+
+    Private Shared Function Psql(sql As String) As String
+        Return Shell("PGPASSWORD=ticket psql -h localhost -U ticket -d TicketManager -tA -c '" & sql.Replace("'", "'\''") & "'").Trim()
+    End Function
+
+    ''' <summary>A sale saved as the booth saves it: items given as museum, price, count; pay type 1 cash, 2 card.</summary>
+    Private Shared Function Sell(cashier As Integer, payType As Integer, foreign As Boolean, ParamArray items As Integer()) As Guid
+        Dim id = Guid.NewGuid()
+        Dim ids, prices, numbers, discounts As New List(Of String)
+        Dim total As Long = 0
+        For i = 0 To items.Length - 1 Step 3
+            ids.Add(items(i)) : prices.Add(items(i + 1)) : numbers.Add(items(i + 2)) : discounts.Add("0")
+            total += CLng(items(i + 1)) * items(i + 2)
+        Next
+        Dim pay As New ReceiptUtilities.PaymentInfo With {.MethodCode = payType, .Serial = CULng(total)}
+        Assert.NotNull(DatabaseHelper.SaveFacture(id, String.Join(",", numbers), String.Join(",", ids), String.Join(",", prices), String.Join(",", discounts),
+                                                  pay, 0, 1, 0D, cashier, 0, foreign, 0, 0, 0, 0, 0, 0))
+        Return id
+    End Function
+
+    ''' <summary>
+    ''' Fresh database (plus a second museum), Main started and the manager logged in through Login,
+    ''' the sales made, then the report tab opened in today mode over the whole day.
+    ''' </summary>
+    Private Shared Function StartAsManager(Optional sales As Action = Nothing, Optional unit As ReceiptUtilities.SaleChannel = ReceiptUtilities.SaleChannel.Unknown) As ManagerForm
+        ResetAll()
+        Psql("INSERT INTO ""Museums"" (""MuseumID"",""Topic"",""Price"",""Price_Foreign"",""Active"",""LayOutIndex"") VALUES (2,'کاخ',300000,900000,1,2)")
+        Dim mf As ManagerForm = Nothing
+        OnUi(Sub()
+                 If Not Forms.Main.Visible Then Forms.Main.Show()
+                 ReceiptUtilities.Company.Channel = unit ' as the PriceUnit setting sets it
+                 Forms.Login.Close()
+                 Forms.Login.Show()
+                 Forms.Login.RollComboBox.SelectedValue = CByte(3)
+                 Forms.Login.PasswordTextBox.Text = "3333"
+                 Forms.Login.LoginButton.PerformClick()
+                 Forms.Login.Close()
+                 If sales IsNot Nothing Then sales()
+                 mf = Forms.ManagerForm
+                 mf.MainTabs.SelectedTab = mf.SettingsTab
+                 mf.CheckBox07.Checked = False
+             End Sub)
+        Assert.True(mf.Visible, "manager screen not open")
+        Return mf
+    End Function
+
+    ' Cash local 1,300,000 (two museums) and card foreign 2,000,000 by the seller (2); cash local
+    ' 900,000 by the manager (3).
+    Private Shared Sub ThreeSales()
+        Sell(2, 1, False, 1, 500000, 2, 2, 300000, 1)
+        Sell(2, 2, True, 1, 2000000, 1)
+        Sell(3, 1, False, 2, 300000, 3)
+    End Sub
+
+    Private Shared Function Col(g As DataGridView, dataProperty As String) As String()
+        Dim c = g.Columns.Cast(Of DataGridViewColumn).First(Function(x) x.DataPropertyName = dataProperty)
+        Return g.Rows.Cast(Of DataGridViewRow).Select(Function(r) Convert.ToString(r.Cells(c.Index).Value)).ToArray()
+    End Function
+
+    ''' <summary>An answer for Mono's file and folder dialogs: picks this path, then OK/Save/Open.</summary>
+    Private Shared Function Choose(target As String) As Action(Of Form)
+        Return Sub(f)
+                   Dim owner = f.GetType().GetField("owner", Hidden).GetValue(f)
+                   If TypeOf owner Is FolderBrowserDialog Then
+                       CType(owner, FolderBrowserDialog).SelectedPath = target
+                       f.DialogResult = DialogResult.OK
+                   Else
+                       CType(GetType(FileDialog).GetField("fileNameComboBox", Hidden).GetValue(owner), ComboBox).Text = target
+                       AllControls(f).OfType(Of Button)().First(Function(b) b.Text = "Save" OrElse b.Text = "Open").PerformClick()
+                   End If
+               End Sub
+    End Function
+
+    Private Shared Sub DoubleClickCell(g As DataGridView, column As DataGridViewColumn, row As Integer)
+        GetType(DataGridView).GetMethod("OnCellDoubleClick", Hidden).Invoke(g, {New DataGridViewCellEventArgs(column.Index, row)})
+    End Sub
+
+    ''' <summary>Text of the PDFs cups-pdf writes for what the body prints.</summary>
+    Private Shared Function PrintedText(body As Action) As String
+        Dim pdfs = Function() If(Directory.Exists(PdfDir), Directory.GetFiles(PdfDir, "*.pdf"), New String() {})
+        Dim before = pdfs()
+        body()
+        Dim added As String() = {}
+        For i = 1 To 40
+            Threading.Thread.Sleep(500)
+            added = pdfs().Except(before).ToArray()
+            If added.Length > 0 AndAlso added.All(Function(a) New FileInfo(a).Length > 0) Then Exit For
+        Next
+        Threading.Thread.Sleep(1000)
+        Return String.Join(vbLf, added.Select(Function(a) Shell("pdftotext '" & a & "' -")))
+    End Function
+
+    <Fact>
+    Public Sub SalesSearchShowsCountsAndSumsForTheFilter()
+        Dim mf = StartAsManager(AddressOf ThreeSales)
+        OnUi(Sub()
+                 mf.BrowseButton.PerformClick()
+                 Assert.Equal(3, mf.DetailsGrid.Rows.Count)
+                 Assert.Equal("3", mf.PaymentSummaryTextBox.Text)
+                 Assert.Equal("4,200,000", mf.ReferenceTextBox2.Text)
+                 mf.SearchButton.PerformClick()
+                 Assert.Equal(4, mf.DetailsGrid.Rows.Count)
+                 ' Cash only: two invoices.
+                 mf.MasterCheck.Checked = True : mf.CashPaymentCheckBox.Checked = True
+                 mf.BrowseButton.PerformClick()
+                 Assert.Equal({"1300000", "900000"}, Col(mf.DetailsGrid, "TPrice"))
+                 Assert.Equal("2,200,000", mf.DiscountSummaryTextBox.Text)
+                 mf.CashPaymentCheckBox.Checked = False : mf.MasterCheck.Checked = False
+                 ' Totals per museum, local and foreign, with each museum's share of the whole.
+                 mf.BreakdownCheckBox.Checked = True
+                 mf.SecondaryButton.PerformClick()
+                 Assert.Equal({"1000000", "1200000"}, Col(mf.OrdersGrid, "TPrice"))
+                 Assert.Equal({"2000000", "0"}, Col(mf.OrdersGrid, "TPrice_Foreign"))
+                 Assert.Equal({"71", "29"}, Col(mf.OrdersGrid, "Percent"))
+                 ' Totals by cashier, then the grand total row.
+                 mf.CheckBox1.Checked = True
+                 Assert.Equal({"3300000", "900000", "4200000"}, Col(mf.HistoryGrid2, "TotalPayment").OrderBy(Function(v) v.Length).ThenByDescending(Function(v) v))
+                 Assert.Equal("3", Col(mf.HistoryGrid2, "TFactureNumber").Last())
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub RefundRequestIsApprovedAndItsLetterPrinted()
+        Dim id As Guid
+        Dim mf = StartAsManager(Sub() id = Sell(2, 1, False, 1, 500000, 2))
+        Psql("UPDATE ""Factures"" SET ""RefundRequest""=1 WHERE ""FactureID""='" & id.ToString & "'")
+        Psql("INSERT INTO ""Facture_SpecialCase"" (""FactureID"",""RequestTypeID"",""ApplicantPersonalD"",""VisitorFullName"",""VisitorMelliCode"") VALUES ('" & id.ToString & "',2,2,'علی رضایی','0012345678')")
+        Dim barcode = Psql("SELECT ""FactureDate""::text||""FactureTime""::text||""FactureNumber""::text FROM ""Factures""")
+        OnUi(Sub()
+                 mf.BrowseButton.PerformClick()
+                 Using d As New Dialogs(Sub(f) CType(f, SelectedFacture).AcceptRequestButt.PerformClick(), Press("OK"))
+                     DoubleClickCell(mf.DetailsGrid, mf.FactureNumberColumn, 0)
+                     Assert.Contains("استرداد این بلیط با موفقیت ثبت شد. ", d.Shown)
+                 End Using
+             End Sub)
+        Assert.Equal("1", Psql("SELECT ""Refunded"" FROM ""Factures"""))
+        ' Print: the pledge letter yes, printer and page dialogs OK, the visitor's receipt no.
+        Dim letter = PrintedText(Sub() OnUi(Sub()
+                                                Using New Dialogs(Sub(f) CType(f, SelectedFacture).PrintRequestButt.PerformClick(), Press("Yes"), Press("OK"), Press("OK"), Press("No"), Press("OK"))
+                                                    DoubleClickCell(mf.DetailsGrid, mf.FactureNumberColumn, 0)
+                                                End Using
+                                            End Sub))
+        Assert.Contains(barcode, letter)
+    End Sub
+
+    <Fact>
+    Public Sub ChartsAreDrawnFromTheReportGrids()
+        Dim mf = StartAsManager(AddressOf ThreeSales)
+        OnUi(Sub()
+                 mf.BreakdownCheckBox.Checked = True
+                 mf.SecondaryButton.PerformClick()
+                 mf.PrimaryButton.PerformClick()
+                 Dim chart = mf.ChartPanel.Controls.OfType(Of Chart)().Single()
+                 Assert.Equal({3000.0, 1200.0}, chart.Series("فروش").Points.Select(Function(p) p.YValue))
+                 mf.BrowseButton.PerformClick()
+                 mf.ResetButton.PerformClick()
+                 chart = mf.ChartPanel.Controls.OfType(Of Chart)().Single()
+                 Assert.Equal({130.0, 200.0, 90.0}, chart.Series("کل").Points.Select(Function(p) p.YValue))
+                 Assert.Equal({130.0, 0.0, 90.0}, chart.Series("نقد").Points.Select(Function(p) p.YValue))
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CsvExportHoldsTheGrid()
+        Dim mf = StartAsManager(AddressOf ThreeSales)
+        Dim file = Path.Combine(Path.GetTempPath(), "report-" & Guid.NewGuid.ToString("N") & ".csv")
+        OnUi(Sub()
+                 mf.BrowseButton.PerformClick()
+                 Using New Dialogs(Choose(file), Press("OK"))
+                     mf.ExportPaymentsButton.PerformClick()
+                 End Using
+             End Sub)
+        Dim lines = IO.File.ReadAllLines(file, Encoding.Unicode)
+        Assert.Equal(4, lines.Length)
+        Dim total = lines(0).Split(vbTab(0)).ToList().IndexOf("مبلغ کل")
+        Assert.Equal({"1300000", "2000000", "900000"}, lines.Skip(1).Select(Function(l) l.Split(vbTab(0))(total)))
+    End Sub
+
+    <Fact>
+    Public Sub PrintedReportShowsTheGridAndTheCashierName()
+        Dim mf = StartAsManager(AddressOf ThreeSales)
+        Dim header As String = Nothing
+        Dim report = PrintedText(Sub() OnUi(Sub()
+                                                mf.CheckBox4.Checked = True : mf.AllTicketsCheck.Checked = True
+                                                mf.DueCombo.SelectedValue = 2
+                                                mf.BrowseButton.PerformClick()
+                                                Using New Dialogs(Sub(f)
+                                                                      header = CType(f, PrintText).HeaderRightBox.Text
+                                                                      CType(f, PrintText).OkButton.PerformClick()
+                                                                  End Sub, Press("No"))
+                                                    mf.Button1.PerformClick()
+                                                End Using
+                                            End Sub))
+        Assert.Contains("صندوق‌دار: فروشنده", header)
+        Assert.Contains("1300000", report)
+        Assert.Contains("2000000", report)
+        Assert.DoesNotContain("900000", report)
+    End Sub
+
+    <Fact>
+    Public Sub BackupRestoredAfterALaterSaleBringsTheDatabaseBack()
+        Dim mf = StartAsManager(AddressOf ThreeSales)
+        Dim dir = Path.Combine(Path.GetTempPath(), "bak-" & Guid.NewGuid.ToString("N"))
+        Directory.CreateDirectory(dir)
+        OnUi(Sub()
+                 mf.MainTabs.SelectedTab = mf.GeneralSettingsTab
+                 Using d As New Dialogs(Choose(dir), Press("OK"))
+                     mf.CloseButton2.PerformClick()
+                     Assert.Contains("تهیه نسخه پشتیبان با موفقیت انجام شد.", d.Shown)
+                 End Using
+             End Sub)
+        Dim bak = Directory.GetFiles(dir, "Ticket*.bak").Single()
+        OnUi(Sub() Sell(2, 1, False, 1, 500000, 1))
+        Assert.Equal("4", Psql("SELECT count(*) FROM ""Factures"""))
+        ' Restore: no backup first, yes to the warning.
+        OnUi(Sub()
+                 Using d As New Dialogs(Choose(bak), Press("No"), Press("Yes"), Press("OK"))
+                     mf.PrintButton.PerformClick()
+                     Assert.Contains("بازیابی اطلاعات با موفقیت انجام شد.", d.Shown)
+                 End Using
+             End Sub)
+        Assert.Equal("3|4200000", Psql("SELECT count(*)||'|'||sum(""Payment"") FROM ""Factures"""))
+    End Sub
+
+    <Fact>
+    Public Sub CashierTotalsWithReprintedTickedNeedNoCountry()
+        Dim mf = StartAsManager(AddressOf ThreeSales)
+        Psql("UPDATE ""Factures"" SET ""ReprintTimes""=1 WHERE ""Payment""=900000")
+        OnUi(Sub()
+                 mf.ReprintedCheckBox.Checked = True
+                 mf.CheckBox1.Checked = True
+                 Assert.Equal({"900000", "900000"}, Col(mf.HistoryGrid2, "TotalPayment"))
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub PercentagesHoldInAnotherPriceUnit()
+        Dim mf = StartAsManager(AddressOf ThreeSales, ReceiptUtilities.SaleChannel.Counter) ' toman
+        OnUi(Sub()
+                 mf.BreakdownCheckBox.Checked = True
+                 mf.SecondaryButton.PerformClick()
+                 Assert.Equal("420,000", mf.ReferenceTextBox2.Text)
+                 Assert.Equal({"71", "29"}, Col(mf.OrdersGrid, "Percent"))
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub GroupedTotalsOverARangeNeedAGroupingOption()
+        Dim mf = StartAsManager(AddressOf ThreeSales)
+        OnUi(Sub()
+                 mf.DailyReportRadio.Checked = True
+                 Using d As New Dialogs()
+                     mf.SecondaryButton.PerformClick()
+                     Assert.Contains("بایستی یک گزینه را برای تفکیک انتخاب کنید!", d.Shown)
+                 End Using
+                 Assert.False(mf.OrdersGrid.Visible)
+             End Sub)
+    End Sub
+End Class

@@ -1,0 +1,151 @@
+' Booth sales paid in cash (issue 6, job 3): the booth clerk (2222) chooses museums and confirms;
+' SetPayBill settles in cash, DatabaseHelper.SaveOrder saves through SaveFacture and prints the
+' receipts (PrintDGV in Persian, PrintDGVEn for a foreign sale) to the CUPS PDF queue. Receipts are
+' read back with pdftotext and pdftoppm, their barcodes with ZXing.
+Imports System.IO
+Imports System.Reflection
+Imports App
+Imports TicketManager
+
+Public Class SaleTests
+    Private Shared ReadOnly Property Forms As TicketManager.My.MyProject.MyForms
+        Get
+            Return TicketManager.My.MyProject.Forms
+        End Get
+    End Property
+    Private Shared ReadOnly PdfDir As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
+
+    Private Shared Function Psql(sql As String) As String
+        Return Shell("PGPASSWORD=ticket psql -h localhost -U ticket -d TicketManager -tA -c '" & sql.Replace("'", "'\''") & "'").Trim()
+    End Function
+
+    Private Shared Function Pdfs() As String()
+        Return If(Directory.Exists(PdfDir), Directory.GetFiles(PdfDir, "*.pdf"), {})
+    End Function
+
+    ''' <summary>
+    ''' Booth 1 with museums 1 (500,000; foreign 2,000,000) and 2 (300,000); open all day, tickets
+    ''' valid 10 days; receipt flags (bit 0 GroupTicket, bit 1 SingleReceipt) as given. The clerk
+    ''' logs in, the museums are pressed for that many visitors (foreign sale when asked), the sale is
+    ''' confirmed and paid in cash. Returns the dialogs shown.
+    ''' </summary>
+    Private Shared Function Sell(flags As Integer, visitors As Integer, foreign As Boolean, ParamArray museums As Integer()) As List(Of String)
+        ResetAll()
+        Psql("INSERT INTO ""Museums"" (""MuseumID"",""Topic"",""Topic_En"",""Price"",""Price_Foreign"",""Active"",""Primary"",""LayOutIndex"",""Interval_Time"") VALUES (2,'کاخ','Palace',300000,900000,1,0,2,0);" &
+             "UPDATE ""Ticketbooths"" SET ""MuseumIDs""='\x0102'::bytea; UPDATE ""Settings"" SET ""Settings""='\x" & flags.ToString("x2") & "0a00059f0000'::bytea")
+        Dim shown As List(Of String) = Nothing
+        OnUi(Sub()
+                 Forms.Main.Show()
+                 Forms.Login.CloseButton.Visible = False
+                 Using New Dialogs(Sub(f)
+                                       Dim l = DirectCast(f, Login)
+                                       l.RollComboBox.SelectedValue = CByte(2)
+                                       l.PasswordTextBox.Text = "2222"
+                                       l.LoginButton.PerformClick()
+                                   End Sub)
+                     Forms.Login.ShowDialog(Forms.Main)
+                 End Using
+                 Try
+                     Dim booth = Forms.TicketOfficeForm
+                     If foreign Then booth.AmountRadio.Checked = True
+                     For Each m In museums
+                         Dim b = booth.ContentPanel2.Controls.OfType(Of Button)().First(Function(x) CInt(x.Tag) = m)
+                         GetType(Control).GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(b, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+                     Next
+                     booth.QuantityBox.Value = visitors
+                     Dim total = booth.EntryTextBox2.Text, payAmount As String = Nothing
+                     Dim pay As Action(Of Form) = Sub(f)
+                                                      Dim bill = DirectCast(f, SetPayBill)
+                                                      payAmount = bill.TotalPriceTextBox.Text & " " & bill.TotalPriceLabel.Text
+                                                      bill.SaveButton.PerformClick()
+                                                  End Sub
+                     Using d As New Dialogs(If(museums.Length = 0, {}, {pay}))
+                         booth.CommandButton5.PerformClick()
+                         shown = d.Shown
+                     End Using
+                     ' SetPayBill showed the booth's total in the price unit (Rial here).
+                     If museums.Length > 0 Then Assert.Equal(total & " مبلغ کل(ریال):", payAmount)
+                 Finally
+                     Forms.Main.Close()
+                     Forms.Login.Dispose()
+                 End Try
+             End Sub)
+        Return shown
+    End Function
+
+    ''' <summary>The ticket code the gate reads: date, time and number of the one facture; the per-visitor copy has a leading 0.</summary>
+    Private Shared Function TicketCode(ownCopy As Boolean) As String
+        Dim f = Psql("SELECT ""FactureDate"" || '|' || ""FactureTime"" || '|' || ""FactureNumber"" FROM ""Factures""").Split("|"c)
+        Return If(ownCopy, "", "0") & f(0) & CInt(f(1)).ToString("0000") & CInt(f(2)).ToString(If(ownCopy, "00000", "0000"))
+    End Function
+
+    ''' <summary>The text of each receipt printed since <paramref name="before"/> that carries the code, once CUPS has written them all.</summary>
+    Private Shared Function Receipts(before As String(), code As String, count As Integer) As List(Of String)
+        Dim found As New List(Of String)
+        Dim deadline = Now.AddSeconds(40)
+        Do
+            Threading.Thread.Sleep(500)
+            found = Pdfs().Except(before).Where(Function(p) Shell("pdftotext -layout '" & p & "' -").Contains(code)).ToList()
+        Loop Until found.Count >= count OrElse Now > deadline
+        Assert.Equal(count, found.Count)
+        Return found
+    End Function
+
+    Private Shared Function Barcode(pdf As String) As String
+        Dim png = Path.Combine(Path.GetTempPath(), "sale-receipt")
+        Shell("pdftoppm -r 150 -png -singlefile '" & pdf & "' " & png)
+        Using page As New Bitmap(png & ".png")
+            Dim reader As New ZXing.BarcodeReader()
+            reader.Options.TryHarder = True
+            Return reader.Decode(page)?.Text
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub CashSaleOfTwoMuseumsForThreeVisitorsSavesTheFactureAndPrintsAReceiptPerMuseum()
+        Dim before = Pdfs()
+        Assert.Equal({"SetPayBill"}, Sell(1, 3, False, 1, 2))
+        ' Cash (1), 3 x (500,000 + 300,000), domestic, by the clerk (user 2), valid 10 days.
+        Assert.Equal("1|1|2400000|0|2|10|6", Psql("SELECT ""FactureTypeID"" || '|' || ""PayBillTypeID"" || '|' || ""Payment"" || '|' || ""Foreign"" || '|' || ""CashierID_KioskID"" || '|' || ""ValidityTime"" || '|' || ""Number"" FROM ""Factures"""))
+        Assert.Equal("1|500000|3|0,2|300000|3|0", Psql("SELECT string_agg(""MuseumID"" || '|' || ""Price"" || '|' || ""Number"" || '|' || ""Discount"", ',' ORDER BY ""MuseumID"") FROM ""Facture_Item"""))
+        ' GroupTicket without SingleReceipt: one receipt per museum, each with the own-copy code.
+        Dim code = TicketCode(True)
+        Dim printed = Receipts(before, code, 2)
+        Dim texts = printed.Select(Function(p) Shell("pdftotext -layout '" & p & "' -")).ToList()
+        Assert.Contains(texts, Function(t) t.Contains("500,000") AndAlso t.Contains("1,500,000"))
+        Assert.Contains(texts, Function(t) t.Contains("300,000") AndAlso t.Contains("900,000"))
+        Assert.All(printed, Sub(p) Assert.Equal(code, Barcode(p)))
+    End Sub
+
+    <Fact>
+    Public Sub ForeignSaleIsSavedAtTheForeignPriceAndPrintsTheEnglishReceipt()
+        Dim before = Pdfs()
+        Sell(1, 1, True, 1)
+        Assert.Equal("1|2000000", Psql("SELECT ""Foreign"" || '|' || ""Payment"" FROM ""Factures"""))
+        Assert.Equal("1|2000000|1", Psql("SELECT ""MuseumID"" || '|' || ""Price"" || '|' || ""Number"" FROM ""Facture_Item"""))
+        Dim code = TicketCode(True)
+        Dim receipt = Receipts(before, code, 1).Single()
+        Dim text = Shell("pdftotext -layout '" & receipt & "' -")
+        Assert.Contains("National Museum", text)
+        Assert.Contains("Total Price", text)
+        Assert.Contains("2,000,000", text)
+        Assert.Equal(code, Barcode(receipt))
+    End Sub
+
+    <Fact>
+    Public Sub SaleWithNothingChosenIsRefused()
+        Assert.Equal({"هیچ موردی انتخاب نشده است!"}, Sell(1, 3, False))
+        Assert.Equal("0", Psql("SELECT count(*) FROM ""Factures"""))
+    End Sub
+
+    ''' <summary>Without GroupTicket each visitor gets receipts with the copy code (leading 0); SingleReceipt puts all museums on one.</summary>
+    <Theory>
+    <InlineData(3, True, 1)>
+    <InlineData(2, False, 3)>
+    <InlineData(0, False, 6)>
+    Public Sub ReceiptsFollowTheGroupAndSingleReceiptSettings(flags As Integer, ownCopy As Boolean, receiptCount As Integer)
+        Dim before = Pdfs()
+        Sell(flags, 3, False, 1, 2)
+        Receipts(before, TicketCode(ownCopy), receiptCount)
+    End Sub
+End Class
