@@ -172,6 +172,8 @@ Friend Class SqlBatch
             Throw New SqlException(ex.MessageText, ex)
         Catch ex As NpgsqlException When TypeOf ex.InnerException Is TimeoutException
             Throw New SqlException("Timeout expired.  The timeout period elapsed prior to completion of the operation or the server is not responding.", ex)
+        Catch ex As NpgsqlException
+            Throw New SqlException("A transport-level error has occurred when receiving results from the server. (" & ex.Message & ")", ex)
         Finally
             For Each t In _tables.Values
                 Using drop As New NpgsqlCommand("DROP TABLE IF EXISTS " & t, _con.Inner)
@@ -672,9 +674,8 @@ Friend Class SqlBatch
         If Result Is Nothing AndAlso res.Names.Count > 0 Then Result = res
     End Sub
 
-    ''' <summary>Ends the database's other sessions (this program's idle pooled ones first), as SQL Server's OFFLINE/SINGLE_USER WITH ROLLBACK IMMEDIATE does.</summary>
+    ''' <summary>Ends the database's other sessions, as SQL Server's OFFLINE/SINGLE_USER WITH ROLLBACK IMMEDIATE does.</summary>
     Private Sub DropSessions(db As String)
-        NpgsqlConnection.ClearAllPools()
         _pending = New List(Of NpgsqlParameter) From {New NpgsqlParameter("db", db)}
         Scalar("SELECT count(pg_terminate_backend(pid)) FROM pg_stat_activity WHERE datname = @db AND pid <> pg_backend_pid()")
     End Sub

@@ -40,7 +40,8 @@ Public Class SqlConnection
 
     ''' <summary>SQL Server keys (Data Source = host[\instance][,port]; Initial Catalog; uid; password; Timeout) as Npgsql's.</summary>
     Friend Shared Function Parse(cs As String) As NpgsqlConnectionStringBuilder
-        Dim b As New NpgsqlConnectionStringBuilder With {.Host = "localhost", .Database = "postgres", .SearchPath = "dbo,pg_catalog,public"}
+        ' No pooling: a pooled session the database's re-creation ended would fail the next call.
+        Dim b As New NpgsqlConnectionStringBuilder With {.Host = "localhost", .Database = "postgres", .SearchPath = "dbo,pg_catalog,public", .Pooling = False}
         For Each part In If(cs, "").Split(";"c)
             Dim i = part.IndexOf("="c)
             If i < 0 Then Continue For

@@ -39,4 +39,30 @@ Public Class ChangeAppsetTests
              End Sub)
         Assert.Empty(Directory.GetFiles(_dir))
     End Sub
+    <Fact>
+    Public Sub SetupScriptBesideTheProgramRunsAgainstTheServerBatchByBatch()
+        Shell("bash 001_TicketManager/db/create-db.sh && bash 002_ChangeAppset/db/create-db.sh")
+        ' "test.txt" is one of the script names RunSetupScripts looks for beside the program.
+        Dim script = Path.Combine(Application.StartupPath, "test.txt")
+        File.WriteAllText(script, "use Melrerex" & vbLf & "GO" & vbLf &
+                          "INSERT INTO tblSetting (SettingName, SettingValue) VALUES (N'ScriptRow', 7)" & vbLf & "GO" & vbLf &
+                          "UPDATE tblSetting SET SettingValue = 1 WHERE SettingName = N'Option3'" & vbLf)
+        Try
+            OnUi(Sub()
+                     Using form As New ChangeAppset.ChangeAppset1(), answers As New Dialogs()
+                         form.Show()
+                         form.InputTextBoxSeven.Text = "localhost"
+                         form.InputTextBoxSix.Text = ""
+                         form.InputTextBoxNine.Text = "ticket"
+                         form.InputTextBoxEight.Text = "ticket"
+                         form.DatabaseTextBox.Text = "Melrerex"
+                         form.ActionButton122.PerformClick()
+                         Assert.Equal({"تم التغيير بنجاح"}, answers.Shown.ToArray())
+                     End Using
+                 End Sub)
+        Finally
+            File.Delete(script)
+        End Try
+        Assert.Equal("7" & vbLf & "1", Shell("PGPASSWORD=ticket psql -At -h localhost -U ticket -d Melrerex -c ""SELECT \""SettingValue\"" FROM dbo.\""tblSetting\"" WHERE \""SettingName\"" IN ('ScriptRow', 'Option3') ORDER BY 1 DESC""").Trim())
+    End Sub
 End Class

@@ -67,7 +67,7 @@ Public Class GateTests
         Dim gate = StartAsGate()
         OnUi(Sub()
                  Assert.Equal("بارکد معتبر نمی‌باشد!", Scan(gate, "123456"))
-                 Assert.Equal("بارکد معتبر نمی‌باشد!", Scan(gate, "12345678901234"))
+                 Assert.Equal("بارکد معتبر نمی‌باشد!", Scan(gate, "12345678901234567"))
                  Dim otherMuseum = Sell(2, 1)
                  Assert.Equal("این بلیط برای این موزه نیست!", Scan(gate, otherMuseum))
                  Dim cancelled = Sell(1, 1)

@@ -288,7 +288,7 @@ CREATE TABLE "Settings" (
 -- SaveFacture: saves an invoice under the client's FactureID (a second save of the same ID
 -- replaces its items and payment and keeps its number). The four lists are parallel,
 -- comma-separated: one Facture_Item per position (MuseumID, unit price, count, unit discount).
--- Payments = PayBillTypeID:Payment:RRN:CustomerPan. The number is the day's next FactureNumber;
+-- Payments = PayBillTypeID:Payment:RRN:CustomerPan (0 = no card). The number is the day's next FactureNumber;
 -- date and time are the server's (Jalali yyyyMMdd, hhmm). Returns the saved Factures row.
 CREATE FUNCTION "SaveFacture"("FactureID" uuid, "IDs" varchar, "Prices" varchar, "Numbers" varchar, "Discounts" varchar,
     "FactureTypeID" integer, "Discount" numeric, "PersonalID" integer, "CustomerCategoryID" smallint, "CustomerCode" integer,
@@ -317,7 +317,7 @@ BEGIN
   IF EXISTS (SELECT 1 FROM "Factures" f WHERE f."FactureID" = id) THEN
     DELETE FROM "Facture_Item" fi WHERE fi."FactureID" = id;
     UPDATE "Factures" f SET "PayBillTypeID" = coalesce(nullif(pay[1], '')::smallint, 0), "Payment" = nullif(pay[2], '')::bigint,
-      "RRN" = nullif(pay[3], ''), "CustomerPan" = nullif(pay[4], ''), "Discount" = "SaveFacture"."Discount", "Number" = total,
+      "RRN" = nullif(pay[3], ''), "CustomerPan" = nullif(nullif(pay[4], ''), '0'), "Discount" = "SaveFacture"."Discount", "Number" = total,
       "CustomerID" = cust, "CustomerCategoryID" = "SaveFacture"."CustomerCategoryID", "Foreign" = "SaveFacture"."Foreign",
       "ProvinceID" = "SaveFacture"."ProvinceID", "CountryID" = "SaveFacture"."CountryID",
       "PartnerCompanyID" = "SaveFacture"."PartnerCompanyID", "ValidityTime" = "SaveFacture"."ValidityTime"
@@ -329,7 +329,7 @@ BEGIN
       "ProvinceID", "PartnerCompanyID", "ValidityTime", "Number")
     VALUES (id, (SELECT coalesce(max(f."FactureNumber"), 0) + 1 FROM "Factures" f WHERE f."FactureDate" = today), today, now_hm, today,
       "SaveFacture"."FactureTypeID", "PersonalID", cust, "SaveFacture"."CustomerCategoryID", coalesce(nullif(pay[1], '')::smallint, 0),
-      nullif(pay[2], '')::bigint, "SaveFacture"."Discount", nullif(pay[3], ''), nullif(pay[4], ''), "SaveFacture"."Foreign",
+      nullif(pay[2], '')::bigint, "SaveFacture"."Discount", nullif(pay[3], ''), nullif(nullif(pay[4], ''), '0'), "SaveFacture"."Foreign",
       "SaveFacture"."CountryID", "SaveFacture"."ProvinceID", "SaveFacture"."PartnerCompanyID", "SaveFacture"."ValidityTime", total);
   END IF;
   FOR i IN 1 .. coalesce(array_length(ids, 1), 0) LOOP

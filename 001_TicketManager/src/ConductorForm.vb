@@ -29,7 +29,8 @@ Public Class ConductorForm
                 MuseumComboBox.DataSource = DatabaseHelper.ExecuteQuery("SELECT MuseumID,Topic FROM Museums WHERE Active=1 ORDER BY LayoutIndex", True, 30, True, True)
                 MuseumComboBox.DisplayMember = "Topic"
                 MuseumComboBox.ValueMember = "MuseumID"
-                MuseumComboBox.SelectedValue = ReceiptUtilities.Company.LeftMargin
+                ' MuseumID comes back as Byte (tinyint), and the combo matches values by type too.
+                MuseumComboBox.SelectedValue = CByte(ReceiptUtilities.Company.LeftMargin)
                 MuseumComboBox.Visible = True
                 LocationLabel.Visible = True
                 CheckTimer.Enabled = True
@@ -78,9 +79,9 @@ Public Class ConductorForm
                     End If
                 Next
 
-                ' At most the first 17 digits are used. The receipt prints the facture number
-                ' unpadded, so its codes are often shorter.
-                barcode = barcode.Substring(0, Math.Min(17, barcode.Length))
+                ' Only the first 17 digits are used. If fewer remain, Substring throws, the catch
+                ' logs it, and the status label keeps its old text.
+                barcode = barcode.Substring(0, 17)
                 ' A leading "0" is stripped. It also picks the second query below, which raises
                 ' UsedNumber instead of setting Used.
                 Dim bool As Boolean = (barcode.Substring(0, 1)) <> "0"

@@ -1,6 +1,8 @@
 -- The Melrerex database that ChangeAppset writes: the module flags (SaveSelection) and the trial
 -- start value computed from DefaultRodkhastFilePath (LoadRecords). PostgreSQL, served through the
 -- SQL Server stand-in in stubs/.
+CREATE SCHEMA dbo;
+SET search_path = dbo;
 CREATE TABLE "tblSetting" (
     "SettingName" varchar(50) PRIMARY KEY,
     "SettingValue" integer NOT NULL DEFAULT 0,
