@@ -62,7 +62,7 @@ Friend Class SqlSchema
         Using cmd As New NpgsqlCommand("SELECT c.table_name::text, c.column_name::text, coalesce(c.domain_name::text, ''), c.is_identity = 'YES' AND c.data_type = 'smallint', " &
             "c.is_identity = 'YES', EXISTS (SELECT 1 FROM information_schema.table_constraints t JOIN information_schema.key_column_usage k ON k.constraint_name = t.constraint_name AND k.table_schema = t.table_schema " &
             "WHERE t.constraint_type = 'PRIMARY KEY' AND t.table_schema = c.table_schema AND t.table_name = c.table_name AND k.column_name = c.column_name) " &
-            "FROM information_schema.columns c WHERE c.table_schema IN ('public', 'sys') " &
+            "FROM information_schema.columns c WHERE c.table_schema IN ('public', 'dbo', 'sys') " &
             "UNION ALL SELECT routine_name::text, NULL, '', false, false, false FROM information_schema.routines WHERE routine_schema IN ('public', 'dbo')", con.Inner)
             Using r = cmd.ExecuteReader()
                 While r.Read()
@@ -439,6 +439,12 @@ Friend Class SqlBatch
         Return sb.ToString()
     End Function
 
+    ''' <summary>Starts the parameters and written names of the next statement sent.</summary>
+    Private Sub Fresh()
+        _pending = New List(Of NpgsqlParameter)
+        _written = New Dictionary(Of String, String)
+    End Sub
+
     Private Function Param(name As String) As String
         If _tables.ContainsKey(name) Then Return _tables(name)
         Dim key = If(name.StartsWith("@@"), "p_" & name.Substring(2), name.TrimStart("@"c))
@@ -459,8 +465,7 @@ Friend Class SqlBatch
     ''' <summary>The statement as PostgreSQL text (UPDATE/INSERT/DELETE/SELECT restructured where T-SQL differs; a bare NULL column is int, as in SQL Server).</summary>
     Private Function Translate(stmt As List(Of Tok)) As String
         Dim t = Rewrite(stmt)
-        _pending = New List(Of NpgsqlParameter)
-        _written = New Dictionary(Of String, String)
+        Fresh()
         For i = 1 To t.Count - 1
             If t(i).Kind = TokKind.Str AndAlso t(i - 1).IsWord("AS") Then t(i) = New Tok(TokKind.QName, t(i).Text)
             If t(i).IsWord("NULL") AndAlso i + 1 < t.Count AndAlso t(i + 1).IsWord("AS") AndAlso (t(i - 1).IsSym(",") OrElse t(i - 1).IsWord("SELECT")) Then t(i) = Raw("CAST(NULL AS integer)")
@@ -543,7 +548,7 @@ Friend Class SqlBatch
     ''' <summary>Runs one statement; returns the rows an INSERT/UPDATE/DELETE affected, else -1.</summary>
     Private Function Exec(s As Stmt) As Integer
         If s.Cond IsNot Nothing Then
-            _pending = New List(Of NpgsqlParameter)
+            Fresh()
             If CInt(Scalar("SELECT CASE WHEN " & Emit(Rewrite(s.Cond)) & " THEN 1 ELSE 0 END")) = 1 Then
                 If s.ThenPart IsNot Nothing Then Return Exec(s.ThenPart)
             ElseIf s.ElsePart IsNot Nothing Then
@@ -558,8 +563,7 @@ Friend Class SqlBatch
                 For Each d In SplitList(t, 1, t.Count)
                     If d(1).IsWord("TABLE") Then
                         Dim name = "tv_" & d(0).Text.TrimStart("@"c)
-                        _pending = New List(Of NpgsqlParameter)
-                        _written = New Dictionary(Of String, String)
+                        Fresh()
                         Dim cols = SplitList(d, 3, d.Count - 1).Select(Function(c) Emit({c(0)}) & " " & MapType(c.Skip(1).ToList()))
                         NonQuery("CREATE TEMP TABLE " & name & " (" & String.Join(", ", cols) & ")")
                         _tables(d(0).Text) = name
@@ -594,8 +598,7 @@ Friend Class SqlBatch
                 Return -1
         End Select
         If t(0).IsWord("UPDATE") AndAlso t(1).IsWord("STATISTICS") Then
-            _pending = New List(Of NpgsqlParameter)
-            _written = New Dictionary(Of String, String)
+            Fresh()
             NonQuery("ANALYZE " & Emit(t.Skip(2)))
             Return -1
         End If
@@ -615,8 +618,7 @@ Friend Class SqlBatch
     ''' <summary>@a = expr [, @b = expr]: the values of SELECT expr, ...</summary>
     Private Sub Assign(t As List(Of Tok))
         Dim items = SplitList(t, 0, t.Count)
-        _pending = New List(Of NpgsqlParameter)
-        _written = New Dictionary(Of String, String)
+        Fresh()
         Dim sql = "SELECT " & String.Join(", ", items.Select(Function(x) Emit(Rewrite(x.Skip(2).ToList()))))
         Using cmd = Command(sql), r = cmd.ExecuteReader()
             r.Read()

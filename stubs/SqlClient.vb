@@ -25,9 +25,6 @@ Public Class SqlConnection
     Friend Inner As NpgsqlConnection
     Friend Pg As NpgsqlConnectionStringBuilder
 
-    Public Sub New()
-    End Sub
-
     Public Sub New(connectionString As String)
         Me.ConnectionString = connectionString
     End Sub
@@ -197,9 +194,6 @@ End Class
 Public Class SqlDataAdapter
     Public Property SelectCommand As SqlCommand
     Friend Builder As SqlCommandBuilder
-
-    Public Sub New()
-    End Sub
 
     Public Sub New(command As SqlCommand)
         SelectCommand = command

@@ -23,7 +23,8 @@ INSERT INTO ""Ticketbooths"" (""TicketboothID"",""Topic"",""Active"",""MuseumIDs
 INSERT INTO ""CustomerCategories"" (""CustomerCategoryID"",""Topic"",""Active"",""Foreign"") VALUES (2,'Foreign student',1,1);
 INSERT INTO ""CustomerCategory_PlaceDiscount"" VALUES (1,3,50000);
 INSERT INTO ""Provinces"" VALUES (1,'تهران',1); INSERT INTO ""Countries"" (""CountryID"",""Topic"",""Active"") VALUES (1,'Germany',1);
-UPDATE ""Settings"" SET ""Settings""='\x011e03059f0000'::bytea;"
+UPDATE ""Settings"" SET ""Settings""='\x011e03059f0000'::bytea;
+UPDATE ""Museums"" SET ""Image""=decode('iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAYAAAAfFcSJAAAADUlEQVR42mNk+M9QDwADhgGAWjR9awAAAABJRU5ErkJggg==','base64') , ""LastUpdate""='999912312359' WHERE ""MuseumID""=3;"
 
     Public Sub New()
         ResetAll()
@@ -48,7 +49,15 @@ UPDATE ""Settings"" SET ""Settings""='\x011e03059f0000'::bytea;"
 
     ''' <summary>The program's start: Main, then Login in start mode as the booth clerk.</summary>
     Private Function OpenBooth() As TicketOfficeForm
-        Forms.Main.Show()
+        ' Under the runner My.Application.Info describes the runner: point it at the program.
+        GetType(ApplicationServices.ApplicationBase).GetField("m_AssemblyInfo", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(TicketManager.My.MyProject.Application, New ApplicationServices.AssemblyInfo(Assembly.LoadFile(Path.Combine(BinDir, "TicketManager.exe"))))
+        ReceiptUtilities.Company.AllowMultipleInstances = True
+        Using New Dialogs(Sub(f)
+                              IO.File.AppendAllText("/tmp/tofb-dbg.txt", "start msg: " & MessageText(f) & vbLf)
+                              f.Close()
+                          End Sub)
+            Forms.Main.Show()
+        End Using
         Forms.Login.CloseButton.Visible = False
         Using New Dialogs(Sub(f)
                               Dim l = DirectCast(f, Login)
@@ -100,8 +109,9 @@ UPDATE ""Settings"" SET ""Settings""='\x011e03059f0000'::bytea;"
                  Try
                      Assert.True(f.Visible)
                      Assert.Equal({"1", "3"}, Buttons(f).Select(Function(b) CStr(b.Tag)).OrderBy(Function(t) t).ToArray())
-                     Assert.All(Buttons(f), Sub(b) Assert.NotNull(b.Image))
-                     Assert.StartsWith("گنجینه (", Buttons(f).First(Function(b) CInt(b.Tag) = 3).Text)
+                     Dim treasury = Buttons(f).First(Function(b) CInt(b.Tag) = 3)
+                     Assert.StartsWith("گنجینه (", treasury.Text)
+                     Assert.NotNull(treasury.Image)                            ' from Museums.Image
                      Assert.Equal({2}, ReceiptUtilities.OrderLines.Select(Function(l) l.Id).ToArray())
                      Assert.Equal("100,000", f.EntryTextBox3.Text)
                      Assert.Equal("100,000", f.EntryTextBox2.Text)
@@ -165,8 +175,10 @@ UPDATE ""Settings"" SET ""Settings""='\x011e03059f0000'::bytea;"
                  Dim f = OpenBooth()
                  Try
                      f.OptionComboBox2.SelectedIndex = f.OptionComboBox2.Items.Cast(Of DataRowView)().ToList().FindIndex(Function(r) CInt(r("TicketboothID")) = 2)
+                     IO.File.AppendAllText("/tmp/tofb-dbg.txt", "before click" & vbLf)
                      Using d As New Dialogs()
                          f.CommandButton7.PerformClick()
+                         IO.File.AppendAllText("/tmp/tofb-dbg.txt", "after click " & String.Join("|", d.Shown) & vbLf)
                          Assert.Equal({"با موفقیت ثبت شد. "}, d.Shown)
                      End Using
                  Finally

@@ -63,6 +63,11 @@ Public Class ChangeAppsetTests
         Finally
             File.Delete(script)
         End Try
-        Assert.Equal("7" & vbLf & "1", Shell("PGPASSWORD=ticket psql -At -h localhost -U ticket -d Melrerex -c ""SELECT \""SettingValue\"" FROM dbo.\""tblSetting\"" WHERE \""SettingName\"" IN ('ScriptRow', 'Option3') ORDER BY 1 DESC""").Trim())
+        Using cn As New SqlConnection("Data Source=localhost;Initial Catalog=Melrerex;uid=ticket;password=ticket")
+            Dim rows As New DataTable
+            Dim da As New SqlDataAdapter(New SqlCommand("SELECT SettingValue FROM tblSetting WHERE SettingName IN (N'ScriptRow', N'Option3') ORDER BY SettingValue DESC", cn))
+            da.Fill(rows)
+            Assert.Equal({7, 1}, rows.Rows.Cast(Of DataRow)().Select(Function(r) CInt(r(0))).ToArray())
+        End Using
     End Sub
 End Class

@@ -23,14 +23,14 @@ Public Class CoreTests
         OnUi(Sub()
                  ' Under the runner My.Application.Info describes the runner: point it at the program,
                  ' and let Main start beside other running copies.
-                 GetType(ApplicationServices.ApplicationBase).GetField("m_AssemblyInfo", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(TicketManager.My.MyProject.Application, New ApplicationServices.AssemblyInfo(Reflection.Assembly.LoadFile(Path.Combine(BinDir, "TicketManager.exe"))))
+                 GetType(ApplicationServices.ApplicationBase).GetField("m_AssemblyInfo", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(TicketManager.My.MyProject.Application, New ApplicationServices.AssemblyInfo(GetType(Main).Assembly))
                  ReceiptUtilities.Company.AllowMultipleInstances = True
                  Using New Dialogs()
                      TicketManager.My.MyProject.Forms.Main.Show()
                      lg = TicketManager.My.MyProject.Forms.Login
                      lg.CloseButton.Visible = False
                      lg.Show(TicketManager.My.MyProject.Forms.Main)
-                     lg.RollComboBox.SelectedValue = roll
+                     lg.RollComboBox.SelectedValue = CByte(roll)
                      lg.PasswordTextBox.Text = password
                      lg.LoginButton.PerformClick()
                  End Using
@@ -142,23 +142,5 @@ Public Class CoreTests
         Assert.Equal({10US, 3US}, {ReceiptUtilities.Company.TopMargin, ReceiptUtilities.Company.BottomMargin})
         Assert.Equal(32, ReceiptUtilities.Company.Margin)
         Assert.Equal(64, ReceiptUtilities.Company.Copies)
-    End Sub
-End Class
-Public Class CoreDebugTmp
-    <Fact>
-    Public Sub Dbg()
-        ResetAll()
-        OnUi(Sub()
-                 GetType(ApplicationServices.ApplicationBase).GetField("m_AssemblyInfo", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(TicketManager.My.MyProject.Application, New ApplicationServices.AssemblyInfo(Reflection.Assembly.LoadFile(IO.Path.Combine(BinDir, "TicketManager.exe"))))
-                 Console.WriteLine("DIR " & TicketManager.My.MyProject.Application.Info.DirectoryPath)
-                 Console.WriteLine(IO.File.Exists(TicketManager.My.MyProject.Application.Info.DirectoryPath & "\" & "Appett.ASI"))
-                 ReceiptUtilities.CopyWithoutHeader(TicketManager.My.MyProject.Application.Info.DirectoryPath & "\" & "Appett.ASI", TicketManager.My.MyProject.Application.Info.DirectoryPath & "\" & "AppSett.mdb")
-                 Console.WriteLine(IO.File.Exists(IO.Path.Combine(BinDir, "AppSett.mdb")))
-                 DatabaseHelper.ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=|DataDirectory|\AppSett.mdb;Persist Security Info=True;Jet OLEDB:Database Password='<database-password>'"
-                 Console.WriteLine(DatabaseHelper.LoadSettings() & DatabaseHelper.MessageText)
-                 Console.WriteLine(DatabaseHelper.LoadAppSettings() & DatabaseHelper.MessageText)
-                 Dim m = TicketManager.My.MyProject.Forms.Main
-                 Console.WriteLine("created")
-             End Sub)
     End Sub
 End Class

@@ -11,8 +11,9 @@ Public Class CustomerTests
         End Get
     End Property
 
+    ' The booth open all day (the Settings blob, as BoothTests has it) selling museum 1 as its entrance;
     ' Sara (code 1) and Reza (code 77) share the other phone 02199990000.
-    Private Const Customers As String = "UPDATE ""Museums"" SET ""Primary""=1, ""Price""=100000; " &
+    Private Const Customers As String = "UPDATE ""Settings"" SET ""Settings""='\x011e03059f0000'::bytea; UPDATE ""Museums"" SET ""Primary""=1, ""Price""=100000; " &
         "INSERT INTO ""Customers"" (""FullName"",""Phone"",""Mobile"",""Address"",""ElseTels"",""DiscountPercent"") VALUES ('Sara Ahmadi','02155551234','9121234567','Tehran Valiasr 12','02166661111,02199990000',15); " &
         "INSERT INTO ""Customers"" (""CustomerCode"",""FullName"",""Phone"",""Mobile"",""Address"",""ElseTels"",""DiscountPercent"") VALUES (77,'Reza Karimi','02133334444','9351112233','Karaj','02199990000',5);"
 
@@ -49,13 +50,21 @@ Public Class CustomerTests
         target.GetType().GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {e.GetType()}, Nothing).Invoke(target, {e})
     End Sub
 
+    ''' <summary>
+    ''' An answer run after the Dialogs timer's tick returns: Mono's timer does not tick again inside
+    ''' its own handler, so message boxes the answer opens are then answered too.
+    ''' </summary>
+    Private Shared Function Later(answer As Action(Of Form)) As Action(Of Form)
+        Return Sub(f) f.BeginInvoke(Sub() answer(f))
+    End Function
+
     ''' <summary>Runs the body on the booth screen; answers are queued for the dialogs it opens.</summary>
     Private Shared Function AtBooth(body As Action(Of TicketOfficeForm), ParamArray answers() As Action(Of Form)) As List(Of String)
         Dim shown As List(Of String) = Nothing
         OnUi(Sub()
                  Start(2, "2222")
                  Try
-                     Using d As New Dialogs(answers)
+                     Using d As New Dialogs(answers.Select(AddressOf Later).ToArray())
                          body(Forms.TicketOfficeForm)
                          shown = d.Shown
                      End Using
@@ -123,13 +132,13 @@ Public Class CustomerTests
                  Try
                      Dim mf = Forms.ManagerForm
                      mf.MainTabs.SelectedTab = mf.SummaryTabPage
-                     Using d As New Dialogs(Sub(f)
+                     Using d As New Dialogs(Later(Sub(f)
                                                 Dim a = DirectCast(f, AddCustomer)
                                                 loaded = a.Text & "|" & a.FirstNameTextBox.Text & "|" & a.MobileTextBox.Text & "|" & a.DiscountNumeric.Value & "|" & a.TelNumbersGrid.RowCount
                                                 a.AddressTextBox.Text = "Karaj"
                                                 Raise(a.TelNumbersGrid, "OnCellContentClick", New DataGridViewCellEventArgs(a.DeleteButtonColumn.Index, 0))
                                                 a.SaveButton.PerformClick()
-                                            End Sub)
+                                            End Sub))
                          Dim row = mf.AttachmentGrid.Rows.Cast(Of DataGridViewRow)().First(Function(r) CInt(r.Cells(mf.CustomerCodeColumn.Index).Value) = 1).Index
                          Raise(mf.AttachmentGrid, "OnCellContentClick", New DataGridViewCellEventArgs(mf.EditCustomerButtonColumn.Index, row))
                          Assert.Equal({"AddCustomer", "با موفقیت ثبت شد."}, d.Shown)

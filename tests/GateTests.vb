@@ -5,7 +5,17 @@ Imports App
 Imports TicketManager
 
 Public Class GateTests
-    Private Shared ReadOnly Forms As TicketManager.My.MyProject.MyForms = TicketManager.My.MyProject.Forms
+    Implements IDisposable
+    ''' <summary>My.Forms of the calling thread (the UI thread's, inside OnUi).</summary>
+    Private Shared ReadOnly Property Forms As TicketManager.My.MyProject.MyForms
+        Get
+            Return TicketManager.My.MyProject.Forms
+        End Get
+    End Property
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        OnUi(Sub() Forms.Main.Close())
+    End Sub
 
     Private Shared Function Psql(sql As String) As String
         Return Shell("PGPASSWORD=ticket psql -h localhost -U ticket -d TicketManager -tA -c '" & sql.Replace("'", "'\''") & "'").Trim()
@@ -26,7 +36,7 @@ Public Class GateTests
         Forms.Login.CloseButton.Visible = False
         Using New Dialogs(Sub(f)
                               Dim l = DirectCast(f, Login)
-                              l.RollComboBox.SelectedValue = CByte(1)
+                              l.RollComboBox.SelectedIndex = l.RollComboBox.Items.Cast(Of DataRowView)().ToList().FindIndex(Function(r) CInt(r("RollID")) = 1)
                               l.PasswordTextBox.Text = "1111"
                               l.LoginButton.PerformClick()
                           End Sub)
@@ -80,13 +90,15 @@ Public Class GateTests
     End Sub
 
     <Fact>
-    Public Sub CopyCodeCountsAnEntryWithoutUsingTheTicket()
+    Public Sub CopyCodeCountsEntriesWithoutUsingTheTicket()
         Dim gate = StartAsGate()
         OnUi(Sub()
-                 Dim code = Sell(1, 2)
-                 Assert.Equal("با موفقیت ثبت شد." & vbCrLf & "1 نفر", Scan(gate, "0" & code))
-                 Assert.Equal("1|", Psql("SELECT ""UsedNumber"" || '|' || COALESCE(""Used""::text,'') FROM ""Facture_Item"""))
-                 Assert.Equal("با موفقیت ثبت شد." & vbCrLf & "2 نفر", Scan(gate, code))
+                 ReceiptUtilities.Company.ShowCustomer = False
+                 Dim copy = Sell(1, 1)
+                 Assert.StartsWith("0", copy)
+                 Assert.Equal("با موفقیت ثبت شد." & vbCrLf & "1 نفر", Scan(gate, copy))
+                 Assert.Equal("با موفقیت ثبت شد." & vbCrLf & "1 نفر", Scan(gate, copy))
+                 Assert.Equal("2|", Psql("SELECT ""UsedNumber"" || '|' || COALESCE(""Used""::text,'') FROM ""Facture_Item"""))
              End Sub)
     End Sub
 

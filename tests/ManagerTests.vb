@@ -25,15 +25,20 @@ Public Class ManagerTests
         ResetAll()
     End Sub
 
-    ''' <summary>Main started, Login in start mode as role/password; returns the manager screen.</summary>
-    Private Shared Function StartAsManager(Optional password As String = "3333", Optional reset As Boolean = True) As ManagerForm
+    ''' <summary>Main started, Login in start mode as the manager; returns the manager screen.</summary>
+    Private Shared Function StartAsManager(Optional reset As Boolean = True) As ManagerForm
         If reset Then ResetDatabase()
         Dim mf As ManagerForm = Nothing
         OnUi(Sub()
                  If Not Forms.Main.Visible Then Forms.Main.Show()
+                 ' A restart: the screen of an earlier login closes first (OpenForm would close the
+                 ' very instance it is about to show).
+                 For Each child In Forms.Main.MdiChildren
+                     child.Close()
+                 Next
                  Forms.Login.Close()
                  Forms.Login.CloseButton.Visible = False
-                 Using New Dialogs(Login(password))
+                 Using New Dialogs(Login())
                      Forms.Login.ShowDialog(Forms.Main)
                  End Using
                  mf = Forms.ManagerForm
@@ -42,12 +47,12 @@ Public Class ManagerTests
         Return mf
     End Function
 
-    ''' <summary>Answers Login (start or verification mode) as role 3 with this password.</summary>
-    Private Shared Function Login(Optional password As String = "3333") As Action(Of Form)
+    ''' <summary>Answers Login (start or verification mode) as the manager, role 3.</summary>
+    Private Shared Function Login() As Action(Of Form)
         Return Sub(f)
                    Dim l = CType(f, Login)
                    l.RollComboBox.SelectedValue = CByte(3)
-                   l.PasswordTextBox.Text = password
+                   l.PasswordTextBox.Text = "3333"
                    l.LoginButton.PerformClick()
                End Sub
     End Function
@@ -66,6 +71,23 @@ Public Class ManagerTests
             g.EndEdit()
             Return d.Shown
         End Using
+    End Function
+
+    ''' <summary>Answers Mono's open-file dialog with this file.</summary>
+    Private Shared Function Choose(file As String) As Action(Of Form)
+        Return Sub(f)
+                   Dim owner = f.GetType().GetField("owner", Hidden).GetValue(f)
+                   CType(GetType(FileDialog).GetField("fileNameComboBox", Hidden).GetValue(owner), ComboBox).Text = file
+                   AllControls(f).OfType(Of Button)().First(Function(b) b.Text = "Open").PerformClick()
+               End Sub
+    End Function
+
+    Private Shared Function Png() As String
+        Dim file = IO.Path.Combine(IO.Path.GetTempPath(), "manager-" & Guid.NewGuid.ToString("N") & ".png")
+        Using b As New Bitmap(16, 16)
+            b.Save(file, Imaging.ImageFormat.Png)
+        End Using
+        Return file
     End Function
 
     Private Shared Function Table(g As DataGridView) As DataTable
@@ -278,6 +300,13 @@ Public Class ManagerTests
         OnUi(Sub()
                  mf.MainTabs.SelectedTab = mf.MuseumTab
                  Assert.Equal({"مبلغ باید مثبت باشد!"}, TypeCell(mf.ItemsGrid, mf.EstimateColumn2, 0, "-1"))
+                 ' The image cell takes a PNG from the file dialog and stamps LastUpdate; the grid saves it.
+                 Using New Dialogs(Choose(Png()))
+                     GetType(DataGridView).GetMethod("OnCellContentDoubleClick", Hidden).Invoke(mf.ItemsGrid, {New DataGridViewCellEventArgs(mf.AvatarColumn.Index, 0)})
+                 End Using
+                 Using New Dialogs()
+                     mf.MuseumsButton.PerformClick()
+                 End Using
                  Using d As New Dialogs(Sub(f)
                                             Dim m = CType(f, AddMuseum)
                                             m.TopicTextBox.Text = "کاخ"
@@ -302,6 +331,7 @@ Public Class ManagerTests
                      ClickCell(mf.ItemsGrid, mf.DetailsColumn, row)
                  End Using
              End Sub)
+        Assert.Equal("t|t", Psql("SELECT ""Image"" IS NOT NULL,""LastUpdate""<>'140001010000' FROM ""Museums"" WHERE ""MuseumID""=1"))
         Assert.Equal("350000|900000|t|2", Psql("SELECT ""Price"",""Price_Foreign"",""Image"" IS NOT NULL,""LayOutIndex"" FROM ""Museums"" WHERE ""Topic""='کاخ'"))
     End Sub
 
@@ -314,13 +344,13 @@ Public Class ManagerTests
                  mf.MainTabs.SelectedTab = mf.AdvancedSettingsTab
                  Table(mf.DataGridView1).Rows.Add(CByte(1), "تهران", True)
                  Table(mf.CountriesGrid).Rows.Add(CByte(1), "ایران", True, "IR")
-                 mf.MainTabs.SelectedTab = mf.DetailsTabPage
-                 Table(mf.PartnerCompaniesGrid).Rows.Add(Nothing, "همکار")
                  Using d As New Dialogs()
                      mf.Button3.PerformClick()
                      mf.Button4.PerformClick()
+                     mf.MainTabs.SelectedTab = mf.DetailsTabPage
+                     Table(mf.PartnerCompaniesGrid).Rows.Add(Nothing, "همکار")
                      mf.ConfirmButton.PerformClick()
-                     Assert.Equal(3, d.Shown.Where(Function(m) m = "تغییرات با موفقیت ثبت شد.").Count())
+                     Assert.Equal(Enumerable.Repeat("تغییرات با موفقیت ثبت شد.", 3), d.Shown)
                  End Using
              End Sub)
         Assert.Equal("تهران|ایران|همکار", Psql("SELECT p.""Topic"",c.""Topic"",h.""Topic"" FROM ""Provinces"" p,""Countries"" c,""PartnerCompanies"" h"))
@@ -338,6 +368,10 @@ Public Class ManagerTests
                  mf.ClosedRadioButton2.Checked = True : mf.ActiveCheckBox.Checked = True : mf.OpenRadioButton.Checked = True
                  mf.MinCountUpDown.Value = 7 : mf.PageSizeUpDown.Value = 15
                  mf.FirstPictureBox.Image = New Bitmap(8, 8)
+                 ' The icon's button (Atach2) fills the icon, not the logo.
+                 Using New Dialogs(Choose(Png()))
+                     mf.ExportButton.PerformClick()
+                 End Using
                  Using d As New Dialogs()
                      mf.SaveButton.PerformClick()
                      mf.ComboBox2.SelectedIndex = 0
@@ -345,7 +379,7 @@ Public Class ManagerTests
                      Assert.Equal({"تغییرات با موفقیت ثبت شد.", "با موفقیت ثبت شد. "}, d.Shown)
                  End Using
              End Sub)
-        Assert.Equal("موزه‌های ملی" & vbTab & vbTab & "museum.ir|خوش آمدید|15|t", Psql("SELECT ""HeritageName"",""HeaderTxt"",""AddedTime"",""Ima1"" IS NOT NULL FROM ""Settings"""))
+        Assert.Equal("موزه‌های ملی" & vbTab & vbTab & "museum.ir|خوش آمدید|15|t|t", Psql("SELECT ""HeritageName"",""HeaderTxt"",""AddedTime"",""Ima1"" IS NOT NULL,""Ima2"" IS NOT NULL FROM ""Settings"""))
         ' A restart starts from an empty profile and reads the settings back.
         ReceiptUtilities.Company = New ReceiptUtilities.CompanyProfile
         mf = StartAsManager(reset:=False)

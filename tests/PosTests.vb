@@ -6,7 +6,12 @@ Imports App
 Imports TicketManager
 
 Public Class PosTests
-    Private Shared ReadOnly Forms As TicketManager.My.MyProject.MyForms = TicketManager.My.MyProject.Forms
+    ''' <summary>My.Forms of the calling thread (the UI thread's, inside OnUi).</summary>
+    Private Shared ReadOnly Property Forms As TicketManager.My.MyProject.MyForms
+        Get
+            Return TicketManager.My.MyProject.Forms
+        End Get
+    End Property
     Private Shared ReadOnly TerminalExe As String = Path.Combine(RepoRoot, "stubs/Terminal/bin/Debug/net48/Terminal.exe")
 
     Private Shared Function Psql(sql As String) As String
@@ -26,7 +31,8 @@ Public Class PosTests
     ''' </summary>
     Private Shared Function SellByCard(price As Integer) As List(Of String)
         ResetAll()
-        Psql("UPDATE ""Museums"" SET ""Primary""=1, ""Price""=" & price)
+        ' The booth is open all day (Settings bytes 3-6: closing 1439, opening 0 minutes).
+        Psql("UPDATE ""Museums"" SET ""Primary""=1, ""Price""=" & price & "; UPDATE ""Settings"" SET ""Settings""='\x011e03059f0000'::bytea")
         If Not File.Exists(TerminalExe) Then Shell("dotnet build stubs/Terminal/Terminal.vbproj -nologo -v q")
         Dim terminal = Process.Start(New ProcessStartInfo("mono", """" & TerminalExe & """ 17000") With {.UseShellExecute = False})
         Try
@@ -37,7 +43,7 @@ Public Class PosTests
                      Forms.Login.CloseButton.Visible = False
                      Using New Dialogs(Sub(f)
                                            Dim l = DirectCast(f, Login)
-                                           l.RollComboBox.SelectedValue = CByte(2)
+                                           l.RollComboBox.SelectedIndex = l.RollComboBox.Items.Cast(Of DataRowView)().ToList().FindIndex(Function(r) CInt(r("RollID")) = 2)
                                            l.PasswordTextBox.Text = "2222"
                                            l.LoginButton.PerformClick()
                                        End Sub)

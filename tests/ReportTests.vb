@@ -10,12 +10,17 @@ Imports App
 Imports TicketManager
 
 Public Class ReportTests
+    Implements IDisposable
     Private Shared ReadOnly Forms As Global.TicketManager.My.MyProject.MyForms = Global.TicketManager.My.MyProject.Forms
     Private Shared ReadOnly PdfDir As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
     Private Const Hidden As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
 
+    Public Sub Dispose() Implements IDisposable.Dispose
+        OnUi(Sub() Forms.Main.Close())
+    End Sub
+
     Private Shared Function Psql(sql As String) As String
-        Return Shell("PGPASSWORD=ticket psql -h localhost -U ticket -d TicketManager -tA -c '" & sql.Replace("'", "'\''") & "'").Trim()
+        Return Shell("PGPASSWORD=ticket psql -h localhost -U ticket -d ${PGDATABASE:-TicketManager} -tA -c '" & sql.Replace("'", "'\''") & "'").Trim()
     End Function
 
     ''' <summary>A sale saved as the booth saves it: items given as museum, price, count; pay type 1 cash, 2 card.</summary>
@@ -42,15 +47,21 @@ Public Class ReportTests
         Psql("INSERT INTO ""Museums"" (""MuseumID"",""Topic"",""Price"",""Price_Foreign"",""Active"",""LayOutIndex"") VALUES (2,'کاخ',300000,900000,1,2)")
         Dim mf As ManagerForm = Nothing
         OnUi(Sub()
-                 If Not Forms.Main.Visible Then Forms.Main.Show()
-                 ReceiptUtilities.Company.Channel = unit ' as the PriceUnit setting sets it
-                 Forms.Login.Close()
-                 Forms.Login.Show()
-                 Forms.Login.RollComboBox.SelectedValue = CByte(3)
-                 Forms.Login.PasswordTextBox.Text = "3333"
-                 Forms.Login.LoginButton.PerformClick()
-                 Forms.Login.Close()
-                 If sales IsNot Nothing Then sales()
+                 ' Under the runner My.Application.Info describes the runner: point it at the program,
+                 ' and let Main start beside other running copies.
+                 GetType(ApplicationServices.ApplicationBase).GetField("m_AssemblyInfo", Hidden).SetValue(Global.TicketManager.My.MyProject.Application, New ApplicationServices.AssemblyInfo(Assembly.LoadFile(Path.Combine(BinDir, "TicketManager.exe"))))
+                 ReceiptUtilities.Company.AllowMultipleInstances = True
+                 Using New Dialogs()
+                     Forms.Main.Show()
+                     ReceiptUtilities.Company.Channel = unit ' as the PriceUnit setting sets it
+                     Forms.Login.CloseButton.Visible = False
+                     Forms.Login.Show(Forms.Main)
+                     Forms.Login.RollComboBox.SelectedValue = CByte(3)
+                     Forms.Login.PasswordTextBox.Text = "3333"
+                     Forms.Login.LoginButton.PerformClick()
+                     Forms.Login.Close()
+                     If sales IsNot Nothing Then sales()
+                 End Using
                  mf = Forms.ManagerForm
                  mf.MainTabs.SelectedTab = mf.SettingsTab
                  mf.CheckBox07.Checked = False

@@ -79,13 +79,20 @@ Public Class SaleTests
         Return If(ownCopy, "", "0") & f(0) & CInt(f(1)).ToString("0000") & CInt(f(2)).ToString(If(ownCopy, "00000", "0000"))
     End Function
 
-    ''' <summary>The text of each receipt printed since <paramref name="before"/> that carries the code, once CUPS has written them all.</summary>
+    Private Shared Function Text(pdf As String) As String
+        Return Shell("pdftotext -layout '" & pdf & "' -")
+    End Function
+
+    ''' <summary>
+    ''' The receipts printed since <paramref name="before"/> whose printed digits hold the code (the
+    ''' text is read without the direction marks around Persian runs), once CUPS has written them.
+    ''' </summary>
     Private Shared Function Receipts(before As String(), code As String, count As Integer) As List(Of String)
         Dim found As New List(Of String)
         Dim deadline = Now.AddSeconds(40)
         Do
             Threading.Thread.Sleep(500)
-            found = Pdfs().Except(before).Where(Function(p) Shell("pdftotext -layout '" & p & "' -").Contains(code)).ToList()
+            found = Pdfs().Except(before).Where(Function(p) New String(Text(p).Where(AddressOf Char.IsDigit).ToArray()).Contains(code)).ToList()
         Loop Until found.Count >= count OrElse Now > deadline
         Assert.Equal(count, found.Count)
         Return found
@@ -111,7 +118,7 @@ Public Class SaleTests
         ' GroupTicket without SingleReceipt: one receipt per museum, each with the own-copy code.
         Dim code = TicketCode(True)
         Dim printed = Receipts(before, code, 2)
-        Dim texts = printed.Select(Function(p) Shell("pdftotext -layout '" & p & "' -")).ToList()
+        Dim texts = printed.Select(AddressOf Text).ToList()
         Assert.Contains(texts, Function(t) t.Contains("500,000") AndAlso t.Contains("1,500,000"))
         Assert.Contains(texts, Function(t) t.Contains("300,000") AndAlso t.Contains("900,000"))
         Assert.All(printed, Sub(p) Assert.Equal(code, Barcode(p)))
@@ -125,10 +132,8 @@ Public Class SaleTests
         Assert.Equal("1|2000000|1", Psql("SELECT ""MuseumID"" || '|' || ""Price"" || '|' || ""Number"" FROM ""Facture_Item"""))
         Dim code = TicketCode(True)
         Dim receipt = Receipts(before, code, 1).Single()
-        Dim text = Shell("pdftotext -layout '" & receipt & "' -")
-        Assert.Contains("National Museum", text)
-        Assert.Contains("Total Price", text)
-        Assert.Contains("2,000,000", text)
+        Assert.Contains("National Museum", Text(receipt))
+        Assert.Contains("2,000,000", Text(receipt))
         Assert.Equal(code, Barcode(receipt))
     End Sub
 

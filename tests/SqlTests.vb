@@ -10,6 +10,7 @@ Public Class SqlTests
         ReceiptUtilities.CopyWithoutHeader(Path.Combine(BinDir, "Appett.ASI"), Path.Combine(BinDir, "AppSett.mdb"))
         DatabaseHelper.ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=|DataDirectory|\AppSett.mdb;Persist Security Info=True;Jet OLEDB:Database Password='x'"
         Assert.True(DatabaseHelper.LoadSettings())
+        File.Delete(Path.Combine(BinDir, "AppSett.mdb"))
     End Sub
 
     Private Function Rows(sql As String) As DataRowCollection

@@ -118,13 +118,18 @@ Public Module TestSupport
             _seen.Add(modal)
             Dim isBox = modal.GetType().Name = "MessageBoxForm"
             Shown.Add(If(isBox, MessageText(modal), modal.GetType().Name))
-            If _answers.Count > 0 Then
-                _answers.Dequeue()(modal)
-            ElseIf isBox Then
-                AllControls(modal).OfType(Of Button)().First().PerformClick()
-            Else
-                modal.DialogResult = DialogResult.Cancel
-            End If
+            ' Answered after this tick returns: Mono's timer does not tick again inside its own
+            ' handler, so a dialog that the answer opens would not be answered.
+            Dim answer = If(_answers.Count > 0, _answers.Dequeue(), Nothing)
+            modal.BeginInvoke(Sub()
+                                  If answer IsNot Nothing Then
+                                      answer(modal)
+                                  ElseIf isBox Then
+                                      AllControls(modal).OfType(Of Button)().First().PerformClick()
+                                  Else
+                                      modal.DialogResult = DialogResult.Cancel
+                                  End If
+                              End Sub)
         End Sub
 
         Public Sub Dispose() Implements IDisposable.Dispose

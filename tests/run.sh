@@ -8,7 +8,7 @@ dotnet build tests/Tests.vbproj -nologo -v q || exit 1
 out=tests/bin/Debug/net48
 runner=$(ls -d ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
 rm -f "$out/results.xml"
-xvfb-run -a -s "-screen 0 1024x768x24" mono "$runner" "$out/Tests.dll" -xml "$out/results.xml" -parallel none
+timeout 2400 xvfb-run -a -s "-screen 0 1024x768x24" mono "$runner" "$out/Tests.dll" -xml "$out/results.xml" -parallel none -noshadow
 rc=$?
 if [ -f "$out/results.xml" ]; then
   total=$(grep -o 'total="[0-9]*"' "$out/results.xml" | head -1 | grep -o '[0-9]*')

@@ -35,4 +35,4 @@ INSERT INTO "RequestTypes" ("RequestTypeID", "Topic") VALUES
  (1, 'ابطال'), (2, 'استرداد');
 
 -- A fresh install: no images, texts, ID1/ID2 or StartVal yet.
-INSERT INTO "Settings" ("AddedTime", "Settings") VALUES (0, '\x01000000000001'::bytea);
+INSERT INTO "Settings" ("AddedTime", "Settings") VALUES (0, '\x010000059f0000'::bytea);

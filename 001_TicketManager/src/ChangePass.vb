@@ -18,7 +18,8 @@ Public Class ChangePass
         RollComboBox.DataSource = DatabaseHelper.ExecuteQuery("SELECT * FROM Rolls WHERE Active=1", True, 30, True, True)
         RollComboBox.DisplayMember = "Topic"
         RollComboBox.ValueMember = "RollID"
-        RollComboBox.SelectedValue = RollID
+        ' RollID is tinyint (Byte) in the list; Mono's ComboBox matches SelectedValue with Equals.
+        RollComboBox.SelectedValue = CByte(RollID)
         ReceiptUtilities.SelectEnglishInput()
         If PassWord = False Then
             OldPasswordBox.Visible = False : OldPasswordLabel.Visible = False

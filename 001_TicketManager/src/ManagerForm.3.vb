@@ -60,6 +60,9 @@ Partial Public Class ManagerForm
 
         End If
 
+        ' The row being edited in the grid (not the empty new row) is committed to its table first,
+        ' as leaving the grid would do (the click does not always move the focus off it).
+        If grid.CurrentRow IsNot Nothing AndAlso Not grid.CurrentRow.IsNewRow Then BindingContext(grid.DataSource).EndCurrentEdit()
         ' On success the table is queried again, so the grid shows the rows as stored.
         If (DatabaseHelper.UpdateTable(grid.DataSource, "Select * FROM " & tableName)) Then
             MsgBox("تغییرات با موفقیت ثبت شد.", MsgBoxStyle.MsgBoxRtlReading, "ثبت")

@@ -50,10 +50,10 @@ Partial Public Class ManagerForm
                         ' most 500000 bytes.
                         Dim photodata(CInt(FileStream.Length - 1)) As Byte
                         FileStream.Read(photodata, 0, photodata.Length)
-                        ' GDI+ needs the source stream for the image's whole lifetime, so this
-                        ' MemoryStream is left open.
-                        Dim photoStream As New System.IO.MemoryStream(photodata)
-                        DGV.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = Image.FromStream(photoStream)
+                        ' The cell takes the file's bytes, the form its bound varbinary column
+                        ' stores (Mono's grid does not convert an Image into them); the image
+                        ' column shows them as the picture.
+                        DGV.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = photodata
                         FileStream.Close()
                     End If
                 End If

@@ -70,7 +70,7 @@ Partial Public Class PrintDGV
     ''' Loaded once when the class is first touched, so a missing Image/Hand.png file makes the
     ''' first use of any shared member throw TypeInitializationException.
     ''' </summary>
-    Private Shared HandImage As Image = Image.FromFile(AppDomain.CurrentDomain.BaseDirectory & "Image/Hand.png")
+    Private Shared HandImage As Image = Image.FromFile(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Image", "Hand.png"))
 
 
     Public Shared margins As New System.Drawing.Printing.Margins

@@ -507,7 +507,7 @@ Partial Public Class PrintDGVEn
     ''' Loaded when the class is first used. If Image/Hand.png is missing under the application
     ''' folder, that first use fails.
     ''' </summary>
-    Private Shared _LogoHand As Image = Image.FromFile(System.AppDomain.CurrentDomain.BaseDirectory + "Image/Hand.png")
+    Private Shared _LogoHand As Image = Image.FromFile(IO.Path.Combine(System.AppDomain.CurrentDomain.BaseDirectory, "Image", "Hand.png"))
     Public Shared margins As New Margins
 
     Public Shared NewFontHeader As New Font("Myriad Pro", 12, FontStyle.Bold)
