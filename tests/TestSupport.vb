@@ -5,6 +5,7 @@ Imports System.Reflection
 Imports System.Threading
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+<Assembly: TestSupport.DisposeFormsAfterEachTest>
 
 Public Module TestSupport
     ''' <summary>The checkout holding 001_TicketManager: above the test binaries, else above the current folder.</summary>
@@ -68,6 +69,22 @@ Public Module TestSupport
                    End Sub)
         If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
     End Sub
+
+    ''' <summary>Disposes every form a test left open, so the next test gets fresh default instances.</summary>
+    <AttributeUsage(AttributeTargets.Assembly)>
+    Public Class DisposeFormsAfterEachTestAttribute
+        Inherits Sdk.BeforeAfterTestAttribute
+
+        Public Overrides Sub After(methodUnderTest As MethodInfo)
+            If _ui Is Nothing Then Return
+            OnUi(Sub()
+                     For Each f In Application.OpenForms.Cast(Of Form)().ToList()
+                         f.Hide()
+                         f.Dispose()
+                     Next
+                 End Sub)
+        End Sub
+    End Class
 
     ''' <summary>Text of a message box form, as Mono's MessageBox keeps it.</summary>
     Public Function MessageText(f As Form) As String
