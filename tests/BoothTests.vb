@@ -64,9 +64,13 @@ UPDATE ""Museums"" SET ""Image""=decode('iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAYAAAA
                               l.RollComboBox.SelectedIndex = l.RollComboBox.Items.Cast(Of DataRowView)().ToList().FindIndex(Function(r) CInt(r("RollID")) = 2)
                               l.PasswordTextBox.Text = "2222"
                               l.LoginButton.PerformClick()
-                          End Sub)
+                          End Sub, Sub(f)
+                                       IO.File.AppendAllText("/tmp/tofb-dbg.txt", "login msg: " & MessageText(f) & vbLf)
+                                       Press("OK")(f)
+                                   End Sub)
             Forms.Login.ShowDialog(Forms.Main)
         End Using
+        IO.File.AppendAllText("/tmp/tofb-dbg.txt", "opened" & vbLf)
         Return Forms.TicketOfficeForm
     End Function
 
@@ -79,7 +83,7 @@ UPDATE ""Museums"" SET ""Image""=decode('iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAYAAAA
         Return f.ContentPanel2.Controls.OfType(Of Button)().Where(Function(b) b.Name.StartsWith("Ice_")).ToList()
     End Function
 
-    Private Shared Sub Press(b As Button)
+    Private Shared Sub PressMuseum(b As Button)
         GetType(Control).GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(b, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
     End Sub
 
@@ -131,19 +135,19 @@ UPDATE ""Museums"" SET ""Image""=decode('iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAYAAAA
                  Dim f = OpenBooth()
                  Try
                      Dim treasury = Buttons(f).First(Function(b) CInt(b.Tag) = 3)
-                     Press(treasury)
+                     PressMuseum(treasury)
                      Assert.Equal("280,000", f.EntryTextBox2.Text)          ' 100000 + 200000 - 20000
                      f.QuantityBox.Value = 3
                      Assert.Equal("840,000", f.EntryTextBox2.Text)
                      f.CategoryComboBox.SelectedIndex = 0                     ' category 1: 50000 off museum 3
                      Assert.Equal("750,000", f.EntryTextBox2.Text)
-                     Press(treasury)
+                     PressMuseum(treasury)
                      Assert.Equal("300,000", f.EntryTextBox2.Text)
                      ' Foreign: foreign prices and the museum's foreign discount.
                      f.AmountRadio.Checked = True
                      Assert.Equal({"Foreign student"}, f.CategoryComboBox.Items.Cast(Of DataRowView)().Select(Function(r) CStr(r("Topic"))).Take(1).ToArray())
                      Assert.Equal("400,000", f.EntryTextBox3.Text)
-                     Press(Buttons(f).First(Function(b) CInt(b.Tag) = 3))
+                     PressMuseum(Buttons(f).First(Function(b) CInt(b.Tag) = 3))
                      Assert.Equal("1,150,000", f.EntryTextBox2.Text)         ' 400000 + 800000 - 50000
                  Finally
                      CloseAll()
@@ -156,7 +160,7 @@ UPDATE ""Museums"" SET ""Image""=decode('iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAYAAAA
         OnUi(Sub()
                  Dim f = OpenBooth()
                  Try
-                     Press(Buttons(f).First(Function(b) CInt(b.Tag) = 3))
+                     PressMuseum(Buttons(f).First(Function(b) CInt(b.Tag) = 3))
                      f.QuantityBox.Value = 2
                      f.CommandButton6.PerformClick()
                      Assert.Equal("100,000", f.EntryTextBox2.Text)

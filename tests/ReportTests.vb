@@ -11,7 +11,12 @@ Imports TicketManager
 
 Public Class ReportTests
     Implements IDisposable
-    Private Shared ReadOnly Forms As Global.TicketManager.My.MyProject.MyForms = Global.TicketManager.My.MyProject.Forms
+    ' The program's default forms of the calling thread (My.Forms is per thread): use on the UI thread.
+    Private Shared ReadOnly Property Forms As Global.TicketManager.My.MyProject.MyForms
+        Get
+            Return Global.TicketManager.My.MyProject.Forms
+        End Get
+    End Property
     Private Shared ReadOnly PdfDir As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
     Private Const Hidden As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
 
@@ -133,6 +138,7 @@ Public Class ReportTests
                  Assert.Equal("2,200,000", mf.DiscountSummaryTextBox.Text)
                  mf.CashPaymentCheckBox.Checked = False : mf.MasterCheck.Checked = False
                  ' Totals per museum, local and foreign, with each museum's share of the whole.
+                 mf.MainTabs2.SelectedTab = mf.DateReportTab
                  mf.BreakdownCheckBox.Checked = True
                  mf.SecondaryButton.PerformClick()
                  Assert.Equal({"1000000", "1200000"}, Col(mf.OrdersGrid, "TPrice"))
@@ -140,7 +146,7 @@ Public Class ReportTests
                  Assert.Equal({"71", "29"}, Col(mf.OrdersGrid, "Percent"))
                  ' Totals by cashier, then the grand total row.
                  mf.CheckBox1.Checked = True
-                 Assert.Equal({"3300000", "900000", "4200000"}, Col(mf.HistoryGrid2, "TotalPayment").OrderBy(Function(v) v.Length).ThenByDescending(Function(v) v))
+                 Assert.Equal({"900000", "3300000", "4200000"}, Col(mf.HistoryGrid2, "TotalPayment").OrderBy(Function(v) CLng(v)))
                  Assert.Equal("3", Col(mf.HistoryGrid2, "TFactureNumber").Last())
              End Sub)
     End Sub
@@ -173,12 +179,14 @@ Public Class ReportTests
     Public Sub ChartsAreDrawnFromTheReportGrids()
         Dim mf = StartAsManager(AddressOf ThreeSales)
         OnUi(Sub()
+                 mf.MainTabs2.SelectedTab = mf.DateReportTab
                  mf.BreakdownCheckBox.Checked = True
                  mf.SecondaryButton.PerformClick()
                  mf.PrimaryButton.PerformClick()
                  Dim chart = mf.ChartPanel.Controls.OfType(Of Chart)().Single()
                  Assert.Equal({3000.0, 1200.0}, chart.Series("فروش").Points.Select(Function(p) p.YValue))
                  mf.BrowseButton.PerformClick()
+                 mf.MainTabs2.SelectedTab = mf.ArchiveTab
                  mf.ResetButton.PerformClick()
                  chart = mf.ChartPanel.Controls.OfType(Of Chart)().Single()
                  Assert.Equal({130.0, 200.0, 90.0}, chart.Series("کل").Points.Select(Function(p) p.YValue))
@@ -263,6 +271,7 @@ Public Class ReportTests
     Public Sub PercentagesHoldInAnotherPriceUnit()
         Dim mf = StartAsManager(AddressOf ThreeSales, ReceiptUtilities.SaleChannel.Counter) ' toman
         OnUi(Sub()
+                 mf.MainTabs2.SelectedTab = mf.DateReportTab
                  mf.BreakdownCheckBox.Checked = True
                  mf.SecondaryButton.PerformClick()
                  Assert.Equal("420,000", mf.ReferenceTextBox2.Text)
@@ -275,11 +284,12 @@ Public Class ReportTests
         Dim mf = StartAsManager(AddressOf ThreeSales)
         OnUi(Sub()
                  mf.DailyReportRadio.Checked = True
+                 mf.MainTabs2.SelectedTab = mf.DateReportTab
                  Using d As New Dialogs()
                      mf.SecondaryButton.PerformClick()
                      Assert.Contains("بایستی یک گزینه را برای تفکیک انتخاب کنید!", d.Shown)
                  End Using
-                 Assert.False(mf.OrdersGrid.Visible)
+                 Assert.Equal(0, mf.OrdersGrid.Rows.Count)
              End Sub)
     End Sub
 End Class

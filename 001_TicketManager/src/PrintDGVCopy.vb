@@ -90,7 +90,7 @@ Partial Public Class PrintDGVCopy
     ''' Image.FromFile runs whenever an instance is created, so a missing Image/Hand.png under the
     ''' application folder makes the constructor throw.
     ''' </summary>
-    Private HandImage As Image = Image.FromFile(AppDomain.CurrentDomain.BaseDirectory & "Image/Hand.png")
+    Private HandImage As Image = Image.FromFile(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Image/Hand.png"))
 
     Public Sub Print_DataGridView(ByVal dgv1 As DataGridView)
         Try

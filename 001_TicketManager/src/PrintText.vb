@@ -116,7 +116,7 @@ Public Class PrintText
     ''' Loaded when the shared fields are first initialized. If Image/Hand.png is missing beside the
     ''' executable, every use of the shared members fails with a TypeInitializationException.
     ''' </summary>
-    Private Shared HandImage As Image = Image.FromFile(AppDomain.CurrentDomain.BaseDirectory & "Image/Hand.png")
+    Private Shared HandImage As Image = Image.FromFile(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Image/Hand.png"))
     '' ------------------------------------------------------------------------------------------
     Public Shared WithEvents PrintDoc As New PrintDocument
 
