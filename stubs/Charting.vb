@@ -201,8 +201,9 @@ Namespace System.Windows.Forms.DataVisualization.Charting
                 Next
             Next
             If maxV = minV Then maxV = minV + 1
-            ' Plot rectangle, leaving room for the value axis, the slanted point labels and the axis titles.
-            Dim plot As New RectangleF(70, top + 10, Width - 90, Height - top - 10 - 110)
+            ' Plot rectangle, leaving room for the value axis, the slanted point labels and the axis
+            ' titles (at most a third of the height for the labels below).
+            Dim plot As New RectangleF(70, top + 10, Width - 90, Height - top - 10 - Math.Min(110, Height \ 3))
             If plot.Width <= 10 OrElse plot.Height <= 10 Then Return
             Dim yOf = Function(v As Double) CSng(plot.Bottom - (v - minV) / (maxV - minV) * plot.Height)
             g.DrawLine(Pens.Black, plot.Left, plot.Top, plot.Left, plot.Bottom)

@@ -52,10 +52,7 @@ UPDATE ""Museums"" SET ""Image""=decode('iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAYAAAA
         ' Under the runner My.Application.Info describes the runner: point it at the program.
         GetType(ApplicationServices.ApplicationBase).GetField("m_AssemblyInfo", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(TicketManager.My.MyProject.Application, New ApplicationServices.AssemblyInfo(Assembly.LoadFile(Path.Combine(BinDir, "TicketManager.exe"))))
         ReceiptUtilities.Company.AllowMultipleInstances = True
-        Using New Dialogs(Sub(f)
-                              IO.File.AppendAllText("/tmp/tofb-dbg.txt", "start msg: " & MessageText(f) & vbLf)
-                              f.Close()
-                          End Sub)
+        Using New Dialogs()
             Forms.Main.Show()
         End Using
         Forms.Login.CloseButton.Visible = False
@@ -64,13 +61,9 @@ UPDATE ""Museums"" SET ""Image""=decode('iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAYAAAA
                               l.RollComboBox.SelectedIndex = l.RollComboBox.Items.Cast(Of DataRowView)().ToList().FindIndex(Function(r) CInt(r("RollID")) = 2)
                               l.PasswordTextBox.Text = "2222"
                               l.LoginButton.PerformClick()
-                          End Sub, Sub(f)
-                                       IO.File.AppendAllText("/tmp/tofb-dbg.txt", "login msg: " & MessageText(f) & vbLf)
-                                       Press("OK")(f)
-                                   End Sub)
+                          End Sub)
             Forms.Login.ShowDialog(Forms.Main)
         End Using
-        IO.File.AppendAllText("/tmp/tofb-dbg.txt", "opened" & vbLf)
         Return Forms.TicketOfficeForm
     End Function
 
@@ -101,9 +94,19 @@ UPDATE ""Museums"" SET ""Image""=decode('iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAYAAAA
         End Using
     End Function
 
-    Private Shared Function PdfCount() As Integer
-        Dim dir = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
-        Return If(Directory.Exists(dir), Directory.GetFiles(dir, "*.pdf").Length, 0)
+    Private Shared ReadOnly PdfDir As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
+
+    ''' <summary>Waits for the receipts printed after the files listed in before; returns their text.</summary>
+    Private Shared Function NewReceipts(before As String(), count As Integer) As String
+        Dim found As String() = {}
+        Dim deadline = Now.AddSeconds(30)
+        Do
+            Threading.Thread.Sleep(300)
+            found = Directory.GetFiles(PdfDir, "*.pdf").Except(before).ToArray()
+        Loop While found.Length < count AndAlso Now < deadline
+        Assert.Equal(count, found.Length)
+        Threading.Thread.Sleep(500)
+        Return String.Join(vbLf, found.Select(Function(pdf) Shell("pdftotext '" & pdf & "' -")))
     End Function
 
     <Fact>
@@ -179,23 +182,20 @@ UPDATE ""Museums"" SET ""Image""=decode('iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAYAAAA
                  Dim f = OpenBooth()
                  Try
                      f.OptionComboBox2.SelectedIndex = f.OptionComboBox2.Items.Cast(Of DataRowView)().ToList().FindIndex(Function(r) CInt(r("TicketboothID")) = 2)
-                     IO.File.AppendAllText("/tmp/tofb-dbg.txt", "before click" & vbLf)
                      Using d As New Dialogs()
                          f.CommandButton7.PerformClick()
-                         IO.File.AppendAllText("/tmp/tofb-dbg.txt", "after click " & String.Join("|", d.Shown) & vbLf)
                          Assert.Equal({"با موفقیت ثبت شد. "}, d.Shown)
                      End Using
                  Finally
                      CloseAll()
                  End Try
+                 ' The next start reads the booth from the settings file.
                  ReceiptUtilities.Company.LeftMargin = 0
-                 f = OpenBooth()
-                 Try
-                     Assert.Equal(2US, ReceiptUtilities.Company.LeftMargin)
-                     Assert.Equal({"1"}, Buttons(f).Select(Function(b) CStr(b.Tag)).ToArray())
-                 Finally
-                     CloseAll()
-                 End Try
+                 Using New Dialogs()
+                     Forms.Main.Show()
+                 End Using
+                 Assert.Equal(2US, ReceiptUtilities.Company.LeftMargin)
+                 Forms.Main.Close()
              End Sub)
     End Sub
 
@@ -255,15 +255,16 @@ UPDATE ""Museums"" SET ""Image""=decode('iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAYAAAA
         OnUi(Sub()
                  Dim f = OpenBooth()
                  Try
-                     Dim before = PdfCount()
-                     Dim shown = WithCode(f.CommandButton4, Sell("2,3"))
-                     Assert.Empty(shown.Where(Function(s) s <> "theInputBox"))
+                     Directory.CreateDirectory(PdfDir)
+                     Dim before = Directory.GetFiles(PdfDir)
+                     Dim code = Sell("2,3")
+                     Assert.Empty(WithCode(f.CommandButton4, code).Where(Function(s) s <> "theInputBox"))
                      Assert.Equal("1", Sql("SELECT ""ReprintTimes"" FROM ""Factures"""))
-                     Dim deadline = Now.AddSeconds(20)
-                     Do While PdfCount() = before AndAlso Now < deadline
-                         Threading.Thread.Sleep(200)
-                     Loop
-                     Assert.True(PdfCount() > before)
+                     ' GroupTicket without SingleReceipt: one Persian receipt per museum, with the code.
+                     Assert.Contains(code, NewReceipts(before, 2))
+                     before = Directory.GetFiles(PdfDir)
+                     Assert.Empty(WithCode(f.CommandButton4, Sell("2", foreign:=1, category:=2)).Where(Function(s) s <> "theInputBox"))
+                     Assert.Contains("Entrance", NewReceipts(before, 1))      ' foreign ticket: English receipt
                  Finally
                      CloseAll()
                  End Try

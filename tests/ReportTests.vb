@@ -118,7 +118,8 @@ Public Class ReportTests
             If added.Length > 0 AndAlso added.All(Function(a) New FileInfo(a).Length > 0) Then Exit For
         Next
         Threading.Thread.Sleep(1000)
-        Return String.Join(vbLf, added.Select(Function(a) Shell("pdftotext '" & a & "' -")))
+        ' Glyphs come out spaced apart, so the text is compared without white space.
+        Return Text.RegularExpressions.Regex.Replace(String.Join("", added.Select(Function(a) Shell("pdftotext '" & a & "' -"))), "\s", "")
     End Function
 
     <Fact>
@@ -160,7 +161,7 @@ Public Class ReportTests
         Dim barcode = Psql("SELECT ""FactureDate""::text||""FactureTime""::text||""FactureNumber""::text FROM ""Factures""")
         OnUi(Sub()
                  mf.BrowseButton.PerformClick()
-                 Using d As New Dialogs(Sub(f) CType(f, SelectedFacture).AcceptRequestButt.PerformClick(), Press("OK"))
+                 Using d As New Dialogs(Sub(f) f.BeginInvoke(New Action(AddressOf CType(f, SelectedFacture).AcceptRequestButt.PerformClick)), Press("OK"))
                      DoubleClickCell(mf.DetailsGrid, mf.FactureNumberColumn, 0)
                      Assert.Contains("استرداد این بلیط با موفقیت ثبت شد. ", d.Shown)
                  End Using
@@ -168,7 +169,7 @@ Public Class ReportTests
         Assert.Equal("1", Psql("SELECT ""Refunded"" FROM ""Factures"""))
         ' Print: the pledge letter yes, printer and page dialogs OK, the visitor's receipt no.
         Dim letter = PrintedText(Sub() OnUi(Sub()
-                                                Using New Dialogs(Sub(f) CType(f, SelectedFacture).PrintRequestButt.PerformClick(), Press("Yes"), Press("OK"), Press("OK"), Press("No"), Press("OK"))
+                                                Using New Dialogs(Sub(f) f.BeginInvoke(New Action(AddressOf CType(f, SelectedFacture).PrintRequestButt.PerformClick)), Press("Yes"), Press("OK"), Press("OK"), Press("No"), Press("OK"))
                                                     DoubleClickCell(mf.DetailsGrid, mf.FactureNumberColumn, 0)
                                                 End Using
                                             End Sub))
@@ -226,9 +227,9 @@ Public Class ReportTests
                                                 End Using
                                             End Sub))
         Assert.Contains("صندوق‌دار: فروشنده", header)
-        Assert.Contains("1300000", report)
-        Assert.Contains("2000000", report)
-        Assert.DoesNotContain("900000", report)
+        ' The seller's two invoices: the grid rows, and the summary under them (3,300,000 of 4,200,000).
+        Assert.Contains("3,300,000", report)
+        Assert.DoesNotContain("4,200,000", report)
     End Sub
 
     <Fact>

@@ -294,6 +294,9 @@ Partial Public Class PrintDGVCopy
         Try
             Dim m As Rectangle = e.MarginBounds
             Dim g As Graphics = e.Graphics
+            ' Hundredths of an inch as points scaled by 0.72: Mono's printer graphics places text in
+            ' its default unit (Display) as if in points, away from the lines and boxes.
+            g.PageUnit = GraphicsUnit.Point : g.ScaleTransform(0.72F, 0.72F)
             Dim y As Single = m.Top
             Dim third As Single = m.Width / 3.0F
             lstPrintTex = New List(Of PrintTex)

@@ -311,7 +311,9 @@ Public Class PrintText
         End If
 
         Try
-
+            ' Hundredths of an inch as points scaled by 0.72: Mono's printer graphics places text in
+            ' its default unit (Display) as if in points, away from the lines and boxes.
+            e.Graphics.PageUnit = GraphicsUnit.Point : e.Graphics.ScaleTransform(0.72F, 0.72F)
 
             ss = ""
             SizeScale = 0
