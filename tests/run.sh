@@ -1,22 +1,36 @@
 #!/usr/bin/env bash
 # The README's test command: builds both programs, the stand-ins and the tests, and runs the
-# tests under Mono and Xvfb; prints "N passed, N failed" at the end.
+# tests under Mono and Xvfb, one runner per test class (each class starts the program afresh);
+# prints "N passed, N failed" at the end. Results are read from the runner's verbose lines, since
+# Mono may time out finalizing the test domain after the tests have run.
 set -uo pipefail
 cd "$(dirname "$0")/.."
 export MONO_IOMAP=all
 dotnet build tests/Tests.vbproj -nologo -v q || exit 1
 out=tests/bin/Debug/net48
 runner=$(ls -d ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
-rm -f "$out/results.xml"
-timeout 2400 xvfb-run -a -s "-screen 0 1024x768x24" mono "$runner" "$out/Tests.dll" -xml "$out/results.xml" -parallel none -noshadow
-rc=$?
-if [ -f "$out/results.xml" ]; then
-  total=$(grep -o 'total="[0-9]*"' "$out/results.xml" | head -1 | grep -o '[0-9]*')
-  failed=$(grep -o 'failed="[0-9]*"' "$out/results.xml" | head -1 | grep -o '[0-9]*')
-  skipped=$(grep -o 'skipped="[0-9]*"' "$out/results.xml" | head -1 | grep -o '[0-9]*')
-  echo "$((total - failed - skipped)) passed, $failed failed"
-else
-  echo "the test runner ended without writing its results"
-  exit 1
-fi
-exit $rc
+passed=0 failed=0
+# One X server for all the runs.
+display=:$(( 90 + RANDOM % 100 ))
+Xvfb "$display" -screen 0 1024x768x24 -nolisten tcp >/dev/null 2>&1 & xvfb=$!
+trap 'kill $xvfb 2>/dev/null' EXIT
+export DISPLAY=$display
+for i in $(seq 50); do xdpyinfo >/dev/null 2>&1 && break; sleep 0.2; done
+for class in $(grep -ho "^Public Class [A-Za-z]*Tests" tests/*.vb | awk '{print $3}' | sort); do
+  log="$out/$class.log"
+  for try in 1 2; do
+    timeout 1200 mono "$runner" "$out/Tests.dll" -class "Tests.$class" -parallel none -noshadow -verbose 2>&1 | tee "$log"
+    # Mono now and then fails to open the X display at start; such a run is repeated once.
+    grep -q "Parameter name: Display" "$log" || break
+  done
+  started=$(grep -c '\[STARTING\]' "$log")
+  finished=$(grep -c '\[FINISHED\]' "$log")
+  bad=$(grep -c '\[FAIL\]$' "$log")
+  if [ "$started" -eq 0 ] || [ "$started" -ne "$finished" ]; then
+    echo "$class: the test runner ended before its tests did"
+    bad=$((bad + started - finished + 1))
+  fi
+  passed=$((passed + finished - $(grep -c '\[FAIL\]$' "$log"))); failed=$((failed + bad))
+done
+echo "$passed passed, $failed failed"
+[ "$failed" -eq 0 ]
