@@ -599,10 +599,10 @@ Partial Public Class PrintDGV
         End Try
     End Sub
 
-    Private Const PageScale As Single = 0.72F
+    Friend Const PageScale As Single = 0.72F
 
     ''' <summary>The font that prints at f's size on the page PrintDoc_PrintPage scales by PageScale.</summary>
-    Private Shared Function OnPage(ByVal f As Font) As Font
+    Friend Shared Function OnPage(ByVal f As Font) As Font
         Return New Font(f.FontFamily, f.SizeInPoints / PageScale, f.Style, GraphicsUnit.Point)
     End Function
 
@@ -610,7 +610,7 @@ Partial Public Class PrintDGV
     ''' Room for one line of an OnPage font, in hundredths of an inch: its height at the enlarged
     ''' size, the height a line-limited layout asks for.
     ''' </summary>
-    Private Shared Function LineHeight(ByVal f As Font) As Single
+    Friend Shared Function LineHeight(ByVal f As Font) As Single
         Return f.GetHeight(100)
     End Function
 

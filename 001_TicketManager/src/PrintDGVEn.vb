@@ -141,31 +141,31 @@ Partial Public Class PrintDGVEn
             ' with the fonts enlarged by the same factor (OnPage): text and shapes then share one
             ' scale, also on Mono's print surface, which places text in points.
             g.PageUnit = GraphicsUnit.Point
-            g.ScaleTransform(PageScale, PageScale)
+            g.ScaleTransform(PrintDGV.PageScale, PrintDGV.PageScale)
             Dim b As Rectangle = e.MarginBounds
-            Dim HeaderFont As Font = OnPage(NewFontHeader), RowFont As Font = OnPage(NewFontRows), FooterFont As Font = OnPage(NewFontFooter1)
+            Dim HeaderFont As Font = PrintDGV.OnPage(NewFontHeader), RowFont As Font = PrintDGV.OnPage(NewFontRows), FooterFont As Font = PrintDGV.OnPage(NewFontFooter1)
             Dim y As Single = b.Top
             Dim table As DataTable = CType(datagrid.DataSource, DataTable)
             pr = New List(Of PrintTex)
             If FooterFinished Then
-                Dim TitleFont As Font = OnPage(New Font(NewFontHeader.FontFamily, NewFontHeader.Size + 2, FontStyle.Bold))
+                Dim TitleFont As Font = PrintDGV.OnPage(New Font(NewFontHeader.FontFamily, NewFontHeader.Size + 2, FontStyle.Bold))
                 If Logo IsNot Nothing Then g.DrawImage(Logo, b.Left, y, 60, 60)
-                pr.Add(New PrintTex With {.Text = MyName, .Font = TitleFont, .Brushes = Brushes.Black, .rect = New RectangleF(b.Left + 70, y + 10, b.Width - 70, LineHeight(TitleFont) * 2), .TextFormat = BGRowTopic1})
-                y += If(Logo IsNot Nothing, 65, LineHeight(TitleFont) * 2 + 10)
+                pr.Add(New PrintTex With {.Text = MyName, .Font = TitleFont, .Brushes = Brushes.Black, .rect = New RectangleF(b.Left + 70, y + 10, b.Width - 70, PrintDGV.LineHeight(TitleFont) * 2), .TextFormat = BGRowTopic1})
+                y += If(Logo IsNot Nothing, 65, PrintDGV.LineHeight(TitleFont) * 2 + 10)
                 For Each Message As String In {HeaderMessage, HeaderText}
                     If Message Is Nothing OrElse Message = "" Then Continue For
                     Dim Lines As Integer = Message.Split(vbLf).Length
-                    MardGapTitle = CShort(LineHeight(RowFont) * Lines + 6)
+                    MardGapTitle = CShort(PrintDGV.LineHeight(RowFont) * Lines + 6)
                     pr.Add(New PrintTex With {.Text = Message, .Font = RowFont, .Brushes = Brushes.Black, .rect = New RectangleF(b.Left, y, b.Width, MardGapTitle), .TextFormat = BGRowTopic1})
                     y += MardGapTitle
                 Next
-                Dim InfoHeight As Single = LineHeight(HeaderFont) + 4
+                Dim InfoHeight As Single = PrintDGV.LineHeight(HeaderFont) + 4
                 pr.Add(New PrintTex With {.Text = "No. " & PrintNumber, .Font = HeaderFont, .Brushes = Brushes.Black, .rect = New RectangleF(b.Left, y, b.Width / 3, InfoHeight), .TextFormat = BGRowTopic5})
                 pr.Add(New PrintTex With {.Text = PrintDate & "  " & PrintTime, .Font = RowFont, .Brushes = Brushes.Black, .rect = New RectangleF(b.Left + b.Width / 3, y, b.Width * 2 / 3, InfoHeight), .TextFormat = BGRowTopic6})
                 y += InfoHeight
                 If DeliveryTime <> "" Then
-                    pr.Add(New PrintTex With {.Text = "Visit time: " & DeliveryTime, .Font = RowFont, .Brushes = Brushes.Black, .rect = New RectangleF(b.Left, y, b.Width, LineHeight(RowFont) + 2), .TextFormat = BGRowTopic5})
-                    y += LineHeight(RowFont) + 2
+                    pr.Add(New PrintTex With {.Text = "Visit time: " & DeliveryTime, .Font = RowFont, .Brushes = Brushes.Black, .rect = New RectangleF(b.Left, y, b.Width, PrintDGV.LineHeight(RowFont) + 2), .TextFormat = BGRowTopic5})
+                    y += PrintDGV.LineHeight(RowFont) + 2
                 End If
                 y += 4
             End If
@@ -187,8 +187,8 @@ Partial Public Class PrintDGVEn
                 ColumnLefts.Add(x)
                 ColumnTitles.Add(col.Name)
             Next
-            Dim RowHeight As Single = LineHeight(RowFont) + 6
-            Dim HeadHeight As Single = LineHeight(HeaderFont) + 6
+            Dim RowHeight As Single = PrintDGV.LineHeight(RowFont) + 6
+            Dim HeadHeight As Single = PrintDGV.LineHeight(HeaderFont) + 6
             Dim GridTop As Single = y
             Dim Amount As Integer = ColumnTitles.IndexOf("TPrice")
             g.FillPath(Brushes.LightGray, GetRoundedRectangle(b.Left, y, b.Width, HeadHeight, 4))
@@ -197,7 +197,7 @@ Partial Public Class PrintDGVEn
             Next
             y += HeadHeight
             ' The footer block (barcode and footer text) must fit under the last row.
-            Dim FooterHeight As Single = 110 + LineHeight(FooterFont) * (PrintFooter.Split(vbLf).Length + 1)
+            Dim FooterHeight As Single = 110 + PrintDGV.LineHeight(FooterFont) * (PrintFooter.Split(vbLf).Length + 1)
             Dim SummaryStart As Integer = table.Rows.Count - TitleRowCount
             CurrentRow = rowStart
             While CurrentRow <= table.Rows.Count
@@ -231,8 +231,8 @@ Partial Public Class PrintDGVEn
             g.InterpolationMode = InterpolationMode.NearestNeighbor
             g.DrawImage(Barcode, New RectangleF(b.Left + (b.Width - 300) / 2, y, 300, 50))
             y += 52
-            g.DrawString(PrintBarcode, RowFont, Brushes.Black, New RectangleF(b.Left, y, b.Width, LineHeight(RowFont) * 2), BGRowCenter)
-            y += LineHeight(RowFont) + 4
+            g.DrawString(PrintBarcode, RowFont, Brushes.Black, New RectangleF(b.Left, y, b.Width, PrintDGV.LineHeight(RowFont) * 2), BGRowCenter)
+            y += PrintDGV.LineHeight(RowFont) + 4
             If PrintFooter.Trim() <> "" Then
                 g.DrawImage(_LogoHand, b.Left, y, 24, 24)
                 g.DrawString(PrintFooter, FooterFont, Brushes.Black, New RectangleF(b.Left + 28, y, b.Width - 28, b.Bottom - y), BGRowCenter)
@@ -245,21 +245,6 @@ Partial Public Class PrintDGVEn
             App.ReceiptUtilities.LogException(ex, False)
         End Try
     End Sub
-
-    Private Const PageScale As Single = 0.72F
-
-    ''' <summary>The font that prints at f's size on the page PrintDoc_PrintPage scales by PageScale.</summary>
-    Private Shared Function OnPage(ByVal f As Font) As Font
-        Return New Font(f.FontFamily, f.SizeInPoints / PageScale, f.Style, GraphicsUnit.Point)
-    End Function
-
-    ''' <summary>
-    ''' Room for one line of an OnPage font, in hundredths of an inch: its height at the enlarged
-    ''' size, the height a line-limited layout asks for.
-    ''' </summary>
-    Private Shared Function LineHeight(ByVal f As Font) As Single
-        Return f.GetHeight(100)
-    End Function
 
     Private Shared FinalColumns As New List(Of String)
     Private Shared VisibleColumns As New List(Of String)
