@@ -9,20 +9,25 @@ Public Class ChangeAppsetTests
     End Sub
 
     <Fact>
-    Public Sub SettingsFileIsWrappedAndUnwrappedByteExactAndTicketManagerReadsIt()
+    Public Sub ChosenSettingsFileIsUnwrappedAndWrappedBackByteExactAndTicketManagerReadsIt()
         Dim original As Byte() = Enumerable.Range(0, 3000).Select(Function(i) CByte((i * 37) Mod 256)).ToArray()
-        Dim plain = Path.Combine(_dir, "AppSett.xml")
+        Dim wrappedBytes = {CByte(&H47)}.Concat(original).Concat({CByte(0)}).ToArray()
         Dim wrapped = Path.Combine(_dir, "AppSett.Appset")
-        Dim back = Path.Combine(_dir, "back.xml")
-        File.WriteAllBytes(plain, original)
+        Dim plain = Path.Combine(_dir, "AppSett.xml")
+        File.WriteAllBytes(wrapped, wrappedBytes)
         OnUi(Sub()
-                 Using form As New ChangeAppset.ChangeAppset1()
-                     form.BuildTelsarexFormatFile(plain, wrapped)
-                     Assert.Equal({CByte(&H47)}.Concat(original).Concat({CByte(0)}).ToArray(), File.ReadAllBytes(wrapped))
-                     form.ReverseFile(wrapped, back)
+                 Using form As New ChangeAppset.ChangeAppset1(), answers As New Dialogs(Choose(wrapped))
+                     form.Show()
+                     form.ActionButtonSix.PerformClick()
+                     Assert.Equal(wrapped, form.FilePathTextBox.Text)
+                     form.ActionButtonSeven.PerformClick()
+                     Assert.Equal(original, File.ReadAllBytes(plain))
+                     form.ActionButtonEight.PerformClick()
+                     Assert.Equal({"DialogForm", "Done", "Done"}, answers.Shown.ToArray())
                  End Using
              End Sub)
-        Assert.Equal(original, File.ReadAllBytes(back))
+        Assert.Equal(wrappedBytes, File.ReadAllBytes(wrapped))
+        Assert.False(File.Exists(plain))
         ' TicketManager unwraps the same file the same way (Appett.ASI -> AppSett.mdb).
         Dim unwrapped = Path.Combine(_dir, "AppSett.mdb")
         App.ReceiptUtilities.CopyWithoutHeader(wrapped, unwrapped)
@@ -69,5 +74,31 @@ Public Class ChangeAppsetTests
             da.Fill(rows)
             Assert.Equal({7, 1}, rows.Rows.Cast(Of DataRow)().Select(Function(r) CInt(r(0))).ToArray())
         End Using
+    End Sub
+    <Fact>
+    Public Sub DatabaseIsRestoredFromAChosenBackupFile()
+        Shell("bash 001_TicketManager/db/create-db.sh && bash 002_ChangeAppset/db/create-db.sh")
+        Dim backup = Path.Combine(_dir, "Melrerex.sql")
+        Using cn As New SqlConnection("Data Source=localhost;Initial Catalog=Melrerex;uid=ticket;password=ticket")
+            cn.Open()
+            Call New SqlCommand("BACKUP DATABASE [Melrerex] TO DISK = N'" & backup & "'", cn).ExecuteNonQuery()
+            Call New SqlCommand("INSERT INTO tblSetting (SettingName, SettingValue) VALUES (N'Later', 1)", cn).ExecuteNonQuery()
+        End Using
+        OnUi(Sub()
+                 Using form As New ChangeAppset.ChangeAppset1(), answers As New Dialogs(Choose(backup))
+                     form.Show()
+                     form.InputTextBoxSeven.Text = "localhost"
+                     form.InputTextBoxSix.Text = ""
+                     form.InputTextBoxNine.Text = "ticket"
+                     form.InputTextBoxEight.Text = "ticket"
+                     form.DatabaseTextBox.Text = "Melrerex"
+                     form.ActionButton15.PerformClick()
+                     Assert.Equal({"DialogForm", "عملیات با موفقیت به اتمام رسید"}, answers.Shown.ToArray())
+                 End Using
+             End Sub)
+        Dim rows As New DataTable
+        Call New SqlDataAdapter(New SqlCommand("SELECT SettingName FROM tblSetting", New SqlConnection("Data Source=localhost;Initial Catalog=Melrerex;uid=ticket;password=ticket"))).Fill(rows)
+        Assert.Equal(16, rows.Rows.Count)
+        Assert.DoesNotContain("Later", rows.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0))))
     End Sub
 End Class

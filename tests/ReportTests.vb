@@ -88,20 +88,6 @@ Public Class ReportTests
         Return g.Rows.Cast(Of DataGridViewRow).Select(Function(r) Convert.ToString(r.Cells(c.Index).Value)).ToArray()
     End Function
 
-    ''' <summary>An answer for Mono's file and folder dialogs: picks this path, then OK/Save/Open.</summary>
-    Private Shared Function Choose(target As String) As Action(Of Form)
-        Return Sub(f)
-                   Dim owner = f.GetType().GetField("owner", Hidden).GetValue(f)
-                   If TypeOf owner Is FolderBrowserDialog Then
-                       CType(owner, FolderBrowserDialog).SelectedPath = target
-                       f.DialogResult = DialogResult.OK
-                   Else
-                       CType(GetType(FileDialog).GetField("fileNameComboBox", Hidden).GetValue(owner), ComboBox).Text = target
-                       AllControls(f).OfType(Of Button)().First(Function(b) b.Text = "Save" OrElse b.Text = "Open").PerformClick()
-                   End If
-               End Sub
-    End Function
-
     Private Shared Sub DoubleClickCell(g As DataGridView, column As DataGridViewColumn, row As Integer)
         GetType(DataGridView).GetMethod("OnCellDoubleClick", Hidden).Invoke(g, {New DataGridViewCellEventArgs(column.Index, row)})
     End Sub
@@ -149,6 +135,11 @@ Public Class ReportTests
                  mf.CheckBox1.Checked = True
                  Assert.Equal({"900000", "3300000", "4200000"}, Col(mf.HistoryGrid2, "TotalPayment").OrderBy(Function(v) CLng(v)))
                  Assert.Equal("3", Col(mf.HistoryGrid2, "TFactureNumber").Last())
+                 ' One museum: the invoices holding it, each amount rebuilt from that museum's items.
+                 mf.CheckBox1.Checked = False
+                 mf.CategoryComboBox.SelectedValue = CByte(2)
+                 mf.BrowseButton.PerformClick()
+                 Assert.Equal({"300000", "900000"}, Col(mf.DetailsGrid, "TPrice").OrderBy(Function(v) CLng(v)))
              End Sub)
     End Sub
 
@@ -173,7 +164,7 @@ Public Class ReportTests
                                                     DoubleClickCell(mf.DetailsGrid, mf.FactureNumberColumn, 0)
                                                 End Using
                                             End Sub))
-        Assert.Contains(barcode, letter)
+        Assert.True(Shows(letter, barcode))
     End Sub
 
     <Fact>
@@ -228,8 +219,8 @@ Public Class ReportTests
                                             End Sub))
         Assert.Contains("صندوق‌دار: فروشنده", header)
         ' The seller's two invoices: the grid rows, and the summary under them (3,300,000 of 4,200,000).
-        Assert.Contains("3,300,000", report)
-        Assert.DoesNotContain("4,200,000", report)
+        Assert.True(Shows(report, "3,300,000"))
+        Assert.False(Shows(report, "4,200,000"))
     End Sub
 
     <Fact>

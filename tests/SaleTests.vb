@@ -27,12 +27,14 @@ Public Class SaleTests
     ''' Booth 1 with museums 1 (500,000; foreign 2,000,000) and 2 (300,000); open all day, tickets
     ''' valid 10 days; receipt flags (bit 0 GroupTicket, bit 1 SingleReceipt) as given. The clerk
     ''' logs in, the museums are pressed for that many visitors (foreign sale when asked), the sale is
-    ''' confirmed and paid in cash. Returns the dialogs shown.
+    ''' confirmed and paid in cash, for partner company 1 when asked (the partner flag, which no
+    ''' setting fills, set by the test's own call). Returns the dialogs shown.
     ''' </summary>
-    Private Shared Function Sell(flags As Integer, visitors As Integer, foreign As Boolean, ParamArray museums As Integer()) As List(Of String)
+    Private Shared Function Sell(flags As Integer, visitors As Integer, foreign As Boolean, partner As Boolean, ParamArray museums As Integer()) As List(Of String)
         ResetAll()
         Psql("INSERT INTO ""Museums"" (""MuseumID"",""Topic"",""Topic_En"",""Price"",""Price_Foreign"",""Active"",""Primary"",""LayOutIndex"",""Interval_Time"") VALUES (2,'کاخ','Palace',300000,900000,1,0,2,0);" &
-             "UPDATE ""Ticketbooths"" SET ""MuseumIDs""='\x0102'::bytea; UPDATE ""Settings"" SET ""Settings""='\x" & flags.ToString("x2") & "0a00059f0000'::bytea")
+             "UPDATE ""Ticketbooths"" SET ""MuseumIDs""='\x0102'::bytea; UPDATE ""Settings"" SET ""Settings""='\x" & flags.ToString("x2") & "0a00059f0000'::bytea;INSERT INTO ""PartnerCompanies"" (""Topic"") VALUES ('همکار')")
+        ReceiptUtilities.Company.UsePartnersCategories = partner
         Dim shown As List(Of String) = Nothing
         OnUi(Sub()
                  Forms.Main.Show()
@@ -48,6 +50,7 @@ Public Class SaleTests
                  Try
                      Dim booth = Forms.TicketOfficeForm
                      If foreign Then booth.AmountRadio.Checked = True
+                     If partner Then booth.OptionComboBox4.SelectedValue = CByte(1)
                      For Each m In museums
                          Dim b = booth.ContentPanel2.Controls.OfType(Of Button)().First(Function(x) CInt(x.Tag) = m)
                          GetType(Control).GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(b, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
@@ -66,6 +69,7 @@ Public Class SaleTests
                      ' SetPayBill showed the booth's total in the price unit (Rial here).
                      If museums.Length > 0 Then Assert.Equal(total & " مبلغ کل(ریال):", payAmount)
                  Finally
+                     ReceiptUtilities.Company.UsePartnersCategories = False
                      Forms.Main.Close()
                      Forms.Login.Dispose()
                  End Try
@@ -103,6 +107,7 @@ Public Class SaleTests
         Shell("pdftoppm -r 150 -png -singlefile '" & pdf & "' " & png)
         Using page As New Bitmap(png & ".png")
             Dim reader As New ZXing.BarcodeReader()
+            reader.Options.PossibleFormats = {ZXing.BarcodeFormat.CODE_128}
             reader.Options.TryHarder = True
             Return reader.Decode(page)?.Text
         End Using
@@ -111,35 +116,35 @@ Public Class SaleTests
     <Fact>
     Public Sub CashSaleOfTwoMuseumsForThreeVisitorsSavesTheFactureAndPrintsAReceiptPerMuseum()
         Dim before = Pdfs()
-        Assert.Equal({"SetPayBill"}, Sell(1, 3, False, 1, 2))
-        ' Cash (1), 3 x (500,000 + 300,000), domestic, by the clerk (user 2), valid 10 days.
-        Assert.Equal("1|1|2400000|0|2|10|6", Psql("SELECT ""FactureTypeID"" || '|' || ""PayBillTypeID"" || '|' || ""Payment"" || '|' || ""Foreign"" || '|' || ""CashierID_KioskID"" || '|' || ""ValidityTime"" || '|' || ""Number"" FROM ""Factures"""))
+        Assert.Equal({"SetPayBill"}, Sell(1, 3, False, True, 1, 2))
+        ' Cash (1), 3 x (500,000 + 300,000), domestic, by the clerk (user 2), valid 10 days, partner 1.
+        Assert.Equal("1|1|2400000|0|2|10|6|1", Psql("SELECT ""FactureTypeID"" || '|' || ""PayBillTypeID"" || '|' || ""Payment"" || '|' || ""Foreign"" || '|' || ""CashierID_KioskID"" || '|' || ""ValidityTime"" || '|' || ""Number"" || '|' || ""PartnerCompanyID"" FROM ""Factures"""))
         Assert.Equal("1|500000|3|0,2|300000|3|0", Psql("SELECT string_agg(""MuseumID"" || '|' || ""Price"" || '|' || ""Number"" || '|' || ""Discount"", ',' ORDER BY ""MuseumID"") FROM ""Facture_Item"""))
         ' GroupTicket without SingleReceipt: one receipt per museum, each with the own-copy code.
         Dim code = TicketCode(True)
         Dim printed = Receipts(before, code, 2)
         Dim texts = printed.Select(AddressOf Text).ToList()
-        Assert.Contains(texts, Function(t) t.Contains("500,000") AndAlso t.Contains("1,500,000"))
-        Assert.Contains(texts, Function(t) t.Contains("300,000") AndAlso t.Contains("900,000"))
+        Assert.Contains(texts, Function(t) Shows(t, "500,000") AndAlso Shows(t, "1,500,000"))
+        Assert.Contains(texts, Function(t) Shows(t, "300,000") AndAlso Shows(t, "900,000"))
         Assert.All(printed, Sub(p) Assert.Equal(code, Barcode(p)))
     End Sub
 
     <Fact>
     Public Sub ForeignSaleIsSavedAtTheForeignPriceAndPrintsTheEnglishReceipt()
         Dim before = Pdfs()
-        Sell(1, 1, True, 1)
+        Sell(1, 1, True, False, 1)
         Assert.Equal("1|2000000", Psql("SELECT ""Foreign"" || '|' || ""Payment"" FROM ""Factures"""))
         Assert.Equal("1|2000000|1", Psql("SELECT ""MuseumID"" || '|' || ""Price"" || '|' || ""Number"" FROM ""Facture_Item"""))
         Dim code = TicketCode(True)
         Dim receipt = Receipts(before, code, 1).Single()
         Assert.Contains("National Museum", Text(receipt))
-        Assert.Contains("2,000,000", Text(receipt))
+        Assert.True(Shows(Text(receipt), "2,000,000"))
         Assert.Equal(code, Barcode(receipt))
     End Sub
 
     <Fact>
     Public Sub SaleWithNothingChosenIsRefused()
-        Assert.Equal({"هیچ موردی انتخاب نشده است!"}, Sell(1, 3, False))
+        Assert.Equal({"هیچ موردی انتخاب نشده است!"}, Sell(1, 3, False, False))
         Assert.Equal("0", Psql("SELECT count(*) FROM ""Factures"""))
     End Sub
 
@@ -150,7 +155,7 @@ Public Class SaleTests
     <InlineData(0, False, 6)>
     Public Sub ReceiptsFollowTheGroupAndSingleReceiptSettings(flags As Integer, ownCopy As Boolean, receiptCount As Integer)
         Dim before = Pdfs()
-        Sell(flags, 3, False, 1, 2)
+        Sell(flags, 3, False, False, 1, 2)
         Receipts(before, TicketCode(ownCopy), receiptCount)
     End Sub
 End Class

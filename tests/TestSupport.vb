@@ -102,6 +102,28 @@ Public Module TestSupport
                End Sub
     End Function
 
+    ''' <summary>An answer for Mono's file and folder dialogs: picks this path, then OK/Save/Open.</summary>
+    Public Function Choose(target As String) As Action(Of Form)
+        Return Sub(f)
+                   Dim owner = f.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)
+                   If TypeOf owner Is FolderBrowserDialog Then
+                       CType(owner, FolderBrowserDialog).SelectedPath = target
+                       f.DialogResult = DialogResult.OK
+                   Else
+                       CType(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(owner), ComboBox).Text = target
+                       AllControls(f).OfType(Of Button)().First(Function(b) b.Text = "Save" OrElse b.Text = "Open").PerformClick()
+                   End If
+               End Sub
+    End Function
+
+    ''' <summary>
+    ''' Whether printed text shows the amount or code. Where the PDF draws a glyph from a Type 3 font
+    ''' (mixed Persian and digit runs), pdftotext gives a control character for that digit.
+    ''' </summary>
+    Public Function Shows(printed As String, value As String) As Boolean
+        Return System.Text.RegularExpressions.Regex.IsMatch(printed, String.Concat(value.Select(Function(c) If(Char.IsDigit(c), "[" & c & "\x01-\x08\x0E-\x1F]", System.Text.RegularExpressions.Regex.Escape(c)))))
+    End Function
+
     Public Iterator Function AllControls(parent As Control) As IEnumerable(Of Control)
         For Each c As Control In parent.Controls
             Yield c

@@ -133,8 +133,7 @@ CREATE TABLE "CustomerCategories" (
   "Active" dbo.bit,
   "Foreign" dbo.bit,
   "DiscountPer" numeric(5,2),
-  "Discount" integer,
-  "PartnerCompanyID" dbo.tinyint);
+  "Discount" integer);
 
 CREATE TABLE "CustomerCategory_PlaceDiscount" (
   "CustomerCategoryID" dbo.tinyint,

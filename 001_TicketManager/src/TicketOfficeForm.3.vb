@@ -49,7 +49,7 @@ Partial Public Class TicketOfficeForm
                 InfoLabel14.Visible = False
                 OptionComboBox4.Visible = False
             Else
-                dt = DatabaseHelper.ExecuteQuery("SELECT Topic,PartnerCompanyID FROM CustomerCategories ORDER BY Topic", True, 30, True, True)
+                dt = DatabaseHelper.ExecuteQuery("SELECT Topic,PartnerCompanyID FROM PartnerCompanies ORDER BY Topic", True, 30, True, True)
                 ' A blank row with a null PartnerCompanyID is added after the sorted topics.
                 ' Selecting that row leaves no partner category chosen at start.
                 Dim dr As DataRow = dt.NewRow()

@@ -21,6 +21,14 @@ Partial Public Class ChangeAppset1
         Dim x As MsgBoxResult = MsgBox("Done", MsgBoxStyle.MsgBoxRtlReading, "Robin")
     End Sub
 
+    Private Sub OnBrowseClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ActionButtonSix.Click
+        ' The chosen wrapped settings file is the one the two conversion buttons work on.
+        If _openFileDialog2.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            _programFilesPath = _openFileDialog2.FileName
+            FilePathTextBox.Text = _programFilesPath
+        End If
+    End Sub
+
     Public Sub ReverseFile(ByVal convertedFileAddress As String, ByVal originalFileAddress As String)
         If FileIO.FileSystem.FileExists(convertedFileAddress) Then
             Try
