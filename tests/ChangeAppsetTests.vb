@@ -1,3 +1,5 @@
+' ChangeAppset (issue 12), driven through its form's buttons: the settings file chosen and converted
+' both ways, the setup scripts beside the program, and a database restored from a chosen backup.
 Imports System.IO
 
 Public Class ChangeAppsetTests
@@ -6,6 +8,16 @@ Public Class ChangeAppsetTests
     Public Sub New()
         If Directory.Exists(_dir) Then Directory.Delete(_dir, True)
         Directory.CreateDirectory(_dir)
+    End Sub
+
+    ''' <summary>Shows the form with its SQL boxes set to the local server, the sample login and the Melrerex database.</summary>
+    Private Shared Sub ShowConnectedToMelrerex(form As ChangeAppset.ChangeAppset1)
+        form.Show()
+        form.InputTextBoxSeven.Text = "localhost"
+        form.InputTextBoxSix.Text = ""
+        form.InputTextBoxNine.Text = "ticket"
+        form.InputTextBoxEight.Text = "ticket"
+        form.DatabaseTextBox.Text = "Melrerex"
     End Sub
 
     <Fact>
@@ -55,12 +67,7 @@ Public Class ChangeAppsetTests
         Try
             OnUi(Sub()
                      Using form As New ChangeAppset.ChangeAppset1(), answers As New Dialogs()
-                         form.Show()
-                         form.InputTextBoxSeven.Text = "localhost"
-                         form.InputTextBoxSix.Text = ""
-                         form.InputTextBoxNine.Text = "ticket"
-                         form.InputTextBoxEight.Text = "ticket"
-                         form.DatabaseTextBox.Text = "Melrerex"
+                         ShowConnectedToMelrerex(form)
                          form.ActionButton122.PerformClick()
                          Assert.Equal({"تم التغيير بنجاح"}, answers.Shown.ToArray())
                      End Using
@@ -86,12 +93,7 @@ Public Class ChangeAppsetTests
         End Using
         OnUi(Sub()
                  Using form As New ChangeAppset.ChangeAppset1(), answers As New Dialogs(Choose(backup))
-                     form.Show()
-                     form.InputTextBoxSeven.Text = "localhost"
-                     form.InputTextBoxSix.Text = ""
-                     form.InputTextBoxNine.Text = "ticket"
-                     form.InputTextBoxEight.Text = "ticket"
-                     form.DatabaseTextBox.Text = "Melrerex"
+                     ShowConnectedToMelrerex(form)
                      form.ActionButton15.PerformClick()
                      Assert.Equal({"DialogForm", "عملیات با موفقیت به اتمام رسید"}, answers.Shown.ToArray())
                  End Using
