@@ -6,12 +6,6 @@ Imports TicketManager
 Imports App
 
 Public Class BoothTests
-    Private Shared ReadOnly Property Forms As TicketManager.My.MyProject.MyForms
-        Get
-            Return TicketManager.My.MyProject.Forms          ' per thread: read on the UI thread
-        End Get
-    End Property
-
     ' Booth 1 sells the entrance museum 2 (Primary) and museums 1 and 3; booth 2 sells 1 and 2.
     ' Category 1 (domestic) gives 50000 off museum 3; category 2 is foreign. Open 00:00-23:59,
     ' tickets valid 30 days, 3 reprints (the SQL Settings blob).
@@ -52,18 +46,7 @@ UPDATE ""Museums"" SET ""Image""=decode('iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAYAAAA
         ' Under the runner My.Application.Info describes the runner: point it at the program.
         GetType(ApplicationServices.ApplicationBase).GetField("m_AssemblyInfo", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(TicketManager.My.MyProject.Application, New ApplicationServices.AssemblyInfo(Assembly.LoadFile(Path.Combine(BinDir, "TicketManager.exe"))))
         ReceiptUtilities.Company.AllowMultipleInstances = True
-        Using New Dialogs()
-            Forms.Main.Show()
-        End Using
-        Forms.Login.CloseButton.Visible = False
-        Using New Dialogs(Sub(f)
-                              Dim l = DirectCast(f, Login)
-                              l.RollComboBox.SelectedIndex = l.RollComboBox.Items.Cast(Of DataRowView)().ToList().FindIndex(Function(r) CInt(r("RollID")) = 2)
-                              l.PasswordTextBox.Text = "2222"
-                              l.LoginButton.PerformClick()
-                          End Sub)
-            Forms.Login.ShowDialog(Forms.Main)
-        End Using
+        StartAs(2, "2222")
         Return Forms.TicketOfficeForm
     End Function
 

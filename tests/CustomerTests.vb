@@ -5,12 +5,6 @@ Imports App
 Imports TicketManager
 
 Public Class CustomerTests
-    Private Shared ReadOnly Property Forms As TicketManager.My.MyProject.MyForms
-        Get
-            Return TicketManager.My.MyProject.Forms
-        End Get
-    End Property
-
     ' The booth open all day (the Settings blob, as BoothTests has it) selling museum 1 as its entrance;
     ' Sara (code 1) and Reza (code 77) share the other phone 02199990000.
     Private Const Customers As String = "UPDATE ""Settings"" SET ""Settings""='\x011e03059f0000'::bytea; UPDATE ""Museums"" SET ""Primary""=1, ""Price""=100000; " &
@@ -25,20 +19,6 @@ Public Class CustomerTests
     Private Shared Function Psql(sql As String) As String
         Return Shell("PGPASSWORD=ticket psql -h localhost -U ticket -d TicketManager -tA -c '" & sql.Replace("'", "'\''") & "'").Trim()
     End Function
-
-    ''' <summary>Main, then Login in start mode with this role and password; LoadFirstPage opens the role's screen.</summary>
-    Private Shared Sub Start(role As Byte, password As String)
-        Forms.Main.Show()
-        Forms.Login.CloseButton.Visible = False
-        Using New Dialogs(Sub(f)
-                              Dim l = DirectCast(f, Login)
-                              l.RollComboBox.SelectedValue = role
-                              l.PasswordTextBox.Text = password
-                              l.LoginButton.PerformClick()
-                          End Sub)
-            Forms.Login.ShowDialog(Forms.Main)
-        End Using
-    End Sub
 
     Private Shared Sub CloseAll()
         Forms.Main.Close()
@@ -62,7 +42,7 @@ Public Class CustomerTests
     Private Shared Function AtBooth(body As Action(Of TicketOfficeForm), ParamArray answers() As Action(Of Form)) As List(Of String)
         Dim shown As List(Of String) = Nothing
         OnUi(Sub()
-                 Start(2, "2222")
+                 StartAs(2, "2222")
                  Try
                      Using d As New Dialogs(answers.Select(AddressOf Later).ToArray())
                          body(Forms.TicketOfficeForm)
@@ -128,7 +108,7 @@ Public Class CustomerTests
     Public Sub ManagerEditLoadsTheCustomerAndSavesTheChangesKeepingTheRest()
         Dim loaded As String = Nothing
         OnUi(Sub()
-                 Start(3, "3333")
+                 StartAs(3, "3333")
                  Try
                      Dim mf = Forms.ManagerForm
                      mf.MainTabs.SelectedTab = mf.SummaryTabPage

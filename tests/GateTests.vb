@@ -6,13 +6,6 @@ Imports TicketManager
 
 Public Class GateTests
     Implements IDisposable
-    ''' <summary>My.Forms of the calling thread (the UI thread's, inside OnUi).</summary>
-    Private Shared ReadOnly Property Forms As TicketManager.My.MyProject.MyForms
-        Get
-            Return TicketManager.My.MyProject.Forms
-        End Get
-    End Property
-
     Public Sub Dispose() Implements IDisposable.Dispose
         OnUi(Sub() Forms.Main.Close())
     End Sub
@@ -32,16 +25,7 @@ Public Class GateTests
 
     Private Shared Function OpenGate() As ConductorForm
         If Forms.Main.Visible Then Forms.Main.Close()
-        Forms.Main.Show()
-        Forms.Login.CloseButton.Visible = False
-        Using New Dialogs(Sub(f)
-                              Dim l = DirectCast(f, Login)
-                              l.RollComboBox.SelectedIndex = l.RollComboBox.Items.Cast(Of DataRowView)().ToList().FindIndex(Function(r) CInt(r("RollID")) = 1)
-                              l.PasswordTextBox.Text = "1111"
-                              l.LoginButton.PerformClick()
-                          End Sub)
-            Forms.Login.ShowDialog(Forms.Main)
-        End Using
+        StartAs(1, "1111")
         Assert.True(Forms.ConductorForm.Visible, "gate screen not open")
         Return Forms.ConductorForm
     End Function

@@ -7,12 +7,6 @@ Imports App
 Imports TicketManager
 
 Public Class ManagerTests
-    ''' <summary>The default form instances of the calling thread (My.Forms is per thread): use on the UI thread.</summary>
-    Private Shared ReadOnly Property Forms As TicketManager.My.MyProject.MyForms
-        Get
-            Return TicketManager.My.MyProject.Forms
-        End Get
-    End Property
     Private Const Hidden As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
 
     Private Shared Function Psql(sql As String) As String

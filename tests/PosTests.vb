@@ -6,12 +6,6 @@ Imports App
 Imports TicketManager
 
 Public Class PosTests
-    ''' <summary>My.Forms of the calling thread (the UI thread's, inside OnUi).</summary>
-    Private Shared ReadOnly Property Forms As TicketManager.My.MyProject.MyForms
-        Get
-            Return TicketManager.My.MyProject.Forms
-        End Get
-    End Property
     Private Shared ReadOnly TerminalExe As String = Path.Combine(RepoRoot, "stubs/Terminal/bin/Debug/net48/Terminal.exe")
 
     Private Shared Function Psql(sql As String) As String
@@ -39,16 +33,7 @@ Public Class PosTests
             Threading.Thread.Sleep(1000)
             Dim shown As List(Of String) = Nothing
             OnUi(Sub()
-                     Forms.Main.Show()
-                     Forms.Login.CloseButton.Visible = False
-                     Using New Dialogs(Sub(f)
-                                           Dim l = DirectCast(f, Login)
-                                           l.RollComboBox.SelectedIndex = l.RollComboBox.Items.Cast(Of DataRowView)().ToList().FindIndex(Function(r) CInt(r("RollID")) = 2)
-                                           l.PasswordTextBox.Text = "2222"
-                                           l.LoginButton.PerformClick()
-                                       End Sub)
-                         Forms.Login.ShowDialog(Forms.Main)
-                     End Using
+                     StartAs(2, "2222")
                      Try
                          Using d As New Dialogs(Sub(f) DirectCast(f, SetPayBill).PayCardButton.PerformClick(),
                                                 Sub(f)

@@ -11,12 +11,6 @@ Imports TicketManager
 
 Public Class ReportTests
     Implements IDisposable
-    ' The program's default forms of the calling thread (My.Forms is per thread): use on the UI thread.
-    Private Shared ReadOnly Property Forms As Global.TicketManager.My.MyProject.MyForms
-        Get
-            Return Global.TicketManager.My.MyProject.Forms
-        End Get
-    End Property
     Private Shared ReadOnly PdfDir As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
     Private Const Hidden As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
 

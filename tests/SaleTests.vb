@@ -8,11 +8,6 @@ Imports App
 Imports TicketManager
 
 Public Class SaleTests
-    Private Shared ReadOnly Property Forms As TicketManager.My.MyProject.MyForms
-        Get
-            Return TicketManager.My.MyProject.Forms
-        End Get
-    End Property
     Private Shared ReadOnly PdfDir As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
 
     Private Shared Function Psql(sql As String) As String
@@ -37,16 +32,7 @@ Public Class SaleTests
         ReceiptUtilities.Company.UsePartnersCategories = partner
         Dim shown As List(Of String) = Nothing
         OnUi(Sub()
-                 Forms.Main.Show()
-                 Forms.Login.CloseButton.Visible = False
-                 Using New Dialogs(Sub(f)
-                                       Dim l = DirectCast(f, Login)
-                                       l.RollComboBox.SelectedValue = CByte(2)
-                                       l.PasswordTextBox.Text = "2222"
-                                       l.LoginButton.PerformClick()
-                                   End Sub)
-                     Forms.Login.ShowDialog(Forms.Main)
-                 End Using
+                 StartAs(2, "2222")
                  Try
                      Dim booth = Forms.TicketOfficeForm
                      If foreign Then booth.AmountRadio.Checked = True

@@ -124,6 +124,32 @@ Public Module TestSupport
         Return System.Text.RegularExpressions.Regex.IsMatch(printed, String.Concat(value.Select(Function(c) If(Char.IsDigit(c), "[" & c & "\x01-\x08\x0E-\x1F]", System.Text.RegularExpressions.Regex.Escape(c)))))
     End Function
 
+    ''' <summary>The program's default forms of the calling thread (My.Forms is per thread): use on the UI thread.</summary>
+    Friend ReadOnly Property Forms As Global.TicketManager.My.MyProject.MyForms
+        Get
+            Return Global.TicketManager.My.MyProject.Forms
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' The program's start, on the UI thread: Main, then Login in start mode answered with this role
+    ''' and password; LoadFirstPage opens the role's screen.
+    ''' </summary>
+    Public Sub StartAs(role As Byte, password As String)
+        Using New Dialogs()
+            Forms.Main.Show()
+        End Using
+        Forms.Login.CloseButton.Visible = False
+        Using New Dialogs(Sub(f)
+                              Dim l = DirectCast(f, Global.TicketManager.Login)
+                              l.RollComboBox.SelectedValue = role
+                              l.PasswordTextBox.Text = password
+                              l.LoginButton.PerformClick()
+                          End Sub)
+            Forms.Login.ShowDialog(Forms.Main)
+        End Using
+    End Sub
+
     Public Iterator Function AllControls(parent As Control) As IEnumerable(Of Control)
         For Each c As Control In parent.Controls
             Yield c

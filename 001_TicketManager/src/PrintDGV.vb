@@ -574,14 +574,7 @@ Partial Public Class PrintDGV
             End While
             g.DrawPath(Pens.Black, DrawRoundedCorners(b.Left, GridTop, b.Width, y - GridTop, 4))
 
-            ' The barcode the gate and the booth read back: date, time and number digits.
-            y += 10
-            Dim Barcode As Bitmap = CType(GetBarcodeImage(PrintBarcode, 300, 50), Bitmap)
-            g.InterpolationMode = Drawing2D.InterpolationMode.NearestNeighbor
-            g.DrawImage(Barcode, New RectangleF(b.Left + (b.Width - 300) / 2, y, 300, 50))
-            y += 52
-            g.DrawString(PrintBarcode, RowFont, Brushes.Black, New RectangleF(b.Left, y, b.Width, LineHeight(RowFont) * 2), sfCenterMid)
-            y += LineHeight(RowFont) + 4
+            y = DrawTicketBarcode(g, PrintBarcode, RowFont, b, y, sfCenterMid)
             If theScale = Scale.Large Then
                 Dim QR As Image = App.ReceiptUtilities.CreateQrCode(PrintBarcode, "Numeric", 0, "M", 3)
                 If QR IsNot Nothing Then g.DrawImage(QR, New RectangleF(b.Left + (b.Width - 80) / 2, y, 80, 80))
@@ -600,6 +593,20 @@ Partial Public Class PrintDGV
     End Sub
 
     Friend Const PageScale As Single = 0.72F
+
+    ''' <summary>
+    ''' Draws the barcode the gate and the booth read back (date, time and number digits) under y,
+    ''' with its digits below it; returns the y under them.
+    ''' </summary>
+    Friend Shared Function DrawTicketBarcode(ByVal g As Graphics, ByVal code As String, ByVal f As Font, ByVal b As Rectangle, ByVal y As Single, ByVal sf As StringFormat) As Single
+        y += 10
+        Dim Barcode As Bitmap = CType(GetBarcodeImage(code, 300, 50), Bitmap)
+        g.InterpolationMode = Drawing2D.InterpolationMode.NearestNeighbor
+        g.DrawImage(Barcode, New RectangleF(b.Left + (b.Width - 300) / 2, y, 300, 50))
+        y += 52
+        g.DrawString(code, f, Brushes.Black, New RectangleF(b.Left, y, b.Width, LineHeight(f) * 2), sf)
+        Return y + LineHeight(f) + 4
+    End Function
 
     ''' <summary>The font that prints at f's size on the page PrintDoc_PrintPage scales by PageScale.</summary>
     Friend Shared Function OnPage(ByVal f As Font) As Font

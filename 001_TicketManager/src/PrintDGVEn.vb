@@ -225,14 +225,7 @@ Partial Public Class PrintDGVEn
             End While
             g.DrawPath(Pens.Black, GetRoundedRectangle(b.Left, GridTop, b.Width, y - GridTop, 4))
 
-            ' The barcode the gate and the booth read back: date, time and number digits.
-            y += 10
-            Dim Barcode As Bitmap = CType(BarcodeImage(PrintBarcode, 300, 50), Bitmap)
-            g.InterpolationMode = InterpolationMode.NearestNeighbor
-            g.DrawImage(Barcode, New RectangleF(b.Left + (b.Width - 300) / 2, y, 300, 50))
-            y += 52
-            g.DrawString(PrintBarcode, RowFont, Brushes.Black, New RectangleF(b.Left, y, b.Width, PrintDGV.LineHeight(RowFont) * 2), BGRowCenter)
-            y += PrintDGV.LineHeight(RowFont) + 4
+            y = PrintDGV.DrawTicketBarcode(g, PrintBarcode, RowFont, b, y, BGRowCenter)
             If PrintFooter.Trim() <> "" Then
                 g.DrawImage(_LogoHand, b.Left, y, 24, 24)
                 g.DrawString(PrintFooter, FooterFont, Brushes.Black, New RectangleF(b.Left + 28, y, b.Width - 28, b.Bottom - y), BGRowCenter)
