@@ -117,10 +117,12 @@ Public Module TestSupport
     End Function
 
     ''' <summary>
-    ''' Whether printed text shows the amount or code. Where the PDF draws a glyph from a Type 3 font
-    ''' (mixed Persian and digit runs), pdftotext gives a control character for that digit.
+    ''' Whether printed text shows the amount or code, read without white space and direction marks
+    ''' (pdftotext may split a number). Where the PDF draws a glyph from a Type 3 font (mixed Persian
+    ''' and digit runs), pdftotext gives a control character for that digit.
     ''' </summary>
     Public Function Shows(printed As String, value As String) As Boolean
+        printed = System.Text.RegularExpressions.Regex.Replace(printed, "[\s\u200E\u200F\u202A-\u202E]", "")
         Return System.Text.RegularExpressions.Regex.IsMatch(printed, String.Concat(value.Select(Function(c) If(Char.IsDigit(c), "[" & c & "\x01-\x08\x0E-\x1F]", System.Text.RegularExpressions.Regex.Escape(c)))))
     End Function
 
