@@ -244,7 +244,7 @@ UPDATE ""Museums"" SET ""Image""=decode('iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAYAAAA
                      Assert.Empty(WithCode(f.CommandButton4, code).Where(Function(s) s <> "theInputBox"))
                      Assert.Equal("1", Sql("SELECT ""ReprintTimes"" FROM ""Factures"""))
                      ' GroupTicket without SingleReceipt: one Persian receipt per museum, with the code.
-                     Assert.Contains(code, NewReceipts(before, 2))
+                     Assert.True(Shows(NewReceipts(before, 2), code))
                      before = Directory.GetFiles(PdfDir)
                      Assert.Empty(WithCode(f.CommandButton4, Sell("2", foreign:=1, category:=2)).Where(Function(s) s <> "theInputBox"))
                      Assert.Contains("Entrance", NewReceipts(before, 1))      ' foreign ticket: English receipt

@@ -98,8 +98,7 @@ Public Class ReportTests
             If added.Length > 0 AndAlso added.All(Function(a) New FileInfo(a).Length > 0) Then Exit For
         Next
         Threading.Thread.Sleep(1000)
-        ' Glyphs come out spaced apart, so the text is compared without white space.
-        Return Text.RegularExpressions.Regex.Replace(String.Join("", added.Select(Function(a) Shell("pdftotext '" & a & "' -"))), "\s", "")
+        Return String.Join(vbLf, added.Select(Function(a) Shell("pdftotext '" & a & "' -")))
     End Function
 
     <Fact>

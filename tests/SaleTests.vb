@@ -74,15 +74,15 @@ Public Class SaleTests
     End Function
 
     ''' <summary>
-    ''' The receipts printed since <paramref name="before"/> whose printed digits hold the code (the
-    ''' text is read without the direction marks around Persian runs), once CUPS has written them.
+    ''' The receipts printed since <paramref name="before"/> whose text shows the code, once CUPS has
+    ''' written them.
     ''' </summary>
     Private Shared Function Receipts(before As String(), code As String, count As Integer) As List(Of String)
         Dim found As New List(Of String)
         Dim deadline = Now.AddSeconds(40)
         Do
             Threading.Thread.Sleep(500)
-            found = Pdfs().Except(before).Where(Function(p) New String(Text(p).Where(AddressOf Char.IsDigit).ToArray()).Contains(code)).ToList()
+            found = Pdfs().Except(before).Where(Function(p) Shows(Text(p), code)).ToList()
         Loop Until found.Count >= count OrElse Now > deadline
         Assert.Equal(count, found.Count)
         Return found

@@ -117,13 +117,13 @@ Public Module TestSupport
     End Function
 
     ''' <summary>
-    ''' Whether printed text shows the amount or code, read without white space and direction marks
-    ''' (pdftotext may split a number). Where the PDF draws a glyph from a Type 3 font (mixed Persian
-    ''' and digit runs), pdftotext gives a control character for that digit.
+    ''' Whether printed text shows the amount or code, read without direction marks. pdftotext may
+    ''' space a number's characters apart, and where the PDF draws a digit from a Type 3 font (mixed
+    ''' Persian and digit runs) it gives a control character or a space for that digit.
     ''' </summary>
     Public Function Shows(printed As String, value As String) As Boolean
-        printed = System.Text.RegularExpressions.Regex.Replace(printed, "[\s\u200E\u200F\u202A-\u202E]", "")
-        Return System.Text.RegularExpressions.Regex.IsMatch(printed, String.Concat(value.Select(Function(c) If(Char.IsDigit(c), "[" & c & "\x01-\x08\x0E-\x1F]", System.Text.RegularExpressions.Regex.Escape(c)))))
+        printed = System.Text.RegularExpressions.Regex.Replace(printed, "[\u200E\u200F\u202A-\u202E]", "")
+        Return System.Text.RegularExpressions.Regex.IsMatch(printed, String.Join("[ \t]*", value.Select(Function(c) If(Char.IsDigit(c), "[" & c & " \x01-\x08\x0E-\x1F]", System.Text.RegularExpressions.Regex.Escape(c)))))
     End Function
 
     ''' <summary>The program's default forms of the calling thread (My.Forms is per thread): use on the UI thread.</summary>
