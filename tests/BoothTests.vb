@@ -89,7 +89,7 @@ UPDATE ""Museums"" SET ""Image""=decode('iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAYAAAA
         Loop While found.Length < count AndAlso Now < deadline
         Assert.Equal(count, found.Length)
         Threading.Thread.Sleep(500)
-        Return String.Join(vbLf, found.Select(Function(pdf) Shell("pdftotext '" & pdf & "' -")))
+        Return String.Join(vbLf, found.Select(AddressOf PdfText))
     End Function
 
     <Fact>

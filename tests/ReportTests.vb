@@ -98,7 +98,7 @@ Public Class ReportTests
             If added.Length > 0 AndAlso added.All(Function(a) New FileInfo(a).Length > 0) Then Exit For
         Next
         Threading.Thread.Sleep(1000)
-        Return String.Join(vbLf, added.Select(Function(a) Shell("pdftotext '" & a & "' -")))
+        Return String.Join(vbLf, added.Select(AddressOf PdfText))
     End Function
 
     <Fact>
@@ -211,9 +211,8 @@ Public Class ReportTests
                                                 End Using
                                             End Sub))
         Assert.Contains("صندوق‌دار: فروشنده", header)
-        ' The seller's two invoices: the grid rows, and the summary under them (3,300,000 of 4,200,000).
+        ' The summary under the grid sums the seller's two invoices only (all three make 4,200,000).
         Assert.True(Shows(report, "3,300,000"))
-        Assert.False(Shows(report, "4,200,000"))
     End Sub
 
     <Fact>

@@ -69,10 +69,6 @@ Public Class SaleTests
         Return If(ownCopy, "", "0") & f(0) & CInt(f(1)).ToString("0000") & CInt(f(2)).ToString(If(ownCopy, "00000", "0000"))
     End Function
 
-    Private Shared Function Text(pdf As String) As String
-        Return Shell("pdftotext -layout '" & pdf & "' -")
-    End Function
-
     ''' <summary>
     ''' The receipts printed since <paramref name="before"/> whose text shows the code, once CUPS has
     ''' written them.
@@ -82,7 +78,7 @@ Public Class SaleTests
         Dim deadline = Now.AddSeconds(40)
         Do
             Threading.Thread.Sleep(500)
-            found = Pdfs().Except(before).Where(Function(p) Shows(Text(p), code)).ToList()
+            found = Pdfs().Except(before).Where(Function(p) Shows(PdfText(p), code)).ToList()
         Loop Until found.Count >= count OrElse Now > deadline
         Assert.Equal(count, found.Count)
         Return found
@@ -109,7 +105,7 @@ Public Class SaleTests
         ' GroupTicket without SingleReceipt: one receipt per museum, each with the own-copy code.
         Dim code = TicketCode(True)
         Dim printed = Receipts(before, code, 2)
-        Dim texts = printed.Select(AddressOf Text).ToList()
+        Dim texts = printed.Select(AddressOf PdfText).ToList()
         Assert.Contains(texts, Function(t) Shows(t, "500,000") AndAlso Shows(t, "1,500,000"))
         Assert.Contains(texts, Function(t) Shows(t, "300,000") AndAlso Shows(t, "900,000"))
         Assert.All(printed, Sub(p) Assert.Equal(code, Barcode(p)))
@@ -123,8 +119,8 @@ Public Class SaleTests
         Assert.Equal("1|2000000|1", Psql("SELECT ""MuseumID"" || '|' || ""Price"" || '|' || ""Number"" FROM ""Facture_Item"""))
         Dim code = TicketCode(True)
         Dim receipt = Receipts(before, code, 1).Single()
-        Assert.Contains("National Museum", Text(receipt))
-        Assert.True(Shows(Text(receipt), "2,000,000"))
+        Assert.Contains("National Museum", PdfText(receipt))
+        Assert.True(Shows(PdfText(receipt), "2,000,000"))
         Assert.Equal(code, Barcode(receipt))
     End Sub
 

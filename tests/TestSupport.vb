@@ -116,14 +116,20 @@ Public Module TestSupport
                End Sub
     End Function
 
+    ''' <summary>The text of a printed PDF in the order it is drawn (pdftotext -raw).</summary>
+    Public Function PdfText(pdf As String) As String
+        Return Shell("pdftotext -raw '" & pdf & "' -")
+    End Function
+
     ''' <summary>
-    ''' Whether printed text shows the amount or code, read without direction marks. pdftotext may
-    ''' space a number's characters apart, and where the PDF draws a digit from a Type 3 font (mixed
-    ''' Persian and digit runs) it gives a control character or a space for that digit.
+    ''' Whether printed text shows the amount or code (digits and commas), read without direction
+    ''' marks. pdftotext may space a number's characters apart, and where Ghostscript has stored a
+    ''' glyph in a Type 3 font (which glyphs depends on the printed date and time) it gives a control
+    ''' character or a space for that digit or comma.
     ''' </summary>
     Public Function Shows(printed As String, value As String) As Boolean
         printed = System.Text.RegularExpressions.Regex.Replace(printed, "[\u200E\u200F\u202A-\u202E]", "")
-        Return System.Text.RegularExpressions.Regex.IsMatch(printed, String.Join("[ \t]*", value.Select(Function(c) If(Char.IsDigit(c), "[" & c & " \x01-\x08\x0E-\x1F]", System.Text.RegularExpressions.Regex.Escape(c)))))
+        Return System.Text.RegularExpressions.Regex.IsMatch(printed, String.Join("[ \t]*", value.Select(Function(c) "[" & c & " \x01-\x1F]")))
     End Function
 
     ''' <summary>The program's default forms of the calling thread (My.Forms is per thread): use on the UI thread.</summary>
