@@ -41,18 +41,20 @@ UPDATE ""Museums"" SET ""Image""=decode('iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAYAAAA
         Return DatabaseHelper.FactureDate & "0930" & n.ToString("00000")
     End Function
 
-    ''' <summary>The program's start: Main, then Login in start mode as the booth clerk.</summary>
-    Private Function OpenBooth() As TicketOfficeForm
-        ' Under the runner My.Application.Info describes the runner: point it at the program.
-        GetType(ApplicationServices.ApplicationBase).GetField("m_AssemblyInfo", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(TicketManager.My.MyProject.Application, New ApplicationServices.AssemblyInfo(Assembly.LoadFile(Path.Combine(BinDir, "TicketManager.exe"))))
-        ReceiptUtilities.Company.AllowMultipleInstances = True
-        StartAs(2, "2222")
-        Return Forms.TicketOfficeForm
-    End Function
-
-    Private Shared Sub CloseAll()
-        Forms.Main.Close()
-        Forms.Login.Dispose()
+    ''' <summary>On the UI thread: the clerk's login opens the booth, the body gets it, then the program closes.</summary>
+    Private Sub OnBooth(body As Action(Of TicketOfficeForm))
+        OnUi(Sub()
+                 ' Under the runner My.Application.Info describes the runner: point it at the program.
+                 GetType(ApplicationServices.ApplicationBase).GetField("m_AssemblyInfo", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(TicketManager.My.MyProject.Application, New ApplicationServices.AssemblyInfo(Assembly.LoadFile(Path.Combine(BinDir, "TicketManager.exe"))))
+                 ReceiptUtilities.Company.AllowMultipleInstances = True
+                 StartAs(2, "2222")
+                 Try
+                     body(Forms.TicketOfficeForm)
+                 Finally
+                     Forms.Main.Close()
+                     Forms.Login.Dispose()
+                 End Try
+             End Sub)
     End Sub
 
     Private Shared Function Buttons(f As TicketOfficeForm) As List(Of Button)
@@ -94,84 +96,66 @@ UPDATE ""Museums"" SET ""Image""=decode('iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAYAAAA
 
     <Fact>
     Public Sub BoothScreenOpensWithItsMuseumsCategoriesAndTheEntranceMuseumPriced()
-        OnUi(Sub()
-                 Dim f = OpenBooth()
-                 Try
-                     Assert.True(f.Visible)
-                     Assert.Equal({"1", "3"}, Buttons(f).Select(Function(b) CStr(b.Tag)).OrderBy(Function(t) t).ToArray())
-                     Dim treasury = Buttons(f).First(Function(b) CInt(b.Tag) = 3)
-                     Assert.StartsWith("گنجینه (", treasury.Text)
-                     Assert.NotNull(treasury.Image)                            ' from Museums.Image
-                     Assert.Equal({2}, ReceiptUtilities.OrderLines.Select(Function(l) l.Id).ToArray())
-                     Assert.Equal("100,000", f.EntryTextBox3.Text)
-                     Assert.Equal("100,000", f.EntryTextBox2.Text)
-                     ' Domestic categories the booth allows, plus "normal"; provinces with the blank row.
-                     Assert.Equal({"دانشجو", "عادی"}, f.CategoryComboBox.Items.Cast(Of DataRowView)().Select(Function(r) CStr(r("Topic"))).ToArray())
-                     Assert.Equal({"تهران", "خالی"}, f.DiscountCombo.Items.Cast(Of DataRowView)().Select(Function(r) CStr(r("Topic"))).ToArray())
-                     Assert.Equal(2, f.OptionComboBox2.Items.Count)
-                 Finally
-                     CloseAll()
-                 End Try
-             End Sub)
+        OnBooth(Sub(f)
+                    Assert.True(f.Visible)
+                    Assert.Equal({"1", "3"}, Buttons(f).Select(Function(b) CStr(b.Tag)).OrderBy(Function(t) t).ToArray())
+                    Dim treasury = Buttons(f).First(Function(b) CInt(b.Tag) = 3)
+                    Assert.StartsWith("گنجینه (", treasury.Text)
+                    Assert.NotNull(treasury.Image)                            ' from Museums.Image
+                    Assert.Equal({2}, ReceiptUtilities.OrderLines.Select(Function(l) l.Id).ToArray())
+                    Assert.Equal("100,000", f.EntryTextBox3.Text)
+                    Assert.Equal("100,000", f.EntryTextBox2.Text)
+                    ' Domestic categories the booth allows, plus "normal"; provinces with the blank row.
+                    Assert.Equal({"دانشجو", "عادی"}, f.CategoryComboBox.Items.Cast(Of DataRowView)().Select(Function(r) CStr(r("Topic"))).ToArray())
+                    Assert.Equal({"تهران", "خالی"}, f.DiscountCombo.Items.Cast(Of DataRowView)().Select(Function(r) CStr(r("Topic"))).ToArray())
+                    Assert.Equal(2, f.OptionComboBox2.Items.Count)
+                End Sub)
     End Sub
 
     <Fact>
     Public Sub TogglingMuseumsQuantityCategoryAndForeignRecomputesTheTotal()
-        OnUi(Sub()
-                 Dim f = OpenBooth()
-                 Try
-                     Dim treasury = Buttons(f).First(Function(b) CInt(b.Tag) = 3)
-                     PressMuseum(treasury)
-                     Assert.Equal("280,000", f.EntryTextBox2.Text)          ' 100000 + 200000 - 20000
-                     f.QuantityBox.Value = 3
-                     Assert.Equal("840,000", f.EntryTextBox2.Text)
-                     f.CategoryComboBox.SelectedIndex = 0                     ' category 1: 50000 off museum 3
-                     Assert.Equal("750,000", f.EntryTextBox2.Text)
-                     PressMuseum(treasury)
-                     Assert.Equal("300,000", f.EntryTextBox2.Text)
-                     ' Foreign: foreign prices and the museum's foreign discount.
-                     f.AmountRadio.Checked = True
-                     Assert.Equal({"Foreign student"}, f.CategoryComboBox.Items.Cast(Of DataRowView)().Select(Function(r) CStr(r("Topic"))).Take(1).ToArray())
-                     Assert.Equal("400,000", f.EntryTextBox3.Text)
-                     PressMuseum(Buttons(f).First(Function(b) CInt(b.Tag) = 3))
-                     Assert.Equal("1,150,000", f.EntryTextBox2.Text)         ' 400000 + 800000 - 50000
-                 Finally
-                     CloseAll()
-                 End Try
-             End Sub)
+        OnBooth(Sub(f)
+                    Dim treasury = Buttons(f).First(Function(b) CInt(b.Tag) = 3)
+                    PressMuseum(treasury)
+                    Assert.Equal("280,000", f.EntryTextBox2.Text)          ' 100000 + 200000 - 20000
+                    f.QuantityBox.Value = 3
+                    Assert.Equal("840,000", f.EntryTextBox2.Text)
+                    f.CategoryComboBox.SelectedIndex = 0                     ' category 1: 50000 off museum 3
+                    Assert.Equal("750,000", f.EntryTextBox2.Text)
+                    PressMuseum(treasury)
+                    Assert.Equal("300,000", f.EntryTextBox2.Text)
+                    ' Foreign: foreign prices and the museum's foreign discount.
+                    f.AmountRadio.Checked = True
+                    Assert.Equal({"Foreign student"}, f.CategoryComboBox.Items.Cast(Of DataRowView)().Select(Function(r) CStr(r("Topic"))).Take(1).ToArray())
+                    Assert.Equal("400,000", f.EntryTextBox3.Text)
+                    PressMuseum(Buttons(f).First(Function(b) CInt(b.Tag) = 3))
+                    Assert.Equal("1,150,000", f.EntryTextBox2.Text)         ' 400000 + 800000 - 50000
+                End Sub)
     End Sub
 
     <Fact>
     Public Sub ResetDropsTheChosenMuseums()
-        OnUi(Sub()
-                 Dim f = OpenBooth()
-                 Try
-                     PressMuseum(Buttons(f).First(Function(b) CInt(b.Tag) = 3))
-                     f.QuantityBox.Value = 2
-                     f.CommandButton6.PerformClick()
-                     Assert.Equal("100,000", f.EntryTextBox2.Text)
-                     Assert.Equal(1D, f.QuantityBox.Value)
-                     Assert.Equal({2}, ReceiptUtilities.OrderLines.Select(Function(l) l.Id).ToArray())
-                     Assert.All(Buttons(f), Sub(b) Assert.Equal(Color.FromArgb(200, 215, 215, 215), b.BackColor))
-                 Finally
-                     CloseAll()
-                 End Try
-             End Sub)
+        OnBooth(Sub(f)
+                    PressMuseum(Buttons(f).First(Function(b) CInt(b.Tag) = 3))
+                    f.QuantityBox.Value = 2
+                    f.CommandButton6.PerformClick()
+                    Assert.Equal("100,000", f.EntryTextBox2.Text)
+                    Assert.Equal(1D, f.QuantityBox.Value)
+                    Assert.Equal({2}, ReceiptUtilities.OrderLines.Select(Function(l) l.Id).ToArray())
+                    Assert.All(Buttons(f), Sub(b) Assert.Equal(Color.FromArgb(200, 215, 215, 215), b.BackColor))
+                End Sub)
     End Sub
 
     <Fact>
     Public Sub ChangedBoothIsSavedInTheSettingsFileAndReadBackOnRestart()
+        OnBooth(Sub(f)
+                    f.OptionComboBox2.SelectedIndex = f.OptionComboBox2.Items.Cast(Of DataRowView)().ToList().FindIndex(Function(r) CInt(r("TicketboothID")) = 2)
+                    Using d As New Dialogs()
+                        f.CommandButton7.PerformClick()
+                        Assert.Equal({"با موفقیت ثبت شد. "}, d.Shown)
+                    End Using
+                End Sub)
         OnUi(Sub()
-                 Dim f = OpenBooth()
-                 Try
-                     f.OptionComboBox2.SelectedIndex = f.OptionComboBox2.Items.Cast(Of DataRowView)().ToList().FindIndex(Function(r) CInt(r("TicketboothID")) = 2)
-                     Using d As New Dialogs()
-                         f.CommandButton7.PerformClick()
-                         Assert.Equal({"با موفقیت ثبت شد. "}, d.Shown)
-                     End Using
-                 Finally
-                     CloseAll()
-                 End Try
                  ' The next start reads the booth from the settings file.
                  ReceiptUtilities.Company.LeftMargin = 0
                  Using New Dialogs()
@@ -184,110 +168,80 @@ UPDATE ""Museums"" SET ""Image""=decode('iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAYAAAA
 
     <Fact>
     Public Sub ReloadingATicketHidesItsMuseumsAndCopiesCountAndCategory()
-        OnUi(Sub()
-                 Dim f = OpenBooth()
-                 Try
-                     Dim shown = WithCode(f.CommandButton3, Sell("2,3"))
-                     Assert.Empty(shown.Where(Function(s) s <> "theInputBox"))
-                     Assert.Equal({"1"}, Buttons(f).Select(Function(b) CStr(b.Tag)).ToArray())
-                     Assert.Equal(3D, f.QuantityBox.Maximum)
-                     Assert.Equal(1, CInt(f.CategoryComboBox.SelectedValue))
-                     Assert.False(f.CategoryComboBox.Enabled)
-                     Assert.False(f.AmountRadio.Enabled)
-                     Assert.Empty(ReceiptUtilities.OrderLines)
-                 Finally
-                     CloseAll()
-                 End Try
-             End Sub)
+        OnBooth(Sub(f)
+                    Dim shown = WithCode(f.CommandButton3, Sell("2,3"))
+                    Assert.Empty(shown.Where(Function(s) s <> "theInputBox"))
+                    Assert.Equal({"1"}, Buttons(f).Select(Function(b) CStr(b.Tag)).ToArray())
+                    Assert.Equal(3D, f.QuantityBox.Maximum)
+                    Assert.Equal(1, CInt(f.CategoryComboBox.SelectedValue))
+                    Assert.False(f.CategoryComboBox.Enabled)
+                    Assert.False(f.AmountRadio.Enabled)
+                    Assert.Empty(ReceiptUtilities.OrderLines)
+                End Sub)
     End Sub
 
     <Fact>
     Public Sub ReloadingAForeignTicketSwitchesToForeignAndKeepsItsCategory()
-        OnUi(Sub()
-                 Dim f = OpenBooth()
-                 Try
-                     Dim shown = WithCode(f.CommandButton3, Sell("2", foreign:=1, category:=2))
-                     Assert.Empty(shown.Where(Function(s) s <> "theInputBox"))
-                     Assert.True(f.AmountRadio.Checked)
-                     Assert.Equal(2, CInt(f.CategoryComboBox.SelectedValue))
-                 Finally
-                     CloseAll()
-                 End Try
-             End Sub)
+        OnBooth(Sub(f)
+                    Dim shown = WithCode(f.CommandButton3, Sell("2", foreign:=1, category:=2))
+                    Assert.Empty(shown.Where(Function(s) s <> "theInputBox"))
+                    Assert.True(f.AmountRadio.Checked)
+                    Assert.Equal(2, CInt(f.CategoryComboBox.SelectedValue))
+                End Sub)
     End Sub
 
     <Fact>
     Public Sub ReloadRefusesUnknownCancelledEntranceLessAndExpiredTickets()
-        OnUi(Sub()
-                 Dim f = OpenBooth()
-                 Try
-                     Assert.Contains("بلیطی با این مشخصات ثبت نشده است!", WithCode(f.CommandButton3, "14000101093099999"))
-                     Assert.Contains("این بلیط لغو شده است!", WithCode(f.CommandButton3, Sell("2", extra:="""Cancel""=1")))
-                     Assert.Contains("برای این بلیط ورودیه ثبت نشده است!", WithCode(f.CommandButton3, Sell("3")))
-                     Dim old = Sell("2", extra:="""ValidityTime""=1")
-                     Sql("UPDATE ""Factures"" SET ""FactureDate""=" & (DatabaseHelper.FactureDate - 100) & " WHERE ""ValidityTime""=1")
-                     Assert.Contains("بلیط منقضی شده است!", WithCode(f.CommandButton3, (DatabaseHelper.FactureDate - 100) & old.Substring(8)))
-                 Finally
-                     CloseAll()
-                 End Try
-             End Sub)
+        OnBooth(Sub(f)
+                    Assert.Contains("بلیطی با این مشخصات ثبت نشده است!", WithCode(f.CommandButton3, "14000101093099999"))
+                    Assert.Contains("این بلیط لغو شده است!", WithCode(f.CommandButton3, Sell("2", extra:="""Cancel""=1")))
+                    Assert.Contains("برای این بلیط ورودیه ثبت نشده است!", WithCode(f.CommandButton3, Sell("3")))
+                    Dim old = Sell("2", extra:="""ValidityTime""=1")
+                    Sql("UPDATE ""Factures"" SET ""FactureDate""=" & (DatabaseHelper.FactureDate - 100) & " WHERE ""ValidityTime""=1")
+                    Assert.Contains("بلیط منقضی شده است!", WithCode(f.CommandButton3, (DatabaseHelper.FactureDate - 100) & old.Substring(8)))
+                End Sub)
     End Sub
 
     <Fact>
     Public Sub ReprintCountsTheReprintAndPrintsTheTicketAgain()
-        OnUi(Sub()
-                 Dim f = OpenBooth()
-                 Try
-                     Directory.CreateDirectory(PdfDir)
-                     Dim before = Directory.GetFiles(PdfDir)
-                     Dim code = Sell("2,3")
-                     Assert.Empty(WithCode(f.CommandButton4, code).Where(Function(s) s <> "theInputBox"))
-                     Assert.Equal("1", Sql("SELECT ""ReprintTimes"" FROM ""Factures"""))
-                     ' GroupTicket without SingleReceipt: one Persian receipt per museum, with the code.
-                     Assert.True(Shows(NewReceipts(before, 2), code))
-                     before = Directory.GetFiles(PdfDir)
-                     Assert.Empty(WithCode(f.CommandButton4, Sell("2", foreign:=1, category:=2)).Where(Function(s) s <> "theInputBox"))
-                     Assert.Contains("Entrance", NewReceipts(before, 1))      ' foreign ticket: English receipt
-                 Finally
-                     CloseAll()
-                 End Try
-             End Sub)
+        OnBooth(Sub(f)
+                    Directory.CreateDirectory(PdfDir)
+                    Dim before = Directory.GetFiles(PdfDir)
+                    Dim code = Sell("2,3")
+                    Assert.Empty(WithCode(f.CommandButton4, code).Where(Function(s) s <> "theInputBox"))
+                    Assert.Equal("1", Sql("SELECT ""ReprintTimes"" FROM ""Factures"""))
+                    ' GroupTicket without SingleReceipt: one Persian receipt per museum, with the code.
+                    Assert.True(Shows(NewReceipts(before, 2), code))
+                    before = Directory.GetFiles(PdfDir)
+                    Assert.Empty(WithCode(f.CommandButton4, Sell("2", foreign:=1, category:=2)).Where(Function(s) s <> "theInputBox"))
+                    Assert.Contains("Entrance", NewReceipts(before, 1))      ' foreign ticket: English receipt
+                End Sub)
     End Sub
 
     <Fact>
     Public Sub ReprintRefusesOverLimitRefundedUsedAndUnpaidTicketsWithoutCounting()
-        OnUi(Sub()
-                 Dim f = OpenBooth()
-                 Try
-                     Assert.Contains("تعداد چاپهای مجدد از حد مجاز گذشته است!", WithCode(f.CommandButton4, Sell("2", extra:="""ReprintTimes""=3")))
-                     Assert.Contains("این بلیط مسترد شده است!", WithCode(f.CommandButton4, Sell("2", extra:="""Refunded""=1")))
-                     Dim used = Sell("2", extra:="""ReprintTimes""=0")
-                     Dim unpaid = Sell("2", extra:="""PayBillTypeID""=0,""ReprintTimes""=1")
-                     Sql("UPDATE ""Facture_Item"" SET ""Used""=1")
-                     Assert.Contains("این بلیط باطل شده است!", WithCode(f.CommandButton4, used))
-                     Assert.Contains("این بلیط پرداخت نشده است!", WithCode(f.CommandButton4, unpaid))
-                     Assert.Equal("3,0,0,1", Sql("SELECT string_agg(COALESCE(""ReprintTimes"",0)::text, ',' ORDER BY ""FactureNumber"") FROM ""Factures"""))
-                     Assert.Contains("بلیطی با این مشخصات ثبت نشده است!", WithCode(f.CommandButton4, "14000101093099999"))
-                 Finally
-                     CloseAll()
-                 End Try
-             End Sub)
+        OnBooth(Sub(f)
+                    Assert.Contains("تعداد چاپهای مجدد از حد مجاز گذشته است!", WithCode(f.CommandButton4, Sell("2", extra:="""ReprintTimes""=3")))
+                    Assert.Contains("این بلیط مسترد شده است!", WithCode(f.CommandButton4, Sell("2", extra:="""Refunded""=1")))
+                    Dim used = Sell("2", extra:="""ReprintTimes""=0")
+                    Dim unpaid = Sell("2", extra:="""PayBillTypeID""=0,""ReprintTimes""=1")
+                    Sql("UPDATE ""Facture_Item"" SET ""Used""=1")
+                    Assert.Contains("این بلیط باطل شده است!", WithCode(f.CommandButton4, used))
+                    Assert.Contains("این بلیط پرداخت نشده است!", WithCode(f.CommandButton4, unpaid))
+                    Assert.Equal("3,0,0,1", Sql("SELECT string_agg(COALESCE(""ReprintTimes"",0)::text, ',' ORDER BY ""FactureNumber"") FROM ""Factures"""))
+                    Assert.Contains("بلیطی با این مشخصات ثبت نشده است!", WithCode(f.CommandButton4, "14000101093099999"))
+                End Sub)
     End Sub
 
     <Fact>
     Public Sub CancelRequestMarksTheTicketOnceAndRefusesUnknownCodes()
-        OnUi(Sub()
-                 Dim f = OpenBooth()
-                 Try
-                     Dim code = Sell("2,3")
-                     Assert.Contains("با موفقیت ثبت شد. ", WithCode(f.CancelTicketButton, code))
-                     Assert.Equal("1", Sql("SELECT ""CancelRequest"" FROM ""Factures"""))
-                     Assert.Contains("درخواست لغو این بلیط قبلاً ثبت شده است!", WithCode(f.CancelTicketButton, code))
-                     Assert.Contains("بلیطی با این مشخصات ثبت نشده است!", WithCode(f.CancelTicketButton, "14000101093099999"))
-                 Finally
-                     CloseAll()
-                 End Try
-             End Sub)
+        OnBooth(Sub(f)
+                    Dim code = Sell("2,3")
+                    Assert.Contains("با موفقیت ثبت شد. ", WithCode(f.CancelTicketButton, code))
+                    Assert.Equal("1", Sql("SELECT ""CancelRequest"" FROM ""Factures"""))
+                    Assert.Contains("درخواست لغو این بلیط قبلاً ثبت شده است!", WithCode(f.CancelTicketButton, code))
+                    Assert.Contains("بلیطی با این مشخصات ثبت نشده است!", WithCode(f.CancelTicketButton, "14000101093099999"))
+                End Sub)
     End Sub
 
     <Fact>
@@ -300,19 +254,14 @@ UPDATE ""Museums"" SET ""Image""=decode('iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAYAAAA
                                              s.CardNumberTextBox.Text = "6037991234567890"
                                              s.SaveButton.PerformClick()
                                          End Sub
-        OnUi(Sub()
-                 Dim f = OpenBooth()
-                 Try
-                     Dim code = Sell("2,3")
-                     Assert.Contains("با موفقیت ثبت شد. ", WithCode(f.CommandButton8, code, details))
-                     Assert.Equal("1|2|علی رضایی|0012345678|6037991234567890", Sql("SELECT F.""RefundRequest"" || '|' || S.""RequestTypeID"" || '|' || S.""VisitorFullName"" || '|' || S.""VisitorMelliCode"" || '|' || S.""CardNumber"" FROM ""Factures"" F JOIN ""Facture_SpecialCase"" S USING (""FactureID"")"))
-                     Assert.Contains("درخواست استرداد این بلیط قبلاً ثبت شده است!", WithCode(f.CommandButton8, code))
-                     Dim other = Sell("2")
-                     WithCode(f.CommandButton8, other, Sub(d) d.Close())
-                     Assert.Equal("0|1", Sql("SELECT ""RefundRequest"" || '|' || (SELECT count(*) FROM ""Facture_SpecialCase"") FROM ""Factures"" WHERE ""FactureNumber""=" & CInt(other.Substring(12))))
-                 Finally
-                     CloseAll()
-                 End Try
-             End Sub)
+        OnBooth(Sub(f)
+                    Dim code = Sell("2,3")
+                    Assert.Contains("با موفقیت ثبت شد. ", WithCode(f.CommandButton8, code, details))
+                    Assert.Equal("1|2|علی رضایی|0012345678|6037991234567890", Sql("SELECT F.""RefundRequest"" || '|' || S.""RequestTypeID"" || '|' || S.""VisitorFullName"" || '|' || S.""VisitorMelliCode"" || '|' || S.""CardNumber"" FROM ""Factures"" F JOIN ""Facture_SpecialCase"" S USING (""FactureID"")"))
+                    Assert.Contains("درخواست استرداد این بلیط قبلاً ثبت شده است!", WithCode(f.CommandButton8, code))
+                    Dim other = Sell("2")
+                    WithCode(f.CommandButton8, other, Sub(d) d.Close())
+                    Assert.Equal("0|1", Sql("SELECT ""RefundRequest"" || '|' || (SELECT count(*) FROM ""Facture_SpecialCase"") FROM ""Factures"" WHERE ""FactureNumber""=" & CInt(other.Substring(12))))
+                End Sub)
     End Sub
 End Class

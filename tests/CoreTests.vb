@@ -10,7 +10,7 @@ Public Class CoreTests
     Public Sub New()
         ResetAll()
         ' The booth opens from minute 0 to 1439 (Settings bytes 3-4 closing, 5-6 opening time).
-        Sql("UPDATE ""Settings"" SET ""Settings""=decode($$010a03059f0000$$,$$hex$$)")
+        Psql("UPDATE ""Settings"" SET ""Settings""=decode($$010a03059f0000$$,$$hex$$)")
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -43,11 +43,6 @@ Public Class CoreTests
         OnUi(Sub() names = TicketManager.My.MyProject.Forms.Main.MdiChildren.Select(Function(f) f.GetType().Name).ToArray())
         Return names
     End Function
-
-    ''' <summary>Runs SQL on the test database as the program's user (no single quotes in it).</summary>
-    Private Sub Sql(statement As String)
-        Shell("PGPASSWORD=ticket psql -q -v ON_ERROR_STOP=1 -h localhost -U ticket -d TicketManager -c '" & statement & "'")
-    End Sub
 
     <Theory>
     <InlineData(1, "1111", "ConductorForm")>
@@ -132,7 +127,7 @@ Public Class CoreTests
 
     <Fact>
     Public Sub LoadAppSettings_ReadsTheServerSettingsRow()
-        Sql("UPDATE ""Settings"" SET ""HeritageName""=concat($$Owner$$,chr(9),$$Museum$$,chr(9),$$Site$$), ""AddedTime""=15, ""Settings""=decode($$050a0300200040$$,$$hex$$)")
+        Psql("UPDATE ""Settings"" SET ""HeritageName""=concat($$Owner$$,chr(9),$$Museum$$,chr(9),$$Site$$), ""AddedTime""=15, ""Settings""=decode($$050a0300200040$$,$$hex$$)")
         UnwrapSettings()
         DatabaseHelper.LoadSettings()
         Assert.True(DatabaseHelper.LoadAppSettings())

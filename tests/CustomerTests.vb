@@ -16,10 +16,6 @@ Public Class CustomerTests
         Psql(Customers)
     End Sub
 
-    Private Shared Function Psql(sql As String) As String
-        Return Shell("PGPASSWORD=ticket psql -h localhost -U ticket -d TicketManager -tA -c '" & sql.Replace("'", "'\''") & "'").Trim()
-    End Function
-
     Private Shared Sub CloseAll()
         Forms.Main.Close()
         Forms.Login.Dispose()

@@ -10,10 +10,6 @@ Public Class GateTests
         OnUi(Sub() Forms.Main.Close())
     End Sub
 
-    Private Shared Function Psql(sql As String) As String
-        Return Shell("PGPASSWORD=ticket psql -h localhost -U ticket -d TicketManager -tA -c '" & sql.Replace("'", "'\''") & "'").Trim()
-    End Function
-
     ''' <summary>Fresh database with a second museum, then the program's start: Main, and Login in start mode as the gate user.</summary>
     Private Shared Function StartAsGate() As ConductorForm
         ResetAll()

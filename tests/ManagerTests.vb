@@ -9,10 +9,6 @@ Imports TicketManager
 Public Class ManagerTests
     Private Const Hidden As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
 
-    Private Shared Function Psql(sql As String) As String
-        Return Shell("PGPASSWORD=ticket psql -h localhost -U ticket -d TicketManager -tA -c '" & sql.Replace("'", "'\''") & "'").Trim()
-    End Function
-
     ''' <summary>ResetAll with Main's timer stopped: its database calls would meet the re-creation.</summary>
     Private Shared Sub ResetDatabase()
         OnUi(Sub() Forms.Main.TickTimer.Enabled = False)

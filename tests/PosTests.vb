@@ -8,10 +8,6 @@ Imports TicketManager
 Public Class PosTests
     Private Shared ReadOnly TerminalExe As String = Path.Combine(RepoRoot, "stubs/Terminal/bin/Debug/net48/Terminal.exe")
 
-    Private Shared Function Psql(sql As String) As String
-        Return Shell("PGPASSWORD=ticket psql -h localhost -U ticket -d TicketManager -tA -c '" & sql.Replace("'", "'\''") & "'").Trim()
-    End Function
-
     Private Shared Function PdfCount() As Integer
         Dim dir = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
         Return If(Directory.Exists(dir), Directory.GetFiles(dir, "*.pdf").Length, 0)

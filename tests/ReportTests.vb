@@ -18,10 +18,6 @@ Public Class ReportTests
         OnUi(Sub() Forms.Main.Close())
     End Sub
 
-    Private Shared Function Psql(sql As String) As String
-        Return Shell("PGPASSWORD=ticket psql -h localhost -U ticket -d ${PGDATABASE:-TicketManager} -tA -c '" & sql.Replace("'", "'\''") & "'").Trim()
-    End Function
-
     ''' <summary>A sale saved as the booth saves it: items given as museum, price, count; pay type 1 cash, 2 card.</summary>
     Private Shared Function Sell(cashier As Integer, payType As Integer, foreign As Boolean, ParamArray items As Integer()) As Guid
         Dim id = Guid.NewGuid()

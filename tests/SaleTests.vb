@@ -10,10 +10,6 @@ Imports TicketManager
 Public Class SaleTests
     Private Shared ReadOnly PdfDir As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
 
-    Private Shared Function Psql(sql As String) As String
-        Return Shell("PGPASSWORD=ticket psql -h localhost -U ticket -d TicketManager -tA -c '" & sql.Replace("'", "'\''") & "'").Trim()
-    End Function
-
     Private Shared Function Pdfs() As String()
         Return If(Directory.Exists(PdfDir), Directory.GetFiles(PdfDir, "*.pdf"), {})
     End Function

@@ -35,6 +35,11 @@ Public Module TestSupport
         End Using
     End Function
 
+    ''' <summary>Runs SQL on the test database as the program's user; returns its rows, unaligned.</summary>
+    Public Function Psql(sql As String) As String
+        Return Shell("PGPASSWORD=ticket psql -h localhost -U ticket -d TicketManager -tA -c '" & sql.Replace("'", "'\''") & "'").Trim()
+    End Function
+
     ''' <summary>A fresh database with the schema, seed and sample rows, and a fresh settings file beside the program.</summary>
     Public Sub ResetAll()
         Shell("bash 001_TicketManager/db/create-db.sh")
