@@ -52,7 +52,24 @@ Public Class ManagerTests
         GetType(DataGridView).GetMethod("OnCellContentClick", Hidden).Invoke(g, {New DataGridViewCellEventArgs(column.Index, row)})
     End Sub
 
-    ''' <summary>Types a value into a grid cell and leaves it; returns the message boxes shown.</summary>
+    ''' <summary>Clicks the grid with the mouse in the middle of a cell (column -1: the row's header).</summary>
+    Private Shared Sub ClickAt(g As DataGridView, column As Integer, row As Integer)
+        Dim r = g.GetCellDisplayRectangle(column, row, False)
+        Dim m As New MouseEventArgs(MouseButtons.Left, 1, r.X + r.Width \ 2, r.Y + r.Height \ 2, 0)
+        For Each e In {"OnMouseDown", "OnMouseClick", "OnMouseUp"}
+            GetType(DataGridView).GetMethod(e, Hidden).Invoke(g, {m})
+        Next
+    End Sub
+
+    ''' <summary>Presses a key on the grid.</summary>
+    Private Shared Sub PressKey(g As DataGridView, key As Keys)
+        GetType(DataGridView).GetMethod("OnKeyDown", Hidden).Invoke(g, {New KeyEventArgs(key)})
+    End Sub
+
+    ''' <summary>
+    ''' Types a value into a grid cell (a combo cell: picks the item with that text) and leaves it;
+    ''' returns the message boxes shown.
+    ''' </summary>
     Private Shared Function TypeCell(g As DataGridView, column As DataGridViewColumn, row As Integer, text As String) As List(Of String)
         Using d As New Dialogs()
             g.CurrentCell = g.Rows(row).Cells(column.Index)
@@ -84,12 +101,12 @@ Public Class ManagerTests
         Return CType(g.DataSource, DataTable)
     End Function
 
-    ''' <summary>Ticks the place rows of SelectedPlace whose PlaceID is listed, then saves.</summary>
+    ''' <summary>Clicks the Select box of the SelectedPlace rows whose tick differs from the listed PlaceIDs, then OK.</summary>
     Private Shared Function Tick(ParamArray ids As Integer()) As Action(Of Form)
         Return Sub(f)
                    Dim d = CType(f, SelectedPlace)
                    For Each r As DataGridViewRow In d.PlaceGrid.Rows
-                       r.Cells(d.SelectColumn.Index).Value = ids.Contains(CInt(r.Cells(d.PlaceIdColumn.Index).Value))
+                       If CBool(r.Cells(d.SelectColumn.Index).Value) <> ids.Contains(CInt(r.Cells(d.PlaceIdColumn.Index).Value)) Then ClickAt(d.PlaceGrid, d.SelectColumn.Index, r.Index)
                    Next
                    d.SaveButton.PerformClick()
                End Sub
@@ -108,7 +125,8 @@ Public Class ManagerTests
         Dim mf = StartAsManager(reset:=False)
         ReceiptUtilities.Company.UsePartnersCategories = False
         OnUi(Sub()
-                 Assert.Equal({"کنترل‌چی", "فروشنده", "مدیر"}, Table(mf.AttachmentsGrid).Rows.Cast(Of DataRow).Select(Function(r) r("FullName")))
+                 ' The last row is the blank one kept for a new user.
+                 Assert.Equal({"کنترل‌چی", "فروشنده", "مدیر", ""}, Table(mf.AttachmentsGrid).Rows.Cast(Of DataRow).Select(Function(r) r("FullName").ToString))
                  For Each t As TabPage In mf.MainTabs.TabPages
                      mf.MainTabs.SelectedTab = t
                  Next
@@ -133,13 +151,13 @@ Public Class ManagerTests
     Public Sub UserIsAddedSavedAndReadBackAfterReopening()
         Dim mf = StartAsManager()
         OnUi(Sub()
-                 Dim row = Table(mf.AttachmentsGrid).Rows.Add()
-                 row("RollID") = CByte(2)
+                 ' Typed into the blank last row; a role picked without a name is refused at saving.
+                 TypeCell(mf.AttachmentsGrid, mf.ComboColumn1, 3, "باجه فروش")
                  Using d As New Dialogs()
                      mf.DeleteButton2.PerformClick()
                      Assert.Equal({"نام کامل را وارد کنید!"}, d.Shown)
                  End Using
-                 row("FullName") = "فروشنده دوم"
+                 TypeCell(mf.AttachmentsGrid, mf.TextColumn4, 3, "فروشنده دوم")
                  Using d As New Dialogs()
                      mf.DeleteButton2.PerformClick()
                      Assert.Equal({"تغییرات با موفقیت ثبت شد."}, d.Shown)
@@ -177,19 +195,22 @@ Public Class ManagerTests
                  Using d As New Dialogs(Sub(f)
                                             Dim p = CType(f, SelectedPlace)
                                             ' The seller's stored access (booth 1) comes ticked.
-                                            Assert.Equal({"True", ""}, p.PlaceGrid.Rows.Cast(Of DataGridViewRow).Select(Function(r) Convert.ToString(r.Cells(p.SelectColumn.Index).Value)))
+                                            Assert.Equal({True, False}, p.PlaceGrid.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(p.SelectColumn.Index).FormattedValue))
                                             Tick(1, 2)(f)
                                         End Sub)
                      ClickCell(mf.AttachmentsGrid, mf.ButtonColumn4, RowOf(mf.AttachmentsGrid, mf.TextColumn3, 2))
                  End Using
+                 ' User 1 by selecting its row and pressing Delete, then user 3 by its delete button.
+                 ClickAt(mf.AttachmentsGrid, -1, RowOf(mf.AttachmentsGrid, mf.TextColumn3, 1))
+                 PressKey(mf.AttachmentsGrid, Keys.Delete)
                  Using New Dialogs(Login())
-                     ClickCell(mf.AttachmentsGrid, mf.ButtonColumn5, RowOf(mf.AttachmentsGrid, mf.TextColumn3, 1))
+                     ClickCell(mf.AttachmentsGrid, mf.ButtonColumn5, RowOf(mf.AttachmentsGrid, mf.TextColumn3, 3))
                  End Using
                  Using New Dialogs()
                      mf.DeleteButton2.PerformClick()
                  End Using
              End Sub)
-        Assert.Equal("2|\x0102" & vbLf & "3|", Psql("SELECT ""UserID"",""PlaceAccessIDs"" FROM ""Users"" ORDER BY 1"))
+        Assert.Equal("2|\x0102", Psql("SELECT ""UserID"",""PlaceAccessIDs"" FROM ""Users"" ORDER BY 1"))
     End Sub
 
     <Fact>
@@ -219,7 +240,9 @@ Public Class ManagerTests
         Dim mf = StartAsManager()
         OnUi(Sub()
                  mf.MainTabs.SelectedTab = mf.DetailsTab2
-                 Table(mf.HistoryGrid).Rows.Add(Nothing, "باجه ۲", "در شمالی", True)
+                 ClickAt(mf.HistoryGrid, mf.CheckColumn1.Index, 1)
+                 TypeCell(mf.HistoryGrid, mf.NoteColumn, 1, "باجه ۲")
+                 TypeCell(mf.HistoryGrid, mf.DateColumn, 1, "در شمالی")
                  Using New Dialogs()
                      mf.CloseButton.PerformClick()
                  End Using
@@ -234,17 +257,24 @@ Public Class ManagerTests
                      mf.CloseButton.PerformClick()
                  End Using
              End Sub)
-        Assert.Equal("در شمالی|\x01|\x01", Psql("SELECT ""Place"",""CustomerCategoryIDs"",""MuseumIDs"" FROM ""Ticketbooths"" WHERE ""TicketboothID""=2"))
+        Assert.Equal("در شمالی|1|\x01|\x01", Psql("SELECT ""Place"",""Active"",""CustomerCategoryIDs"",""MuseumIDs"" FROM ""Ticketbooths"" WHERE ""TicketboothID""=2"))
     End Sub
 
     <Fact>
-    Public Sub KioskIsEditedThroughAddSubscriberAndABadIpIsRefused()
-        ResetDatabase()
-        Psql("INSERT INTO ""Kiosks"" (""InstanceName"",""PC_Name"",""IP"",""Active"") VALUES ('کیوسک','PC1','127.0.0.1',1)")
-        Dim mf = StartAsManager(reset:=False)
+    Public Sub KioskIsAddedEditedThroughAddSubscriberAndABadIpIsRefused()
+        Dim mf = StartAsManager()
         OnUi(Sub()
                  mf.MainTabs.SelectedTab = mf.DetailsTab
+                 TypeCell(mf.EntriesGrid, mf.VersionColumn, 0, "کیوسک")
+                 TypeCell(mf.EntriesGrid, mf.LastResponseColumn, 0, "PC1")
+                 TypeCell(mf.EntriesGrid, mf.ClosedAtColumn, 0, "127.0.0.1")
                  Assert.Equal({"قالب وارد شده برای IP صحیح نمی‌باشد!"}, TypeCell(mf.EntriesGrid, mf.ClosedAtColumn, 0, "10.0.1"))
+                 Using New Dialogs()
+                     mf.KiosksButton.PerformClick()
+                 End Using
+             End Sub)
+        Assert.Equal("1|کیوسک|PC1|127.0.0.1", Psql("SELECT ""KioskID"",""InstanceName"",""PC_Name"",""IP"" FROM ""Kiosks"""))
+        OnUi(Sub()
                  Using d As New Dialogs(Sub(f)
                                             Dim k = CType(f, AddSubscriber)
                                             Assert.Equal("PC1", k.PCNameTxt.Text)
@@ -266,21 +296,28 @@ Public Class ManagerTests
         OnUi(Sub()
                  mf.MainTabs.SelectedTab = mf.CustomerCategoryTab
                  Assert.Equal({"درصد باید مثبت باشد!"}, TypeCell(mf.CustomerCategoriesGrid, mf.UpdatedColumn, 0, "-5"))
-                 Dim row = Table(mf.CustomerCategoriesGrid).Rows.Add()
-                 row("Topic") = "سرباز" : row("DiscountPer") = 10 : row("Active") = True
+                 ClickAt(mf.CustomerCategoriesGrid, mf.ResolvedColumn.Index, 1)
+                 TypeCell(mf.CustomerCategoriesGrid, mf.CreatedColumn, 1, "سرباز")
+                 TypeCell(mf.CustomerCategoriesGrid, mf.UpdatedColumn, 1, "10")
                  Using New Dialogs()
                      mf.CustomerCategoriesButton.PerformClick()
                  End Using
+                 ' Typed and still in edit when OK is clicked; a discount above the museum's price is
+                 ' refused there and the dialog stays open.
                  Using d As New Dialogs(Sub(f)
                                             Dim p = CType(f, SelectedPlace)
-                                            p.PlaceGrid.Rows(0).Cells(p.DiscountColumn.Index).Value = 100000
-                                            p.SaveButton.PerformClick()
+                                            For Each discount In {"600000", "100000"}
+                                                p.PlaceGrid.CurrentCell = p.PlaceGrid.Rows(0).Cells(p.DiscountColumn.Index)
+                                                p.PlaceGrid.BeginEdit(True)
+                                                p.PlaceGrid.EditingControl.Text = discount
+                                                p.SaveButton.PerformClick()
+                                            Next
                                         End Sub)
                      ClickCell(mf.CustomerCategoriesGrid, mf.ActionColumn, RowOf(mf.CustomerCategoriesGrid, mf.CreatedColumn, "سرباز"))
-                     Assert.Equal({"SelectedPlace", "با موفقیت ثبت شد."}, d.Shown)
+                     Assert.Equal({"SelectedPlace", "تخفیف باید از مبلغ کمتر باشد!", "با موفقیت ثبت شد."}, d.Shown)
                  End Using
              End Sub)
-        Assert.Equal("10.00", Psql("SELECT ""DiscountPer"" FROM ""CustomerCategories"" WHERE ""Topic""='سرباز'"))
+        Assert.Equal("|10.00|1", Psql("SELECT ""DiscountPer"" FROM ""CustomerCategories"" WHERE ""Topic""='دانشجو'") & "|" & Psql("SELECT ""DiscountPer"",""Active"" FROM ""CustomerCategories"" WHERE ""Topic""='سرباز'"))
         Assert.Equal("2|1|100000", Psql("SELECT * FROM ""CustomerCategory_PlaceDiscount"""))
     End Sub
 
@@ -321,7 +358,7 @@ Public Class ManagerTests
                      ClickCell(mf.ItemsGrid, mf.DetailsColumn, row)
                  End Using
              End Sub)
-        Assert.Equal("t|t", Psql("SELECT ""Image"" IS NOT NULL,""LastUpdate""<>'140001010000' FROM ""Museums"" WHERE ""MuseumID""=1"))
+        Assert.Equal("500000|t|t", Psql("SELECT ""Price"",""Image"" IS NOT NULL,""LastUpdate""<>'140001010000' FROM ""Museums"" WHERE ""MuseumID""=1"))
         Assert.Equal("350000|900000|t|2", Psql("SELECT ""Price"",""Price_Foreign"",""Image"" IS NOT NULL,""LayOutIndex"" FROM ""Museums"" WHERE ""Topic""='کاخ'"))
     End Sub
 
@@ -332,18 +369,21 @@ Public Class ManagerTests
         ReceiptUtilities.Company.UsePartnersCategories = False
         OnUi(Sub()
                  mf.MainTabs.SelectedTab = mf.AdvancedSettingsTab
-                 Table(mf.DataGridView1).Rows.Add(CByte(1), "تهران", True)
-                 Table(mf.CountriesGrid).Rows.Add(CByte(1), "ایران", True, "IR")
+                 TypeCell(mf.DataGridView1, mf.RequesterColumn, 0, "1")
+                 TypeCell(mf.DataGridView1, mf.CategoryColumn, 0, "تهران")
+                 TypeCell(mf.CountriesGrid, mf.TicketIdColumn, 0, "1")
+                 TypeCell(mf.CountriesGrid, mf.SubjectColumn, 0, "ایران")
+                 TypeCell(mf.CountriesGrid, mf.CreatedColumn2, 0, "IR")
                  Using d As New Dialogs()
                      mf.Button3.PerformClick()
                      mf.Button4.PerformClick()
                      mf.MainTabs.SelectedTab = mf.DetailsTabPage
-                     Table(mf.PartnerCompaniesGrid).Rows.Add(Nothing, "همکار")
+                     TypeCell(mf.PartnerCompaniesGrid, mf.TitleColumn, 0, "همکار")
                      mf.ConfirmButton.PerformClick()
                      Assert.Equal(Enumerable.Repeat("تغییرات با موفقیت ثبت شد.", 3), d.Shown)
                  End Using
              End Sub)
-        Assert.Equal("تهران|ایران|همکار", Psql("SELECT p.""Topic"",c.""Topic"",h.""Topic"" FROM ""Provinces"" p,""Countries"" c,""PartnerCompanies"" h"))
+        Assert.Equal("تهران|ایران|IR|همکار", Psql("SELECT p.""Topic"",c.""Topic"",c.""Abb"",h.""Topic"" FROM ""Provinces"" p,""Countries"" c,""PartnerCompanies"" h"))
     End Sub
 
     <Fact>

@@ -330,6 +330,10 @@ Partial Class ManagerForm
         Me.ExportExcelCustomerButton = Btn("Butt_ExportExcelCustomer", "خروجی")
         Me.SummaryTabPage = Page(New TabPage, "Tab_Customer", "مشتریان", AttachmentGrid, ExportExcelCustomerButton)
 
+        ' The editing grids show no new row of their own under Mono (see KeepBlankRow); museums are added with AddMuseumButton.
+        For Each g As DataGridView In New DataGridView() {AttachmentsGrid, HistoryGrid, EntriesGrid, CustomerCategoriesGrid, ItemsGrid, DataGridView1, CountriesGrid, PartnerCompaniesGrid}
+            g.AllowUserToAddRows = False
+        Next
         Me.MainTabs = New TabControl With {.Name = "MainTabControl", .Dock = DockStyle.Fill, .RightToLeftLayout = True}
         MainTabs.TabPages.AddRange(New TabPage() {OverviewTab, DetailsTab2, DetailsTab, CustomerCategoryTab, MuseumTab, SettingsTab, GeneralSettingsTab, AdvancedSettingsTab, DetailsTabPage, SummaryTabPage})
         Me.Controls.Add(MainTabs)

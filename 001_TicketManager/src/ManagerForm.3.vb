@@ -15,7 +15,7 @@ Partial Public Class ManagerForm
         If CType(sender, Button).Name = DeleteButton2.Name Then
 
             For Each row As DataGridViewRow In AttachmentsGrid.Rows
-                If (row.IsNewRow) Then Continue For
+                If (row.IsNewRow OrElse IsBlankRow(row.DataBoundItem.Row)) Then Continue For
                 ' A name made only of spaces counts as empty.
                 If (row.Cells("FullNameCol").Value Is DBNull.Value OrElse row.Cells("FullNameCol").Value.ToString.Replace(" ", "") = "") Then
                     MsgBox("نام کامل را وارد کنید!", MsgBoxStyle.MsgBoxRtlReading + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Exclamation, "خطا")
@@ -63,6 +63,10 @@ Partial Public Class ManagerForm
         ' The row being edited in the grid (not the empty new row) is committed to its table first,
         ' as leaving the grid would do (the click does not always move the focus off it).
         If grid.CurrentRow IsNot Nothing AndAlso Not grid.CurrentRow.IsNewRow Then BindingContext(grid.DataSource).EndCurrentEdit()
+        ' The blank row kept for a new record (KeepBlankRow) is not inserted.
+        For Each row As DataRow In CType(grid.DataSource, DataTable).Select("", "", DataViewRowState.Added)
+            If IsBlankRow(row) Then row.AcceptChanges()
+        Next
         ' On success the table is queried again, so the grid shows the rows as stored.
         If (DatabaseHelper.UpdateTable(grid.DataSource, "Select * FROM " & tableName)) Then
             MsgBox("تغییرات با موفقیت ثبت شد.", MsgBoxStyle.MsgBoxRtlReading, "ثبت")
@@ -74,6 +78,37 @@ Partial Public Class ManagerForm
             MsgBox("خطا در ثبت تغییرات!", MsgBoxStyle.MsgBoxRtlReading + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Exclamation, "خطا")
         End If
 
+    End Sub
+
+    ''' <summary>
+    ''' Mono's grid takes no new record through its own new row while bound to a table: leaving
+    ''' the first typed cell starts a second record, loses the typed value or throws. So these grids
+    ''' show no new row of their own (AllowUserToAddRows is off); their table keeps one blank row
+    ''' at its end for a new record instead, and gets another once that one is typed into or
+    ''' deleted. A blank row is never saved.
+    ''' </summary>
+    Private Sub KeepBlankRow(ByVal grid As DataGridView, ByVal e As EventArgs) Handles AttachmentsGrid.DataSourceChanged, AttachmentsGrid.CellEndEdit, AttachmentsGrid.RowsRemoved,
+            HistoryGrid.DataSourceChanged, HistoryGrid.CellEndEdit, HistoryGrid.RowsRemoved, EntriesGrid.DataSourceChanged, EntriesGrid.CellEndEdit, EntriesGrid.RowsRemoved,
+            CustomerCategoriesGrid.DataSourceChanged, CustomerCategoriesGrid.CellEndEdit, CustomerCategoriesGrid.RowsRemoved, DataGridView1.DataSourceChanged, DataGridView1.CellEndEdit, DataGridView1.RowsRemoved,
+            CountriesGrid.DataSourceChanged, CountriesGrid.CellEndEdit, CountriesGrid.RowsRemoved, PartnerCompaniesGrid.DataSourceChanged, PartnerCompaniesGrid.CellEndEdit, PartnerCompaniesGrid.RowsRemoved
+        Dim table As DataTable = grid.DataSource
+        If table IsNot Nothing AndAlso (table.Rows.Count = 0 OrElse Not IsBlankRow(table.Rows(table.Rows.Count - 1))) Then table.Rows.Add()
+    End Sub
+
+    ''' <summary>A row with no value, in the table (added, or left unchanged by a save), not one being deleted.</summary>
+    Private Shared Function IsBlankRow(ByVal row As DataRow) As Boolean
+        Return (row.RowState = DataRowState.Added OrElse row.RowState = DataRowState.Unchanged) AndAlso row.ItemArray.All(Function(value) value Is DBNull.Value)
+    End Function
+
+    ''' <summary>
+    ''' Mono's combo cell reads the role's shown name back as its RollID and fails; the role picked
+    ''' in the list is stored instead, and the edit ends.
+    ''' </summary>
+    Private Sub StorePickedRoll(ByVal grid As DataGridView, ByVal e As DataGridViewDataErrorEventArgs) Handles AttachmentsGrid.DataError
+        If TypeOf grid.EditingControl Is ComboBox Then
+            grid.CurrentCell.Value = CType(grid.EditingControl, ComboBox).SelectedValue
+            grid.CancelEdit()
+        End If
     End Sub
 
 #Region "Rolls"

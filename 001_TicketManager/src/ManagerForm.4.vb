@@ -62,9 +62,9 @@ Partial Public Class ManagerForm
                             Or grid.Rows(e.RowIndex).Cells(ComboColumn1.Name).Value = ReceiptUtilities.ServiceStatus.Blocked Then
                             c.Places = DatabaseHelper.ExecuteQuery("SELECT TicketboothID AS PlaceID,Topic FROM Ticketbooths WHERE Active=1", True, 30, True, True)
                         End If
-                        ' The column is added without a type, so it is a String column and True is
-                        ' stored as text.
-                        c.Places.Columns.Add("Select")
+                        ' A Boolean column, False by default, as the dialog's check-box column and its
+                        ' OK button read it.
+                        c.Places.Columns.Add(New DataColumn("Select", GetType(Boolean)) With {.DefaultValue = False})
                         If bytes IsNot Nothing Then
                             ' The cursor carries the current RowIndex to the predicate, so a row
                             ' is pre-checked when the predicate accepts any entry of the stored
@@ -92,7 +92,7 @@ Partial Public Class ManagerForm
                     My.Forms.SelectedPlace.Close()
                     c.Places = New DataTable
                     c.Places = DatabaseHelper.ExecuteQuery("SELECT CustomerCategoryID AS PlaceID,Topic FROM CustomerCategories WHERE Active=1", True, 30, True, True)
-                    c.Places.Columns.Add("Select")
+                    c.Places.Columns.Add(New DataColumn("Select", GetType(Boolean)) With {.DefaultValue = False})
                     If bytes IsNot Nothing Then
                         With New CategoryGrant.CategoryGrantCursor
                             .Closure = c
@@ -114,7 +114,7 @@ Partial Public Class ManagerForm
                     My.Forms.SelectedPlace.Close()
                     c.Places = New DataTable
                     c.Places = DatabaseHelper.ExecuteQuery("SELECT MuseumID AS PlaceID,Topic FROM Museums WHERE Active=1 ORDER BY LayoutIndex", True, 30, True, True)
-                    c.Places.Columns.Add("Select")
+                    c.Places.Columns.Add(New DataColumn("Select", GetType(Boolean)) With {.DefaultValue = False})
                     If bytes IsNot Nothing Then
                         With New MuseumGrant.MuseumGrantCursor
                             .Closure = c
@@ -136,7 +136,7 @@ Partial Public Class ManagerForm
                     My.Forms.SelectedPlace.Close()
                     c.Places = New DataTable
                     c.Places = DatabaseHelper.ExecuteQuery("SELECT MuseumID AS PlaceID,Topic FROM Museums WHERE Active=1 ORDER BY LayoutIndex", True, 30, True, True)
-                    c.Places.Columns.Add("Select")
+                    c.Places.Columns.Add(New DataColumn("Select", GetType(Boolean)) With {.DefaultValue = False})
                     If bytes IsNot Nothing Then
                         With New PlaceAccessGrant.PlaceAccessGrantCursor
                             .Closure = c
@@ -209,10 +209,9 @@ Partial Public Class ManagerForm
                 If grid.Rows(e.RowIndex).Cells(TextColumn3.Name).Value Is DBNull.Value Then
                     MsgBox("ابتدا ذخیره کنید سپس حذف کنید!", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRtlReading, "خطا")
                 ElseIf AuthenticateUser() Then
-                    ' The grid row index is used as the index into the bound table's Rows. This
-                    ' holds only while grid order matches table order, and DataSource must expose
-                    ' rows with Delete. The row is only marked deleted in the table here.
-                    grid.DataSource.rows(e.RowIndex).delete()
+                    ' The row bound to the clicked grid row (the table's own index also counts rows
+                    ' deleted before). The row is only marked deleted in the table here.
+                    grid.Rows(e.RowIndex).DataBoundItem.Delete()
                 End If
             ElseIf grid.Columns(e.ColumnIndex).Name = ActionColumn.Name Then
                 If grid.Rows(e.RowIndex).Cells(OwnerColumn2.Name).Value Is DBNull.Value Then

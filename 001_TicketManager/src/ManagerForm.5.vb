@@ -71,46 +71,50 @@ Partial Public Class ManagerForm
         End Try
     End Sub
 
+    ''' <summary>
+    ''' A refused value is discarded (CancelEdit) and the edit cancelled (Cancel): Mono's grid
+    ''' stores the value it parsed before this check unless Cancel is set.
+    ''' </summary>
     Private Sub ValidateCellInput(ByVal DGV As DataGridView, ByVal e As System.Windows.Forms.DataGridViewCellValidatingEventArgs) Handles EntriesGrid.CellValidating, CustomerCategoriesGrid.CellValidating, ItemsGrid.CellValidating
         If e.RowIndex > -1 Then
             If DGV.Columns(e.ColumnIndex).Name = ClosedAtColumn.Name Then
                 Dim Val As String = e.FormattedValue
                 If (Val.Split(".").Length <> 4 Or (Not IsNumeric(Val.Replace(".", "")))) Then
                     MsgBox("قالب وارد شده برای IP صحیح نمی‌باشد!", MsgBoxStyle.Exclamation + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
-                    DGV.CancelEdit()
+                    DGV.CancelEdit() : e.Cancel = True
                 End If
             ElseIf DGV.Columns(e.ColumnIndex).Name = UpdatedColumn.Name Then
                 ' IsNumeric runs first so the < 0 comparison never sees text; zero is accepted.
                 If Not IsNumeric(e.FormattedValue) Then
                     MsgBox("درصد باید عدد باشد!", MsgBoxStyle.Exclamation + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
-                    DGV.CancelEdit()
+                    DGV.CancelEdit() : e.Cancel = True
                 ElseIf e.FormattedValue < 0 Then
                     MsgBox("درصد باید مثبت باشد!", MsgBoxStyle.Exclamation + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
-                    DGV.CancelEdit()
+                    DGV.CancelEdit() : e.Cancel = True
                 End If
             ElseIf DGV.Columns(e.ColumnIndex).Name = EstimateColumn2.Name Then
                 If Not IsNumeric(e.FormattedValue) Then
                     MsgBox("مبلغ باید عدد باشد!", MsgBoxStyle.Exclamation + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
-                    DGV.CancelEdit()
+                    DGV.CancelEdit() : e.Cancel = True
                 ElseIf e.FormattedValue < 0 Then
                     MsgBox("مبلغ باید مثبت باشد!", MsgBoxStyle.Exclamation + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
-                    DGV.CancelEdit()
+                    DGV.CancelEdit() : e.Cancel = True
                 End If
             ElseIf DGV.Columns(e.ColumnIndex).Name = ResolutionColumn2.Name Then
                 If Not IsNumeric(e.FormattedValue) Then
                     MsgBox("مبلغ باید عدد باشد!", MsgBoxStyle.Exclamation + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
-                    DGV.CancelEdit()
+                    DGV.CancelEdit() : e.Cancel = True
                 ElseIf e.FormattedValue < 0 Then
                     MsgBox("مبلغ باید مثبت باشد!", MsgBoxStyle.Exclamation + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
-                    DGV.CancelEdit()
+                    DGV.CancelEdit() : e.Cancel = True
                 End If
             ElseIf DGV.Columns(e.ColumnIndex).Name = ChannelColumn2.Name Then
                 If Not IsNumeric(e.FormattedValue) Then
                     MsgBox("مبلغ باید عدد باشد!", MsgBoxStyle.Exclamation + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
-                    DGV.CancelEdit()
+                    DGV.CancelEdit() : e.Cancel = True
                 ElseIf e.FormattedValue < 0 Then
                     MsgBox("مبلغ باید مثبت باشد!", MsgBoxStyle.Exclamation + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
-                    DGV.CancelEdit()
+                    DGV.CancelEdit() : e.Cancel = True
                 End If
             End If
         End If

@@ -2,6 +2,8 @@ Public Class SelectedPlace
     Public Bytes As New List(Of Byte)
     Private _UpdateFlag As Boolean
     Private Sub SaveButton_Click(sender As Object, e As EventArgs) Handles SaveButton.Click
+        ' A value still being typed is committed first (its check may refuse it and keep the dialog open).
+        If Not PlaceGrid.EndEdit() Then Exit Sub
         Bytes = New List(Of Byte)
         For Each row As DataGridViewRow In PlaceGrid.Rows
             If CBool(row.Cells(SelectColumn.Name).FormattedValue) Then
@@ -29,21 +31,23 @@ Public Class SelectedPlace
     Private Sub PlaceGrid_CellValidating(sender As DataGridView, e As System.Windows.Forms.DataGridViewCellValidatingEventArgs) Handles PlaceGrid.CellValidating
         If e.RowIndex > -1 Then
             If sender.Columns(e.ColumnIndex).Name = DiscountColumn.Name Then
-                If e.FormattedValue Is Nothing OrElse e.FormattedValue Is DBNull.Value OrElse (e.FormattedValue = "") Then Exit Sub
+                ' Mono passes the parsed number here rather than the typed text.
+                If e.FormattedValue Is Nothing OrElse e.FormattedValue Is DBNull.Value OrElse (e.FormattedValue.ToString = "") Then Exit Sub
                 If Not IsNumeric(e.FormattedValue) Then
                     MsgBox("مبلغ باید عدد باشد!", MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.MsgBoxRtlReading, "خطا")
-                    ' CancelEdit discards the typed value and restores the previous one.
-                    sender.CancelEdit()
+                    ' CancelEdit discards the typed value and restores the previous one; Cancel keeps
+                    ' Mono's grid from storing the value it parsed before this check.
+                    sender.CancelEdit() : e.Cancel = True
                     Exit Sub
                 End If
                 If e.FormattedValue > sender.Rows(e.RowIndex).Cells(PriceColumn.Name).Value Then
                     MsgBox("تخفیف باید از مبلغ کمتر باشد!", MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.MsgBoxRtlReading, "خطا")
-                    sender.CancelEdit()
+                    sender.CancelEdit() : e.Cancel = True
                     Exit Sub
                 End If
                 If e.FormattedValue < 0 Then
                     MsgBox("تخفیف باید مثبت باشد!", MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.MsgBoxRtlReading, "خطا")
-                    sender.CancelEdit()
+                    sender.CancelEdit() : e.Cancel = True
                     Exit Sub
                 End If
             End If
