@@ -1,7 +1,8 @@
 #!/usr/bin/env bash
 # Starts TicketManager the README way: builds it, starts PostgreSQL (and CUPS with the PDF
-# queue), creates the database, makes the settings file Appett.ASI beside the program, starts
-# the card-terminal stand-in, and runs the program under Mono (Xvfb 1024x768 unless DISPLAY is set).
+# queue), creates the database, makes the settings file Appett.ASI beside the program (with the
+# NAME=VALUE arguments, as make-settings.sh takes them), starts the card-terminal stand-in, and
+# runs the program under Mono (Xvfb 1024x768 unless DISPLAY is set).
 set -euo pipefail
 root=$(cd "$(dirname "$0")/.." && pwd)
 export MONO_IOMAP=all
@@ -9,7 +10,7 @@ dotnet build "$root/001_TicketManager/src/TicketManager.vbproj" -nologo -v q
 out="$root/001_TicketManager/src/bin/Debug/net48"
 bash "$root/.ci/services"
 bash "$root/001_TicketManager/db/create-db.sh"
-bash "$root/001_TicketManager/db/make-settings.sh" "$out"
+bash "$root/001_TicketManager/db/make-settings.sh" "$out" "$@"
 if [ -f "$root/stubs/Terminal/Terminal.vbproj" ]; then
   dotnet build "$root/stubs/Terminal/Terminal.vbproj" -nologo -v q
 fi

@@ -10,9 +10,9 @@ Public Class ManagerTests
     Private Const Hidden As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
 
     ''' <summary>ResetAll with Main's timer stopped: its database calls would meet the re-creation.</summary>
-    Private Shared Sub ResetDatabase()
+    Private Shared Sub ResetDatabase(ParamArray settings As String())
         OnUi(Sub() Forms.Main.TickTimer.Enabled = False)
-        ResetAll()
+        ResetAll(settings)
     End Sub
 
     ''' <summary>Main started, Login in start mode as the manager; returns the manager screen.</summary>
@@ -101,12 +101,9 @@ Public Class ManagerTests
 
     <Fact>
     Public Sub EachTabLoadsItsData()
-        ResetDatabase()
+        ResetDatabase("UsePartnersCategories=True")
         Psql("INSERT INTO ""Provinces"" VALUES (1,'تهران',1,NULL,0,0,NULL);INSERT INTO ""Countries"" VALUES (1,'ایران',1,'IR',NULL,1,NULL);INSERT INTO ""PartnerCompanies"" (""Topic"") VALUES ('همکار');INSERT INTO ""Kiosks"" (""InstanceName"",""IP"",""Active"") VALUES ('کیوسک','127.0.0.1',1);INSERT INTO ""Customers"" (""FullName"",""Mobile"") VALUES ('رضا','0912')")
-        ' No settings row fills this flag yet; it shows the partner tab.
-        ReceiptUtilities.Company.UsePartnersCategories = True
         Dim mf = StartAsManager(reset:=False)
-        ReceiptUtilities.Company.UsePartnersCategories = False
         OnUi(Sub()
                  Assert.Equal({"کنترل‌چی", "فروشنده", "مدیر"}, Table(mf.AttachmentsGrid).Rows.Cast(Of DataRow).Select(Function(r) r("FullName")))
                  For Each t As TabPage In mf.MainTabs.TabPages
@@ -327,9 +324,8 @@ Public Class ManagerTests
 
     <Fact>
     Public Sub ProvincesCountriesAndPartnersAreSaved()
-        ReceiptUtilities.Company.UsePartnersCategories = True
-        Dim mf = StartAsManager()
-        ReceiptUtilities.Company.UsePartnersCategories = False
+        ResetDatabase("UsePartnersCategories=True")
+        Dim mf = StartAsManager(reset:=False)
         OnUi(Sub()
                  mf.MainTabs.SelectedTab = mf.AdvancedSettingsTab
                  Table(mf.DataGridView1).Rows.Add(CByte(1), "تهران", True)

@@ -18,20 +18,20 @@ Public Class SaleTests
     ''' Booth 1 with museums 1 (500,000; foreign 2,000,000) and 2 (300,000); open all day, tickets
     ''' valid 10 days; receipt flags (bit 0 GroupTicket, bit 1 SingleReceipt) as given. The clerk
     ''' logs in, the museums are pressed for that many visitors (foreign sale when asked), the sale is
-    ''' confirmed and paid in cash, for partner company 1 when asked (the partner flag, which no
-    ''' setting fills, set by the test's own call). Returns the dialogs shown.
+    ''' confirmed and paid in cash, for partner company 1 when asked (the settings row
+    ''' UsePartnersCategories shows the partner list). Returns the dialogs shown.
     ''' </summary>
     Private Shared Function Sell(flags As Integer, visitors As Integer, foreign As Boolean, partner As Boolean, ParamArray museums As Integer()) As List(Of String)
-        ResetAll()
+        ResetAll("UsePartnersCategories=" & partner)
         Psql("INSERT INTO ""Museums"" (""MuseumID"",""Topic"",""Topic_En"",""Price"",""Price_Foreign"",""Active"",""Primary"",""LayOutIndex"",""Interval_Time"") VALUES (2,'کاخ','Palace',300000,900000,1,0,2,0);" &
              "UPDATE ""Ticketbooths"" SET ""MuseumIDs""='\x0102'::bytea; UPDATE ""Settings"" SET ""Settings""='\x" & flags.ToString("x2") & "0a00059f0000'::bytea;INSERT INTO ""PartnerCompanies"" (""Topic"") VALUES ('همکار')")
-        ReceiptUtilities.Company.UsePartnersCategories = partner
         Dim shown As List(Of String) = Nothing
         OnUi(Sub()
                  StartAs(2, "2222")
                  Try
                      Dim booth = Forms.TicketOfficeForm
                      If foreign Then booth.AmountRadio.Checked = True
+                     Assert.Equal(partner, booth.OptionComboBox4.Visible)
                      If partner Then booth.OptionComboBox4.SelectedValue = CByte(1)
                      For Each m In museums
                          Dim b = booth.ContentPanel2.Controls.OfType(Of Button)().First(Function(x) CInt(x.Tag) = m)
@@ -51,7 +51,6 @@ Public Class SaleTests
                      ' SetPayBill showed the booth's total in the price unit (Rial here).
                      If museums.Length > 0 Then Assert.Equal(total & " مبلغ کل(ریال):", payAmount)
                  Finally
-                     ReceiptUtilities.Company.UsePartnersCategories = False
                      Forms.Main.Close()
                      Forms.Login.Dispose()
                  End Try

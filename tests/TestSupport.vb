@@ -40,10 +40,13 @@ Public Module TestSupport
         Return Shell("PGPASSWORD=ticket psql -h localhost -U ticket -d TicketManager -tA -c '" & sql.Replace("'", "'\''") & "'").Trim()
     End Function
 
-    ''' <summary>A fresh database with the schema, seed and sample rows, and a fresh settings file beside the program.</summary>
-    Public Sub ResetAll()
+    ''' <summary>
+    ''' A fresh database with the schema, seed and sample rows, and a fresh settings file beside the
+    ''' program, with the settings rows given as NAME=VALUE.
+    ''' </summary>
+    Public Sub ResetAll(ParamArray settings As String())
         Shell("bash 001_TicketManager/db/create-db.sh")
-        Shell("bash 001_TicketManager/db/make-settings.sh '" & BinDir & "'")
+        Shell("bash 001_TicketManager/db/make-settings.sh '" & BinDir & "' " & String.Join(" ", settings))
     End Sub
 
     Private _ui As Control

@@ -16,4 +16,5 @@ INSERT INTO Settings (SettingName, SettingValue) VALUES
  ('StoreID', '1'),
  ('NaghdEnabled', '3'),
  ('PriceUnit', '0'),
- ('DisplayType', '0');
+ ('DisplayType', '0'),
+ ('UsePartnersCategories', 'False');

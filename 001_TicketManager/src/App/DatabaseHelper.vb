@@ -109,6 +109,8 @@ Module DatabaseHelper
                         ReceiptUtilities.Company.LeftMargin = CUShort(Row(0))
                     ElseIf Row(1) = "DisplayType" AndAlso Row(0) IsNot DBNull.Value Then
                         ReceiptUtilities.Company.PageLimit = CInt(Row(0))
+                    ElseIf Row(1) = "UsePartnersCategories" AndAlso Row(0) IsNot DBNull.Value Then
+                        ReceiptUtilities.Company.UsePartnersCategories = CBool(Row(0))
                     ElseIf Row(1) = "Language" AndAlso Row(0) IsNot DBNull.Value Then
                         ReceiptUtilities.Company.IsFooterEnabled = CBool(Row(0))
                     ElseIf Row(1) = "NewVerification" Then
