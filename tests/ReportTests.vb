@@ -212,6 +212,30 @@ Public Class ReportTests
     End Sub
 
     <Fact>
+    Public Sub CashCardUnpaidAndCancelledTotalsAreShownAndPrinted()
+        Dim cancelled As Guid
+        Dim mf = StartAsManager(Sub()
+                                    Sell(2, 1, False, 1, 500000, 1)
+                                    Sell(2, 1, False, 2, 300000, 1)
+                                    Sell(2, 2, False, 1, 500000, 3)
+                                    Sell(2, 0, False, 2, 300000, 2)
+                                    cancelled = Sell(2, 1, False, 1, 500000, 2)
+                                End Sub)
+        Psql("UPDATE ""Factures"" SET ""Cancel""=1 WHERE ""FactureID""='" & cancelled.ToString & "'")
+        Dim boxes As String() = Nothing
+        Dim report = PrintedText(Sub() OnUi(Sub()
+                                                mf.BrowseButton.PerformClick()
+                                                boxes = {mf.TextBox07.Text, mf.CountSummaryTextBox.Text, mf.ClearableTextBox2.Text, mf.ClearableTextBox1.Text}
+                                                Using New Dialogs(Sub(f) CType(f, PrintText).OkButton.PerformClick(), Press("No"))
+                                                    mf.Button1.PerformClick()
+                                                End Using
+                                            End Sub))
+        Assert.Equal({"800,000", "1,500,000", "600,000", "1,000,000"}, boxes)
+        ' The report prints the unpaid and cancelled totals (the grid's amounts have no commas).
+        Assert.True(Shows(report, "600,000") And Shows(report, "1,000,000"))
+    End Sub
+
+    <Fact>
     Public Sub BackupRestoredAfterALaterSaleBringsTheDatabaseBack()
         Dim mf = StartAsManager(AddressOf ThreeSales)
         Dim dir = Path.Combine(Path.GetTempPath(), "bak-" & Guid.NewGuid.ToString("N"))

@@ -166,7 +166,7 @@ Partial Class ManagerForm
         Me.Label01 = Lbl("LbCard", "کارت:") : Me.CountSummaryTextBox = Sum("TCardTxt")
         Me.Label3 = Lbl("Label3", "پرداخت نشده:") : Me.ClearableTextBox2 = Sum("TnotPayTxt")
         Me.Label4 = Lbl("Label4", "ابطال:") : Me.ClearableTextBox1 = Sum("TCancelTxt")
-        Me.LeftPanel = New FlowLayoutPanel With {.Name = "Panel1", .Dock = DockStyle.Top, .Height = 32}
+        Me.LeftPanel = New FlowLayoutPanel With {.Name = "Panel1", .Dock = DockStyle.Top, .Height = 64}
         LeftPanel.Controls.AddRange(New Control() {Label11, ReferenceTextBox2, Label08, DiscountSummaryTextBox, Label10, NumberSummaryTextBox, Label09, PaymentSummaryTextBox, Label12, NoteTextBox3,
             Label02, TextBox07, Label01, CountSummaryTextBox, Label3, ClearableTextBox2, Label4, ClearableTextBox1})
 

@@ -259,6 +259,30 @@ Partial Public Class ManagerForm
             NumberSummaryTextBox.Text = (Convert.ToInt64(dtOffsSale.Rows(0).Item("Discount")) / DatabaseHelper.ReservedCount).ToString("###,##0")
             NoteTextBox3.Text = Convert.ToInt64(dtOnsSale.Rows(0).Item("MuseumNumber")).ToString("###,##0")
             PaymentSummaryTextBox.Text = Convert.ToInt64(dtOffsSale.Rows(0).Item("FactureNumber")).ToString("###,##0")
+            ' Cash (1), card (2) and unpaid (0) sum the live invoices as the status boxes above pick
+            ' them; cancelled invoices sum apart. One row per invoice, as in the totals above.
+            Dim dtPayTypeSums As New DataTable
+            Using PayTypeConnection As New SqlConnection(DatabaseHelper.ConnectionString)
+                Dim PayTypeCommand As New SqlCommand("SELECT ISNULL(SUM(CASE WHEN FF.Live=1 AND FF.PayBillTypeID=@Cash THEN CONVERT(bigint,FF.Payment) ELSE 0 END),0) AS Cash," &
+                                      "ISNULL(SUM(CASE WHEN FF.Live=1 AND FF.PayBillTypeID=@Card THEN CONVERT(bigint,FF.Payment) ELSE 0 END),0) AS Card," &
+                                      "ISNULL(SUM(CASE WHEN FF.Live=1 AND FF.PayBillTypeID=@NotPaid THEN CONVERT(bigint,FF.Payment) ELSE 0 END),0) AS NotPaid," &
+                                      "ISNULL(SUM(CASE WHEN FF.Cancel=@Cancelled THEN CONVERT(bigint,FF.Payment) ELSE 0 END),0) AS Cancelled FROM " &
+                                      "(" &
+                                      "SELECT F.PayBillTypeID,F.Cancel,CASE WHEN " & DateFilterNotCanceledAndRefundNotRequested & " AND " & RefundNotRequested & " THEN 1 ELSE 0 END AS Live," & PrisePriceSum_S & " AS Payment FROM ((Factures AS F LEFT OUTER JOIN Customers AS C ON F.CustomerID=C.CustomerID) INNER JOIN (Facture_Item AS FI INNER JOIN Museums AS M ON M.MuseumID=FI.MuseumID) ON F.FactureID=FI.FactureID) WHERE " & DateFilter &
+                                      " GROUP BY F.FactureID,F.PayBillTypeID,F.Cancel,F.CancelRequest,F.Refunded,F.RefundRequest,F.Payment" &
+                                      ") AS FF", PayTypeConnection)
+                PayTypeCommand.Parameters.AddWithValue("@Cash", 1)
+                PayTypeCommand.Parameters.AddWithValue("@Card", 2)
+                PayTypeCommand.Parameters.AddWithValue("@NotPaid", 0)
+                PayTypeCommand.Parameters.AddWithValue("@Cancelled", 1)
+                PayTypeConnection.Open()
+                Dim PayTypeAdapter As New SqlDataAdapter(PayTypeCommand)
+                PayTypeAdapter.Fill(dtPayTypeSums)
+            End Using
+            TextBox07.Text = (Convert.ToInt64(dtPayTypeSums.Rows(0).Item("Cash")) / DatabaseHelper.ReservedCount).ToString("###,##0")
+            CountSummaryTextBox.Text = (Convert.ToInt64(dtPayTypeSums.Rows(0).Item("Card")) / DatabaseHelper.ReservedCount).ToString("###,##0")
+            ClearableTextBox2.Text = (Convert.ToInt64(dtPayTypeSums.Rows(0).Item("NotPaid")) / DatabaseHelper.ReservedCount).ToString("###,##0")
+            ClearableTextBox1.Text = (Convert.ToInt64(dtPayTypeSums.Rows(0).Item("Cancelled")) / DatabaseHelper.ReservedCount).ToString("###,##0")
             ' Item-only columns are hidden by default; the SearchButton branch turns most of them
             ' back on.
             DetailsGrid.Columns.Item(CustomerNameColumn.Name).Visible = False
