@@ -11,6 +11,8 @@ Partial Public Class ManagerForm
 
     Private Sub BuildDateChart(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrimaryButton.Click
         Try
+            ' The one chart panel moves to the tab whose chart button was pressed.
+            DateReportTab.Controls.Add(ChartPanel)
             ChartPanel.BringToFront()
             ChartPanel.Controls.Clear()
             ChartPanel.Location = OrdersGrid.Location
@@ -76,6 +78,7 @@ Partial Public Class ManagerForm
 
     Private Sub BuildTotalChart(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ResetButton.Click
         Try
+            ArchiveTab.Controls.Add(ChartPanel)
             ChartPanel.BringToFront()
             ChartPanel.Controls.Clear()
             Dim DT As New DataTable
