@@ -332,21 +332,25 @@ Partial Public Class PrintDGVCopy
                 If c.Visible AndAlso isColumnsInvisibleReverse.Contains(c.HeaderText) Then cols.Add(c)
             Next
             Dim scale As Single = If(ct > m.Width, m.Width / CSng(ct), 1.0F)
+            ' The header and row text shrink with the columns; at full size amounts and dates no
+            ' longer fit their shrunk cells and end in an ellipsis.
+            Dim headFont As New Font(NewFontHeader.FontFamily, NewFontHeader.Size * scale, NewFontHeader.Style)
+            Dim rowFont As New Font(NewFontRows.FontFamily, NewFontRows.Size * scale, NewFontRows.Style)
             Dim x0 As Single = m.Right - Math.Min(ct, m.Width)
-            Dim rowH As Single = NewFontRows.GetHeight(g) + 6
+            Dim rowH As Single = rowFont.GetHeight(g) + 6
             Dim lastRow As Integer = _DGV.Rows.Count - 1
             If lastRow >= 0 AndAlso _DGV.Rows(lastRow).IsNewRow Then lastRow -= 1
             If row_ind <= lastRow Then
                 Dim headH As Single = 0
                 For Each c As DataGridViewColumn In cols
-                    headH = Math.Max(headH, g.MeasureString(c.HeaderText, NewFontHeader, CInt(c.Width * scale)).Height + 6)
+                    headH = Math.Max(headH, g.MeasureString(c.HeaderText, headFont, CInt(c.Width * scale)).Height + 6)
                 Next
                 Dim x As Single = x0
                 For Each c As DataGridViewColumn In cols
                     Dim r As New RectangleF(x, y, c.Width * scale, headH)
                     g.FillRectangle(New SolidBrush(c.HeaderCell.Style.BackColor), r)
                     g.DrawRectangle(Pens.Black, r.X, r.Y, r.Width, r.Height)
-                    g.DrawString(c.HeaderText, NewFontHeader, New SolidBrush(c.HeaderCell.Style.ForeColor), r, sfNormalLeft_H1)
+                    g.DrawString(c.HeaderText, headFont, New SolidBrush(c.HeaderCell.Style.ForeColor), r, sfNormalLeft_H1)
                     x += r.Width
                 Next
                 y += headH
@@ -358,7 +362,7 @@ Partial Public Class PrintDGVCopy
                         If TypeOf v Is Image Then
                             g.DrawImage(CType(v, Image), r)
                         ElseIf v IsNot Nothing AndAlso v IsNot DBNull.Value Then
-                            g.DrawString(v.ToString, NewFontRows, Brushes.Black, r, sfNormalLeft_H1)
+                            g.DrawString(v.ToString, rowFont, Brushes.Black, r, sfNormalLeft_H1)
                         End If
                         g.DrawRectangle(Pens.Black, r.X, r.Y, r.Width, r.Height)
                         x += r.Width
