@@ -451,6 +451,7 @@ Partial Class SelectedFacture
         Me.RightToLeftLayout = True
         Me.ShowIcon = False
         Me.ShowInTaskbar = False
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "فاکتور انتخاب شده"
         CType(Me.DGVFactureItem, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.DGVSpecialCase, System.ComponentModel.ISupportInitialize).EndInit()
