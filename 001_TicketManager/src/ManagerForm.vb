@@ -69,7 +69,9 @@ Partial Class ManagerForm
         ' This must come after the combo is filled, or setting index 4 throws
         ' ArgumentOutOfRangeException. It selects the fifth name in enum-value order.
         ChartTypeComboBox.SelectedIndex = 4
-        ' The tab shown first raises no SelectedIndexChanged, so its data is loaded here.
-        OnMainTabIndexChanged(MainTabs, e)
+        ' The tab shown first raises no SelectedIndexChanged, so it is selected anew here: that loads
+        ' its data and, where the removals above took away the selected tab, shows the tab now first.
+        MainTabs.SelectedIndex = MainTabs.TabCount - 1
+        MainTabs.SelectedIndex = 0
     End Sub
 End Class
