@@ -207,7 +207,9 @@ Partial Public Class TicketOfficeForm
 
             End If
 
-            ContentPanel1.Height = (SessionCount - ColumnWidth) - 2 * ContentPanel1.Location.Y
+            ' The side panel grows to a taller screen but never shrinks below its controls (the form
+            ' scrolls instead), so its bottom-anchored controls stay clear of ContentPanel3/4.
+            ContentPanel1.Height = Math.Max(ContentPanel1.Height, (SessionCount - ColumnWidth) - 2 * ContentPanel1.Location.Y)
             ContentPanel2.Height = (SessionCount - ColumnWidth) - 2 * ContentPanel2.Location.Y
 
             If IsCategoryAllowed("SetPlace") Then
