@@ -165,11 +165,13 @@ Public Class ReportTests
                  mf.SecondaryButton.PerformClick()
                  mf.PrimaryButton.PerformClick()
                  Dim chart = mf.ChartPanel.Controls.OfType(Of Chart)().Single()
+                 Assert.True(chart.Visible, "chart not on the date tab")
                  Assert.Equal({3000.0, 1200.0}, chart.Series("فروش").Points.Select(Function(p) p.YValue))
                  mf.BrowseButton.PerformClick()
                  mf.MainTabs2.SelectedTab = mf.ArchiveTab
                  mf.ResetButton.PerformClick()
                  chart = mf.ChartPanel.Controls.OfType(Of Chart)().Single()
+                 Assert.True(chart.Visible, "chart not on the factures tab")
                  Assert.Equal({130.0, 200.0, 90.0}, chart.Series("کل").Points.Select(Function(p) p.YValue))
                  Assert.Equal({130.0, 0.0, 90.0}, chart.Series("نقد").Points.Select(Function(p) p.YValue))
              End Sub)
@@ -209,6 +211,8 @@ Public Class ReportTests
         Assert.Contains("صندوق‌دار: فروشنده", header)
         ' The summary under the grid sums the seller's two invoices only (all three make 4,200,000).
         Assert.True(Shows(report, "3,300,000"))
+        ' The 16-column grid shrinks to the page with its text, so no date or amount is cut to "1300…".
+        Assert.DoesNotContain("…", report)
     End Sub
 
     <Fact>
