@@ -80,13 +80,15 @@ Public Class CustomerTests
     End Sub
 
     <Fact>
-    Public Sub TypingAKnownPhoneLoadsItsCustomerOrOpensThePickerForSeveral()
+    Public Sub TypingAKnownPhoneOrMobileLoadsItsCustomerOrOpensThePickerForSeveral()
         Dim loaded As New List(Of String)
+        ' A number starting 09 is typed into the mobile box, as entered (stored without the 0).
         Dim phoneTyped = Function(phone As String) As Action(Of Form)
                              Return Sub(f)
                                         Dim a = DirectCast(f, AddCustomer)
-                                        a.PhoneTextBox.Text = phone
-                                        Raise(a.PhoneTextBox, "OnValidated", EventArgs.Empty)
+                                        Dim box = If(phone.StartsWith("09"), a.MobileTextBox, a.PhoneTextBox)
+                                        box.Text = phone
+                                        Raise(box, "OnValidated", EventArgs.Empty)
                                         loaded.Add(a.CustomerCodeTextBox.Text & "|" & a.FirstNameTextBox.Text & "|" & a.MobileTextBox.Text & "|" & a.TelNumbersGrid.RowCount)
                                         a.Close()
                                     End Sub
@@ -94,10 +96,26 @@ Public Class CustomerTests
         Dim shown = AtBooth(Sub(b)
                                 b.CommandButton11.PerformClick()
                                 b.CommandButton11.PerformClick()
-                            End Sub, phoneTyped("02166661111"), Press("Yes"), phoneTyped("02199990000"), Press("Yes"), Pick("Reza Karimi"))
-        Assert.Equal({"1|Sara Ahmadi|09121234567|3", "77|Reza Karimi|09351112233|2"}, loaded)
+                                b.CommandButton11.PerformClick()
+                            End Sub, phoneTyped("02166661111"), Press("Yes"), phoneTyped("02199990000"), Press("Yes"), Pick("Reza Karimi"), phoneTyped("09121234567"), Press("Yes"))
+        Assert.Equal({"1|Sara Ahmadi|09121234567|3", "77|Reza Karimi|09351112233|2", "1|Sara Ahmadi|09121234567|3"}, loaded)
         Assert.Equal({"AddCustomer", "این شماره تلفن قبلاً برای مشترک شماره 1" & vbCrLf & " آیا می‌خواهید اطلاعات این مشترک بارگزاری شود؟",
-                      "AddCustomer", "این شماره تلفن قبلاً برای چند مشترک ثبت شده است " & vbCrLf & " آیا باز هم می‌خواهید از بین آنها انتخاب کنید؟", "SelectCustomer"}, shown)
+                      "AddCustomer", "این شماره تلفن قبلاً برای چند مشترک ثبت شده است " & vbCrLf & " آیا باز هم می‌خواهید از بین آنها انتخاب کنید؟", "SelectCustomer",
+                      "AddCustomer", "این شماره تلفن قبلاً برای مشترک شماره 1" & vbCrLf & " آیا می‌خواهید اطلاعات این مشترک بارگزاری شود؟"}, shown)
+    End Sub
+
+    <Fact>
+    Public Sub BoothEditOfALoadedCustomerKeepsItsCategory()
+        Psql("UPDATE ""Customers"" SET ""CustomerCategoryID""=1 WHERE ""CustomerCode""=1")
+        AtBooth(Sub(b) b.CommandButton11.PerformClick(),
+                Sub(f)
+                    Dim a = DirectCast(f, AddCustomer)
+                    a.PhoneTextBox.Text = "02155551234"
+                    Raise(a.PhoneTextBox, "OnValidated", EventArgs.Empty)
+                    a.AddressTextBox.Text = "Karaj"
+                    a.SaveButton.PerformClick()
+                End Sub, Press("Yes"))
+        Assert.Equal("Karaj|1", Psql("SELECT ""Address""||'|'||""CustomerCategoryID"" FROM ""Customers"" WHERE ""CustomerCode""=1"))
     End Sub
 
     <Fact>
@@ -205,7 +223,7 @@ Public Class CustomerTests
         Dim shown = AtBooth(Sub(b) b.CommandButton11.PerformClick(),
                             Sub(f)
                                 Dim a = DirectCast(f, AddCustomer)
-                                For Each c In {"|0912abc4567|021||Tehran", "|09121234567|021-55|x|Tehran", "|09121234567|||Tehran", "|||Neda|Tehran", "|0912123||Neda|Tehran", "|09121234567||Neda|"}
+                                For Each c In {"|0912abc4567|021||Tehran", "|09125556677|021-55|x|Tehran", "|09125556677|||Tehran", "|||Neda|Tehran", "|0912123||Neda|Tehran", "|09125556677||Neda|"}
                                     Dim v = c.Split("|"c)
                                     a.MobileTextBox.Text = v(1) : a.PhoneTextBox.Text = v(2) : a.FirstNameTextBox.Text = v(3) : a.AddressTextBox.Text = v(4)
                                     a.SaveButton.PerformClick()

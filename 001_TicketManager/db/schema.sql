@@ -198,7 +198,7 @@ CREATE TABLE "Customers" (
   "BirthCertificateIssuePlace" varchar(250),
   "FullBirthDate" integer,
   "Email" varchar(250),
-  "CustomerCategoryID" integer,
+  "CustomerCategoryID" dbo.tinyint,
   "ValidityTime" integer,
   "PurchaseCeiling" integer);
 

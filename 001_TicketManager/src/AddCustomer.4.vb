@@ -63,7 +63,8 @@ Partial Public Class AddCustomer
             l = 11
         End If
         If box.Text IsNot Nothing AndAlso box.Text.Replace(" ", "") <> "" AndAlso box.Text.Replace(" ", "").Length >= l Then
-            Dim d As DataTable = DatabaseHelper.ExecuteQuery("SELECT CustomerCode,FullName,Phone,Mobile,Address,0 AS SelectVal,ValidityTime FROM Customers WHERE CustomerCode<>" & CustomerCodeLiteral() & " AND (Phone LIKE N'%" & box.Text.Replace("'", "''") & "%' OR Mobile LIKE N'%" & box.Text.Replace("'", "''") & "%' OR ElseTels LIKE N'%" & box.Text.Replace("'", "''") & "%')", True, 30, True, True)
+            ' Mobile is stored as a number (CULng on save), so it is searched without the leading 0.
+            Dim d As DataTable = DatabaseHelper.ExecuteQuery("SELECT CustomerCode,FullName,Phone,Mobile,Address,0 AS SelectVal,ValidityTime FROM Customers WHERE CustomerCode<>" & CustomerCodeLiteral() & " AND (Phone LIKE N'%" & box.Text.Replace("'", "''") & "%' OR Mobile LIKE N'%" & box.Text.Replace("'", "''").TrimStart("0"c) & "%' OR ElseTels LIKE N'%" & box.Text.Replace("'", "''") & "%')", True, 30, True, True)
             If d Is Nothing And DatabaseHelper.MessageText <> "" Then MsgBox(DatabaseHelper.MessageText, DatabaseHelper.MessageStyle, DatabaseHelper.MessageTitle) : Exit Sub
             If d IsNot Nothing AndAlso d.Rows.Count = 1 Then
                 Select Case MsgBox("این شماره تلفن قبلاً برای مشترک شماره " & d.Rows(0)("CustomerCode") & Chr(13) & Chr(10) & " آیا می‌خواهید اطلاعات این مشترک بارگزاری شود؟", MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.MsgBoxRtlReading, "اخطار")
