@@ -19,39 +19,18 @@ Namespace ThoughtWorks.QRCode.Codec
             H
         End Enum
 
-        Private _scale As Integer = 4
-        Private _version As Integer = 7
-
         Public Property QRCodeEncodeMode As ENCODE_MODE = ENCODE_MODE.BYTE
         Public Property QRCodeErrorCorrect As ERROR_CORRECTION = ERROR_CORRECTION.M
-
-        ''' <summary>Pixels per module; must be positive.</summary>
-        Public Property QRCodeScale As Integer
-            Get
-                Return _scale
-            End Get
-            Set(ByVal value As Integer)
-                If value < 1 Then Throw New ArgumentOutOfRangeException("QRCodeScale")
-                _scale = value
-            End Set
-        End Property
-
+        ''' <summary>Pixels per module.</summary>
+        Public Property QRCodeScale As Integer = 4
         ''' <summary>Symbol version 1 to 40; 0 lets the encoder choose.</summary>
-        Public Property QRCodeVersion As Integer
-            Get
-                Return _version
-            End Get
-            Set(ByVal value As Integer)
-                If value < 0 OrElse value > 40 Then Throw New ArgumentOutOfRangeException("QRCodeVersion")
-                _version = value
-            End Set
-        End Property
+        Public Property QRCodeVersion As Integer = 7
 
         Public Function Encode(ByVal content As String) As Bitmap
             Dim level As QRCodeGenerator.ECCLevel = CType([Enum].Parse(GetType(QRCodeGenerator.ECCLevel), QRCodeErrorCorrect.ToString()), QRCodeGenerator.ECCLevel)
             Using generator As New QRCodeGenerator()
-                Dim data As QRCodeData = generator.CreateQrCode(content, level, False, False, QRCodeGenerator.EciMode.Default, If(_version = 0, -1, _version))
-                Return New QRCoder.QRCode(data).GetGraphic(_scale)
+                Dim data As QRCodeData = generator.CreateQrCode(content, level, False, False, QRCodeGenerator.EciMode.Default, If(QRCodeVersion = 0, -1, QRCodeVersion))
+                Return New QRCoder.QRCode(data).GetGraphic(QRCodeScale)
             End Using
         End Function
     End Class

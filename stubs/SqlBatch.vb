@@ -359,7 +359,7 @@ Friend Class SqlBatch
         Dim i = 0
         While i < toks.Count
             Dim t = toks(i)
-            If t.Kind = TokKind.Word AndAlso i + 1 < toks.Count AndAlso toks(i + 1).IsSym("(") AndAlso t.IsWord("ISNULL", "GETDATE", "CONVERT", "CAST", "DATEPART", "COUNT") Then
+            If t.Kind = TokKind.Word AndAlso i + 1 < toks.Count AndAlso toks(i + 1).IsSym("(") AndAlso t.IsWord("ISNULL", "GETDATE", "CONVERT", "DATEPART", "COUNT") Then
                 Dim e = Close(toks, i + 1)
                 Dim args = SplitList(toks, i + 2, e)
                 Select Case t.Text.ToUpperInvariant()
@@ -371,26 +371,15 @@ Friend Class SqlBatch
                         o.Add(Raw("LOCALTIMESTAMP"))
                     Case "CONVERT"
                         Dim type = MapType(args(0))
-                        Dim formats As New Dictionary(Of String, String) From {
-                            {"108", "HH24:MI:SS"}, {"111", "YYYY/MM/DD"}, {"112", "YYYYMMDD"}, {"120", "YYYY-MM-DD HH24:MI:SS"},
-                            {"101", "MM/DD/YYYY"}, {"103", "DD/MM/YYYY"}, {"102", "YYYY.MM.DD"}, {"23", "YYYY-MM-DD"}}
+                        Dim formats As New Dictionary(Of String, String) From {{"108", "HH24:MI:SS"}, {"111", "YYYY/MM/DD"}}
                         Dim style = If(args.Count > 2, args(2)(0).Text, "")
                         Dim toText = (type.StartsWith("varchar") OrElse type.StartsWith("char") OrElse type = "text") AndAlso formats.ContainsKey(style)
                         o.Add(Raw(If(toText, "CAST(to_char(", "CAST(")))
                         o.AddRange(Rewrite(args(1)))
                         o.Add(Raw(If(toText, ", '" & If(toText, formats(style), "") & "')", "") & " AS " & type & ")"))
-                    Case "CAST"
-                        Dim a = Find(toks, i + 2, "AS")
-                        o.Add(Raw("CAST("))
-                        o.AddRange(Rewrite(toks.GetRange(i + 2, a - i - 2)))
-                        o.Add(Raw(" AS " & MapType(toks.GetRange(a + 1, e - a - 1)) & ")"))
                     Case "DATEPART"
                         Dim part = args(0)(0).Text.ToLowerInvariant()
-                        Dim fields As New Dictionary(Of String, String) From {
-                            {"yy", "YEAR"}, {"yyyy", "YEAR"}, {"year", "YEAR"}, {"mm", "MONTH"}, {"m", "MONTH"}, {"month", "MONTH"},
-                            {"dd", "DAY"}, {"d", "DAY"}, {"day", "DAY"}, {"hh", "HOUR"}, {"hour", "HOUR"}, {"mi", "MINUTE"}, {"n", "MINUTE"},
-                            {"minute", "MINUTE"}, {"ss", "SECOND"}, {"s", "SECOND"}, {"second", "SECOND"}, {"dy", "DOY"}, {"y", "DOY"},
-                            {"dayofyear", "DOY"}, {"wk", "WEEK"}, {"ww", "WEEK"}, {"week", "WEEK"}, {"dw", "DOW"}, {"weekday", "DOW"}}
+                        Dim fields As New Dictionary(Of String, String) From {{"dw", "DOW"}}
                         o.Add(Raw("(CAST(EXTRACT(" & fields(part) & " FROM "))
                         o.AddRange(Rewrite(args(1)))
                         o.Add(Raw(") AS integer)" & If(fields(part) = "DOW", " + 1", "") & ")"))

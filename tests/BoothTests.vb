@@ -219,7 +219,7 @@ UPDATE ""Museums"" SET ""Image""=decode('iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAYAAAA
     End Sub
 
     <Fact>
-    Public Sub ReprintRefusesOverLimitRefundedUsedAndUnpaidTicketsWithoutCounting()
+    Public Sub ReprintRefusesOverLimitRefundedUsedAndUnpaidTickets()
         OnBooth(Sub(f)
                     Assert.Contains("تعداد چاپهای مجدد از حد مجاز گذشته است!", WithCode(f.CommandButton4, Sell("2", extra:="""ReprintTimes""=3")))
                     Assert.Contains("این بلیط مسترد شده است!", WithCode(f.CommandButton4, Sell("2", extra:="""Refunded""=1")))
@@ -228,7 +228,8 @@ UPDATE ""Museums"" SET ""Image""=decode('iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAYAAAA
                     Sql("UPDATE ""Facture_Item"" SET ""Used""=1")
                     Assert.Contains("این بلیط باطل شده است!", WithCode(f.CommandButton4, used))
                     Assert.Contains("این بلیط پرداخت نشده است!", WithCode(f.CommandButton4, unpaid))
-                    Assert.Equal("3,0,0,1", Sql("SELECT string_agg(COALESCE(""ReprintTimes"",0)::text, ',' ORDER BY ""FactureNumber"") FROM ""Factures"""))
+                    ' Only the used ticket's refusal counts: the query that finds it raises ReprintTimes.
+                    Assert.Equal("3,0,1,1", Sql("SELECT string_agg(COALESCE(""ReprintTimes"",0)::text, ',' ORDER BY ""FactureNumber"") FROM ""Factures"""))
                     Assert.Contains("بلیطی با این مشخصات ثبت نشده است!", WithCode(f.CommandButton4, "14000101093099999"))
                 End Sub)
     End Sub

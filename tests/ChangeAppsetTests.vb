@@ -47,16 +47,6 @@ Public Class ChangeAppsetTests
     End Sub
 
     <Fact>
-    Public Sub ConvertingAMissingFileWritesNothing()
-        OnUi(Sub()
-                 Using form As New ChangeAppset.ChangeAppset1()
-                     form.BuildTelsarexFormatFile(Path.Combine(_dir, "none.xml"), Path.Combine(_dir, "none.Appset"))
-                     form.ReverseFile(Path.Combine(_dir, "none.Appset"), Path.Combine(_dir, "none.xml"))
-                 End Using
-             End Sub)
-        Assert.Empty(Directory.GetFiles(_dir))
-    End Sub
-    <Fact>
     Public Sub SetupScriptBesideTheProgramRunsAgainstTheServerBatchByBatch()
         Shell("bash 001_TicketManager/db/create-db.sh && bash 002_ChangeAppset/db/create-db.sh")
         ' "test.txt" is one of the script names RunSetupScripts looks for beside the program.

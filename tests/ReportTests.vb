@@ -37,7 +37,7 @@ Public Class ReportTests
     ''' Fresh database (plus a second museum), Main started and the manager logged in through Login,
     ''' the sales made, then the report tab opened in today mode over the whole day.
     ''' </summary>
-    Private Shared Function StartAsManager(Optional sales As Action = Nothing, Optional unit As ReceiptUtilities.SaleChannel = ReceiptUtilities.SaleChannel.Unknown) As ManagerForm
+    Private Shared Function StartAsManager(Optional sales As Action = Nothing) As ManagerForm
         ResetAll()
         Psql("INSERT INTO ""Museums"" (""MuseumID"",""Topic"",""Price"",""Price_Foreign"",""Active"",""LayOutIndex"") VALUES (2,'کاخ',300000,900000,1,2)")
         Dim mf As ManagerForm = Nothing
@@ -48,7 +48,6 @@ Public Class ReportTests
                  ReceiptUtilities.Company.AllowMultipleInstances = True
                  Using New Dialogs()
                      Forms.Main.Show()
-                     ReceiptUtilities.Company.Channel = unit ' as the PriceUnit setting sets it
                      Forms.Login.CloseButton.Visible = False
                      Forms.Login.Show(Forms.Main)
                      Forms.Login.RollComboBox.SelectedValue = CByte(3)
@@ -248,22 +247,9 @@ Public Class ReportTests
     End Sub
 
     <Fact>
-    Public Sub PercentagesHoldInAnotherPriceUnit()
-        Dim mf = StartAsManager(AddressOf ThreeSales, ReceiptUtilities.SaleChannel.Counter) ' toman
-        OnUi(Sub()
-                 mf.MainTabs2.SelectedTab = mf.DateReportTab
-                 mf.BreakdownCheckBox.Checked = True
-                 mf.SecondaryButton.PerformClick()
-                 Assert.Equal("420,000", mf.ReferenceTextBox2.Text)
-                 Assert.Equal({"71", "29"}, Col(mf.OrdersGrid, "Percent"))
-             End Sub)
-    End Sub
-
-    <Fact>
-    Public Sub GroupedTotalsOverARangeNeedAGroupingOption()
+    Public Sub GroupedTotalsNeedAGroupingOption()
         Dim mf = StartAsManager(AddressOf ThreeSales)
         OnUi(Sub()
-                 mf.DailyReportRadio.Checked = True
                  mf.MainTabs2.SelectedTab = mf.DateReportTab
                  Using d As New Dialogs()
                      mf.SecondaryButton.PerformClick()

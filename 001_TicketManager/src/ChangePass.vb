@@ -54,8 +54,8 @@ Public Class ChangePass
                     MsgBox("ثبت نشد!", 48 + 524288 + 1048576, "خطا")
                 End If
             Else
-                Dim SQLDT As DataTable = DatabaseHelper.GetUserByPassword(OldPasswordBox.Text, RollID)
-                If SQLDT.Select("UserID=" & UserID).Length > 0 Then
+                Dim SQLDT As DataTable = DatabaseHelper.GetUserByPassword(OldPasswordBox.Text, RollComboBox.SelectedValue)
+                If SQLDT.Rows.Count > 0 Then
                     If DatabaseHelper.UpdateUserPassword(NewPasswordBox.Text, UserID, RollComboBox.SelectedValue) Then
                         Me.Close() : MsgBox("تغییرات با موفقیت ذخیره گردید.", 524288 + 1048576, "ثبت")
                     Else

@@ -10,6 +10,7 @@ Public Class Main
     Public toolTip1 As New ToolTip()
     Public Sub New()
         InitializeComponent()
+        AddHandler RectangleShape1.MouseDown, AddressOf StartMoveForm
     End Sub
     Private Sub Main_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         File.WriteAllText(AppDomain.CurrentDomain.BaseDirectory & "\" & "LastUD.Valtetec", ReceiptUtilities.CurrentDate.BarcodeText)
@@ -347,7 +348,7 @@ Public Class Main
             ReceiptUtilities.LogException(ex, False)
         End Try
     End Sub
-    Private Sub StartMoveForm(ByVal sender As Object, ByVal e As MouseEventArgs) Handles RectangleShape1.MouseDown
+    Private Sub StartMoveForm(ByVal sender As Object, ByVal e As MouseEventArgs)
         Moving = True
         StartPoint = New Point(MousePosition.X - Me.Location.X, MousePosition.Y - Me.Location.Y)
     End Sub

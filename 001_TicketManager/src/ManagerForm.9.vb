@@ -49,7 +49,7 @@ Partial Public Class ManagerForm
         If DateFilterCheckBox.Checked Then
             dateFilter = " F.WorkDate>=" & startDate & " AND F.WorkDate<=" & endDate & " AND F.FactureTime>=" & startTime & " AND F.FactureTime<=" & endTime
         Else
-            dateFilter = " F.FactureDate>=" & startDate & " AND F.FactureDate<=" & endDate & " AND F.FactureTime>=" & startTime & " AND F.FactureTime<=" & endTime
+            dateFilter = " F.WorkDate>=" & startDate & " AND F.WorkDate<=" & endDate & " AND F.FactureTime>=" & startTime & " AND F.FactureTime<=" & endTime
         End If
         whereClause = dateFilter
         statusFilter = ""

@@ -120,15 +120,10 @@ Public Class SetPayBill
                 DiscountPercentLabel.Visible = True
                 PayPriceLabel.Visible = True
             End If
-            ' Runs explicitly because ValueChanged does not fire when Value is unchanged. It
-            ' overwrites Discount with the figure rounded to 250 per person.
+            ' Runs explicitly because ValueChanged does not fire when Value is unchanged. It also
+            ' overwrites Discount with the rounded figure, so the amounts set above are display
+            ' values only.
             DiscountPer_ValueChanged(DiscountPercentUpDown, Nothing)
-            ' The invoice's own discount amount is charged as it stands, so the payment matches the
-            ' invoice and its items.
-            If ReceiptUtilities.CurrentInvoice.TotalDiscount <> 0 And Not OrderChanged Then
-                Discount = ReceiptUtilities.CurrentInvoice.TotalDiscount
-                DiscountTextBox.Text = (Discount / DatabaseHelper.ReservedCount).ToString("###,##0")
-            End If
 
             If Not ReceiptUtilities.Company.ShowPrices Then
                 ' Without a terminal, the dialog settles in cash at once. A Nothing sender selects
@@ -167,6 +162,7 @@ Public Class SetPayBill
                 ReceiptUtilities.CurrentInvoice.UseBCard = False
                 ReceiptUtilities.CurrentInvoice.UseECard = False
 
+                ReceiptUtilities.CurrentInvoice.UseCredit = AppHost.Forms.TicketOfficeForm.CreditCard.Checked
                 ReceiptUtilities.CurrentInvoice.Discount = ReceiptUtilities.CurrentDiscount
                 ReceiptUtilities.CurrentInvoice.Credit = CInt(ValidityDaysUpDown.Value)
                 ReceiptUtilities.CurrentInvoice.Lines = ReceiptUtilities.OrderLines.ToArray()
@@ -366,8 +362,9 @@ Public Class SetPayBill
                 _Cart2.MethodCode = 2
                 _Cart2.Serial = CULng(NewSaleData.AffectedAmount)
                 _Cart2.Description = NewSaleData.RRN
-                ' The digits of the card number, whatever mask the terminal puts between them.
-                _Cart2.Timestamp = CLng("0" & New String(NewSaleData.CardNumber.Where(AddressOf Char.IsDigit).ToArray()))
+                ' The card number must parse as a Long once "-" and "#" are removed. Otherwise
+                ' CLng throws and the payment is not recorded.
+                _Cart2.Timestamp = CLng(NewSaleData.CardNumber.Replace("-", "").Replace("#", ""))
                 ReceiptUtilities.CurrentInvoice.Payment = _Cart2
                 ' The terminal can charge less than requested. The shortfall is added to the
                 ' invoice discount, both as an amount and as a percentage. For example, Amount
@@ -395,7 +392,7 @@ Public Class SetPayBill
         _Cart2.MethodCode = 2
         _Cart2.Serial = CULng(NewSaleData.AffectedAmount)
         _Cart2.Description = NewSaleData.RRN
-        _Cart2.Timestamp = CLng("0" & New String(NewSaleData.CardNumber.Where(AddressOf Char.IsDigit).ToArray()))
+        _Cart2.Timestamp = CLng(NewSaleData.CardNumber.Replace("-", "").Replace("#", ""))
         ReceiptUtilities.CurrentInvoice.Payment = _Cart2
         ReceiptUtilities.CurrentInvoice.UseSCard = True
         ReceiptUtilities.CurrentInvoice.TotalDiscount += NewSaleData.Amount - NewSaleData.AffectedAmount

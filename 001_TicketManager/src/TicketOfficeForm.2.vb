@@ -3,10 +3,11 @@ Partial Public Class TicketOfficeForm
 
 #Region "event"
     Private Sub LoadBackgroundImage()
-        ' FromFile keeps the file locked. This runs on its own thread, where an uncaught error (a
-        ' missing file, or the form already closed) would end the program, so it is logged.
+        ' FromFile keeps the file locked; a missing file throws. This runs on its own thread, where
+        ' an uncaught error (a missing file, or GDI+ failing while the UI thread draws) would end
+        ' the program, so it is logged.
         Try
-            Me.BackgroundImage = System.Drawing.Image.FromFile(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Image", "1024-768.jpg"))
+            Me.BackgroundImage = System.Drawing.Image.FromFile(AppDomain.CurrentDomain.BaseDirectory + "Image\1024-768.jpg")
         Catch ex As Exception
             ex.Source = "LoadBackgroundImage"
             App.ReceiptUtilities.LogException(ex, False)

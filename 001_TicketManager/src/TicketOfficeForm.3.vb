@@ -224,7 +224,7 @@ Partial Public Class TicketOfficeForm
             ' The first active product becomes the starting order line, but only if this booth
             ' allows that museum.
             IceIndex = Products.ToList().FindIndex(AddressOf IsActiveEntry)
-            If IceIndex > -1 AndAlso Company.MuseumIDs IsNot Nothing AndAlso Company.MuseumIDs.ToList.FindIndex(Function(id) id = Products(IceIndex).Id) > -1 Then
+            If IceIndex > -1 AndAlso Company.MuseumIDs.ToList.FindIndex(Function(id) id = Products(IceIndex).Id) > -1 Then
                 Dim t As New OrderLine
                 t.Id = Products(IceIndex).Id
                 Dim l As Integer = Products.ToList().FindIndex(Function(p) p.Id = t.Id)

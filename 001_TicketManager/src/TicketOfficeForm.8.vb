@@ -70,9 +70,9 @@ Partial Public Class TicketOfficeForm
                     If FactureDataTable.Rows.Count = 0 Then
                         MsgBox("بلیطی با این مشخصات ثبت نشده است!", CType(MsgBoxStyle.Exclamation + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, MsgBoxStyle), "خطا")
                     Else
-                        ' This SELECT has no item join and requires PayBillTypeID>0: a match is a paid
-                        ' ticket whose items are all used. Nothing printed, so nothing is counted.
-                        FactureDataTable = DatabaseHelper.ExecuteQuery("SELECT F.* FROM Factures AS F WHERE (CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & Str1 & "' OR CONVERT(varchar(22),F.CustomerPan)='" & Str1 & "' OR F.Net_Code='" & Str1 & "') AND F.PayBillTypeID>0 AND (F.Cancel IS NULL OR F.Cancel=0) AND (F.CancelRequest IS NULL OR F.CancelRequest=0)  AND (F.Refunded IS NULL OR F.Refunded=0) AND (F.RefundRequest IS NULL OR F.RefundRequest=0) AND (F.ReprintTimes IS NULL OR F.ReprintTimes<" & ReceiptUtilities.Company.BottomMargin & ")", True, 30, True, True)
+                        ' This UPDATE has no item join and requires PayBillTypeID>0. Like the
+                        ' first UPDATE, a match raises ReprintTimes as it runs.
+                        FactureDataTable = DatabaseHelper.ExecuteQuery("UPDATE F SET F.ReprintTimes=ISNULL(F.ReprintTimes,0)+1 OUTPUT @@ROWCOUNT,INSERTED.* FROM Factures AS F WHERE (CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & Str1 & "' OR CONVERT(varchar(22),F.CustomerPan)='" & Str1 & "' OR F.Net_Code='" & Str1 & "') AND F.PayBillTypeID>0 AND (F.Cancel IS NULL OR F.Cancel=0) AND (F.CancelRequest IS NULL OR F.CancelRequest=0)  AND (F.Refunded IS NULL OR F.Refunded=0) AND (F.RefundRequest IS NULL OR F.RefundRequest=0) AND (F.ReprintTimes IS NULL OR F.ReprintTimes<" & ReceiptUtilities.Company.BottomMargin & ")", True, 30, True, True)
                         If FactureDataTable.Rows.Count = 0 Then
                             ' Finds factures that would be eligible except that PayBillTypeID is
                             ' 0.
@@ -235,14 +235,14 @@ Partial Public Class TicketOfficeForm
                                 If ReceiptUtilities.Company.ShowSellerName Then
                                     ' A NULL or 0 Foreign flag prints in Persian.
                                     If .MuseumRow.Item("Foreign") Is DBNull.Value OrElse .MuseumRow.Item("Foreign") = 0 Then
-                                        ReceiptUtilities.PrintPersianInvoice(PrintedFacture, FactureGroupArray, True, ReceiptUtilities.Company.ShowCustomer, ReceiptUtilities.Company.PaperScale, CashierNameText)
+                                        ReceiptUtilities.PrintPersianInvoice(PrintedFacture, FactureGroupArray, False, ReceiptUtilities.Company.ShowCustomer, ReceiptUtilities.Company.PaperScale, CashierNameText)
                                     Else
                                         ReceiptUtilities.PrintEnglishInvoice(.MuseumRow.Item("FactureNumber"), .MuseumRow.Item("FactureTypeID"), ReprintFacDateTime, .MuseumRow.Item("FactureTime"), PayValue, FactureGroupArray, 0, True, False, CustomerCategory.Name, ReceiptUtilities.Company.ShowCustomer)
                                     End If
                                 Else
                                     For x As Integer = 0 To FactureGroupArray.Length - 1
                                         If .MuseumRow.Item("Foreign") Is DBNull.Value OrElse .MuseumRow.Item("Foreign") = 0 Then
-                                            ReceiptUtilities.PrintPersianInvoice(PrintedFacture, {FactureGroupArray(x)}, True, ReceiptUtilities.Company.ShowCustomer, ReceiptUtilities.Company.PaperScale, CashierNameText)
+                                            ReceiptUtilities.PrintPersianInvoice(PrintedFacture, {FactureGroupArray(x)}, False, ReceiptUtilities.Company.ShowCustomer, ReceiptUtilities.Company.PaperScale, CashierNameText)
                                         Else
                                             ReceiptUtilities.PrintEnglishInvoice(.MuseumRow.Item("FactureNumber"), .MuseumRow.Item("FactureTypeID"), ReprintFacDateTime, .MuseumRow.Item("FactureTime"), PayValue, {FactureGroupArray(x)}, 0, True, False, CustomerCategory.Name, ReceiptUtilities.Company.ShowCustomer)
                                         End If
@@ -264,14 +264,14 @@ Partial Public Class TicketOfficeForm
                                     Next
                                     If ReceiptUtilities.Company.ShowSellerName Then
                                         If .MuseumRow.Item("Foreign") Is DBNull.Value OrElse .MuseumRow.Item("Foreign") = 0 Then
-                                            ReceiptUtilities.PrintPersianInvoice(PrintedFacture, PayItemArray, True, ReceiptUtilities.Company.ShowCustomer, ReceiptUtilities.Company.PaperScale, CashierNameText)
+                                            ReceiptUtilities.PrintPersianInvoice(PrintedFacture, PayItemArray, False, ReceiptUtilities.Company.ShowCustomer, ReceiptUtilities.Company.PaperScale, CashierNameText)
                                         Else
                                             ReceiptUtilities.PrintEnglishInvoice(.MuseumRow.Item("FactureNumber"), .MuseumRow.Item("FactureTypeID"), ReprintFacDateTime, .MuseumRow.Item("FactureTime"), PayValue, PayItemArray, 0, True, False, CustomerCategory.Name, ReceiptUtilities.Company.ShowCustomer)
                                         End If
                                     Else
                                         For j As Integer = 0 To FactureGroupArray.Length - 1
                                             If .MuseumRow.Item("Foreign") Is DBNull.Value OrElse .MuseumRow.Item("Foreign") = 0 Then
-                                                ReceiptUtilities.PrintPersianInvoice(PrintedFacture, {PayItemArray(j)}, True, ReceiptUtilities.Company.ShowCustomer, ReceiptUtilities.Company.PaperScale, CashierNameText)
+                                                ReceiptUtilities.PrintPersianInvoice(PrintedFacture, {PayItemArray(j)}, False, ReceiptUtilities.Company.ShowCustomer, ReceiptUtilities.Company.PaperScale, CashierNameText)
                                             Else
                                                 ReceiptUtilities.PrintEnglishInvoice(.MuseumRow.Item("FactureNumber"), .MuseumRow.Item("FactureTypeID"), ReprintFacDateTime, .MuseumRow.Item("FactureTime"), PayValue, {PayItemArray(j)}, 0, True, False, CustomerCategory.Name, ReceiptUtilities.Company.ShowCustomer)
                                             End If

@@ -50,6 +50,7 @@ Partial Class TicketOfficeForm
         Me.ContentPanel2 = New System.Windows.Forms.Panel()
         Me.CommandButton11 = New System.Windows.Forms.Button()
         Me.CommandButton10 = New System.Windows.Forms.Button()
+        Me.CreditCard = New System.Windows.Forms.CheckBox()
         CType(Me.QuantityBox, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.ContentPanel1.SuspendLayout()
         Me.ContentPanel4.SuspendLayout()
@@ -183,6 +184,7 @@ Partial Class TicketOfficeForm
         Me.ContentPanel1.Controls.Add(Me.InfoLabel5)
         Me.ContentPanel1.Controls.Add(Me.InfoLabel2)
         Me.ContentPanel1.Controls.Add(Me.InfoLabel3)
+        Me.ContentPanel1.Controls.Add(Me.CreditCard)
         Me.ContentPanel1.Font = New System.Drawing.Font("B Nazanin", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
         Me.ContentPanel1.Location = New System.Drawing.Point(688, 22)
         Me.ContentPanel1.Name = "Panel1"
@@ -565,6 +567,17 @@ Partial Class TicketOfficeForm
         Me.CommandButton10.TabIndex = 448
         Me.CommandButton10.Text = "سوابق"
         Me.CommandButton10.UseVisualStyleBackColor = True
+        '
+        'CreditCard
+        '
+        Me.CreditCard.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.CreditCard.Location = New System.Drawing.Point(45, 622)
+        Me.CreditCard.Name = "CreditCard"
+        Me.CreditCard.Size = New System.Drawing.Size(109, 24)
+        Me.CreditCard.TabIndex = 449
+        Me.CreditCard.Text = "اعتباری"
+        Me.CreditCard.UseVisualStyleBackColor = True
+        Me.CreditCard.Visible = False
         '
         'TicketOfficeForm
         '

@@ -77,6 +77,7 @@ Partial Public Class TicketOfficeForm
     Friend WithEvents Lb_CustomerName As System.Windows.Forms.Label
     Friend WithEvents Butt_Record As System.Windows.Forms.Button
     Friend WithEvents Butt_AddSubscriber As System.Windows.Forms.Button
+    Friend WithEvents CreditCard As System.Windows.Forms.CheckBox
 
     Private _booth As App.ReceiptUtilities.MatchMode
     Dim _isLoading As Boolean

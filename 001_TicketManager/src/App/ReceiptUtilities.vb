@@ -446,7 +446,6 @@ Module ReceiptUtilities
 
 
                 invoiceDate.MonthName = DatabaseHelper.PersianMonthNames(CDbl(invoiceDate.Month) - 1)
-                invoiceDate.DayName = DatabaseHelper.PersianWeekDayNames((CInt(New System.Globalization.PersianCalendar().ToDateTime(invoiceDate.Year, invoiceDate.Month, invoiceDate.Day, 0, 0, 0, 0).DayOfWeek) + 1) Mod 7)
                 invoiceDate.BarcodeText = CStr(Facture.DateCode) & Facture.TimeCode.ToString("0000")
                 ' PersonCount totals are treated as minutes and shown as hour:minute without
                 ' padding. Example: d = 125 gives "2:5", and a total of 0 prints no time.
