@@ -10,6 +10,7 @@ Public Class Login
             DatabaseHelper.ReservedFlag = True
             If PasswordTextBox.Text.Replace(" ", "") = "" Then
                 MsgBox("لطفاً کلمه عبور را وارد کنید.", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading + MsgBoxStyle.Question, "خطا")
+                ReceiptUtilities.CurrentService.AllowedIds = "0"
             Else
                 If PasswordTextBox.Text = DatabaseHelper.LastUpdateStamp Then
                     ReceiptUtilities.CurrentService.AllowedIds = "Full"
