@@ -247,9 +247,10 @@ Public Class ReportTests
     End Sub
 
     <Fact>
-    Public Sub GroupedTotalsNeedAGroupingOption()
+    Public Sub GroupedTotalsOverARangeNeedAGroupingOption()
         Dim mf = StartAsManager(AddressOf ThreeSales)
         OnUi(Sub()
+                 mf.DailyReportRadio.Checked = True
                  mf.MainTabs2.SelectedTab = mf.DateReportTab
                  Using d As New Dialogs()
                      mf.SecondaryButton.PerformClick()

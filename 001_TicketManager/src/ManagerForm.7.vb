@@ -12,18 +12,16 @@ Partial Public Class ManagerForm
     Private Sub SearchClick(sender As Button, e As EventArgs) Handles BrowseButton.Click, SearchButton.Click, SecondaryButton.Click
         Try
             ChartPanel.SendToBack()
-            ' When the end-date combos are hidden, the search covers a single day, so the start
-            ' date is copied into the end date. SecondaryButton is refused here unless at least
-            ' one grouping option is checked.
-            If Not ComboBox01.Visible Then
-                If sender.Name = SecondaryButton.Name And Not (CheckBox01.Checked Or CheckBox02.Checked Or BreakdownCheckBox.Checked) Then
-                    MsgBox("بایستی یک گزینه را برای تفکیک انتخاب کنید!", MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.MsgBoxRtlReading, "خطا")
-                    Exit Sub
-                Else
-                    ComboBox01.Text = ComboBox02.Text
-                    ComboBox05.Text = ComboBox06.Text
-                    ComboBox03.Text = ComboBox04.Text
-                End If
+            ' SecondaryButton is refused unless at least one grouping option is checked. When the
+            ' end-date combos are hidden, the search covers a single day, so the start date is
+            ' copied into the end date.
+            If sender.Name = SecondaryButton.Name And Not (CheckBox01.Checked Or CheckBox02.Checked Or BreakdownCheckBox.Checked) Then
+                MsgBox("بایستی یک گزینه را برای تفکیک انتخاب کنید!", MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                Exit Sub
+            ElseIf Not ComboBox01.Visible Then
+                ComboBox01.Text = ComboBox02.Text
+                ComboBox05.Text = ComboBox06.Text
+                ComboBox03.Text = ComboBox04.Text
             End If
 
             ' Dates are packed as year*10000 + month*100 + day, so integer order matches date
