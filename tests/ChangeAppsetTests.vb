@@ -51,7 +51,11 @@ Public Class ChangeAppsetTests
         Shell("bash 001_TicketManager/db/create-db.sh && bash 002_ChangeAppset/db/create-db.sh")
         ' "test.txt" is one of the script names RunSetupScripts looks for beside the program.
         Dim script = Path.Combine(Application.StartupPath, "test.txt")
-        File.WriteAllText(script, "use Melrerex" & vbLf & "GO" & vbLf &
+        Shell("PGPASSWORD=ticket dropdb -h localhost -U ticket --if-exists ScriptDb")
+        File.WriteAllText(script, "CREATE DATABASE ScriptDb" & vbLf & "GO" & vbLf & "USE ScriptDb" & vbLf & "GO" & vbLf &
+                          "CREATE TABLE Visitors (ID int IDENTITY(1,1) PRIMARY KEY, FullName nvarchar(50) NOT NULL, Tickets int)" & vbLf & "GO" & vbLf &
+                          "INSERT INTO Visitors (FullName, Tickets) VALUES (N'Sara', 2)" & vbLf & "INSERT INTO Visitors (FullName, Tickets) VALUES (N'Reza', 3)" & vbLf & "GO" & vbLf &
+                          "use Melrerex" & vbLf & "GO" & vbLf &
                           "INSERT INTO tblSetting (SettingName, SettingValue) VALUES (N'ScriptRow', 7)" & vbLf & "GO" & vbLf &
                           "UPDATE tblSetting SET SettingValue = 1 WHERE SettingName = N'Option3'" & vbLf)
         Try
@@ -71,28 +75,9 @@ Public Class ChangeAppsetTests
             da.Fill(rows)
             Assert.Equal({7, 1}, rows.Rows.Cast(Of DataRow)().Select(Function(r) CInt(r(0))).ToArray())
         End Using
-    End Sub
-    <Fact>
-    Public Sub SetupScriptCreatesADatabaseAndATableAndFillsIt()
-        Shell("PGPASSWORD=ticket dropdb -h localhost -U ticket --if-exists ScriptDb")
-        Dim script = Path.Combine(Application.StartupPath, "test.txt")
-        File.WriteAllText(script, "CREATE DATABASE ScriptDb" & vbLf & "GO" & vbLf & "USE ScriptDb" & vbLf & "GO" & vbLf &
-                          "CREATE TABLE Visitors (ID int IDENTITY(1,1) PRIMARY KEY, FullName nvarchar(50) NOT NULL, Tickets int)" & vbLf & "GO" & vbLf &
-                          "INSERT INTO Visitors (FullName, Tickets) VALUES (N'Sara', 2)" & vbLf & "INSERT INTO Visitors (FullName, Tickets) VALUES (N'Reza', 3)" & vbLf)
-        Try
-            OnUi(Sub()
-                     Using form As New ChangeAppset.ChangeAppset1(), answers As New Dialogs()
-                         ShowConnectedToMelrerex(form)
-                         form.ActionButton122.PerformClick()
-                         Assert.Equal({"تم التغيير بنجاح"}, answers.Shown.ToArray())
-                     End Using
-                 End Sub)
-        Finally
-            File.Delete(script)
-        End Try
-        Dim rows As New DataTable
-        Call New SqlDataAdapter(New SqlCommand("SELECT ID, FullName, Tickets FROM Visitors ORDER BY ID", New SqlConnection("Data Source=localhost;Initial Catalog=ScriptDb;uid=ticket;password=ticket"))).Fill(rows)
-        Assert.Equal({"1|Sara|2", "2|Reza|3"}, rows.Rows.Cast(Of DataRow)().Select(Function(r) String.Join("|", r.ItemArray)).ToArray())
+        Dim visitors As New DataTable
+        Call New SqlDataAdapter(New SqlCommand("SELECT ID, FullName, Tickets FROM Visitors ORDER BY ID", New SqlConnection("Data Source=localhost;Initial Catalog=ScriptDb;uid=ticket;password=ticket"))).Fill(visitors)
+        Assert.Equal({"1|Sara|2", "2|Reza|3"}, visitors.Rows.Cast(Of DataRow)().Select(Function(r) String.Join("|", r.ItemArray)).ToArray())
     End Sub
     <Fact>
     Public Sub DatabaseIsRestoredFromAChosenBackupFile()
