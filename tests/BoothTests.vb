@@ -265,4 +265,30 @@ UPDATE ""Museums"" SET ""Image""=decode('iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAYAAAA
                     Assert.Equal("0|1", Sql("SELECT ""RefundRequest"" || '|' || (SELECT count(*) FROM ""Facture_SpecialCase"") FROM ""Factures"" WHERE ""FactureNumber""=" & CInt(other.Substring(12))))
                 End Sub)
     End Sub
+    <Fact>
+    Public Sub CashBalanceSumsTheSellersLiveCashSalesOfTheWorkDay()
+        OnBooth(Sub(f)
+                    Assert.Equal("", f.EntryTextBox1.Text)
+                    f.CommandButton2.PerformClick()
+                    Assert.Equal("0", f.EntryTextBox1.Text)
+                    ' Two cash sales of the entrance museum (100,000) through the booth: 1 and 2 visitors.
+                    For Each visitors In {1, 2}
+                        f.QuantityBox.Value = visitors
+                        Using d As New Dialogs(Sub(b) DirectCast(b, SetPayBill).SaveButton.PerformClick())
+                            f.CommandButton5.PerformClick()
+                        End Using
+                    Next
+                    ' Not counted: a card sale, another seller's cash sale, a cash sale of another work day.
+                    Dim today = DatabaseHelper.FactureDate
+                    For Each extra In {"""PayBillTypeID""=2,""WorkDate""=" & today, """CashierID_KioskID""=3,""WorkDate""=" & today, """WorkDate""=" & (today - 1)}
+                        Sell("2", extra:=extra)
+                    Next
+                    f.CommandButton2.PerformClick()
+                    Assert.Equal("300,000", f.EntryTextBox1.Text)
+                    ' The manager's approved cancel of the 100,000 sale takes it out.
+                    Sql("UPDATE ""Factures"" SET ""Cancel""=1 WHERE ""Payment""=100000")
+                    f.CommandButton2.PerformClick()
+                    Assert.Equal("200,000", f.EntryTextBox1.Text)
+                End Sub)
+    End Sub
 End Class

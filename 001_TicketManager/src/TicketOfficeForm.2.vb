@@ -7,7 +7,7 @@ Partial Public Class TicketOfficeForm
         ' an uncaught error (a missing file, or GDI+ failing while the UI thread draws) would end
         ' the program, so it is logged.
         Try
-            Me.BackgroundImage = System.Drawing.Image.FromFile(AppDomain.CurrentDomain.BaseDirectory + "Image\1024-768.jpg")
+            Me.BackgroundImage = System.Drawing.Image.FromFile(AppDomain.CurrentDomain.BaseDirectory + "Image/1024-768.jpg")
         Catch ex As Exception
             ex.Source = "LoadBackgroundImage"
             App.ReceiptUtilities.LogException(ex, False)

@@ -202,4 +202,29 @@ Partial Public Class TicketOfficeForm
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Shows the cash this seller has taken at the booth on the work day: cash invoices that are not
+    ''' cancelled or refunded, counted as the manager's cashier totals count cash.
+    ''' </summary>
+    Private Sub ShowCashBalance(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CommandButton2.Click
+        Try
+            Dim dtCash As New DataTable
+            Using CashConnection As New SqlConnection(DatabaseHelper.ConnectionString)
+                Dim CashCommand As New SqlCommand("SELECT ISNULL(SUM(CONVERT(bigint,F.Payment)),0) AS Cash FROM Factures AS F WHERE F.FactureTypeID=@FactureTypeID AND F.CashierID_KioskID=@CashierID AND F.WorkDate=@WorkDate AND F.PayBillTypeID=@Cash" &
+                                                  " AND (F.Cancel=0 OR F.Cancel IS NULL) AND (F.CancelRequest=0 OR F.CancelRequest IS NULL) AND (F.Refunded=0 OR F.Refunded IS NULL) AND (F.RefundRequest=0 OR F.RefundRequest IS NULL)", CashConnection)
+                CashCommand.Parameters.AddWithValue("@FactureTypeID", 1)
+                CashCommand.Parameters.AddWithValue("@CashierID", ReceiptUtilities.CurrentService.Id)
+                CashCommand.Parameters.AddWithValue("@WorkDate", DatabaseHelper.FactureDate)
+                CashCommand.Parameters.AddWithValue("@Cash", 1)
+                CashConnection.Open()
+                Dim CashAdapter As New SqlDataAdapter(CashCommand)
+                CashAdapter.Fill(dtCash)
+            End Using
+            EntryTextBox1.Text = (Convert.ToInt64(dtCash.Rows(0).Item("Cash")) / DatabaseHelper.ReservedCount).ToString("###,##0")
+        Catch ex As Exception
+            ex.Source = "CashButt_Click"
+            ReceiptUtilities.LogException(ex, False)
+        End Try
+    End Sub
+
 End Class
