@@ -18,7 +18,10 @@ Public Class ReportTests
         OnUi(Sub() Forms.Main.Close())
     End Sub
 
-    ''' <summary>A sale saved as the booth saves it: items given as museum, price, count; pay type 1 cash, 2 card.</summary>
+    ''' <summary>
+    ''' A sale saved as the booth saves it: items given as museum, price, count; pay type 1 cash, 2
+    ''' card, 0 unpaid (Payment 0, as the booth saves a sale before the card charge).
+    ''' </summary>
     Private Shared Function Sell(cashier As Integer, payType As Integer, foreign As Boolean, ParamArray items As Integer()) As Guid
         Dim id = Guid.NewGuid()
         Dim ids, prices, numbers, discounts As New List(Of String)
@@ -27,7 +30,7 @@ Public Class ReportTests
             ids.Add(items(i)) : prices.Add(items(i + 1)) : numbers.Add(items(i + 2)) : discounts.Add("0")
             total += CLng(items(i + 1)) * items(i + 2)
         Next
-        Dim pay As New ReceiptUtilities.PaymentInfo With {.MethodCode = payType, .Serial = CULng(total)}
+        Dim pay As New ReceiptUtilities.PaymentInfo With {.MethodCode = payType, .Serial = If(payType = 0, 0UL, CULng(total))}
         Assert.NotNull(DatabaseHelper.SaveFacture(id, String.Join(",", numbers), String.Join(",", ids), String.Join(",", prices), String.Join(",", discounts),
                                                   pay, 0, 1, 0D, cashier, 0, foreign, 0, 0, 0, 0, 0, 0))
         Return id
@@ -37,8 +40,8 @@ Public Class ReportTests
     ''' Fresh database (plus a second museum), Main started and the manager logged in through Login,
     ''' the sales made, then the report tab opened in today mode over the whole day.
     ''' </summary>
-    Private Shared Function StartAsManager(Optional sales As Action = Nothing) As ManagerForm
-        ResetAll()
+    Private Shared Function StartAsManager(Optional sales As Action = Nothing, Optional setting As String = "") As ManagerForm
+        ResetAll(setting)
         Psql("INSERT INTO ""Museums"" (""MuseumID"",""Topic"",""Price"",""Price_Foreign"",""Active"",""LayOutIndex"") VALUES (2,'کاخ',300000,900000,1,2)")
         Dim mf As ManagerForm = Nothing
         OnUi(Sub()
@@ -220,7 +223,7 @@ Public Class ReportTests
         Dim mf = StartAsManager(Sub()
                                     Sell(2, 1, False, 1, 500000, 1)
                                     Sell(2, 1, False, 2, 300000, 1)
-                                    Sell(2, 2, False, 1, 500000, 3)
+                                    Sell(2, 2, True, 1, 500000, 3)
                                     Sell(2, 0, False, 2, 300000, 2)
                                     cancelled = Sell(2, 1, False, 1, 500000, 2)
                                 End Sub)
@@ -236,6 +239,28 @@ Public Class ReportTests
         Assert.Equal({"800,000", "1,500,000", "600,000", "1,000,000"}, boxes)
         ' The report prints the unpaid and cancelled totals (the grid's amounts have no commas).
         Assert.True(Shows(report, "600,000") And Shows(report, "1,000,000"))
+        ' The grid's خارجی and ابطال columns tick the foreign and the cancelled invoice only: the
+        ' tick stands before the row's amount (pdftotext gives it as a control character or a space
+        ' where Ghostscript stored it in a Type 3 font).
+        Dim ticked = RegularExpressions.Regex.Matches(report, "^21 \d \d [✓\x01-\x1F ] ?(\d+) ", RegularExpressions.RegexOptions.Multiline)
+        Assert.Equal({"1500000", "1000000"}, ticked.Cast(Of RegularExpressions.Match).Select(Function(m) m.Groups(1).Value))
+    End Sub
+
+    <Fact>
+    Public Sub PartnerFilterFindsThePartnersSalesAndTheOnesWithout()
+        Dim mf = StartAsManager(Sub()
+                                    Psql("INSERT INTO ""PartnerCompanies"" (""Topic"") VALUES ('Alpha')")
+                                    Dim alpha = Sell(2, 1, False, 1, 500000, 2)
+                                    Psql("UPDATE ""Factures"" SET ""PartnerCompanyID""=1 WHERE ""FactureID""='" & alpha.ToString & "'")
+                                    Sell(2, 1, False, 2, 300000, 3)
+                                End Sub, "UsePartnersCategories=True")
+        OnUi(Sub()
+                 For Each partner In {"Alpha", "عادی"}
+                     mf.FilterComboBox.SelectedIndex = mf.FilterComboBox.FindStringExact(partner)
+                     mf.BrowseButton.PerformClick()
+                     Assert.Equal({If(partner = "Alpha", "1000000", "900000")}, Col(mf.DetailsGrid, "TPrice"))
+                 Next
+             End Sub)
     End Sub
 
     <Fact>

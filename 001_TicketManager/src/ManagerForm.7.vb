@@ -190,10 +190,11 @@ Partial Public Class ManagerForm
             If ComboBox08.Visible AndAlso TypeOf ComboBox08.SelectedValue Is Byte AndAlso ComboBox08.SelectedValue > 0 AndAlso ComboBox08.Text <> "" Then
                 DateFilter &= " AND ISNULL(F.CustomerCategoryID,0)=" & ComboBox08.SelectedValue
             End If
-            ' Unlike the other combos, value 0 is accepted here and matches PartnerCompanyID 0.
+            ' Unlike the other combos, value 0 is accepted here and matches the sales without a
+            ' partner (PartnerCompanyID NULL, as SaveFacture stores 0).
             If TypeOf FilterComboBox.SelectedValue Is Byte AndAlso FilterComboBox.Text <> "" Then
                 If FilterComboBox.SelectedValue = 0 Then
-                    DateFilter &= " AND F.PartnerCompanyID=0"
+                    DateFilter &= " AND ISNULL(F.PartnerCompanyID,0)=0"
                 Else
                     DateFilter &= " AND F.PartnerCompanyID=" & FilterComboBox.SelectedValue
                 End If
@@ -260,15 +261,17 @@ Partial Public Class ManagerForm
             NoteTextBox3.Text = Convert.ToInt64(dtOnsSale.Rows(0).Item("MuseumNumber")).ToString("###,##0")
             PaymentSummaryTextBox.Text = Convert.ToInt64(dtOffsSale.Rows(0).Item("FactureNumber")).ToString("###,##0")
             ' Cash (1), card (2) and unpaid (0) sum the live invoices as the status boxes above pick
-            ' them; cancelled invoices sum apart. One row per invoice, as in the totals above.
+            ' them; cancelled invoices sum apart. One row per invoice, as in the totals above. An
+            ' unpaid invoice keeps Payment 0, so it counts what its items are worth, as the sales
+            ' figure counts them: Number 3, Price 300,000 and no discount give 900,000.
             Dim dtPayTypeSums As New DataTable
             Using PayTypeConnection As New SqlConnection(DatabaseHelper.ConnectionString)
                 Dim PayTypeCommand As New SqlCommand("SELECT ISNULL(SUM(CASE WHEN FF.Live=1 AND FF.PayBillTypeID=@Cash THEN CONVERT(bigint,FF.Payment) ELSE 0 END),0) AS Cash," &
                                       "ISNULL(SUM(CASE WHEN FF.Live=1 AND FF.PayBillTypeID=@Card THEN CONVERT(bigint,FF.Payment) ELSE 0 END),0) AS Card," &
-                                      "ISNULL(SUM(CASE WHEN FF.Live=1 AND FF.PayBillTypeID=@NotPaid THEN CONVERT(bigint,FF.Payment) ELSE 0 END),0) AS NotPaid," &
+                                      "ISNULL(SUM(CASE WHEN FF.Live=1 AND FF.PayBillTypeID=@NotPaid THEN FF.Amount ELSE 0 END),0) AS NotPaid," &
                                       "ISNULL(SUM(CASE WHEN FF.Cancel=@Cancelled THEN CONVERT(bigint,FF.Payment) ELSE 0 END),0) AS Cancelled FROM " &
                                       "(" &
-                                      "SELECT F.PayBillTypeID,F.Cancel,CASE WHEN " & DateFilterNotCanceledAndRefundNotRequested & " AND " & RefundNotRequested & " THEN 1 ELSE 0 END AS Live," & PrisePriceSum_S & " AS Payment FROM ((Factures AS F LEFT OUTER JOIN Customers AS C ON F.CustomerID=C.CustomerID) INNER JOIN (Facture_Item AS FI INNER JOIN Museums AS M ON M.MuseumID=FI.MuseumID) ON F.FactureID=FI.FactureID) WHERE " & DateFilter &
+                                      "SELECT F.PayBillTypeID,F.Cancel,CASE WHEN " & DateFilterNotCanceledAndRefundNotRequested & " AND " & RefundNotRequested & " THEN 1 ELSE 0 END AS Live," & PrisePriceSum_S & " AS Payment,SUM(CONVERT(bigint,FI.Number*(FI.Price-ISNULL(FI.Discount,0)))) AS Amount FROM ((Factures AS F LEFT OUTER JOIN Customers AS C ON F.CustomerID=C.CustomerID) INNER JOIN (Facture_Item AS FI INNER JOIN Museums AS M ON M.MuseumID=FI.MuseumID) ON F.FactureID=FI.FactureID) WHERE " & DateFilter &
                                       " GROUP BY F.FactureID,F.PayBillTypeID,F.Cancel,F.CancelRequest,F.Refunded,F.RefundRequest,F.Payment" &
                                       ") AS FF", PayTypeConnection)
                 PayTypeCommand.Parameters.AddWithValue("@Cash", 1)

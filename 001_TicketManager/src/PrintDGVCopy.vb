@@ -361,6 +361,9 @@ Partial Public Class PrintDGVCopy
                         Dim v As Object = _DGV(c.Index, row_ind).Value
                         If TypeOf v Is Image Then
                             g.DrawImage(CType(v, Image), r)
+                        ElseIf TypeOf v Is Boolean Then
+                            ' A check-box cell: a tick when ticked, nothing when not.
+                            If v Then g.DrawString("✓", rowFont, Brushes.Black, r, sfNormalLeft_H1)
                         ElseIf v IsNot Nothing AndAlso v IsNot DBNull.Value Then
                             g.DrawString(v.ToString, rowFont, Brushes.Black, r, sfNormalLeft_H1)
                         End If
@@ -498,8 +501,9 @@ Partial Public Class PrintDGVCopy
                     If TypeOf (Datagrid.Columns(i)) Is DataGridViewCheckBoxColumn Then
                         For j = 0 To Datagrid.RowCount - 1
                             If Datagrid.Item(i, j).FormattedValue.ToString() = "1" Or Datagrid.Item(i, j).FormattedValue.ToString() = "True" Then
-
+                                dgv.Item(indexreverse, j).Value = True
                             ElseIf Datagrid.Item(i, j).FormattedValue.ToString() = "0" Or Datagrid.Item(i, j).FormattedValue.ToString() = "False" Then
+                                dgv.Item(indexreverse, j).Value = False
                             End If
                         Next
                     ElseIf TypeOf (Datagrid.Columns(i)) Is DataGridViewImageColumn Then
