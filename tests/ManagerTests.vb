@@ -66,6 +66,17 @@ Public Class ManagerTests
         GetType(DataGridView).GetMethod("OnKeyDown", Hidden).Invoke(g, {New KeyEventArgs(key)})
     End Sub
 
+    ''' <summary>Clicks a grid's combo cell, opens its list and clicks the item with that text.</summary>
+    Private Shared Sub PickInList(g As DataGridView, column As DataGridViewColumn, row As Integer, text As String)
+        ClickAt(g, column.Index, row)
+        PressKey(g, Keys.F2)
+        Dim combo = CType(g.EditingControl, ComboBox)
+        combo.DroppedDown = True
+        Dim list = CType(GetType(ComboBox).GetField("listbox_ctrl", Hidden).GetValue(combo), Control)
+        Dim y = combo.ItemHeight * combo.FindStringExact(text) + combo.ItemHeight \ 2
+        GetType(Control).GetMethod("OnMouseUp", Hidden).Invoke(list, {New MouseEventArgs(MouseButtons.Left, 1, 5, y, 0)})
+    End Sub
+
     ''' <summary>
     ''' Types a value into a grid cell (a combo cell: picks the item with that text) and leaves it;
     ''' returns the message boxes shown.
@@ -148,13 +159,15 @@ Public Class ManagerTests
     Public Sub UserIsAddedSavedAndReadBackAfterReopening()
         Dim mf = StartAsManager()
         OnUi(Sub()
-                 ' Typed into the blank last row; a role picked without a name is refused at saving.
-                 TypeCell(mf.AttachmentsGrid, mf.ComboColumn1, 3, "باجه فروش")
+                 ' Typed into the blank last row; a role picked in its list without a name is refused at saving.
+                 PickInList(mf.AttachmentsGrid, mf.ComboColumn1, 3, "باجه فروش")
                  Using d As New Dialogs()
                      mf.DeleteButton2.PerformClick()
                      Assert.Equal({"نام کامل را وارد کنید!"}, d.Shown)
                  End Using
-                 TypeCell(mf.AttachmentsGrid, mf.TextColumn4, 3, "فروشنده دوم")
+                 ' The name is typed into the cell clicked after the pick.
+                 ClickAt(mf.AttachmentsGrid, mf.TextColumn4.Index, 3)
+                 TypeCell(mf.AttachmentsGrid, mf.AttachmentsGrid.CurrentCell.OwningColumn, 3, "فروشنده دوم")
                  Using d As New Dialogs()
                      mf.DeleteButton2.PerformClick()
                      Assert.Equal({"تغییرات با موفقیت ثبت شد."}, d.Shown)
@@ -365,8 +378,16 @@ Public Class ManagerTests
         Dim mf = StartAsManager(reset:=False)
         OnUi(Sub()
                  mf.MainTabs.SelectedTab = mf.AdvancedSettingsTab
-                 TypeCell(mf.DataGridView1, mf.RequesterColumn, 0, "1")
+                 ' A province without its code is refused; its code and a province typed into the blank
+                 ' row below it afterwards are both stored by the next save.
                  TypeCell(mf.DataGridView1, mf.CategoryColumn, 0, "تهران")
+                 Using d As New Dialogs()
+                     mf.Button3.PerformClick()
+                     Assert.Equal({"خطا در ثبت تغییرات!"}, d.Shown)
+                 End Using
+                 TypeCell(mf.DataGridView1, mf.RequesterColumn, 0, "1")
+                 TypeCell(mf.DataGridView1, mf.RequesterColumn, 1, "2")
+                 TypeCell(mf.DataGridView1, mf.CategoryColumn, 1, "فارس")
                  TypeCell(mf.CountriesGrid, mf.TicketIdColumn, 0, "1")
                  TypeCell(mf.CountriesGrid, mf.SubjectColumn, 0, "ایران")
                  TypeCell(mf.CountriesGrid, mf.CreatedColumn2, 0, "IR")
@@ -379,7 +400,7 @@ Public Class ManagerTests
                      Assert.Equal(Enumerable.Repeat("تغییرات با موفقیت ثبت شد.", 3), d.Shown)
                  End Using
              End Sub)
-        Assert.Equal("تهران|ایران|IR|همکار", Psql("SELECT p.""Topic"",c.""Topic"",c.""Abb"",h.""Topic"" FROM ""Provinces"" p,""Countries"" c,""PartnerCompanies"" h"))
+        Assert.Equal("تهران|ایران|IR|همکار" & vbLf & "فارس|ایران|IR|همکار", Psql("SELECT p.""Topic"",c.""Topic"",c.""Abb"",h.""Topic"" FROM ""Provinces"" p,""Countries"" c,""PartnerCompanies"" h ORDER BY p.""ProvinceID"""))
     End Sub
 
     <Fact>

@@ -64,8 +64,9 @@ Partial Public Class ManagerForm
         ' as leaving the grid would do (the click does not always move the focus off it).
         If grid.CurrentRow IsNot Nothing AndAlso Not grid.CurrentRow.IsNewRow Then BindingContext(grid.DataSource).EndCurrentEdit()
         ' The blank row kept for a new record (KeepBlankRow) is not inserted.
-        For Each row As DataRow In CType(grid.DataSource, DataTable).Select("", "", DataViewRowState.Added)
-            If IsBlankRow(row) Then row.AcceptChanges()
+        Dim blankRows As DataRow() = CType(grid.DataSource, DataTable).Select("", "", DataViewRowState.Added).Where(AddressOf IsBlankRow).ToArray()
+        For Each row As DataRow In blankRows
+            row.AcceptChanges()
         Next
         ' On success the table is queried again, so the grid shows the rows as stored.
         If (DatabaseHelper.UpdateTable(grid.DataSource, "Select * FROM " & tableName)) Then
@@ -75,6 +76,8 @@ Partial Public Class ManagerForm
             ' Runs after every successful save, whichever table was edited.
             DatabaseHelper.LoadUsers()
         Else
+            ' The blank rows are new again, so a record typed into one later is inserted, not updated.
+            Array.ForEach(blankRows, Sub(row) row.SetAdded())
             MsgBox("خطا در ثبت تغییرات!", MsgBoxStyle.MsgBoxRtlReading + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Exclamation, "خطا")
         End If
 
@@ -109,6 +112,14 @@ Partial Public Class ManagerForm
             grid.CurrentCell.Value = CType(grid.EditingControl, ComboBox).SelectedValue
             grid.CancelEdit()
         End If
+    End Sub
+
+    ''' <summary>
+    ''' A role picked in the list is committed at once (through StorePickedRoll), so the next click
+    ''' and typing land where the user clicks. Mono makes a new list for each edit of the cell.
+    ''' </summary>
+    Private Sub CommitPickedRoll(ByVal grid As DataGridView, ByVal e As DataGridViewEditingControlShowingEventArgs) Handles AttachmentsGrid.EditingControlShowing
+        If TypeOf e.Control Is ComboBox Then AddHandler CType(e.Control, ComboBox).SelectionChangeCommitted, Sub() grid.EndEdit()
     End Sub
 
 #Region "Rolls"
