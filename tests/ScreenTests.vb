@@ -1,6 +1,7 @@
 ' What a user can see and reach on the screens at 1024x768 (issue 17): the booth's side panel, the
-' ticket details dialog and a reporter's first tab. Each test starts the program as a user does
-' (TestSupport.StartAs) over a fresh database.
+' ticket details dialog and a reporter's first tab; the settings tab's numbers and the manager's
+' dialogs (issue 25). Each test starts the program as a user does (TestSupport.StartAs) over a fresh
+' database.
 Imports System.Reflection
 Imports TicketManager
 
@@ -47,6 +48,72 @@ Public Class ScreenTests
         Assert.Equal(3, places.Count)
         Assert.Equal(places(0), places(2))
         Assert.True(places(2).Bottom <= Screen.PrimaryScreen.Bounds.Height, "dialog below the screen edge")
+    End Sub
+
+    ''' <summary>Whether the control shows something dark on the screen left of its arrows (a number, for a number box).</summary>
+    Private Shared Function Drawn(c As Control) As Boolean
+        Dim r = c.RectangleToScreen(New Rectangle(2, 2, c.Width - 22, c.Height - 4))
+        Using b As New Bitmap(r.Width, r.Height), g = Graphics.FromImage(b)
+            g.CopyFromScreen(r.Location, Point.Empty, r.Size)
+            Return Enumerable.Range(0, r.Width * r.Height).Any(Function(i) b.GetPixel(i Mod r.Width, i \ r.Width).GetBrightness() < 0.4)
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub SettingsTabShowsItsNumbersLeftOfTheirLabelsAndKeepsATypedOne()
+        OnUi(Sub()
+                 StartAs(3, "3333")
+                 Dim mf = Forms.ManagerForm
+                 mf.MainTabs.SelectedTab = mf.GeneralSettingsTab
+                 ' The reprint limit typed over its stored 0, as a user types into the box.
+                 mf.MaxCountUpDown.Focus()
+                 mf.MaxCountUpDown.Controls.OfType(Of TextBox)().First().Text = "3"
+                 Using New Dialogs()
+                     mf.SaveButton.PerformClick()
+                 End Using
+                 mf.Refresh()
+                 Application.DoEvents()
+                 For Each n In {mf.EstimateUpDown, mf.StartMinuteUpDown, mf.EndHourUpDown, mf.EndMinuteUpDown2, mf.MinCountUpDown, mf.MaxCountUpDown, mf.PageSizeUpDown}
+                     Assert.True(Drawn(n), n.Name & " shows no number")
+                 Next
+                 ' A right-to-left reader reads each caption, then the box on its left.
+                 Dim items = mf.GeneralSettingsTab.Controls(0).Controls
+                 For i = 0 To items.Count - 2
+                     If TypeOf items(i) Is Label Then Assert.True(items(i + 1).Right <= items(i).Left And items(i + 1).Top < items(i).Bottom, items(i).Text & " is not right of its box")
+                 Next
+             End Sub)
+        Assert.Equal("3", Psql("SELECT get_byte(""Settings"",2) FROM ""Settings"""))
+    End Sub
+
+    <Fact>
+    Public Sub ManagerDialogsOpenAtTheSamePlaceEachTime()
+        Psql("INSERT INTO ""Customers"" (""FullName"",""Mobile"") VALUES ('رضا','0912')")
+        Dim places As New List(Of String)
+        OnUi(Sub()
+                 StartAs(3, "3333")
+                 Dim mf = Forms.ManagerForm
+                 Dim content = Sub(g As DataGridView, c As DataGridViewColumn) GetType(DataGridView).GetMethod("OnCellContentClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {New DataGridViewCellEventArgs(c.Index, 0)})
+                 Dim opens As New List(Of Tuple(Of TabPage, Action)) From {
+                     Tuple.Create(Of TabPage, Action)(mf.MuseumTab, Sub() mf.AddMuseumButton.PerformClick()),
+                     Tuple.Create(Of TabPage, Action)(mf.OverviewTab, Sub() content(mf.AttachmentsGrid, mf.ButtonColumn4)),
+                     Tuple.Create(Of TabPage, Action)(mf.SummaryTabPage, Sub() content(mf.AttachmentGrid, mf.EditCustomerButtonColumn)),
+                     Tuple.Create(Of TabPage, Action)(mf.SettingsTab, Sub() GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(mf.CustomerComboBox, {EventArgs.Empty}))}
+                 For Each o In opens
+                     mf.MainTabs.SelectedTab = o.Item1
+                     For i = 1 To 3
+                         Using New Dialogs(Sub(f)
+                                               places.Add(f.GetType().Name & " " & f.Bounds.ToString() & " " & (f.Bottom <= Screen.PrimaryScreen.Bounds.Height))
+                                               f.DialogResult = DialogResult.Cancel
+                                           End Sub)
+                             o.Item2.Invoke()
+                         End Using
+                     Next
+                 Next
+             End Sub)
+        Assert.Equal(12, places.Count)
+        ' Each dialog three times at one place, whole on the screen.
+        Assert.Equal(4, places.Distinct().Count())
+        Assert.All(places, Sub(p) Assert.EndsWith(" True", p))
     End Sub
 
     <Fact>

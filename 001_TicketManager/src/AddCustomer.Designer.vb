@@ -860,6 +860,7 @@ Partial Class AddCustomer
         Me.RightToLeftLayout = True
         Me.ShowIcon = False
         Me.ShowInTaskbar = False
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "افزودن مشترک"
         Me.TopMost = True
         CType(Me.TelNumbersGrid, System.ComponentModel.ISupportInitialize).EndInit()

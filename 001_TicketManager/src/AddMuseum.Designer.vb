@@ -614,6 +614,7 @@ Partial Class AddMuseum
         Me.RightToLeftLayout = True
         Me.ShowIcon = False
         Me.ShowInTaskbar = False
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "افزودن موزه جدید"
         CType(Me.ProductPictureBox, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.PreparationTimeUpDown, System.ComponentModel.ISupportInitialize).EndInit()

@@ -275,14 +275,15 @@ Partial Class ManagerForm
         Me.ComboBox2 = Cmb("CBTicketbooths", 150) : Me.Button2 = Btn("OKButt", "ثبت باجه این رایانه")
         Me.CloseButton2 = Btn("BackupBut", "پشتیبان‌گیری") : Me.PrintButton = Btn("RestoreBut", "بازیابی پشتیبان")
         Me.GeneralSettingsTab = Page(New TabPage, "TabSetting", "تنظیمات",
-            Cap("نام مجموعه:"), TitleTextBox, Cap("لاتین:"), DescriptionTextBox, Cap("نام بخش:"), SecondValueTextBox, Cap("لاتین:"), FirstValueTextBox,
-            Cap("نام اصلی:"), EmailTextBox, Cap("لاتین:"), DescriptionTextBox3, Cap("سرتیتر:"), NoteTextBox2, Cap("لاتین:"), DescriptionTextBox4,
-            Cap("پیام پایین:"), ReferenceTextBox, Cap("لاتین:"), CodeTextBox,
+            Cap("نام مجموعه:"), TitleTextBox, Cap("لاتین:"), DescriptionTextBox, Break(Cap("نام بخش:")), SecondValueTextBox, Cap("لاتین:"), FirstValueTextBox,
+            Break(Cap("نام اصلی:")), EmailTextBox, Cap("لاتین:"), DescriptionTextBox3, Break(Cap("سرتیتر:")), NoteTextBox2, Cap("لاتین:"), DescriptionTextBox4,
+            Break(Cap("پیام پایین:")), ReferenceTextBox, Cap("لاتین:"), CodeTextBox,
             Break(Cap("ساعت شروع:")), EstimateUpDown, StartMinuteUpDown, Cap("ساعت پایان:"), EndHourUpDown, EndMinuteUpDown2,
             Cap("اعتبار بلیت:"), MinCountUpDown, Cap("دفعات چاپ مجدد:"), MaxCountUpDown, Cap("زمان افزوده:"), PageSizeUpDown,
             Break(ticketPanel), StatusPanel, FilterPanel, ActiveCheckBox,
             Break(FirstPictureBox), DeleteButton, CancelButton, IconPictureBox, ExportButton, RefreshButton,
             Break(SaveButton), Cap("باجه این رایانه:"), ComboBox2, Button2, CloseButton2, PrintButton)
+        CType(GeneralSettingsTab.Controls(0), FlowLayoutPanel).FlowDirection = FlowDirection.RightToLeft
 
         ' Provinces and countries.
         Me.RequesterColumn = Col(New DataGridViewTextBoxColumn, "ProvinceIDCol", "ProvinceID", "کد")
@@ -404,7 +405,12 @@ Partial Class ManagerForm
     End Function
 
     Private Shared Function Num(ByVal name As String, ByVal maximum As Integer) As NumericUpDown
-        Return New NumericUpDown With {.Name = name, .Maximum = maximum, .Width = 55}
+        ' Left to right: under Mono a right-to-left box draws no number. Mono's box also takes the
+        ' first typed change for one of its own until its text has changed once, so it goes to 1 and
+        ' back to 0 here; a number typed over a stored 0 is then kept.
+        Dim n As New NumericUpDown With {.Name = name, .Maximum = maximum, .Width = 55, .RightToLeft = RightToLeft.No, .Value = 1}
+        n.Value = 0
+        Return n
     End Function
 
     Private Shared Function Txt(ByVal name As String) As TextBox

@@ -381,6 +381,7 @@ Partial Class SelectCustomer
         Me.RightToLeftLayout = True
         Me.ShowIcon = False
         Me.ShowInTaskbar = False
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "انتخاب مشترک"
         CType(Me.CustomerGrid, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)

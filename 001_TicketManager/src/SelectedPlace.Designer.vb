@@ -147,6 +147,7 @@ Partial Class SelectedPlace
         Me.RightToLeftLayout = True
         Me.ShowIcon = False
         Me.ShowInTaskbar = False
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "انتخاب سطح دسترسی ها"
         CType(Me.PlaceGrid, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
