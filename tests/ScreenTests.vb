@@ -1,6 +1,6 @@
-' What a user can see and reach on the screens at 1024x768 (issue 17): the booth's side panel, the
-' ticket details dialog and a reporter's first tab; the settings tab's numbers and the manager's
-' dialogs (issue 25). Each test starts the program as a user does (TestSupport.StartAs) over a fresh
+' What a user can see and reach on the screens at 1024x768 (issues 17 and 25): the booth's side
+' panel, a reporter's first tab, the settings tab's numbers and the manager's dialogs (the ticket
+' details among them). Each test starts the program as a user does (TestSupport.StartAs) over a fresh
 ' database.
 Imports System.Reflection
 Imports TicketManager
@@ -25,29 +25,6 @@ Public Class ScreenTests
                      Assert.Same(c, f.ContentPanel1.GetChildAtPoint(New Point(c.Left + c.Width \ 2, c.Top + c.Height \ 2)))
                  Next
              End Sub)
-    End Sub
-
-    <Fact>
-    Public Sub TicketDetailsOpenAtTheSamePlaceEachTime()
-        Psql("SELECT 1 FROM ""SaveFacture""(gen_random_uuid(),'1','500000','2','0',1,0,2,1::smallint,NULL::int,NULL,NULL::smallint,NULL::smallint,'1:1000000',0::smallint,NULL::int,0)")
-        Dim places As New List(Of Rectangle)
-        OnUi(Sub()
-                 StartAs(3, "3333")
-                 Dim mf = Forms.ManagerForm
-                 mf.MainTabs.SelectedTab = mf.SettingsTab
-                 mf.BrowseButton.PerformClick()
-                 For i = 1 To 3
-                     Using New Dialogs(Sub(f)
-                                           places.Add(f.Bounds)
-                                           f.DialogResult = DialogResult.Cancel
-                                       End Sub)
-                         GetType(DataGridView).GetMethod("OnCellDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(mf.DetailsGrid, {New DataGridViewCellEventArgs(mf.FactureNumberColumn.Index, 0)})
-                     End Using
-                 Next
-             End Sub)
-        Assert.Equal(3, places.Count)
-        Assert.Equal(places(0), places(2))
-        Assert.True(places(2).Bottom <= Screen.PrimaryScreen.Bounds.Height, "dialog below the screen edge")
     End Sub
 
     ''' <summary>Whether the control shows something dark on the screen left of its arrows (a number, for a number box).</summary>
@@ -88,12 +65,16 @@ Public Class ScreenTests
     <Fact>
     Public Sub ManagerDialogsOpenAtTheSamePlaceEachTime()
         Psql("INSERT INTO ""Customers"" (""FullName"",""Mobile"") VALUES ('رضا','0912')")
+        Psql("SELECT 1 FROM ""SaveFacture""(gen_random_uuid(),'1','500000','2','0',1,0,2,1::smallint,NULL::int,NULL,NULL::smallint,NULL::smallint,'1:1000000',0::smallint,NULL::int,0)")
         Dim places As New List(Of String)
         OnUi(Sub()
                  StartAs(3, "3333")
                  Dim mf = Forms.ManagerForm
+                 mf.MainTabs.SelectedTab = mf.SettingsTab
+                 mf.BrowseButton.PerformClick()
                  Dim content = Sub(g As DataGridView, c As DataGridViewColumn) GetType(DataGridView).GetMethod("OnCellContentClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {New DataGridViewCellEventArgs(c.Index, 0)})
                  Dim opens As New List(Of Tuple(Of TabPage, Action)) From {
+                     Tuple.Create(Of TabPage, Action)(mf.SettingsTab, Sub() GetType(DataGridView).GetMethod("OnCellDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(mf.DetailsGrid, {New DataGridViewCellEventArgs(mf.FactureNumberColumn.Index, 0)})),
                      Tuple.Create(Of TabPage, Action)(mf.MuseumTab, Sub() mf.AddMuseumButton.PerformClick()),
                      Tuple.Create(Of TabPage, Action)(mf.OverviewTab, Sub() content(mf.AttachmentsGrid, mf.ButtonColumn4)),
                      Tuple.Create(Of TabPage, Action)(mf.SummaryTabPage, Sub() content(mf.AttachmentGrid, mf.EditCustomerButtonColumn)),
@@ -110,9 +91,9 @@ Public Class ScreenTests
                      Next
                  Next
              End Sub)
-        Assert.Equal(12, places.Count)
+        Assert.Equal(15, places.Count)
         ' Each dialog three times at one place, whole on the screen.
-        Assert.Equal(4, places.Distinct().Count())
+        Assert.Equal(5, places.Distinct().Count())
         Assert.All(places, Sub(p) Assert.EndsWith(" True", p))
     End Sub
 
