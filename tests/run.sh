@@ -7,6 +7,9 @@ set -uo pipefail
 cd "$(dirname "$0")/.."
 export MONO_IOMAP=all
 dotnet build tests/Tests.vbproj -nologo -v q || exit 1
+# Mono's file dialog remembers its last folder in ~/.mono/mwf_config; when that folder is gone (a
+# clone since deleted) the dialog refuses every chosen file, so the tests start without it.
+rm -f ~/.mono/mwf_config
 out=tests/bin/Debug/net48
 runner=$(ls -d ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
 passed=0 failed=0
