@@ -426,7 +426,7 @@ Public Class ManagerTests
                      Assert.Equal({"تغییرات با موفقیت ثبت شد.", "با موفقیت ثبت شد. "}, d.Shown)
                  End Using
              End Sub)
-        Assert.Equal("موزه‌های ملی" & vbTab & vbTab & "museum.ir|خوش آمدید|15|t|t", Psql("SELECT ""HeritageName"",""HeaderTxt"",""AddedTime"",""Ima1"" IS NOT NULL,""Ima2"" IS NOT NULL FROM ""Settings"""))
+        Assert.Equal("موزه‌های ملی" & vbTab & "موزه" & vbTab & "museum.ir|خوش آمدید|15|t|t", Psql("SELECT ""HeritageName"",""HeaderTxt"",""AddedTime"",""Ima1"" IS NOT NULL,""Ima2"" IS NOT NULL FROM ""Settings"""))
         ' A restart starts from an empty profile and reads the settings back.
         ReceiptUtilities.Company = New ReceiptUtilities.CompanyProfile
         mf = StartAsManager(reset:=False)

@@ -1,4 +1,4 @@
-' What a user can see and reach on the screens at 1024x768 (issues 17 and 25): the booth's side
+' What a user can see and reach on the screens at 1024x768 (issues 17, 25 and 28): the booth's side
 ' panel, a reporter's first tab, the settings tab's numbers and the manager's dialogs (the ticket
 ' details among them). Each test starts the program as a user does (TestSupport.StartAs) over a fresh
 ' database.
@@ -36,6 +36,15 @@ Public Class ScreenTests
         End Using
     End Function
 
+    Private Shared Iterator Function Flows(c As Control) As IEnumerable(Of FlowLayoutPanel)
+        If TypeOf c Is FlowLayoutPanel Then Yield DirectCast(c, FlowLayoutPanel)
+        For Each child As Control In c.Controls
+            For Each f In Flows(child)
+                Yield f
+            Next
+        Next
+    End Function
+
     <Fact>
     Public Sub SettingsTabShowsItsNumbersLeftOfTheirLabelsAndKeepsATypedOne()
         OnUi(Sub()
@@ -53,10 +62,18 @@ Public Class ScreenTests
                  For Each n In {mf.EstimateUpDown, mf.StartMinuteUpDown, mf.EndHourUpDown, mf.EndMinuteUpDown2, mf.MinCountUpDown, mf.MaxCountUpDown, mf.PageSizeUpDown}
                      Assert.True(Drawn(n), n.Name & " shows no number")
                  Next
-                 ' A right-to-left reader reads each caption, then the box on its left.
-                 Dim items = mf.GeneralSettingsTab.Controls(0).Controls
-                 For i = 0 To items.Count - 2
-                     If TypeOf items(i) Is Label Then Assert.True(items(i + 1).Right <= items(i).Left And items(i + 1).Top < items(i).Bottom, items(i).Text & " is not right of its box")
+                 ' A right-to-left reader reads each caption, then the control on its left, on every tab (the
+                 ' report's filters and totals among them), and no control is cut off at either side.
+                 For Each tab As TabPage In mf.MainTabs.TabPages
+                     mf.MainTabs.SelectedTab = tab
+                     Application.DoEvents()
+                     For Each flow In Flows(tab)
+                         Dim items = flow.Controls.Cast(Of Control)().Where(Function(c) c.Visible).ToList()
+                         For i = 0 To items.Count - 1
+                             Assert.True(items(i).Left >= 0 And items(i).Right <= flow.ClientSize.Width, tab.Text & ": " & items(i).Name & " is cut off")
+                             If i < items.Count - 1 AndAlso TypeOf items(i) Is Label Then Assert.True(items(i + 1).Right <= items(i).Left And items(i + 1).Top < items(i).Bottom, tab.Text & ": " & items(i).Text & " is not right of its control")
+                         Next
+                     Next
                  Next
              End Sub)
         Assert.Equal("3", Psql("SELECT get_byte(""Settings"",2) FROM ""Settings"""))

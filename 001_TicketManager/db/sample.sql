@@ -18,3 +18,8 @@ INSERT INTO "Users" ("UserID", "FullName", "PassWord", "RollID", "PlaceAccessIDs
  (2, 'فروشنده', decode(md5(decode(regexp_replace(encode('2222', 'hex'), '(..)', '\100', 'g'), 'hex')), 'hex'), 2, '\x01'::bytea),
  (3, 'مدیر', decode(md5(decode(regexp_replace(encode('3333', 'hex'), '(..)', '\100', 'g'), 'hex')), 'hex'), 3, NULL);
 SELECT setval(pg_get_serial_sequence('"Users"', 'UserID'), 3);
+
+-- The names the screens and receipts use (owner, section, web site / e-mail; tab-separated, as
+-- DatabaseHelper reads them).
+UPDATE "Settings" SET "HeritageName" = 'میراث فرهنگی' || chr(9) || 'موزه' || chr(9) || 'www.museum.example',
+ "HeritageName_En" = 'Cultural Heritage' || chr(9) || 'Museum' || chr(9) || 'info@museum.example';

@@ -146,15 +146,13 @@ Partial Class ManagerForm
         Me.CheckBox1 = Chk("CBTotalReport", "جمع صندوق‌داران") : Me.ArchivedCheck = Chk("CBTotalReportCC", "جمع گونه‌ها")
         Me.BrowseButton = Btn("SearchFacture", "جستجوی فاکتور") : Me.SearchButton = Btn("SearchFullFacture", "جستجوی اقلام")
         Me.DurationUpDown = Num("TPriceVal", 1000000000) : DurationUpDown.Width = 100
-        Me.Panel3 = New FlowLayoutPanel With {.Name = "Panel3", .AutoSize = True}
-        Panel3.Controls.AddRange(New Control() {BrowseButton, SearchButton, Cap("مبلغ:"), DurationUpDown})
+        Me.Panel3 = Flow(New FlowLayoutPanel With {.Name = "Panel3", .AutoSize = True}, BrowseButton, SearchButton, Cap("مبلغ:"), DurationUpDown)
         Me.Button1 = Btn("PrintButt", "چاپ")
-        Dim filters As New FlowLayoutPanel With {.Dock = DockStyle.Top, .Height = 205, .AutoScroll = True}
-        filters.Controls.AddRange(New Control() {MonthlyReportRadio, DailyReportRadio, CheckBox07, Cap("از:"), ComboBox02, ComboBox06, ComboBox04, Label16, ComboBox01, Label14, ComboBox05, Label23, ComboBox03,
-            Cap("ساعت از:"), NumericUpDown02, NumericUpDown01, Cap("تا:"), EndHourUpDown2, EndMinuteUpDown, MuseumLabel, CategoryComboBox, DueLabel, DueCombo, CategoryLabel, CategoryCombo,
-            Label25, ComboBox08, Cap("استان:"), ProvinceComboBox, Cap("کشور:"), ComboBox09, Cap("مشتری:"), CustomerComboBox, FilterLabel, FilterComboBox,
+        Dim filters = Flow(New FlowLayoutPanel With {.Dock = DockStyle.Top, .Height = 205, .AutoScroll = True}, MonthlyReportRadio, DailyReportRadio, CheckBox07, Cap("از:"), ComboBox02, ComboBox06, ComboBox04, Label16, ComboBox01, Label14, ComboBox05, Label23, ComboBox03,
+            Cap("ساعت از:"), NumericUpDown02, NumericUpDown01, Cap("تا:"), EndHourUpDown2, EndMinuteUpDown, Break(MuseumLabel), CategoryComboBox, DueLabel, DueCombo, CategoryLabel, CategoryCombo,
+            Label25, ComboBox08, Break(Cap("استان:")), ProvinceComboBox, Cap("کشور:"), ComboBox09, Cap("مشتری:"), CustomerComboBox, FilterLabel, FilterComboBox,
             MasterCheck, CardPaymentCheckBox, CashPaymentCheckBox, ArchivedCheckBox, CheckBox6, CancelledCheckBox, CancelRequestCheckBox, CheckBox12, CheckBox13, ActiveCheckBox2, CheckBox9, CheckBox10,
-            CheckBox05, CheckBox06, CheckBox4, AllTicketsCheck, AssignedCheck, CheckBox2, ExclusiveCheck, ReprintedCheckBox, DateFilterCheckBox, IfCheckBox, CustomerTotalCheckBox, CheckBox1, ArchivedCheck, Panel3, Button1})
+            CheckBox05, CheckBox06, CheckBox4, AllTicketsCheck, AssignedCheck, CheckBox2, ExclusiveCheck, ReprintedCheckBox, DateFilterCheckBox, IfCheckBox, CustomerTotalCheckBox, CheckBox1, ArchivedCheck, Panel3, Button1)
 
         ' Summary boxes; the Label* captions are the ones the report printout reads.
         Me.Label11 = Lbl("Label11", "فروش:") : Me.ReferenceTextBox2 = Sum("TSell")
@@ -166,9 +164,8 @@ Partial Class ManagerForm
         Me.Label01 = Lbl("LbCard", "کارت:") : Me.CountSummaryTextBox = Sum("TCardTxt")
         Me.Label3 = Lbl("Label3", "پرداخت نشده:") : Me.ClearableTextBox2 = Sum("TnotPayTxt")
         Me.Label4 = Lbl("Label4", "ابطال:") : Me.ClearableTextBox1 = Sum("TCancelTxt")
-        Me.LeftPanel = New FlowLayoutPanel With {.Name = "Panel1", .Dock = DockStyle.Top, .Height = 64}
-        LeftPanel.Controls.AddRange(New Control() {Label11, ReferenceTextBox2, Label08, DiscountSummaryTextBox, Label10, NumberSummaryTextBox, Label09, PaymentSummaryTextBox, Label12, NoteTextBox3,
-            Label02, TextBox07, Label01, CountSummaryTextBox, Label3, ClearableTextBox2, Label4, ClearableTextBox1})
+        Me.LeftPanel = Flow(New FlowLayoutPanel With {.Name = "Panel1", .Dock = DockStyle.Top, .Height = 64}, Label11, ReferenceTextBox2, Label08, DiscountSummaryTextBox, Label10, NumberSummaryTextBox, Label09, PaymentSummaryTextBox, Label12, NoteTextBox3,
+            Break(Label02), TextBox07, Label01, CountSummaryTextBox, Label3, ClearableTextBox2, Label4, ClearableTextBox1)
 
         Me.FactureNumberColumn = Col(New DataGridViewTextBoxColumn, "FactureNumberCol", "FactureNumber", "شماره فاکتور")
         Me.FactureIdColumn = Col(New DataGridViewTextBoxColumn, "FactureIDCol", "FactureID", "", False)
@@ -283,7 +280,6 @@ Partial Class ManagerForm
             Break(ticketPanel), StatusPanel, FilterPanel, ActiveCheckBox,
             Break(FirstPictureBox), DeleteButton, CancelButton, IconPictureBox, ExportButton, RefreshButton,
             Break(SaveButton), Cap("باجه این رایانه:"), ComboBox2, Button2, CloseButton2, PrintButton)
-        CType(GeneralSettingsTab.Controls(0), FlowLayoutPanel).FlowDirection = FlowDirection.RightToLeft
 
         ' Provinces and countries.
         Me.RequesterColumn = Col(New DataGridViewTextBoxColumn, "ProvinceIDCol", "ProvinceID", "کد")
@@ -348,25 +344,31 @@ Partial Class ManagerForm
 
     Private Shared Function Page(ByVal tab As TabPage, ByVal name As String, ByVal text As String, ByVal ParamArray items As Control()) As TabPage
         tab.Name = name : tab.Text = text
-        Dim flow As New FlowLayoutPanel With {.Dock = DockStyle.Fill, .AutoScroll = True}
-        flow.Controls.AddRange(items)
-        For i As Integer = 1 To items.Length - 1
-            flow.SetFlowBreak(items(i - 1), Equals(items(i).Tag, "break"))
-        Next
-        tab.Controls.Add(flow)
+        tab.Controls.Add(Flow(New FlowLayoutPanel With {.Dock = DockStyle.Fill, .AutoScroll = True}, items))
         Return tab
     End Function
 
-    ''' <summary>Starts a new line in the tab page's flow before this control.</summary>
+    ''' <summary>
+    ''' Fills a flow panel right to left, as a right-to-left reader reads a caption and then its
+    ''' control (under Mono a flow panel does not mirror for the form's RightToLeft).
+    ''' </summary>
+    Private Shared Function Flow(ByVal panel As FlowLayoutPanel, ByVal ParamArray items As Control()) As FlowLayoutPanel
+        panel.FlowDirection = FlowDirection.RightToLeft
+        panel.Controls.AddRange(items)
+        For i As Integer = 1 To items.Length - 1
+            panel.SetFlowBreak(items(i - 1), Equals(items(i).Tag, "break"))
+        Next
+        Return panel
+    End Function
+
+    ''' <summary>Starts a new line in the flow before this control.</summary>
     Private Shared Function Break(ByVal c As Control) As Control
         c.Tag = "break"
         Return c
     End Function
 
     Private Shared Function Bar(ByVal ParamArray items As Control()) As FlowLayoutPanel
-        Dim flow As New FlowLayoutPanel With {.Dock = DockStyle.Top, .Height = 34}
-        flow.Controls.AddRange(items)
-        Return flow
+        Return Flow(New FlowLayoutPanel With {.Dock = DockStyle.Top, .Height = 34}, items)
     End Function
 
     Private Shared Function Grid(ByVal g As DataGridView, ByVal name As String, ByVal width As Integer, ByVal height As Integer, ByVal ParamArray cols As DataGridViewColumn()) As DataGridView
