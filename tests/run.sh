@@ -13,19 +13,16 @@ rm -f ~/.mono/mwf_config
 out=tests/bin/Debug/net48
 runner=$(ls -d ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
 passed=0 failed=0
-# One X server for all the runs.
+# One X server for all the runs; it must not reset when a runner, its last client, leaves, since a
+# runner that connects during the reset is dropped and cannot open the display.
 display=:$(( 90 + RANDOM % 100 ))
-Xvfb "$display" -screen 0 1024x768x24 -nolisten tcp >/dev/null 2>&1 & xvfb=$!
+Xvfb "$display" -screen 0 1024x768x24 -nolisten tcp -noreset >/dev/null 2>&1 & xvfb=$!
 trap 'kill $xvfb 2>/dev/null' EXIT
 export DISPLAY=$display
 for i in $(seq 50); do xdpyinfo >/dev/null 2>&1 && break; sleep 0.2; done
 for class in $(grep -ho "^Public Class [A-Za-z]*Tests" tests/*.vb | awk '{print $3}' | sort); do
   log="$out/$class.log"
-  for try in 1 2; do
-    timeout 1200 mono "$runner" "$out/Tests.dll" -class "Tests.$class" -parallel none -noshadow -verbose 2>&1 | tee "$log"
-    # Mono now and then fails to open the X display at start; such a run is repeated once.
-    grep -q "Parameter name: Display" "$log" || break
-  done
+  timeout 1200 mono "$runner" "$out/Tests.dll" -class "Tests.$class" -parallel none -noshadow -verbose 2>&1 | tee "$log"
   started=$(grep -c '\[STARTING\]' "$log")
   finished=$(grep -c '\[FINISHED\]' "$log")
   bad=$(grep -c '\[FAIL\]$' "$log")
