@@ -47,11 +47,6 @@ Public Class ManagerTests
                End Sub
     End Function
 
-    ''' <summary>Clicks a grid cell's content (a button cell) as the user does.</summary>
-    Private Shared Sub ClickCell(g As DataGridView, column As DataGridViewColumn, row As Integer)
-        GetType(DataGridView).GetMethod("OnCellContentClick", Hidden).Invoke(g, {New DataGridViewCellEventArgs(column.Index, row)})
-    End Sub
-
     ''' <summary>Clicks the grid with the mouse in the middle of a cell (column -1: the row's header).</summary>
     Private Shared Sub ClickAt(g As DataGridView, column As Integer, row As Integer)
         Dim r = g.GetCellDisplayRectangle(column, row, False)

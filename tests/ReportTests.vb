@@ -80,10 +80,6 @@ Public Class ReportTests
         Return g.Rows.Cast(Of DataGridViewRow).Select(Function(r) Convert.ToString(r.Cells(c.Index).Value)).ToArray()
     End Function
 
-    Private Shared Sub DoubleClickCell(g As DataGridView, column As DataGridViewColumn, row As Integer)
-        GetType(DataGridView).GetMethod("OnCellDoubleClick", Hidden).Invoke(g, {New DataGridViewCellEventArgs(column.Index, row)})
-    End Sub
-
     ''' <summary>Text of the PDFs cups-pdf writes for what the body prints.</summary>
     Private Shared Function PrintedText(body As Action) As String
         Dim pdfs = Function() If(Directory.Exists(PdfDir), Directory.GetFiles(PdfDir, "*.pdf"), New String() {})

@@ -36,15 +36,6 @@ Public Class ScreenTests
         End Using
     End Function
 
-    Private Shared Iterator Function Flows(c As Control) As IEnumerable(Of FlowLayoutPanel)
-        If TypeOf c Is FlowLayoutPanel Then Yield DirectCast(c, FlowLayoutPanel)
-        For Each child As Control In c.Controls
-            For Each f In Flows(child)
-                Yield f
-            Next
-        Next
-    End Function
-
     <Fact>
     Public Sub SettingsTabShowsItsNumbersLeftOfTheirLabelsAndKeepsATypedOne()
         OnUi(Sub()
@@ -67,7 +58,7 @@ Public Class ScreenTests
                  For Each tab As TabPage In mf.MainTabs.TabPages
                      mf.MainTabs.SelectedTab = tab
                      Application.DoEvents()
-                     For Each flow In Flows(tab)
+                     For Each flow In AllControls(tab).OfType(Of FlowLayoutPanel)()
                          Dim items = flow.Controls.Cast(Of Control)().Where(Function(c) c.Visible).ToList()
                          For i = 0 To items.Count - 1
                              Assert.True(items(i).Left >= 0 And items(i).Right <= flow.ClientSize.Width, tab.Text & ": " & items(i).Name & " is cut off")
@@ -89,12 +80,11 @@ Public Class ScreenTests
                  Dim mf = Forms.ManagerForm
                  mf.MainTabs.SelectedTab = mf.SettingsTab
                  mf.BrowseButton.PerformClick()
-                 Dim content = Sub(g As DataGridView, c As DataGridViewColumn) GetType(DataGridView).GetMethod("OnCellContentClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {New DataGridViewCellEventArgs(c.Index, 0)})
                  Dim opens As New List(Of Tuple(Of TabPage, Action)) From {
-                     Tuple.Create(Of TabPage, Action)(mf.SettingsTab, Sub() GetType(DataGridView).GetMethod("OnCellDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(mf.DetailsGrid, {New DataGridViewCellEventArgs(mf.FactureNumberColumn.Index, 0)})),
+                     Tuple.Create(Of TabPage, Action)(mf.SettingsTab, Sub() DoubleClickCell(mf.DetailsGrid, mf.FactureNumberColumn, 0)),
                      Tuple.Create(Of TabPage, Action)(mf.MuseumTab, Sub() mf.AddMuseumButton.PerformClick()),
-                     Tuple.Create(Of TabPage, Action)(mf.OverviewTab, Sub() content(mf.AttachmentsGrid, mf.ButtonColumn4)),
-                     Tuple.Create(Of TabPage, Action)(mf.SummaryTabPage, Sub() content(mf.AttachmentGrid, mf.EditCustomerButtonColumn)),
+                     Tuple.Create(Of TabPage, Action)(mf.OverviewTab, Sub() ClickCell(mf.AttachmentsGrid, mf.ButtonColumn4, 0)),
+                     Tuple.Create(Of TabPage, Action)(mf.SummaryTabPage, Sub() ClickCell(mf.AttachmentGrid, mf.EditCustomerButtonColumn, 0)),
                      Tuple.Create(Of TabPage, Action)(mf.SettingsTab, Sub() GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(mf.CustomerComboBox, {EventArgs.Empty}))}
                  For Each o In opens
                      mf.MainTabs.SelectedTab = o.Item1

@@ -166,6 +166,15 @@ Public Module TestSupport
         End Using
     End Sub
 
+    ''' <summary>Clicks a grid cell's content (a button cell) as the user does.</summary>
+    Public Sub ClickCell(g As DataGridView, column As DataGridViewColumn, row As Integer)
+        GetType(DataGridView).GetMethod("OnCellContentClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {New DataGridViewCellEventArgs(column.Index, row)})
+    End Sub
+
+    Public Sub DoubleClickCell(g As DataGridView, column As DataGridViewColumn, row As Integer)
+        GetType(DataGridView).GetMethod("OnCellDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {New DataGridViewCellEventArgs(column.Index, row)})
+    End Sub
+
     Public Iterator Function AllControls(parent As Control) As IEnumerable(Of Control)
         For Each c As Control In parent.Controls
             Yield c
