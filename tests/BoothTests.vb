@@ -81,8 +81,8 @@ UPDATE ""Museums"" SET ""Image""=decode('iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAYAAAA
 
     Private Shared ReadOnly PdfDir As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
 
-    ''' <summary>Waits for the receipts printed after the files listed in before; returns their text.</summary>
-    Private Shared Function NewReceipts(before As String(), count As Integer) As String
+    ''' <summary>Waits for the receipts printed after the files listed in before; returns their files.</summary>
+    Private Shared Function NewReceipts(before As String(), count As Integer) As String()
         Dim found As String() = {}
         Dim deadline = Now.AddSeconds(30)
         Do
@@ -91,7 +91,7 @@ UPDATE ""Museums"" SET ""Image""=decode('iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAYAAAA
         Loop While found.Length < count AndAlso Now < deadline
         Assert.Equal(count, found.Length)
         Threading.Thread.Sleep(500)
-        Return String.Join(vbLf, found.Select(AddressOf PdfText))
+        Return found
     End Function
 
     <Fact>
@@ -211,10 +211,10 @@ UPDATE ""Museums"" SET ""Image""=decode('iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAYAAAA
                     Assert.Empty(WithCode(f.CommandButton4, code).Where(Function(s) s <> "theInputBox"))
                     Assert.Equal("1", Sql("SELECT ""ReprintTimes"" FROM ""Factures"""))
                     ' GroupTicket without SingleReceipt: one Persian receipt per museum, with the code.
-                    Assert.True(Shows(NewReceipts(before, 2), code))
+                    Assert.All(NewReceipts(before, 2), Sub(p) Assert.Equal(code, Barcode(p)))
                     before = Directory.GetFiles(PdfDir)
                     Assert.Empty(WithCode(f.CommandButton4, Sell("2", foreign:=1, category:=2)).Where(Function(s) s <> "theInputBox"))
-                    Assert.Contains("Entrance", NewReceipts(before, 1))      ' foreign ticket: English receipt
+                    Assert.Contains("Entrance", PdfText(NewReceipts(before, 1).Single()))      ' foreign ticket: English receipt
                 End Sub)
     End Sub
 

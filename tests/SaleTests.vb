@@ -65,29 +65,18 @@ Public Class SaleTests
     End Function
 
     ''' <summary>
-    ''' The receipts printed since <paramref name="before"/> whose text shows the code, once CUPS has
-    ''' written them.
+    ''' The receipts printed since <paramref name="before"/> whose barcode holds the code, once CUPS
+    ''' has written them.
     ''' </summary>
     Private Shared Function Receipts(before As String(), code As String, count As Integer) As List(Of String)
         Dim found As New List(Of String)
         Dim deadline = Now.AddSeconds(40)
         Do
             Threading.Thread.Sleep(500)
-            found = Pdfs().Except(before).Where(Function(p) Shows(PdfText(p), code)).ToList()
+            found = Pdfs().Except(before).Where(Function(p) Barcode(p) = code).ToList()
         Loop Until found.Count >= count OrElse Now > deadline
         Assert.Equal(count, found.Count)
         Return found
-    End Function
-
-    Private Shared Function Barcode(pdf As String) As String
-        Dim png = Path.Combine(Path.GetTempPath(), "sale-receipt")
-        Shell("pdftoppm -r 150 -png -singlefile '" & pdf & "' " & png)
-        Using page As New Bitmap(png & ".png")
-            Dim reader As New ZXing.BarcodeReader()
-            reader.Options.PossibleFormats = {ZXing.BarcodeFormat.CODE_128}
-            reader.Options.TryHarder = True
-            Return reader.Decode(page)?.Text
-        End Using
     End Function
 
     <Fact>
@@ -103,7 +92,6 @@ Public Class SaleTests
         Dim texts = printed.Select(AddressOf PdfText).ToList()
         Assert.Contains(texts, Function(t) Shows(t, "500,000") AndAlso Shows(t, "1,500,000"))
         Assert.Contains(texts, Function(t) Shows(t, "300,000") AndAlso Shows(t, "900,000"))
-        Assert.All(printed, Sub(p) Assert.Equal(code, Barcode(p)))
     End Sub
 
     <Fact>
@@ -116,7 +104,6 @@ Public Class SaleTests
         Dim receipt = Receipts(before, code, 1).Single()
         Assert.Contains("National Museum", PdfText(receipt))
         Assert.True(Shows(PdfText(receipt), "2,000,000"))
-        Assert.Equal(code, Barcode(receipt))
     End Sub
 
     <Fact>

@@ -129,15 +129,30 @@ Public Module TestSupport
         Return Shell("pdftotext -raw '" & pdf & "' -")
     End Function
 
+    ''' <summary>The code that a printed receipt's barcode holds (pdftoppm, then ZXing); Nothing where none is read.</summary>
+    Public Function Barcode(pdf As String) As String
+        Dim png = Path.Combine(Path.GetTempPath(), "receipt")
+        Shell("pdftoppm -r 150 -png -singlefile '" & pdf & "' " & png)
+        Using page As New Bitmap(png & ".png")
+            Dim reader As New ZXing.BarcodeReader()
+            reader.Options.PossibleFormats = {ZXing.BarcodeFormat.CODE_128}
+            reader.Options.TryHarder = True
+            Return reader.Decode(page)?.Text
+        End Using
+    End Function
+
     ''' <summary>
     ''' Whether printed text shows the amount or code (digits and commas), read without direction
     ''' marks. pdftotext may space a number's characters apart, and where Ghostscript has stored a
     ''' glyph in a Type 3 font (which glyphs depends on the printed date and time) it gives a control
-    ''' character or a space for that digit or comma.
+    ''' character or a space for that digit or comma, the same one wherever the character stands (a
+    ''' character's first place names a group, its other places repeat it). One such glyph it may give
+    ''' no character at all, so one of the value's characters, the same one throughout, may be absent.
     ''' </summary>
     Public Function Shows(printed As String, value As String) As Boolean
         printed = System.Text.RegularExpressions.Regex.Replace(printed, "[\u200E\u200F\u202A-\u202E]", "")
-        Return System.Text.RegularExpressions.Regex.IsMatch(printed, String.Join("[ \t]*", value.Select(Function(c) "[" & c & " \x01-\x1F]")))
+        Dim pattern = Function(absent As Char) String.Join("[ \t]*", value.Select(Function(c, i) If(value.IndexOf(c) < i, "\k<c" & AscW(c) & ">", "(?<c" & AscW(c) & ">[" & c & " \x01-\x1F]" & If(c = absent, "?", "") & ")")))
+        Return value.Distinct().Any(Function(absent) System.Text.RegularExpressions.Regex.IsMatch(printed, pattern(absent)))
     End Function
 
     ''' <summary>The program's default forms of the calling thread (My.Forms is per thread): use on the UI thread.</summary>
