@@ -79,15 +79,13 @@ UPDATE ""Museums"" SET ""Image""=decode('iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAYAAAA
         End Using
     End Function
 
-    Private Shared ReadOnly PdfDir As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
-
     ''' <summary>Waits for the receipts printed after the files listed in before; returns their files.</summary>
     Private Shared Function NewReceipts(before As String(), count As Integer) As String()
         Dim found As String() = {}
         Dim deadline = Now.AddSeconds(30)
         Do
             Threading.Thread.Sleep(300)
-            found = Directory.GetFiles(PdfDir, "*.pdf").Except(before).ToArray()
+            found = Pdfs().Except(before).ToArray()
         Loop While found.Length < count AndAlso Now < deadline
         Assert.Equal(count, found.Length)
         Threading.Thread.Sleep(500)
@@ -205,14 +203,13 @@ UPDATE ""Museums"" SET ""Image""=decode('iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAYAAAA
     <Fact>
     Public Sub ReprintCountsTheReprintAndPrintsTheTicketAgain()
         OnBooth(Sub(f)
-                    Directory.CreateDirectory(PdfDir)
-                    Dim before = Directory.GetFiles(PdfDir)
+                    Dim before = Pdfs()
                     Dim code = Sell("2,3")
                     Assert.Empty(WithCode(f.CommandButton4, code).Where(Function(s) s <> "theInputBox"))
                     Assert.Equal("1", Sql("SELECT ""ReprintTimes"" FROM ""Factures"""))
                     ' GroupTicket without SingleReceipt: one Persian receipt per museum, with the code.
                     Assert.All(NewReceipts(before, 2), Sub(p) Assert.Equal(code, Barcode(p)))
-                    before = Directory.GetFiles(PdfDir)
+                    before = Pdfs()
                     Assert.Empty(WithCode(f.CommandButton4, Sell("2", foreign:=1, category:=2)).Where(Function(s) s <> "theInputBox"))
                     Assert.Contains("Entrance", PdfText(NewReceipts(before, 1).Single()))      ' foreign ticket: English receipt
                 End Sub)

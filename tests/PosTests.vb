@@ -8,11 +8,6 @@ Imports TicketManager
 Public Class PosTests
     Private Shared ReadOnly TerminalExe As String = Path.Combine(RepoRoot, "stubs/Terminal/bin/Debug/net48/Terminal.exe")
 
-    Private Shared Function PdfCount() As Integer
-        Dim dir = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
-        Return If(Directory.Exists(dir), Directory.GetFiles(dir, "*.pdf").Length, 0)
-    End Function
-
     ''' <summary>
     ''' Sells one visitor of the entrance museum priced <paramref name="price"/> with the terminal
     ''' running: the booth's save opens SetPayBill, its card button is pressed, and any message box
@@ -52,16 +47,16 @@ Public Class PosTests
 
     <Fact>
     Public Sub ApprovedCardSaleSavesTheFactureWithTheCardPaymentAndPrints()
-        Dim before = PdfCount()
+        Dim before = Pdfs().Length
         Dim shown = SellByCard(120000)
         Assert.Equal({"SetPayBill"}, shown)
         Dim row = Psql("SELECT ""PayBillTypeID"" || '|' || ""Payment"" || '|' || ""CustomerPan"" || '|' || length(""RRN"") FROM ""Factures""")
         Assert.Equal("2|120000|6037991234|12", row)
         Dim deadline = Now.AddSeconds(20)
-        Do While PdfCount() = before AndAlso Now < deadline
+        Do While Pdfs().Length = before AndAlso Now < deadline
             Threading.Thread.Sleep(200)
         Loop
-        Assert.True(PdfCount() > before, "no receipt printed")
+        Assert.True(Pdfs().Length > before, "no receipt printed")
     End Sub
 
     <Fact>

@@ -11,7 +11,6 @@ Imports TicketManager
 
 Public Class ReportTests
     Implements IDisposable
-    Private Shared ReadOnly PdfDir As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
     Private Const Hidden As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -82,13 +81,12 @@ Public Class ReportTests
 
     ''' <summary>Text of the PDFs cups-pdf writes for what the body prints.</summary>
     Private Shared Function PrintedText(body As Action) As String
-        Dim pdfs = Function() If(Directory.Exists(PdfDir), Directory.GetFiles(PdfDir, "*.pdf"), New String() {})
-        Dim before = pdfs()
+        Dim before = Pdfs()
         body()
         Dim added As String() = {}
         For i = 1 To 40
             Threading.Thread.Sleep(500)
-            added = pdfs().Except(before).ToArray()
+            added = Pdfs().Except(before).ToArray()
             If added.Length > 0 AndAlso added.All(Function(a) New FileInfo(a).Length > 0) Then Exit For
         Next
         Threading.Thread.Sleep(1000)

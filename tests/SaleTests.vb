@@ -8,12 +8,6 @@ Imports App
 Imports TicketManager
 
 Public Class SaleTests
-    Private Shared ReadOnly PdfDir As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
-
-    Private Shared Function Pdfs() As String()
-        Return If(Directory.Exists(PdfDir), Directory.GetFiles(PdfDir, "*.pdf"), {})
-    End Function
-
     ''' <summary>
     ''' Booth 1 with museums 1 (500,000; foreign 2,000,000) and 2 (300,000); open all day, tickets
     ''' valid 10 days; receipt flags (bit 0 GroupTicket, bit 1 SingleReceipt) as given. The clerk

@@ -124,6 +124,12 @@ Public Module TestSupport
                End Sub
     End Function
 
+    ''' <summary>The PDFs printed so far (the CUPS PDF queue writes them to ~/PDF).</summary>
+    Public Function Pdfs() As String()
+        Dim dir = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
+        Return If(Directory.Exists(dir), Directory.GetFiles(dir, "*.pdf"), {})
+    End Function
+
     ''' <summary>The text of a printed PDF in the order it is drawn (pdftotext -raw).</summary>
     Public Function PdfText(pdf As String) As String
         Return Shell("pdftotext -raw '" & pdf & "' -")
