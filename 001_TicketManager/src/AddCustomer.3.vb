@@ -18,73 +18,73 @@ Partial Public Class AddCustomer
             ' the check and is allowed.
             If MobileTextBox.Text.Replace(" ", "") <> "" Then mobileValue = CLng(MobileTextBox.Text)
         Catch err As Exception
-            MsgBox("تلفن همراه عدد نیست!", MsgBoxStyle.MsgBoxRtlReading + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Critical + MsgBoxStyle.Question, "خطا")
+            MsgBox("تلفن همراه عدد نیست!", MsgBoxStyle.MsgBoxRtlReading + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Critical, "خطا")
             Exit Sub
         End Try
 
         Try
             If PhoneTextBox.Text.Replace(" ", "") <> "" Then phoneValue = CLng(PhoneTextBox.Text)
         Catch err As Exception
-            MsgBox("تلفن عدد نیست!", MsgBoxStyle.MsgBoxRtlReading + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Critical + MsgBoxStyle.Question, "خطا")
+            MsgBox("تلفن عدد نیست!", MsgBoxStyle.MsgBoxRtlReading + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Critical, "خطا")
             Exit Sub
         End Try
 
         Try
             If DiscountPercentTextBox2.Text.Replace(" ", "") <> "" Then postalValue = CLng(DiscountPercentTextBox2.Text)
         Catch err As Exception
-            MsgBox("کدپستی عدد نیست!", MsgBoxStyle.MsgBoxRtlReading + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Critical + MsgBoxStyle.Question, "خطا")
+            MsgBox("کدپستی عدد نیست!", MsgBoxStyle.MsgBoxRtlReading + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Critical, "خطا")
             Exit Sub
         End Try
 
         Try
             If AgeTextBox.Text.Replace(" ", "") <> "" Then nationalValue = CLng(AgeTextBox.Text)
         Catch err As Exception
-            MsgBox("کدملی عدد نیست!", MsgBoxStyle.MsgBoxRtlReading + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Critical + MsgBoxStyle.Question, "خطا")
+            MsgBox("کدملی عدد نیست!", MsgBoxStyle.MsgBoxRtlReading + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Critical, "خطا")
             Exit Sub
         End Try
 
         Try
 
             If FirstNameTextBox.Text.Replace(" ", "") = "" Then
-                MsgBox("لطفاً نام مشترک را وارد کنید!", MsgBoxStyle.MsgBoxRtlReading + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Critical + MsgBoxStyle.Question, "خطا")
+                MsgBox("لطفاً نام مشترک را وارد کنید!", MsgBoxStyle.MsgBoxRtlReading + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Critical, "خطا")
                 Exit Sub
             End If
             ' At least one of phone or mobile is required. Entries made only of spaces count
             ' as empty.
             If PhoneTextBox.Text.Replace(" ", "") = "" And MobileTextBox.Text.Replace(" ", "") = "" Then
-                MsgBox("تلفن ثابت یا همراه را وارد کنید!", MsgBoxStyle.MsgBoxRtlReading + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Critical + MsgBoxStyle.Question, "خطا")
+                MsgBox("تلفن ثابت یا همراه را وارد کنید!", MsgBoxStyle.MsgBoxRtlReading + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Critical, "خطا")
                 Exit Sub
             End If
 
             ' Minimum lengths are 4 for phone, 4 for postal code, 11 for mobile and 10 for
             ' national code. No maximum is checked.
             If PhoneTextBox.Text.Replace(" ", "") <> "" And PhoneTextBox.Text.Length < 4 Then
-                MsgBox("تعداد ارقام تلفن صحیح نیست!", MsgBoxStyle.MsgBoxRtlReading + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Critical + MsgBoxStyle.Question, "خطا")
+                MsgBox("تعداد ارقام تلفن صحیح نیست!", MsgBoxStyle.MsgBoxRtlReading + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Critical, "خطا")
                 Exit Sub
             End If
 
             If DiscountPercentTextBox2.Text.Replace(" ", "") <> "" And DiscountPercentTextBox2.Text.Length < 4 Then
-                MsgBox("تعداد ارقام کدپستی صحیح نیست!", MsgBoxStyle.MsgBoxRtlReading + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Critical + MsgBoxStyle.Question, "خطا")
+                MsgBox("تعداد ارقام کدپستی صحیح نیست!", MsgBoxStyle.MsgBoxRtlReading + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Critical, "خطا")
                 Exit Sub
             End If
 
             If MobileTextBox.Text.Replace(" ", "") <> "" And MobileTextBox.Text.Length < 11 Then
-                MsgBox("تعداد ارقام تلفن همراه صحیح نیست!", MsgBoxStyle.MsgBoxRtlReading + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Critical + MsgBoxStyle.Question, "خطا")
+                MsgBox("تعداد ارقام تلفن همراه صحیح نیست!", MsgBoxStyle.MsgBoxRtlReading + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Critical, "خطا")
                 Exit Sub
             End If
 
             If AgeTextBox.Text.Replace(" ", "") <> "" And AgeTextBox.Text.Length < 10 Then
-                MsgBox("تعداد ارقام کدملی صحیح نیست!", MsgBoxStyle.MsgBoxRtlReading + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Critical + MsgBoxStyle.Question, "خطا")
+                MsgBox("تعداد ارقام کدملی صحیح نیست!", MsgBoxStyle.MsgBoxRtlReading + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Critical, "خطا")
                 Exit Sub
             End If
             If AddressTextBox.Text Is DBNull.Value OrElse AddressTextBox.Text.Replace(" ", "") = "" Then
-                MsgBox("آدرس را وارد کنید!", MsgBoxStyle.MsgBoxRtlReading + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Critical + MsgBoxStyle.Question, "خطا")
+                MsgBox("آدرس را وارد کنید!", MsgBoxStyle.MsgBoxRtlReading + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Critical, "خطا")
                 Exit Sub
             End If
             ' More than 10 characters after removing commas is rejected. For example,
             ' "1,234,567,890" has 10 digits and passes.
             If PurchaseCeilingTextBox.Text IsNot DBNull.Value AndAlso PurchaseCeilingTextBox.Text IsNot Nothing AndAlso PurchaseCeilingTextBox.Text.Replace(" ", "") <> "" AndAlso PurchaseCeilingTextBox.Text.Replace(",", "").Length > 10 Then
-                MsgBox("سقف خرید بیش از حد مجاز است!", MsgBoxStyle.MsgBoxRtlReading + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Critical + MsgBoxStyle.Question, "خطا")
+                MsgBox("سقف خرید بیش از حد مجاز است!", MsgBoxStyle.MsgBoxRtlReading + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Critical, "خطا")
                 Exit Sub
             End If
 
@@ -92,7 +92,7 @@ Partial Public Class AddCustomer
             ' Stops at RowCount - 2, so the last row is never read. That row is the grid's
             ' new-entry row. An empty grid runs no iterations.
             For j = 0 To TelNumbersGrid.RowCount - 2
-                If TelNumbersGrid.Rows(j).Cells("TelNumberCol").Value.ToString.Replace(" ", "") = "" Then Continue For
+                If Convert.ToString(TelNumbersGrid.Rows(j).Cells("TelNumberCol").Value).Replace(" ", "") = "" Then Continue For
                 ElseTels &= TelNumbersGrid.Rows(j).Cells("TelNumberCol").Value
                 ElseTels &= ","
             Next j
