@@ -50,7 +50,7 @@ Partial Public Class AddCustomer
             Catch ex As Exception
                 ' Any exception in the block clears the cell, not only a failed conversion.
                 grid.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = ""
-                MsgBox("تلفن عدد نیست!", MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRtlReading + MsgBoxStyle.MsgBoxRight, "خطا")
+                MsgBox("تلفن عدد نیست!", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRtlReading + MsgBoxStyle.MsgBoxRight, "خطا")
             End Try
         End If
     End Sub
