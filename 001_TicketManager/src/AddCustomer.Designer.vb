@@ -710,7 +710,7 @@ Partial Class AddCustomer
         Me.EmailTextBox.Font = New System.Drawing.Font("B Nazanin", 12.0!)
         Me.EmailTextBox.Location = New System.Drawing.Point(108, 418)
         Me.EmailTextBox.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
-        Me.EmailTextBox.MaxLength = 10
+        Me.EmailTextBox.MaxLength = 250
         Me.EmailTextBox.Name = "Txt_Email"
         Me.EmailTextBox.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.EmailTextBox.Size = New System.Drawing.Size(137, 31)
