@@ -52,10 +52,18 @@ Public Class AddMuseum
             If MuseumIDTextBox.Text = "" Then
                 ProductPictureBox.Image = Nothing
                 TopicTextBox.Text = ""
+                TopicEnTextBox.Text = ""
+                TopicArTextBox.Text = ""
                 PriceTextBox.Text = ""
+                PriceForeignTextBox.Text = ""
+                DescriptionTextBox.Text = ""
+                DescriptionEnTextBox.Text = ""
+                DescriptionArTextBox.Text = ""
                 DiscountTextBox.Text = ""
                 DiscountForeignTextBox.Text = ""
                 ActiveCheckBox.Checked = False
+                ActiveKioskCheckBox.Checked = False
+                SelectableCheckBox.Checked = False
                 ProPosedCheckBox.Checked = False
                 BestSellingCheckBox.Checked = False
 
@@ -66,6 +74,8 @@ Public Class AddMuseum
                 Dim br = New System.Drawing.Drawing2D.LinearGradientBrush(New Point(0, 0), New Point(bmp.Width, bmp.Height), gradientColor, gradientColor2)
                 Dim g As Graphics = Graphics.FromImage(bmp)
                 g.FillRectangle(br, New RectangleF(0, 0, bmp.Width, bmp.Height))
+                g.Dispose()
+                br.Dispose()
                 ProductPictureBox.Image = bmp
             End If
 
@@ -87,7 +97,7 @@ Public Class AddMuseum
             Dim getFile As New System.IO.FileInfo(file.FileName)
             ' The limit is 500000 bytes. A larger file is refused and the previous image stays.
             If sender.Name = AttachImageButton.Name And getFile.Length > 500000 Then
-                MsgBox("حجم فایل مورد نظر بیش از حدمجاز 500kB است!", MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                MsgBox("حجم فایل مورد نظر بیش از حدمجاز 500kB است!", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
             ElseIf sender.Name = AttachImageButton.Name Then
                 ' ImageLocation loads the file into Image, which is what SaveMuseum receives.
                 ProductPictureBox.ImageLocation = file.FileName
@@ -98,7 +108,7 @@ Public Class AddMuseum
 
     Private Sub SaveButt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveButton.Click
         If TopicTextBox.Text.Replace(" ", "") = "" Then
-            MsgBox("لطفاً نام " & If(ReceiptUtilities.Company.MuseumName Is Nothing, "موزه", ReceiptUtilities.Company.MuseumName) & " را وارد کنید!", MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
+            MsgBox("لطفاً نام " & If(ReceiptUtilities.Company.MuseumName Is Nothing, "موزه", ReceiptUtilities.Company.MuseumName) & " را وارد کنید!", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
             Return
         End If
 
@@ -106,37 +116,37 @@ Public Class AddMuseum
         ' Commas are stripped first because NumbersMod inserts them while typing. Zero is accepted
         ' and only negatives are refused.
         If Integer.TryParse(PriceTextBox.Text.Replace(",", ""), price) = False Then
-            MsgBox("مبلغ عدد نیست!", MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
+            MsgBox("مبلغ عدد نیست!", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
             Return
         ElseIf price < 0 Then
-            MsgBox("مبلغ باید عدد مثبت باشد.", MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
+            MsgBox("مبلغ باید عدد مثبت باشد.", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
             Return
         End If
 
         If Integer.TryParse(PriceForeignTextBox.Text.Replace(",", ""), price) = False Then
-            MsgBox("مبلغ خارجی عدد نیست!", MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
+            MsgBox("مبلغ خارجی عدد نیست!", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
             Return
         ElseIf price < 0 Then
-            MsgBox("مبلغ خارجی باید عدد مثبت باشد.", MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
+            MsgBox("مبلغ خارجی باید عدد مثبت باشد.", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
             Return
         End If
 
-        ' Both discounts are only checked to parse as whole numbers, so an empty box stops the
-        ' save here.
-        If Integer.TryParse(DiscountTextBox.Text.Replace(",", ""), price) = False Then
-            MsgBox("تخفیف عدد نیست!", MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
+        ' Both discounts are only checked to parse as whole numbers; an empty box is allowed and
+        ' saved as zero.
+        If DiscountTextBox.Text IsNot Nothing AndAlso DiscountTextBox.Text.Replace(" ", "") <> "" AndAlso Integer.TryParse(DiscountTextBox.Text.Replace(",", ""), price) = False Then
+            MsgBox("تخفیف عدد نیست!", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
             Return
         End If
 
-        If Integer.TryParse(DiscountForeignTextBox.Text.Replace(",", ""), price) = False Then
-            MsgBox("تخفیف خارجی عدد نیست!", MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
+        If DiscountForeignTextBox.Text IsNot Nothing AndAlso DiscountForeignTextBox.Text.Replace(" ", "") <> "" AndAlso Integer.TryParse(DiscountForeignTextBox.Text.Replace(",", ""), price) = False Then
+            MsgBox("تخفیف خارجی عدد نیست!", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
             Return
         End If
         If MuseumIDTextBox.Text = "" Then
             ' Duplicate names are checked only when adding, against ReceiptUtilities.Products,
             ' with all spaces removed from both sides, so "Art Hall" matches "ArtHall".
             If ReceiptUtilities.Products IsNot Nothing AndAlso ReceiptUtilities.Products.ToList.FindIndex(Function(x) x.Name.Replace(" ", "") = TopicTextBox.Text.Replace(" ", "")) > -1 Then
-                MsgBox("این نام قبلاً ثبت شده است!", MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                MsgBox("این نام قبلاً ثبت شده است!", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
                 Return
             End If
 
@@ -200,7 +210,7 @@ Public Class AddMuseum
                 ' text, and that clears the box.
                 i = cb.Text.Replace(",", "")
             Catch ex As Exception
-                MsgBox(cb.Text & " عدد نیست!", MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                MsgBox(cb.Text & " عدد نیست!", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
                 cb.Text = ""
                 Return
             End Try
