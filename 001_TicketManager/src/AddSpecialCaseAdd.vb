@@ -129,7 +129,7 @@ Public Class AddSpecialCaseAdd
     End Sub
 
     Private Sub VirtualKeyboardButt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles VirtualKeyboardButton.Click
-        virtualkeyboardProcess = Process.Start("osk.exe")
+        If virtualkeyboardProcess Is Nothing OrElse virtualkeyboardProcess.HasExited Then virtualkeyboardProcess = Process.Start("osk.exe")
     End Sub
     Private Sub FillKeyboards(ByVal sender As Object, ByVal e As System.EventArgs) Handles FullNameTextBox.GotFocus, FatherNameTextBox.GotFocus
         ReceiptUtilities.SelectPersianInput()
