@@ -473,7 +473,7 @@ Partial Class AddSubscriber
         Me.TextBox1.Font = New System.Drawing.Font("B Nazanin", 12.0!)
         Me.TextBox1.Location = New System.Drawing.Point(120, 435)
         Me.TextBox1.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
-        Me.TextBox1.MaxLength = 10
+        Me.TextBox1.MaxLength = 254
         Me.TextBox1.Name = "TextBox1"
         Me.TextBox1.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.TextBox1.Size = New System.Drawing.Size(137, 31)
