@@ -81,25 +81,30 @@ Public Class AddSubscriber
 
     Private Sub SaveButt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveButt.Click
         If Me.InstanceNameTxt.Text.Replace(" ", "") = "" Then
-            MsgBox("لطفاً نام مجازی کیوسک را وارد کنید!", MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
+            MsgBox("لطفاً نام مجازی کیوسک را وارد کنید!", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
         ElseIf Me.PCNameTxt.Text.Replace(" ", "") = "" Then
-            MsgBox("لطفاً نام رایانه کیوسک را وارد کنید!", MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
+            MsgBox("لطفاً نام رایانه کیوسک را وارد کنید!", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
         Else
             Dim IP As String = Me.IPTxt.Text
-            ' An empty IP is allowed. Otherwise it needs exactly four dot-separated parts and must
-            ' be numeric once the dots are removed.
-            If IP <> "" AndAlso Not (IP.Split("."c).Length = 4 And IsNumeric(IP.Replace(".", ""))) Then
-                MsgBox("قالب وارد شده برای IP صحیح نمی‌باشد!", MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
+            ' An empty IP is allowed. Otherwise it needs exactly four dot-separated parts, each made
+            ' of digits only with a value from 0 to 255.
+            If IP <> "" AndAlso Not (IP.Split("."c).Length = 4 And IsNumeric(IP.Replace(".", "")) And IsValidOctets(IP)) Then
+                MsgBox("قالب وارد شده برای IP صحیح نمی‌باشد!", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
                 Exit Sub
             End If
 
             '-------------------------------------------------------
             Dim DT As DataTable = DatabaseHelper.ExecuteQuery("SELECT * FROM Kiosks WHERE InstanceName = N'" & Me.InstanceNameTxt.Text.Replace("'", "''") & "' AND KioskID<>" & SubscriberID, True, 30, True, True)
 
+            If DT Is Nothing Then
+                MsgBox(DatabaseHelper.MessageText, MsgBoxStyle.Exclamation, DatabaseHelper.MessageTitle)
+                Exit Sub
+            End If
+
             ' On edit, KioskID<>SubscriberID leaves out the record itself, so keeping its own name
             ' is not a duplicate.
             If DT.Rows.Count > 0 Then
-                MsgBox("این نام تکراری است!", MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                MsgBox("این نام تکراری است!", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
                 Exit Sub
             End If
             '-------------------------------------------------------
@@ -123,6 +128,14 @@ Public Class AddSubscriber
         End If
 
     End Sub
+
+    Private Function IsValidOctets(ByVal IP As String) As Boolean
+        For Each Part As String In IP.Split("."c)
+            Dim Octet As Byte
+            If Not Byte.TryParse(Part, Globalization.NumberStyles.None, Globalization.CultureInfo.InvariantCulture, Octet) Then Return False
+        Next
+        Return True
+    End Function
 
 #End Region
 
