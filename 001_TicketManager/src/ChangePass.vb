@@ -55,7 +55,7 @@ Public Class ChangePass
                 End If
             Else
                 Dim SQLDT As DataTable = DatabaseHelper.GetUserByPassword(OldPasswordBox.Text, RollComboBox.SelectedValue)
-                If SQLDT.Rows.Count > 0 Then
+                If SQLDT.Rows.Count > 0 AndAlso SQLDT.Select("UserID=" & UserID).Length > 0 Then
                     If DatabaseHelper.UpdateUserPassword(NewPasswordBox.Text, UserID, RollComboBox.SelectedValue) Then
                         Me.Close() : MsgBox("تغییرات با موفقیت ذخیره گردید.", 524288 + 1048576, "ثبت")
                     Else
