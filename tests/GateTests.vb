@@ -60,6 +60,7 @@ Public Class GateTests
                  Assert.Equal("بارکد معتبر نمی‌باشد!", Scan(gate, "12345678901234567"))
                  Dim otherMuseum = Sell(2, 1)
                  Assert.Equal("این بلیط برای این موزه نیست!", Scan(gate, otherMuseum))
+                 Assert.Equal("این بلیط معتبر نمی‌باشد!", Scan(gate, otherMuseum.Substring(0, 12) & "99999"))
                  Dim cancelled = Sell(1, 1)
                  Psql("UPDATE ""Factures"" SET ""Cancel""=1 WHERE ""FactureNumber""=" & cancelled.Substring(12))
                  Assert.Equal("این بلیط باطل شده است!", Scan(gate, cancelled))

@@ -120,7 +120,12 @@ Public Class ConductorForm
                         If dt.Rows.Count = 0 OrElse dt.Rows(0)(0) = 0 Then
                             dt = DatabaseHelper.ExecuteQuery("SELECT F.FactureID FROM Facture_Item AS FI INNER JOIN Factures AS F ON F.FactureID=FI.FactureID AND ((F.FactureNumber=" & TicketNumber & " AND F.FactureDate=" & FactureDate & ") OR (F.Net_Code=" & barcode & ")) AND (F.Cancel IS NULL OR F.Cancel=0) AND (F.CancelRequest IS NULL OR F.CancelRequest=0)", True, 30, True, True)
                             If dt.Rows.Count = 0 Then
-                                StatusLabel.Text = "این بلیط باطل شده است!"
+                                dt = DatabaseHelper.ExecuteQuery("SELECT F.FactureID FROM Factures AS F WHERE ((F.FactureNumber=" & TicketNumber & " AND F.FactureDate=" & FactureDate & ") OR (F.Net_Code=" & barcode & "))", True, 30, True, True)
+                                If dt.Rows.Count = 0 Then
+                                    StatusLabel.Text = "این بلیط معتبر نمی‌باشد!"
+                                Else
+                                    StatusLabel.Text = "این بلیط باطل شده است!"
+                                End If
                                 StatusLabel.ForeColor = Color.Red
                             Else
                                 ' The ticket is not cancelled and has an item for this museum, so
