@@ -28,7 +28,7 @@ Public Class Main
             ' failure path too.
             ReceiptUtilities.DeleteFilePermanently(My.Application.Info.DirectoryPath & "\" & "AppSett.mdb")
             If Not SettingsLoaded Then
-                MsgBox(DatabaseHelper.MessageText, MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading Or MsgBoxStyle.Question, DatabaseHelper.MessageTitle)
+                MsgBox(DatabaseHelper.MessageText, MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, DatabaseHelper.MessageTitle)
                 End
             End If
             ' OpenOrCreate then Close makes sure the file exists, so ReadAllText does not throw on
@@ -40,12 +40,12 @@ Public Class Main
             If ReceiptUtilities.Company.Address = "" Then ReceiptUtilities.Company.Address = CStr(0)
             File.WriteAllText(AppDomain.CurrentDomain.BaseDirectory & "\" & "LastUD.Valtetec", ReceiptUtilities.CurrentDate.BarcodeText)
             If Not DatabaseHelper.LoadAppSettings() And DatabaseHelper.MessageText <> "" Then
-                MsgBox(DatabaseHelper.MessageText, MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading Or MsgBoxStyle.Question, "خطا")
+                MsgBox(DatabaseHelper.MessageText, MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
                 End
             End If
             ' The count includes this process, so more than one means another copy is running.
             If Not ReceiptUtilities.Company.AllowMultipleInstances AndAlso Process.GetProcessesByName(My.Application.Info.AssemblyName).Length > 1 Then
-                MsgBox("نرم افزار در حال حاضر در حال اجراست!", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRtlReading Or MsgBoxStyle.Question, "خطا")
+                MsgBox("نرم افزار در حال حاضر در حال اجراست!", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRtlReading, "خطا")
                 End
             End If
             If Not Control.IsKeyLocked(Keys.NumLock) Then KeyboardHelper.PressKey("NumLock")
@@ -211,7 +211,7 @@ Public Class Main
             Dim EnPoint As New Point(0, RectangleShape1.Height)
             Dim StColor As Color = Color.FromArgb(255, 148, 190, 228)
             Dim EnColor As Color = Color.FromArgb(255, 204, 248, 255)
-            If H >= 6 And H <= 8 Then 'فجر
+            If H >= 6 And H < 7 Then 'فجر
                 StColor = Color.FromArgb(255, 148, 190, 228)  'ابر الف
                 EnColor = Color.FromArgb(255, 204, 248, 255)  'ابر ب
             ElseIf H >= 6 And H < 8 Then 'طلوع آفتاب
@@ -242,14 +242,18 @@ Public Class Main
             Dim objBrush As New LinearGradientBrush(StPoint, EnPoint, StColor, EnColor)
             Dim objGraphics As Graphics = Graphics.FromImage(objBitMap)
             objGraphics.FillRectangle(objBrush, New RectangleF(0, 0, objBitMap.Width, objBitMap.Height))
+            objGraphics.Dispose()
+            objBrush.Dispose()
             ' Both shapes are disposed and rebuilt on every call, and the bitmap becomes the new
             ' shape's background.
+            If RectangleShape1.BackgroundImage IsNot Nothing Then RectangleShape1.BackgroundImage.Dispose()
             ShapeContainer1.Dispose()
             RectangleShape1.Dispose()
 
             ' Assigning the WithEvents field moves the Handles clauses for MouseMove and MouseUp
             ' to the new shape.
             RectangleShape1 = New Microsoft.VisualBasic.PowerPacks.RectangleShape()
+            AddHandler RectangleShape1.MouseDown, AddressOf StartMoveForm
             Me.RectangleShape1.BackColor = System.Drawing.Color.Black
             Me.RectangleShape1.BackStyle = Microsoft.VisualBasic.PowerPacks.BackStyle.Opaque
             Me.RectangleShape1.FillGradientColor = System.Drawing.Color.Black
@@ -269,12 +273,16 @@ Public Class Main
             Me.Controls.Add(ShapeContainer1)
             RectangleShape1.Refresh()
 
+            Dim OldImages As Image() = {ExitButton.BackgroundImage, Minimize.BackgroundImage, DateLab.Image, TimeLab.Image, UserNameLabel.Image, LogoPictureBox.BackgroundImage}
             ExitButton.BackgroundImage = SetColorTone(ExitButton, StColor, deltaR, deltaG, deltaB, ExitButton.Width, ExitButton.Height)
             Minimize.BackgroundImage = SetColorTone(ExitButton, StColor, deltaR, deltaG, deltaB, Minimize.Width, Minimize.Height)
             DateLab.Image = SetColorTone(DateLab, StColor, deltaR, deltaG, deltaB, DateLab.Width, DateLab.Height)
             TimeLab.Image = SetColorTone(TimeLab, StColor, deltaR, deltaG, deltaB, TimeLab.Width, TimeLab.Height)
             UserNameLabel.Image = SetColorTone(UserNameLabel, StColor, deltaR, deltaG, deltaB, UserNameLabel.Width, UserNameLabel.Height)
             LogoPictureBox.BackgroundImage = SetColorTone(LogoPictureBox, StColor, deltaR, deltaG, deltaB, LogoPictureBox.Width, LogoPictureBox.Height)
+            For Each OldImage As Image In OldImages
+                If OldImage IsNot Nothing Then OldImage.Dispose()
+            Next
         Catch ex As Exception
             ex.Source = "SetHeaderRGB"
             ReceiptUtilities.LogException(ex, False)
@@ -299,8 +307,11 @@ Public Class Main
         Dim bmp As Image = New Bitmap(width, height)
         Dim Grp As Graphics = Graphics.FromImage(bmp)
         Dim br As Brush = New LinearGradientBrush(New PointF(0, 0), New PointF(0, bmp.Height), sC, EC)
+        Grp.Dispose()
         Grp = Graphics.FromImage(bmp)
         Grp.FillRectangle(br, New RectangleF(0, 0, bmp.Width, bmp.Height))
+        Grp.Dispose()
+        br.Dispose()
         Return bmp
     End Function
     Dim secLast As Short
