@@ -8,7 +8,7 @@ Partial Public Class ManagerForm
             ' Any visible grid that has no rows stops the print, even if another visible grid has
             ' rows.
             If (HistoryGrid2.Visible AndAlso HistoryGrid2.RowCount = 0) Or (OrdersGrid.Visible AndAlso OrdersGrid.RowCount = 0) Or (DetailsGrid.Visible AndAlso DetailsGrid.RowCount = 0) Then
-                MsgBox("هیچ ردیفی برای چاپ وجود ندارد!", MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                MsgBox("هیچ ردیفی برای چاپ وجود ندارد!", MsgBoxStyle.Critical Or MsgBoxStyle.MsgBoxRtlReading, "خطا")
                 Exit Sub
             End If
 
