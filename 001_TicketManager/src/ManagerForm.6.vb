@@ -37,7 +37,7 @@ Partial Public Class ManagerForm
         If DatabaseHelper.SaveAppSettings() Then
             MsgBox("تغییرات با موفقیت ثبت شد.", MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "ثبت")
         Else
-            MsgBox("خطا در ثبت اطلاعات!", MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
+            MsgBox("خطا در ثبت اطلاعات!", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
         End If
         ' Settings are reloaded whether or not the save succeeded.
         DatabaseHelper.LoadAppSettings()
@@ -54,7 +54,7 @@ Partial Public Class ManagerForm
             PicFile = New FileInfo(ofd.FileName)
             ' Limit is 50000 bytes, checked before the image is loaded.
             If PicFile.Length > 50000.0 Then
-                MsgBox("حجم فایل مورد نظر بیش از حدمجاز 50kB است!", MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                MsgBox("حجم فایل مورد نظر بیش از حدمجاز 50kB است!", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
             Else
                 ' Any button whose name contains "2" targets the icon, every other one the logo.
                 If sender.Name.Contains("2") Then
@@ -99,7 +99,7 @@ Partial Public Class ManagerForm
                     DB_cmd.ExecuteNonQuery()
                     MsgBox("تهیه نسخه پشتیبان با موفقیت انجام شد.", MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "پیام")
                 Catch ex As Exception
-                    MsgBox("در گرفتن نسخه پشتیبانی مشکلی وجود دارد!", MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                    MsgBox("در گرفتن نسخه پشتیبانی مشکلی وجود دارد!", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
                 End Try
                 DB_Con.Close()
             End Using
@@ -122,6 +122,13 @@ Partial Public Class ManagerForm
                     ' restore still runs.
                     BackupBut_Click()
                     RestoreDatabase(FilePath)
+                    Thread.Sleep(1000)
+                    DatabaseHelper.LoadCustomerCategories()
+                    DatabaseHelper.LoadMuseums()
+                    DatabaseHelper.LoadItems()
+                    DatabaseHelper.LoadUsers()
+                    DatabaseHelper.ExportMuseumImages()
+                    ReceiptUtilities.Company.Address = ReceiptUtilities.CurrentDate.BarcodeText
                 Else
                     Answer = MsgBox("اطلاعات جدید شما پاک خواهد شد. آیا مطمئن هستید؟", MsgBoxStyle.YesNo + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "اخطار")
                     If Answer = MsgBoxResult.Yes Then
@@ -138,7 +145,7 @@ Partial Public Class ManagerForm
                     End If
                 End If
             Catch ex As Exception
-                MsgBox("در بازیابی اطلاعات مشکلی وجود دارد!", MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                MsgBox("در بازیابی اطلاعات مشکلی وجود دارد!", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
                 MsgBox("RestoreDatabase" & ex.ToString)
             End Try
         End If
@@ -173,14 +180,14 @@ Partial Public Class ManagerForm
             ' Failures in this block are swallowed, so a failed log backup never stops the
             ' restore.
             Try
-                MyDbCommand.CommandText = "ALTER DATABASE " & SafeDbName & " SET RECOVERY SIMPLE"
-                MyDbCommand.ExecuteNonQuery()
-                MyDbCommand.CommandText = "ALTER DATABASE " & SafeDbName & " SET RECOVERY FULL"
-                MyDbCommand.ExecuteNonQuery()
                 ' The log file name is the restore path with ".bak" removed plus "log.bak", e.g.
                 ' D:\b\Ticket1.bak gives D:\b\Ticket1log.bak. Replace drops every ".bak", not only
                 ' the extension.
                 MyDbCommand.CommandText = "USE master; BACKUP LOG " & SafeDbName & " TO DISK = N'" & SafePath.Replace(".bak", "") & "log.bak';"
+                MyDbCommand.ExecuteNonQuery()
+                MyDbCommand.CommandText = "ALTER DATABASE " & SafeDbName & " SET RECOVERY SIMPLE"
+                MyDbCommand.ExecuteNonQuery()
+                MyDbCommand.CommandText = "ALTER DATABASE " & SafeDbName & " SET RECOVERY FULL"
                 MyDbCommand.ExecuteNonQuery()
             Catch ex As Exception
             End Try
