@@ -76,12 +76,9 @@ Partial Public Class ManagerForm
                     CheckBox4.Checked = Not AssignedCheck.Checked
                     ExclusiveCheck.Checked = Not AssignedCheck.Checked
                 End If
-            ElseIf CB.Name = AssignedCheck.Name Then
+            ElseIf CB.Name = ExclusiveCheck.Name Then
                 If AllTicketsCheck.Enabled Then
                     AllTicketsCheck.Checked = False
-                Else
-                    CheckBox4.Checked = Not AssignedCheck.Checked
-                    ExclusiveCheck.Checked = Not AssignedCheck.Checked
                 End If
             ElseIf CB.Name = CheckBox1.Name And (ArchivedCheck.Checked = False Or CheckBox1.Checked) Then
                 ' The search runs before the view switch, on both tick and untick.
