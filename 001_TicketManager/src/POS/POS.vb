@@ -122,6 +122,7 @@ Namespace POS
                     ' The thread gets the per-row amounts, not the summed total.
                     th.Start(PaymentAmount)
 
+                    Count = 0
                     tim.Enabled = True
                     tim.Start()
 
@@ -173,7 +174,7 @@ Namespace POS
         Private Sub tim_Elapsed(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs) Handles tim.Elapsed
             Try
                 Count += 1
-                ' Acts only when Count equals 18. Count is set to zero only in the constructor.
+                ' Acts only when Count equals 18. Count is set to zero when a payment starts.
                 If Count = 18 Then
                     Try
                         ' Closes any handles left from an earlier timeout before the log is
@@ -217,7 +218,9 @@ Namespace POS
         Public Sub PortClose(ByVal _message As String)
             Try
                 If Me._BankName = "Saman" Then
-                    theSamanPOS.PortClose()
+                    If Not theSamanPOS Is Nothing Then
+                        theSamanPOS.PortClose()
+                    End If
                     tim.Stop()
                     tim.Enabled = False
 
