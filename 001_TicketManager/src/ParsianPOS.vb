@@ -147,13 +147,14 @@ Public Class ParsianPOS
 
                 Try
                     ' ReadByte blocks for up to the two-minute timeout set above. Only byte 6, the
-                    ' ASCII ACK, ends the call quietly. Any other byte returns without raising an
-                    ' event and leaves the port open.
+                    ' ASCII ACK, ends the call quietly. Any other byte closes the port and raises
+                    ' an event.
                     Dim _readByte As Byte = SamanPort.ReadByte()
                     If _readByte = 6 Then
                         Exit Sub
                     Else
-
+                        PortClose()
+                        RaiseEvent POSResponse(100, "دستگاه کارتخوان را بررسی کنید", "Check terminals", "", __Amount, "")
                     End If
                 Catch ex As Exception
                     ' Code 100 marks a connection or timeout failure and is not one of the
