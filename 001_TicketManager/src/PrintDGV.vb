@@ -265,6 +265,9 @@ Partial Public Class PrintDGV
         Dim final As New Bitmap(barcodeWidth, barcodeHeight)
         Dim graphic_final As Graphics = Graphics.FromImage(final)
         graphic_final.DrawImage(temp, New Rectangle(0, 0, barcodeWidth, barcodeHeight), New Rectangle(0, barcodeHeight, barcodeWidth, barcodeHeight), GraphicsUnit.Pixel)
+        graphic_final.Dispose()
+        graphic_temp.Dispose()
+        temp.Dispose()
 
         Return final
     End Function
@@ -283,11 +286,15 @@ Partial Public Class PrintDGV
 
         Dim strm As MemoryStream = New MemoryStream()
         barcode.drawBarcode(strm)
+        strm.Position = 0
         Dim temp_Image As System.Drawing.Image = System.Drawing.Image.FromStream(strm)
 
         Dim final As New Bitmap(temp_Image.Width, barcodeHeight)
         Dim graphic_final As Graphics = Graphics.FromImage(final)
         graphic_final.DrawImage(temp_Image, New Rectangle(0, 0, temp_Image.Width, barcodeHeight), New Rectangle(0, barcodeHeight, temp_Image.Width, barcodeHeight), GraphicsUnit.Pixel)
+        graphic_final.Dispose()
+        temp_Image.Dispose()
+        strm.Dispose()
 
         Return final
     End Function
@@ -375,6 +382,7 @@ Partial Public Class PrintDGV
             TicketFooterFontSize = 9
         End If
 
+        Dim printdialog As PrintPreviewDialog = Nothing
         Try
             datagrid.RightToLeft = Windows.Forms.RightToLeft.Yes
 
@@ -412,7 +420,6 @@ Partial Public Class PrintDGV
             NextPrintPageCounter = 0
 
 
-            Dim printdialog As PrintPreviewDialog
             printdialog = New PrintPreviewDialog()
             printdialog.Document = PrintDoc
             ' This can be overwritten by the A5 branch below.
@@ -434,9 +441,9 @@ Partial Public Class PrintDGV
 
 
 
-            ' This sets a fallback paper size in case no A5 is listed. It needs at least two paper
-            ' sizes; with only one, the index throws and the Catch shows the message.
-            PrintDoc.DefaultPageSettings.PaperSize = PrintDoc.PrinterSettings.PaperSizes(1)
+            ' This sets a fallback paper size in case no A5 is listed. It uses the second paper
+            ' size, or the only one when just one is listed.
+            PrintDoc.DefaultPageSettings.PaperSize = PrintDoc.PrinterSettings.PaperSizes(Math.Min(1, PrintDoc.PrinterSettings.PaperSizes.Count - 1))
 
             Dim int As Integer
             ' The first paper size named exactly "A5" wins. It brings 50-unit margins, which are
@@ -469,7 +476,7 @@ Partial Public Class PrintDGV
         Catch myException As Exception
             MessageBox.Show(myException.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
-
+            If printdialog IsNot Nothing Then printdialog.Dispose()
         End Try
 
     End Sub
