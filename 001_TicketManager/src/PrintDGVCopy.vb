@@ -147,9 +147,11 @@ Partial Public Class PrintDGVCopy
                 Dim result As System.Windows.Forms.DialogResult = PrintDial.ShowDialog()
                 If result = System.Windows.Forms.DialogResult.OK Then
                     PrintDoc.PrinterSettings.PrinterName = PrintDial.PrinterSettings.PrinterName
+                    PrintDial.Dispose()
 
                 Else
                     ' Cancelling the printer dialog ends the call without printing.
+                    PrintDial.Dispose()
                     Exit Sub
                 End If
 
@@ -165,15 +167,18 @@ Partial Public Class PrintDGVCopy
                     PrintDoc.DefaultPageSettings.PaperSize = PageSetDialog.PageSettings.PaperSize
                     PrintDoc.DefaultPageSettings.Landscape = PageSetDialog.PageSettings.Landscape
                     PrintDoc.PrinterSettings.PrinterName = PageSetDialog.PrinterSettings.PrinterName
+                    PageSetDialog.Dispose()
                     ' FastPrint skips the preview and sends the document straight to the printer.
                     If FastPrint = False Then
                         Dim dlgPreview As New PrintPreviewDialog()
                         dlgPreview.Document = PrintDoc
                         dlgPreview.ShowDialog()
+                        dlgPreview.Dispose()
                     Else
                         PrintDoc.Print()
                     End If
                 Else
+                    PageSetDialog.Dispose()
                     Exit Sub
                 End If
             Else
@@ -185,6 +190,7 @@ Partial Public Class PrintDGVCopy
                     Dim dlgPreview As New PrintPreviewDialog()
                     dlgPreview.Document = PrintDoc
                     dlgPreview.ShowDialog()
+                    dlgPreview.Dispose()
                 Else
                     PrintDoc.Print()
                 End If
@@ -490,7 +496,7 @@ Partial Public Class PrintDGVCopy
             ' catch. When the last row is the new-row placeholder, it is not copied.
             If Datagrid.Rows(Datagrid.RowCount - 1).IsNewRow = True Then
 
-                dgv.Rows.Add(Datagrid.RowCount - 1)
+                If Datagrid.RowCount > 1 Then dgv.Rows.Add(Datagrid.RowCount - 1)
             Else
                 dgv.Rows.Add(Datagrid.RowCount)
             End If
