@@ -121,6 +121,9 @@ Public Class PrintText
     Public Shared WithEvents PrintDoc As New PrintDocument
 
     Public Shared Sub Print_DataGridView()
+        Dim preview As PrintPreviewDialog = Nothing
+        Dim pageSettings As System.Windows.Forms.PageSetupDialog = Nothing
+        Dim PrintDial As System.Windows.Forms.PrintDialog = Nothing
         Try
 
             SamePage.Clear()
@@ -152,18 +155,18 @@ Public Class PrintText
             SumLengthgv = 0
             Scalling_Number = 0
 
-            Dim preview As New PrintPreviewDialog
+            preview = New PrintPreviewDialog
             preview.Document = PrintDoc
 
             ' ------------------------------------------------------------------------------------------
 
             Dim OldMargin As New Margins
 
-            Dim pageSettings As New System.Windows.Forms.PageSetupDialog
+            pageSettings = New System.Windows.Forms.PageSetupDialog
             pageSettings.PageSettings = PrintDoc.DefaultPageSettings
             pageSettings.PrinterSettings = PrintDoc.PrinterSettings
 
-            Dim PrintDial As New System.Windows.Forms.PrintDialog
+            PrintDial = New System.Windows.Forms.PrintDialog
             PrintDial.PrinterSettings = PrintDoc.PrinterSettings
 
             ' Cancelling either the printer or the page setup dialog ends the routine with nothing
@@ -205,6 +208,9 @@ Public Class PrintText
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
+            If preview IsNot Nothing Then preview.Dispose()
+            If pageSettings IsNot Nothing Then pageSettings.Dispose()
+            If PrintDial IsNot Nothing Then PrintDial.Dispose()
         End Try
     End Sub
 
@@ -298,7 +304,7 @@ Public Class PrintText
 
         Dim Pr As PrintTex
         Dim PrFooter As PrintTex
-        Dim _bitmap As System.Drawing.Bitmap
+        Dim _bitmap As System.Drawing.Bitmap = Nothing
         Dim ss As String
         Dim SizeScale As Integer
 
@@ -415,6 +421,7 @@ Public Class PrintText
             ' An exception before HasMorePages is set ends the job after this page.
             MessageBox.Show(ex.ToString, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
+            If _bitmap IsNot Nothing Then _bitmap.Dispose()
         End Try
     End Sub
     '' -----------------------------------------------------------------------------------------------------
