@@ -59,7 +59,7 @@ Public Class SelectFactures
 
     Private Sub CustomerGrid_CellClick(ByVal sender As System.Windows.Forms.DataGridView, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles CustomerGrid.CellClick
         ' Header clicks have row index -1.
-        If e.RowIndex > -1 AndAlso sender.Columns(e.ColumnIndex).Name = FactureNumberColumn.Name Then
+        If e.RowIndex > -1 AndAlso e.ColumnIndex > -1 AndAlso sender.Columns(e.ColumnIndex).Name = FactureNumberColumn.Name Then
             AppHost.Forms.SelectedFacture.Close()
             AppHost.Forms.SelectedFacture.FactureID = CType(sender.Rows(e.RowIndex).Cells(FactureIdColumn.Name).Value, System.Guid)
             AppHost.Forms.SelectedFacture.ShowDialog()
