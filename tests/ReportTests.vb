@@ -137,6 +137,14 @@ Public Class ReportTests
         Dim barcode = Psql("SELECT ""FactureDate""::text||""FactureTime""::text||""FactureNumber""::text FROM ""Factures""")
         OnUi(Sub()
                  mf.BrowseButton.PerformClick()
+                 ' Reject, then No to its question: the request stays.
+                 Using New Dialogs(Sub(f) f.BeginInvoke(New Action(Sub()
+                                                                      CType(f, SelectedFacture).RejectButt.PerformClick()
+                                                                      f.Close()
+                                                                  End Sub)), Press("No"))
+                     DoubleClickCell(mf.DetailsGrid, mf.FactureNumberColumn, 0)
+                 End Using
+                 Assert.Equal("1", Psql("SELECT ""RefundRequest"" FROM ""Factures"""))
                  Using d As New Dialogs(Sub(f) f.BeginInvoke(New Action(AddressOf CType(f, SelectedFacture).AcceptRequestButt.PerformClick)), Press("OK"))
                      DoubleClickCell(mf.DetailsGrid, mf.FactureNumberColumn, 0)
                      Assert.Contains("استرداد این بلیط با موفقیت ثبت شد. ", d.Shown)

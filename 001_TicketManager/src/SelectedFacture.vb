@@ -63,7 +63,7 @@ Public Class SelectedFacture
         If Dt.Rows.Count = 0 Then
             ' This second lookup only tells a missing facture apart from one already processed.
             Dt = DatabaseHelper.ExecuteQuery("SELECT F.Number FROM Factures AS F WHERE CONVERT(varchar(50),FactureID)='" & FactureID.ToString & "'", True, 30, True, True)
-            If Dt.Rows.Count = 0 Then MsgBox("بلیطی با این مشخصات ثبت نشده است!", MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.MsgBoxRtlReading Or MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.OkOnly, "خطا") Else MsgBox("لغو این بلیط قبلاً تأیید شده است!", MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.MsgBoxRtlReading Or MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.OkOnly, "خطا")
+            If Dt.Rows.Count = 0 Then MsgBox("بلیطی با این مشخصات ثبت نشده است!", MsgBoxStyle.Critical Or MsgBoxStyle.MsgBoxRtlReading Or MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.OkOnly, "خطا") Else MsgBox("لغو این بلیط قبلاً تأیید شده است!", MsgBoxStyle.Critical Or MsgBoxStyle.MsgBoxRtlReading Or MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.OkOnly, "خطا")
         Else
             MsgBox("لغو این بلیط با موفقیت ثبت شد. ", MsgBoxStyle.MsgBoxRtlReading Or MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.OkOnly, "ثبت")
         End If
@@ -77,7 +77,7 @@ Public Class SelectedFacture
         Dim Dt As DataTable = DatabaseHelper.ExecuteQuery("UPDATE F SET F.Refunded=1 OUTPUT @@ROWCOUNT,INSERTED.FactureID,INSERTED.FactureNumber FROM Factures AS F WHERE CONVERT(varchar(50),FactureID)='" & FactureID.ToString & "' AND (F.Refunded=0 OR F.Refunded IS NULL)", True, 30, True, True)
         If Dt.Rows.Count = 0 Then
             Dt = DatabaseHelper.ExecuteQuery("SELECT F.Number FROM Factures AS F WHERE CONVERT(varchar(50),FactureID)='" & FactureID.ToString & "'", True, 30, True, True)
-            If Dt.Rows.Count = 0 Then MsgBox("بلیطی با این مشخصات ثبت نشده است!", MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.MsgBoxRtlReading Or MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.OkOnly, "خطا") Else MsgBox("استرداد این بلیط قبلاً تأیید شده است!", MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.MsgBoxRtlReading Or MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.OkOnly, "خطا")
+            If Dt.Rows.Count = 0 Then MsgBox("بلیطی با این مشخصات ثبت نشده است!", MsgBoxStyle.Critical Or MsgBoxStyle.MsgBoxRtlReading Or MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.OkOnly, "خطا") Else MsgBox("استرداد این بلیط قبلاً تأیید شده است!", MsgBoxStyle.Critical Or MsgBoxStyle.MsgBoxRtlReading Or MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.OkOnly, "خطا")
         Else
             MsgBox("استرداد این بلیط با موفقیت ثبت شد. ", MsgBoxStyle.MsgBoxRtlReading Or MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.OkOnly, "ثبت")
         End If
@@ -90,20 +90,22 @@ Public Class SelectedFacture
     Private Sub Reject(ByVal sender As Object, ByVal e As System.EventArgs) Handles RejectButt.Click
         Dim Dt As DataTable
         If Me.AcceptRequestButt.Visible = True Then
+            If MsgBox("درخواست استرداد این بلیط رد شود؟", MsgBoxStyle.Question Or MsgBoxStyle.MsgBoxRtlReading Or MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.YesNo Or MsgBoxStyle.OkOnly, "تأیید") <> MsgBoxResult.Yes Then Exit Sub
             Dt = DatabaseHelper.ExecuteQuery("UPDATE F SET F.RefundRequest=0 OUTPUT @@ROWCOUNT,INSERTED.FactureID,INSERTED.FactureNumber FROM Factures AS F WHERE CONVERT(varchar(50),FactureID)='" & FactureID.ToString & "' AND (F.Refunded=0 OR F.Refunded IS NULL)", True, 30, True, True)
             If Dt.Rows.Count = 0 Then
                 Dt = DatabaseHelper.ExecuteQuery("SELECT F.Number FROM Factures AS F WHERE CONVERT(varchar(50),FactureID)='" & FactureID.ToString & "'", True, 30, True, True)
-                If Dt.Rows.Count = 0 Then MsgBox("بلیطی با این مشخصات ثبت نشده است!", MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.MsgBoxRtlReading Or MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.OkOnly, "خطا") Else MsgBox("استرداد این بلیط قبلاً تأیید شده است!", MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.MsgBoxRtlReading Or MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.OkOnly, "خطا")
+                If Dt.Rows.Count = 0 Then MsgBox("بلیطی با این مشخصات ثبت نشده است!", MsgBoxStyle.Critical Or MsgBoxStyle.MsgBoxRtlReading Or MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.OkOnly, "خطا") Else MsgBox("استرداد این بلیط قبلاً تأیید شده است!", MsgBoxStyle.Critical Or MsgBoxStyle.MsgBoxRtlReading Or MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.OkOnly, "خطا")
             Else
-                If MsgBox("درخواست استرداد این بلیط رد شود؟", MsgBoxStyle.Question Or MsgBoxStyle.MsgBoxRtlReading Or MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.YesNo Or MsgBoxStyle.OkOnly, "تأیید") = MsgBoxResult.Yes Then MsgBox("درخواست استرداد بلیط رد شد. ", MsgBoxStyle.MsgBoxRtlReading Or MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.OkOnly, "ثبت")
+                MsgBox("درخواست استرداد بلیط رد شد. ", MsgBoxStyle.MsgBoxRtlReading Or MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.OkOnly, "ثبت")
             End If
         ElseIf AcceptCancelButt.Visible = True Then
+            If MsgBox("درخواست لغو این بلیط رد شود؟", MsgBoxStyle.Question Or MsgBoxStyle.MsgBoxRtlReading Or MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.YesNo Or MsgBoxStyle.OkOnly, "تأیید") <> MsgBoxResult.Yes Then Exit Sub
             Dt = DatabaseHelper.ExecuteQuery("UPDATE F SET F.CancelRequest=0 OUTPUT @@ROWCOUNT,INSERTED.FactureID,INSERTED.FactureNumber FROM Factures AS F WHERE CONVERT(varchar(50),FactureID)='" & FactureID.ToString & "' AND (F.Cancel=0 OR F.Cancel IS NULL)", True, 30, True, True)
             If Dt.Rows.Count = 0 Then
                 Dt = DatabaseHelper.ExecuteQuery("SELECT F.Number FROM Factures AS F WHERE CONVERT(varchar(50),FactureID)='" & FactureID.ToString & "'", True, 30, True, True)
-                If Dt.Rows.Count = 0 Then MsgBox("بلیطی با این مشخصات ثبت نشده است!", MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.MsgBoxRtlReading Or MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.OkOnly, "خطا") Else MsgBox("لغو این بلیط قبلاً تأیید شده است!", MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.MsgBoxRtlReading Or MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.OkOnly, "خطا")
+                If Dt.Rows.Count = 0 Then MsgBox("بلیطی با این مشخصات ثبت نشده است!", MsgBoxStyle.Critical Or MsgBoxStyle.MsgBoxRtlReading Or MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.OkOnly, "خطا") Else MsgBox("لغو این بلیط قبلاً تأیید شده است!", MsgBoxStyle.Critical Or MsgBoxStyle.MsgBoxRtlReading Or MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.OkOnly, "خطا")
             Else
-                If MsgBox("درخواست لغو این بلیط رد شود؟", MsgBoxStyle.Question Or MsgBoxStyle.MsgBoxRtlReading Or MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.YesNo Or MsgBoxStyle.OkOnly, "تأیید") = MsgBoxResult.Yes Then MsgBox("درخواست لغو بلیط رد شد. ", MsgBoxStyle.MsgBoxRtlReading Or MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.OkOnly, "ثبت")
+                MsgBox("درخواست لغو بلیط رد شد. ", MsgBoxStyle.MsgBoxRtlReading Or MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.OkOnly, "ثبت")
             End If
         End If
     End Sub
@@ -114,7 +116,7 @@ Public Class SelectedFacture
         Dim Dt As DataTable = DatabaseHelper.ExecuteQuery("SELECT F.FactureID,F.FactureID,F.FactureNumber,F.FactureDate,F.FactureTime FROM Factures AS F WHERE CONVERT(varchar(50),FactureID)='" & FactureID.ToString & "'", True, 30, True, True)
         If Dt.Rows.Count = 0 Then
             Dt = DatabaseHelper.ExecuteQuery("SELECT F.Number FROM Factures AS F WHERE CONVERT(varchar(50),FactureID)='" & FactureID.ToString & "'", True, 30, True, True)
-            If Dt.Rows.Count = 0 Then MsgBox("بلیطی با این مشخصات ثبت نشده است!", MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.MsgBoxRtlReading Or MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.OkOnly, "خطا") Else MsgBox("استرداد این بلیط قبلاً تأیید شده است!", MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.MsgBoxRtlReading Or MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.OkOnly, "خطا")
+            If Dt.Rows.Count = 0 Then MsgBox("بلیطی با این مشخصات ثبت نشده است!", MsgBoxStyle.Critical Or MsgBoxStyle.MsgBoxRtlReading Or MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.OkOnly, "خطا") Else MsgBox("استرداد این بلیط قبلاً تأیید شده است!", MsgBoxStyle.Critical Or MsgBoxStyle.MsgBoxRtlReading Or MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.OkOnly, "خطا")
         Else
             ' Like the other prints, the letters go straight to the printer when FastPrint is set.
             PrintText.FastPrint = DatabaseHelper.FastPrint
