@@ -34,19 +34,19 @@ Public Class SelectedPlace
                 ' Mono passes the parsed number here rather than the typed text.
                 If e.FormattedValue Is Nothing OrElse e.FormattedValue Is DBNull.Value OrElse (e.FormattedValue.ToString = "") Then Exit Sub
                 If Not IsNumeric(e.FormattedValue) Then
-                    MsgBox("مبلغ باید عدد باشد!", MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                    MsgBox("مبلغ باید عدد باشد!", MsgBoxStyle.Critical Or MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.MsgBoxRtlReading, "خطا")
                     ' CancelEdit discards the typed value and restores the previous one; Cancel keeps
                     ' Mono's grid from storing the value it parsed before this check.
                     sender.CancelEdit() : e.Cancel = True
                     Exit Sub
                 End If
                 If e.FormattedValue > sender.Rows(e.RowIndex).Cells(PriceColumn.Name).Value Then
-                    MsgBox("تخفیف باید از مبلغ کمتر باشد!", MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                    MsgBox("تخفیف باید از مبلغ کمتر باشد!", MsgBoxStyle.Critical Or MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.MsgBoxRtlReading, "خطا")
                     sender.CancelEdit() : e.Cancel = True
                     Exit Sub
                 End If
                 If e.FormattedValue < 0 Then
-                    MsgBox("تخفیف باید مثبت باشد!", MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                    MsgBox("تخفیف باید مثبت باشد!", MsgBoxStyle.Critical Or MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.MsgBoxRtlReading, "خطا")
                     sender.CancelEdit() : e.Cancel = True
                     Exit Sub
                 End If
