@@ -41,7 +41,7 @@ Partial Public Class TicketOfficeForm
             ' started. Application.Exit returns to this method, so the rest of the load still runs
             ' until the message loop ends.
             If ((timeValue \ 100) * 60 + timeValue Mod 100 < Company.Copies Or (timeValue \ 100) * 60 + timeValue Mod 100 > Company.Margin) Or Company.IsTicketBoothStarted = False Then
-                MsgBox("درحال حاضر گیشه غیرفعال است!", MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "پیغام")
+                MsgBox("درحال حاضر گیشه غیرفعال است!", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "پیغام")
                 Application.Exit()
             End If
 
@@ -177,11 +177,17 @@ Partial Public Class TicketOfficeForm
                     End If
                     Dim sourcePic As String = AppDomain.CurrentDomain.BaseDirectory & "Pics/pic-" & m.Id & ".png"
                     If File.Exists(sourcePic) Then
-                        Dim logo As Image = Image.FromFile(sourcePic)
+                        Dim logo As Image
+                        Using fileLogo As Image = Image.FromFile(sourcePic)
+                            logo = New Bitmap(fileLogo)
+                        End Using
                         Dim logoScaleGrap As Graphics = Graphics.FromImage(logo)
                         grap.DrawImage(logo, New RectangleF(3, 0, CSng(142 * _refreshDelay), CSng(95 * _refreshDelay)))
+                        logoScaleGrap.Dispose()
+                        logo.Dispose()
                         IceList.Image = temppic
                     End If
+                    grap.Dispose()
                     IceList.BackgroundImageLayout = ImageLayout.Center
                     IceList.ImageAlign = ContentAlignment.TopCenter
                     IceList.TextAlign = ContentAlignment.BottomCenter
@@ -226,7 +232,7 @@ Partial Public Class TicketOfficeForm
             ' The first active product becomes the starting order line, but only if this booth
             ' allows that museum.
             IceIndex = Products.ToList().FindIndex(AddressOf IsActiveEntry)
-            If IceIndex > -1 AndAlso Company.MuseumIDs.ToList.FindIndex(Function(id) id = Products(IceIndex).Id) > -1 Then
+            If IceIndex > -1 AndAlso Company.MuseumIDs IsNot Nothing AndAlso Company.MuseumIDs.ToList.FindIndex(Function(id) id = Products(IceIndex).Id) > -1 Then
                 Dim t As New OrderLine
                 t.Id = Products(IceIndex).Id
                 Dim l As Integer = Products.ToList().FindIndex(Function(p) p.Id = t.Id)
