@@ -126,6 +126,11 @@ Partial Public Class TicketOfficeForm
             CategoryComboBox.DataSource = customers
             CategoryComboBox.DisplayMember = "Topic"
             CategoryComboBox.ValueMember = "CustomerCategoryID"
+            If ChoiceRadioButton1.Checked Then
+                _booth = ReceiptUtilities.MatchMode.Exact
+            Else
+                _booth = ReceiptUtilities.MatchMode.Prefix
+            End If
             If ReceiptUtilities.IsCategoryAllowed("NormalIssuingTicket") Then
                 CategoryComboBox.SelectedValue = DBNull.Value
             Else
@@ -137,11 +142,6 @@ Partial Public Class TicketOfficeForm
                 End If
             End If
 
-            If ChoiceRadioButton1.Checked Then
-                _booth = ReceiptUtilities.MatchMode.Exact
-            Else
-                _booth = ReceiptUtilities.MatchMode.Prefix
-            End If
             If _isLoading Then
                 Dim filterScope As New CategoryLoadContext.ControlFilterScope
                 For Each ctrl As Control In ContentPanel2.Controls
@@ -167,7 +167,7 @@ Partial Public Class TicketOfficeForm
                 loadContext.RowIndex = ReceiptUtilities.Products.ToList.FindIndex(AddressOf IsEnabledEntry)
                 ' A price is shown only for the enabled entry whose code is in the company's
                 ' ProductIds. Exact mode shows Price and the other mode shows SalePrice.
-                If loadContext.RowIndex > -1 AndAlso ReceiptUtilities.Company.MuseumIDs.ToList.FindIndex(AddressOf loadContext.MatchesRowCode) > -1 Then
+                If loadContext.RowIndex > -1 AndAlso ReceiptUtilities.Company.MuseumIDs IsNot Nothing AndAlso ReceiptUtilities.Company.MuseumIDs.ToList.FindIndex(AddressOf loadContext.MatchesRowCode) > -1 Then
                     If _booth = ReceiptUtilities.MatchMode.Exact Then
                         EntryTextBox3.Text = CStr(ReceiptUtilities.Products(loadContext.RowIndex).Price)
                     Else
@@ -199,12 +199,12 @@ Partial Public Class TicketOfficeForm
             ' Integer.TryParse also fails above Int32.MaxValue, so an overflowing amount is
             ' cleared as "not a number". A decimal point fails as well.
             If Not Integer.TryParse(sender.Text.Replace(",", ""), input) Then
-                MsgBox("مبلغ عدد نیست!", MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                MsgBox("مبلغ عدد نیست!", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
                 sender.Text = ""
                 Exit Sub
             End If
             If input < 0 Then
-                MsgBox("مبلغ باید عدد مثبت باشد.", MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                MsgBox("مبلغ باید عدد مثبت باشد.", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
                 sender.Text = ""
                 Exit Sub
             End If
