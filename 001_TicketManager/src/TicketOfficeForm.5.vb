@@ -13,7 +13,11 @@ Partial Public Class TicketOfficeForm
                 If TypeOf .SelectedValue Is Byte AndAlso (.SelectedValue > 0) AndAlso .Text <> "" Then
                     ' FindIndex gives -1 when no rule has this category ID.
                     Dim CustomerCategoryItemsIndex As Integer = ReceiptUtilities.DiscountRules.ToList.FindIndex(Function(TP As ReceiptUtilities.DiscountRule) TP.Id = .SelectedValue)
-                    ReceiptUtilities.CurrentDiscount = ReceiptUtilities.DiscountRules(CustomerCategoryItemsIndex)
+                    If CustomerCategoryItemsIndex > -1 Then
+                        ReceiptUtilities.CurrentDiscount = ReceiptUtilities.DiscountRules(CustomerCategoryItemsIndex)
+                    Else
+                        ReceiptUtilities.CurrentDiscount = Nothing
+                    End If
 
                     Me._lastRefreshTicks = ReceiptUtilities.ApplyDiscounts(ReceiptUtilities.OrderLines.ToArray, Me.QuantityBox.Value, _booth, ReceiptUtilities.CurrentDiscount, ReceiptUtilities.OrderLines, 0, 0)
                     EntryTextBox2.Text = CStr(Me._lastRefreshTicks)
