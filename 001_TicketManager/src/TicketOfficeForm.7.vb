@@ -20,30 +20,34 @@ Partial Public Class TicketOfficeForm
                         TicketSerialCode = TicketSerialCode.Remove(i, 1)
                     End If
                 Next
-                ' Needs at least 17 digits after filtering. A shorter code throws here and ends up
-                ' in the Catch block below, with no message box.
-                TicketSerialCode = TicketSerialCode.Substring(0, 17)
-                ' Drops a leading zero. The next check can then drop one more character, so 15 to
-                ' 17 digits remain.
-                If TicketSerialCode.Substring(0, 1) = "0" Then
-                    TicketSerialCode = TicketSerialCode.Substring(1)
-                End If
-                If TicketSerialCode.Substring(0, 1) <> "1" Then
-                    TicketSerialCode = TicketSerialCode.Substring(1)
-                End If
+                ' Keeps every digit for the card-number comparison.
+                Dim CardCode As String = TicketSerialCode
+                ' A barcode needs at least 17 digits after filtering. A shorter code is left as it
+                ' is and is matched as a card number.
+                If TicketSerialCode.Length >= 17 Then
+                    TicketSerialCode = TicketSerialCode.Substring(0, 17)
+                    ' Drops a leading zero. The next check can then drop one more character, so 15 to
+                    ' 17 digits remain.
+                    If TicketSerialCode.Substring(0, 1) = "0" Then
+                        TicketSerialCode = TicketSerialCode.Substring(1)
+                    End If
+                    If TicketSerialCode.Substring(0, 1) <> "1" Then
+                        TicketSerialCode = TicketSerialCode.Substring(1)
+                    End If
 
-                ' The first 12 digits stay as they are. The tail, 3 to 5 digits, loses its leading
-                ' zeros, so "00042" becomes "42". This matches the query key: an 8-character date,
-                ' a 4-digit zero-padded time, then the unpadded FactureNumber.
-                TicketSerialCode = TicketSerialCode.Substring(0, 12) & CInt(TicketSerialCode.Substring(12))
+                    ' The first 12 digits stay as they are. The tail, 3 to 5 digits, loses its leading
+                    ' zeros, so "00042" becomes "42". This matches the query key: an 8-character date,
+                    ' a 4-digit zero-padded time, then the unpadded FactureNumber.
+                    TicketSerialCode = TicketSerialCode.Substring(0, 12) & CInt(TicketSerialCode.Substring(12))
+                End If
                 ' When no product matches, any item of the ticket is accepted. Otherwise the join
                 ' keeps only items whose MuseumID is that product's Id.
                 Dim ii As Integer = ReceiptUtilities.Products.ToList().FindIndex(AddressOf IsVisibleEntry)
                 Dim TicketResult, PanResult As DataTable
                 If ii = -1 Then
-                    TicketResult = DatabaseHelper.ExecuteQuery("SELECT FI.Number,ISNULL(F.CustomerCategoryID,0),FI.Price,F.FactureDate,F.[Foreign],F.ValidityTime FROM (Factures AS F INNER JOIN Facture_Item AS FI ON FI.FactureID=F.FactureID) WHERE (CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & TicketSerialCode & "' OR CONVERT(varchar(22),F.CustomerPan)='" & TicketSerialCode & "' OR F.Net_Code=" & TicketSerialCode & ") AND (F.Cancel IS NULL OR F.Cancel=0) AND (F.CancelRequest IS NULL OR F.CancelRequest=0)", True, 30, True, True)
+                    TicketResult = DatabaseHelper.ExecuteQuery("SELECT FI.Number,ISNULL(F.CustomerCategoryID,0),FI.Price,F.FactureDate,F.[Foreign],F.ValidityTime FROM (Factures AS F INNER JOIN Facture_Item AS FI ON FI.FactureID=F.FactureID) WHERE (CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & TicketSerialCode & "' OR CONVERT(varchar(22),F.CustomerPan)='" & CardCode & "' OR F.Net_Code=" & TicketSerialCode & ") AND (F.Cancel IS NULL OR F.Cancel=0) AND (F.CancelRequest IS NULL OR F.CancelRequest=0)", True, 30, True, True)
                 Else
-                    TicketResult = DatabaseHelper.ExecuteQuery("SELECT FI.Number,ISNULL(F.CustomerCategoryID,0),FI.Price,F.FactureDate,F.[Foreign],F.ValidityTime FROM (Factures AS F INNER JOIN Facture_Item AS FI ON FI.FactureID=F.FactureID AND FI.MuseumID=" & ReceiptUtilities.Products(ii).Id & ") WHERE (CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & TicketSerialCode & "' OR CONVERT(varchar(22),F.CustomerPan)='" & TicketSerialCode & "' OR F.Net_Code=" & TicketSerialCode & ") AND (F.Cancel IS NULL OR F.Cancel=0) AND (F.CancelRequest IS NULL OR F.CancelRequest=0)", True, 30, True, True)
+                    TicketResult = DatabaseHelper.ExecuteQuery("SELECT FI.Number,ISNULL(F.CustomerCategoryID,0),FI.Price,F.FactureDate,F.[Foreign],F.ValidityTime FROM (Factures AS F INNER JOIN Facture_Item AS FI ON FI.FactureID=F.FactureID AND FI.MuseumID=" & ReceiptUtilities.Products(ii).Id & ") WHERE (CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & TicketSerialCode & "' OR CONVERT(varchar(22),F.CustomerPan)='" & CardCode & "' OR F.Net_Code=" & TicketSerialCode & ") AND (F.Cancel IS NULL OR F.Cancel=0) AND (F.CancelRequest IS NULL OR F.CancelRequest=0)", True, 30, True, True)
                 End If
 
                 ' When nothing matches, the checks are relaxed one at a time to find the reason.
@@ -51,11 +55,11 @@ Partial Public Class TicketOfficeForm
                 If TicketResult.Rows.Count = 0 Then
                     ' Same filters without the item join. A row here means the ticket exists but
                     ' has no matching item.
-                    PanResult = DatabaseHelper.ExecuteQuery("SELECT F.Number,ISNULL(F.CustomerCategoryID,0) FROM Factures AS F WHERE (CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & TicketSerialCode & "' OR CONVERT(varchar(22),F.CustomerPan)='" & TicketSerialCode & "' OR F.Net_Code='" & TicketSerialCode & "') AND (F.Cancel IS NULL OR F.Cancel=0) AND (F.CancelRequest IS NULL OR F.CancelRequest=0)", True, 30, True, True)
+                    PanResult = DatabaseHelper.ExecuteQuery("SELECT F.Number,ISNULL(F.CustomerCategoryID,0) FROM Factures AS F WHERE (CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & TicketSerialCode & "' OR CONVERT(varchar(22),F.CustomerPan)='" & CardCode & "' OR F.Net_Code='" & TicketSerialCode & "') AND (F.Cancel IS NULL OR F.Cancel=0) AND (F.CancelRequest IS NULL OR F.CancelRequest=0)", True, 30, True, True)
                     If PanResult.Rows.Count = 0 Then
                         ' Cancel filters removed. A row here means the ticket was cancelled or a
                         ' cancel was requested.
-                        PanResult = DatabaseHelper.ExecuteQuery("SELECT F.Number,ISNULL(F.CustomerCategoryID,0) FROM Factures AS F WHERE (CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & TicketSerialCode & "' OR CONVERT(varchar(22),F.CustomerPan)='" & TicketSerialCode & "' OR F.Net_Code='" & TicketSerialCode & "')", True, 30, True, True)
+                        PanResult = DatabaseHelper.ExecuteQuery("SELECT F.Number,ISNULL(F.CustomerCategoryID,0) FROM Factures AS F WHERE (CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & TicketSerialCode & "' OR CONVERT(varchar(22),F.CustomerPan)='" & CardCode & "' OR F.Net_Code='" & TicketSerialCode & "')", True, 30, True, True)
                         If PanResult.Rows.Count = 0 Then
                             MsgBox("بلیطی با این مشخصات ثبت نشده است!", MsgBoxStyle.Exclamation + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
                         Else
@@ -74,7 +78,7 @@ Partial Public Class TicketOfficeForm
                         ChoiceRadioButton1.Checked = True
                     End If
                     ' Holds every MuseumID on the ticket, with no product filter.
-                    _dataTable = DatabaseHelper.ExecuteQuery("SELECT FI.MuseumID FROM (Factures AS F INNER JOIN Facture_Item AS FI ON FI.FactureID=F.FactureID) WHERE (CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & TicketSerialCode & "' OR CONVERT(varchar(22),F.CustomerPan)='" & TicketSerialCode & "' OR F.Net_Code=" & TicketSerialCode & ") AND (F.Cancel IS NULL OR F.Cancel=0) AND (F.CancelRequest IS NULL OR F.CancelRequest=0)", True, 30, True, True)
+                    _dataTable = DatabaseHelper.ExecuteQuery("SELECT FI.MuseumID FROM (Factures AS F INNER JOIN Facture_Item AS FI ON FI.FactureID=F.FactureID) WHERE (CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & TicketSerialCode & "' OR CONVERT(varchar(22),F.CustomerPan)='" & CardCode & "' OR F.Net_Code=" & TicketSerialCode & ") AND (F.Cancel IS NULL OR F.Cancel=0) AND (F.CancelRequest IS NULL OR F.CancelRequest=0)", True, 30, True, True)
                     OnFormLoad()
                     ' A null or zero ValidityTime falls back to the company default. Only the
                     ' first row is used for date, category, quantity and foreign flag.
