@@ -239,6 +239,10 @@ UPDATE ""Museums"" SET ""Image""=decode('iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAYAAAA
                     Assert.Equal("1", Sql("SELECT ""CancelRequest"" FROM ""Factures"""))
                     Assert.Contains("درخواست لغو این بلیط قبلاً ثبت شده است!", WithCode(f.CancelTicketButton, code))
                     Assert.Contains("بلیطی با این مشخصات ثبت نشده است!", WithCode(f.CancelTicketButton, "14000101093099999"))
+                    ' A visitor card number, as the prompt invites, finds the ticket paid with that card.
+                    Dim card = Sell("2", extra:="""CustomerPan""='6037991234561234'")
+                    Assert.Contains("با موفقیت ثبت شد. ", WithCode(f.CancelTicketButton, "6037-9912-3456-1234"))
+                    Assert.Equal("1", Sql("SELECT ""CancelRequest"" FROM ""Factures"" WHERE ""FactureNumber""=" & CInt(card.Substring(12))))
                 End Sub)
     End Sub
 

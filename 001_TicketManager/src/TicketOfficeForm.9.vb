@@ -19,18 +19,22 @@ Partial Public Class TicketOfficeForm
                 For i As Integer = FacNum.Length - 1 To 0 Step -1
                     If Not IsNumeric(FacNum(i)) Then FacNum = FacNum.Remove(i, 1)
                 Next
-                ' Keeps the first 17 digits; fewer than 17 throws here and ends in the Catch
-                ' below, which only logs. Example: "12345678901200045" passes the next two checks
+                ' The card number is compared using all of its digits, as entered.
+                Dim CardNum As String = FacNum
+                ' Keeps the first 17 digits when there are at least 17; shorter input is left as
+                ' it is. Example: "12345678901200045" passes the next two checks
                 ' unchanged.
-                FacNum = FacNum.Substring(0, 17)
-                ' A leading zero is dropped. If the next digit is still not "1", one more digit is
-                ' dropped.
-                If FacNum.Substring(0, 1) = "0" Then FacNum = FacNum.Substring(1)
-                If FacNum.Substring(0, 1) <> "1" Then FacNum = FacNum.Substring(1)
+                If FacNum.Length >= 17 Then
+                    FacNum = FacNum.Substring(0, 17)
+                    ' A leading zero is dropped. If the next digit is still not "1", one more digit is
+                    ' dropped.
+                    If FacNum.Substring(0, 1) = "0" Then FacNum = FacNum.Substring(1)
+                    If FacNum.Substring(0, 1) <> "1" Then FacNum = FacNum.Substring(1)
                 ' The first 12 digits stay as they are, and the rest loses its leading zeros.
                 ' Example: "123456789012" & CInt("00045") gives "12345678901245". This matches the
                 ' SQL key below: date (8) + time padded to 4 + facture number with no padding.
-                FacNum = FacNum.Substring(0, 12) & CInt(FacNum.Substring(12))
+                    FacNum = FacNum.Substring(0, 12) & CInt(FacNum.Substring(12))
+                End If
                 ' Both buttons share this handler, and the sender's Name picks the action.
                 If sender.Name = CancelTicketButton.Name Then
                     ' Only rows with no cancel request yet are updated, so scanning the same
@@ -38,7 +42,7 @@ Partial Public Class TicketOfficeForm
                     ' single row.
                     Dim SqlComStr As String = "UPDATE F SET F.CancelRequest=1 FROM Factures AS F WHERE " & _
                     "(CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & FacNum & "' " & _
-                    "OR CONVERT(varchar(22),F.CustomerPan)='" & FacNum & "' " & _
+                    "OR CONVERT(varchar(22),F.CustomerPan)='" & CardNum & "' " & _
                     "OR F.Net_Code='" & FacNum & "') " & _
                     "AND (F.CancelRequest=0 OR F.CancelRequest IS NULL) " & _
                     "SELECT @@ROWCOUNT"
@@ -48,13 +52,13 @@ Partial Public Class TicketOfficeForm
                     If dt.Rows(0).Item(0) = 0 Then
                         SqlComStr = "SELECT F.Number FROM Factures AS F WHERE " & _
                         "CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & FacNum & "' " & _
-                        "OR CONVERT(varchar(22),F.CustomerPan)='" & FacNum & "' " & _
+                        "OR CONVERT(varchar(22),F.CustomerPan)='" & CardNum & "' " & _
                         "OR F.Net_Code='" & FacNum & "'"
                         dt = DatabaseHelper.ExecuteQuery(SqlComStr, True, 30, True, True)
                         If dt.Rows.Count = 0 Then
-                            MsgBox("بلیطی با این مشخصات ثبت نشده است!", vbCritical + vbQuestion + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                            MsgBox("بلیطی با این مشخصات ثبت نشده است!", vbCritical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
                         Else
-                            MsgBox("درخواست لغو این بلیط قبلاً ثبت شده است!", vbCritical + vbQuestion + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                            MsgBox("درخواست لغو این بلیط قبلاً ثبت شده است!", vbCritical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
                         End If
                     Else
                         MsgBox("با موفقیت ثبت شد. ", MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "ثبت")
@@ -64,7 +68,7 @@ Partial Public Class TicketOfficeForm
                     ' rows means nothing was updated.
                     Dim SqlComStr As String = "UPDATE F SET F.RefundRequest=1 OUTPUT @@ROWCOUNT,INSERTED.FactureID FROM Factures AS F WHERE " & _
                     "(CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & FacNum & "' " & _
-                    "OR CONVERT(varchar(22),F.CustomerPan)='" & FacNum & "' " & _
+                    "OR CONVERT(varchar(22),F.CustomerPan)='" & CardNum & "' " & _
                     "OR F.Net_Code='" & FacNum & "') " & _
                     "AND (F.RefundRequest=0 OR F.RefundRequest IS NULL)"
                     dt = DatabaseHelper.ExecuteQuery(SqlComStr, True, 30, True, True)
@@ -73,28 +77,28 @@ Partial Public Class TicketOfficeForm
                     If dt.Rows.Count = 0 Then
                         SqlComStr = "SELECT F.Number FROM Factures AS F WHERE " & _
                         "CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & FacNum & "' " & _
-                        "OR CONVERT(varchar(22),F.CustomerPan)='" & FacNum & "' " & _
+                        "OR CONVERT(varchar(22),F.CustomerPan)='" & CardNum & "' " & _
                         "OR F.Net_Code='" & FacNum & "' " & _
                         "OR F.Net_Code='" & FacNum & "'"
                         dt = DatabaseHelper.ExecuteQuery(SqlComStr, True, 30, True, True)
                         If dt.Rows.Count = 0 Then
-                            MsgBox("بلیطی با این مشخصات ثبت نشده است!", vbCritical + vbQuestion + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                            MsgBox("بلیطی با این مشخصات ثبت نشده است!", vbCritical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
                         Else
-                            MsgBox("درخواست استرداد این بلیط قبلاً ثبت شده است!", vbCritical + vbQuestion + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                            MsgBox("درخواست استرداد این بلیط قبلاً ثبت شده است!", vbCritical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
                         End If
                     Else
                         AddSpecialCaseAdd.Close()
-                        ' Only the first updated row's FactureID is passed to the dialog and used
-                        ' by the reset below.
+                        ' Only the first updated row's FactureID is passed to the dialog.
                         AddSpecialCaseAdd.FactureID = dt.Rows(0).Item(1)
                         Dim ddd As DialogResult = AddSpecialCaseAdd.ShowDialog
                         If ddd = Windows.Forms.DialogResult.OK Then
                             MsgBox("با موفقیت ثبت شد. ", MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "ثبت")
                         Else
-                            ' If the refund dialog is not confirmed, the flag is cleared again so
-                            ' the ticket can be requested later. The ID is read before dt is
-                            ' overwritten.
-                            dt = DatabaseHelper.ExecuteQuery("UPDATE F SET F.RefundRequest=0 FROM Factures AS F WHERE CONVERT(char(50),F.FactureID)=N'" & dt.Rows(0).Item(1).ToString & "'", True, 30, True, True)
+                            ' If the refund dialog is not confirmed, the flag is cleared again on
+                            ' every updated invoice so the ticket can be requested later.
+                            For Each r As DataRow In dt.Rows
+                                DatabaseHelper.ExecuteQuery("UPDATE F SET F.RefundRequest=0 FROM Factures AS F WHERE CONVERT(char(50),F.FactureID)=N'" & r.Item(1).ToString & "'", True, 30, True, True)
+                            Next
                         End If
                     End If
                 End If
