@@ -21,6 +21,8 @@ Partial Public Class ChangeAppset1
                     Connection.Open()
                 Catch ex As Exception
                     MsgBox(StringPool.GetString(2565), MsgBoxStyle.MsgBoxRtlReading, StringPool.GetString(2622))
+                    Connection.Dispose()
+                    Call DeleteOriginalFile(_programFilesPath.Replace(StringPool.GetString(2300), StringPool.GetString(2321)))
                     Exit Sub
                 End Try
 
