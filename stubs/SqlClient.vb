@@ -17,6 +17,17 @@ Public Class SqlConnectionStringBuilder
     Public Property InitialCatalog As String = ""
     Public Property UserID As String = ""
     Public Property Password As String = ""
+
+    ''' <summary>The keys that are set, each value quoted where it holds a separator or a quote.</summary>
+    Public ReadOnly Property ConnectionString As String
+        Get
+            Dim b As New DbConnectionStringBuilder
+            For Each pair In {Tuple.Create("Data Source", DataSource), Tuple.Create("Initial Catalog", InitialCatalog), Tuple.Create("User ID", UserID), Tuple.Create("Password", Password)}
+                If pair.Item2 <> "" Then b(pair.Item1) = pair.Item2
+            Next
+            Return b.ConnectionString
+        End Get
+    End Property
 End Class
 
 Public Class SqlConnection
@@ -39,11 +50,10 @@ Public Class SqlConnection
     Friend Shared Function Parse(cs As String) As NpgsqlConnectionStringBuilder
         ' No pooling: a pooled session the database's re-creation ended would fail the next call.
         Dim b As New NpgsqlConnectionStringBuilder With {.Host = "localhost", .Database = "postgres", .SearchPath = "dbo,pg_catalog,public", .Pooling = False}
-        For Each part In If(cs, "").Split(";"c)
-            Dim i = part.IndexOf("="c)
-            If i < 0 Then Continue For
-            Dim value = part.Substring(i + 1).Trim()
-            Select Case part.Substring(0, i).Trim().ToLowerInvariant()
+        Dim parts As New DbConnectionStringBuilder With {.ConnectionString = If(cs, "")}
+        For Each key As String In parts.Keys
+            Dim value = CStr(parts(key)).Trim()
+            Select Case key.ToLowerInvariant()
                 Case "data source", "server", "address", "addr"
                     Dim host = value.Split("\"c)(0).Split(","c)(0).Trim()
                     b.Host = If(host = "" OrElse host = "." OrElse host.ToLowerInvariant() = "(local)", "localhost", host)

@@ -57,6 +57,7 @@ Public Class ChangeAppsetTests
                           "INSERT INTO Visitors (FullName, Tickets) VALUES (N'Sara', 2)" & vbLf & "INSERT INTO Visitors (FullName, Tickets) VALUES (N'Reza', 3)" & vbLf & "GO" & vbLf &
                           "use Melrerex" & vbLf & "GO" & vbLf &
                           "INSERT INTO tblSetting (SettingName, SettingValue) VALUES (N'ScriptRow', 7)" & vbLf & "GO" & vbLf &
+                          "INSERT INTO tblSetting (SettingName, SettingValue) VALUES (N'GOLNAR', 5)" & vbLf & "GO" & vbLf &
                           "UPDATE tblSetting SET SettingValue = 1 WHERE SettingName = N'Option3'" & vbLf)
         Try
             OnUi(Sub()
@@ -71,9 +72,9 @@ Public Class ChangeAppsetTests
         End Try
         Using cn As New SqlConnection("Data Source=localhost;Initial Catalog=Melrerex;uid=ticket;password=ticket")
             Dim rows As New DataTable
-            Dim da As New SqlDataAdapter(New SqlCommand("SELECT SettingValue FROM tblSetting WHERE SettingName IN (N'ScriptRow', N'Option3') ORDER BY SettingValue DESC", cn))
+            Dim da As New SqlDataAdapter(New SqlCommand("SELECT SettingValue FROM tblSetting WHERE SettingName IN (N'ScriptRow', N'GOLNAR', N'Option3') ORDER BY SettingValue DESC", cn))
             da.Fill(rows)
-            Assert.Equal({7, 1}, rows.Rows.Cast(Of DataRow)().Select(Function(r) CInt(r(0))).ToArray())
+            Assert.Equal({7, 5, 1}, rows.Rows.Cast(Of DataRow)().Select(Function(r) CInt(r(0))).ToArray())
         End Using
         Dim visitors As New DataTable
         Call New SqlDataAdapter(New SqlCommand("SELECT ID, FullName, Tickets FROM Visitors ORDER BY ID", New SqlConnection("Data Source=localhost;Initial Catalog=ScriptDb;uid=ticket;password=ticket"))).Fill(visitors)

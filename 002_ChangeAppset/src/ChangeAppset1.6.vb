@@ -1,5 +1,6 @@
 Imports System.Data.SqlClient
 Imports System.IO
+Imports System.Text.RegularExpressions
 
 Partial Public Class ChangeAppset1
     Inherits System.Windows.Forms.Form
@@ -12,12 +13,14 @@ Partial Public Class ChangeAppset1
     End Sub
 
     Private Sub OnConvertFileClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ActionButtonEight.Click
-        ' The .Appset file is deleted before the .xml exists is checked. If the .xml file is
-        ' missing, the .Appset file is removed and not rebuilt.
-        DeleteOriginalFile(_programFilesPath)
-        BuildTelsarexFormatFile(_programFilesPath.Replace(".Appset", ".xml"), _programFilesPath)
-        ' Removes the intermediate .xml, so only the rebuilt .Appset file remains.
-        DeleteOriginalFile(_programFilesPath.Replace(".Appset", ".xml"))
+        ' The .Appset file is deleted and rebuilt only when the .xml file exists. If the .xml
+        ' file is missing, the .Appset file is left as it is.
+        If FileIO.FileSystem.FileExists(_programFilesPath.Replace(".Appset", ".xml")) Then
+            DeleteOriginalFile(_programFilesPath)
+            BuildTelsarexFormatFile(_programFilesPath.Replace(".Appset", ".xml"), _programFilesPath)
+            ' Removes the intermediate .xml, so only the rebuilt .Appset file remains.
+            DeleteOriginalFile(_programFilesPath.Replace(".Appset", ".xml"))
+        End If
         Dim x As MsgBoxResult = MsgBox("Done", MsgBoxStyle.MsgBoxRtlReading, "Robin")
     End Sub
 
@@ -32,10 +35,10 @@ Partial Public Class ChangeAppset1
     Public Sub ReverseFile(ByVal convertedFileAddress As String, ByVal originalFileAddress As String)
         If FileIO.FileSystem.FileExists(convertedFileAddress) Then
             Try
-                Dim sR As New FileStream(convertedFileAddress, FileMode.Open)
+                Using sR As New FileStream(convertedFileAddress, FileMode.Open)
                 ' FileMode.Create truncates or creates the output before anything is read, so
                 ' on a failure after this line the output file is left empty.
-                Dim sW As New FileStream(originalFileAddress, FileMode.Create)
+                Using sW As New FileStream(originalFileAddress, FileMode.Create)
                 Dim ByteArray(sR.Length - 1) As Byte
                 Dim BytesCount As Integer = sR.Read(ByteArray, 0, sR.Length)
                 sR.Close()
@@ -46,6 +49,8 @@ Partial Public Class ChangeAppset1
                 sW.Write(ByteArray, 1, ByteArray.Length - 2)
                 sW.Flush()
                 sW.Close()
+                End Using
+                End Using
             Catch ex As Exception
                 Dim x As MsgBoxResult = MsgBox(ex.ToString, MsgBoxStyle.OkOnly)
             End Try
@@ -61,8 +66,7 @@ Partial Public Class ChangeAppset1
 
     Public Sub BuildTelsarexFormatFile(ByVal originalFileAddress As String, ByVal ConvertedFileName As String)
         If FileIO.FileSystem.FileExists(originalFileAddress) Then
-            Dim sR As New FileStream(originalFileAddress, FileMode.Open)
-            Dim sW As New FileStream(ConvertedFileName, FileMode.Create)
+            Using sR As New FileStream(originalFileAddress, FileMode.Open), sW As New FileStream(ConvertedFileName, FileMode.Create)
             ' Sized at two bytes more than the source. Index 0 holds a leading byte, the read
             ' fills indices 1 to sR.Length, and the last index stays 0. For example, a 10-byte
             ' .xml file gives a 12-byte file.
@@ -74,6 +78,7 @@ Partial Public Class ChangeAppset1
             sW.Write(ByteArray, 0, ByteArray.Length)
             sW.Flush()
             sW.Close()
+            End Using
         End If
     End Sub
 
@@ -81,25 +86,28 @@ Partial Public Class ChangeAppset1
         Try
             ' Only the server, user and password are copied, so the batches run against the
             ' login's default database unless a script selects one.
-            Dim cn As New SqlConnection("Data Source=" & connection.DataSource & ";user id=" & connection.UserID & ";password=" & connection.Password)
+            Dim csb As New SqlConnectionStringBuilder With {.DataSource = connection.DataSource, .UserID = connection.UserID, .Password = connection.Password}
+            Dim cn As New SqlConnection(csb.ConnectionString)
             Try
                 cn.Open()
                 Dim cmd As SqlCommand = New SqlCommand
                 cmd = New SqlCommand()
                 cmd.Connection = cn
                 cmd.CommandType = CommandType.Text
-                Dim strarray As String() = MySplit(cmdstring, "GO")
+                ' Batches are split at the lines that hold only GO; a blank batch is not sent.
+                Dim strarray As String() = Regex.Split(cmdstring, "^\s*GO\s*$", RegexOptions.Multiline)
                 Dim str As String
                 ' Each batch runs in its own Try, so a failing batch is reported and the
                 ' remaining batches still run.
                 For Each str In strarray
+                    If str.Trim() = "" Then Continue For
                     Try
-                        cmd.CommandText = str.Replace("GO", "")
+                        cmd.CommandText = str
                         Dim x As Integer = cmd.ExecuteNonQuery
                     Catch ex As Exception
                         ' This one message is not shown. Every other batch error is displayed
                         ' together with the batch text.
-                        If ex.Message <> "Cannot drop database "" because it is currently in use." Then
+                        If Not (ex.Message.StartsWith("Cannot drop database ") AndAlso ex.Message.EndsWith(" because it is currently in use.")) Then
                             Dim x As MsgBoxResult = MsgBox(str & "," & ex.Message, MsgBoxStyle.OkOnly)
                         End If
                     End Try
