@@ -40,58 +40,61 @@ Partial Public Class TicketOfficeForm
                         Str1 = Str1.Remove(i, 1)
                     End If
                 Next
-                ' At least 17 digits must remain after stripping. Shorter input throws here and
-                ' ends in the Catch below.
-                Str1 = Str1.Substring(0, 17)
-                ' At most two leading digits are dropped: a 0, then one more if what is left does
-                ' not start with 1. The key is therefore 15 to 17 characters long.
-                If (Str1.Substring(0, 1) = "0") Then
-                    Str1 = Str1.Substring(1)
+                ' The card number is compared using all of its digits, as entered.
+                Dim CardNum As String = Str1
+                ' A barcode keeps its first 17 digits; shorter input is left as it is.
+                If Str1.Length >= 17 Then
+                    Str1 = Str1.Substring(0, 17)
+                    ' At most two leading digits are dropped: a 0, then one more if what is left does
+                    ' not start with 1. The key is therefore 15 to 17 characters long.
+                    If (Str1.Substring(0, 1) = "0") Then
+                        Str1 = Str1.Substring(1)
+                    End If
+                    If (Str1.Substring(0, 1) <> "1") Then
+                        Str1 = Str1.Substring(1)
+                    End If
+                    ' The first 12 characters are the yyyymmdd date and the hhmm time. The rest is the
+                    ' facture number, and CInt strips its leading zeros to match the unpadded
+                    ' CONVERT(varchar(10),FactureNumber). Example: 14020315093000042 becomes
+                    ' 14020315093042.
+                    Str1 = Str1.Substring(0, 12) + CStr(CInt(Str1.Substring(12)))
                 End If
-                If (Str1.Substring(0, 1) <> "1") Then
-                    Str1 = Str1.Substring(1)
-                End If
-                ' The first 12 characters are the yyyymmdd date and the hhmm time. The rest is the
-                ' facture number, and CInt strips its leading zeros to match the unpadded
-                ' CONVERT(varchar(10),FactureNumber). Example: 14020315093000042 becomes
-                ' 14020315093042.
-                Str1 = Str1.Substring(0, 12) + CStr(CInt(Str1.Substring(12)))
 
-                Dim FactureDataTable As DataTable = DatabaseHelper.ExecuteQuery("SELECT F.* FROM (Factures AS F INNER JOIN Facture_Item AS FI ON FI.FactureID=F.FactureID) WHERE (CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & Str1 & "' OR CONVERT(varchar(22),F.CustomerPan)='" & Str1 & "' OR F.Net_Code='" & Str1 & "') AND (F.Cancel IS NULL OR F.Cancel=0) AND (F.CancelRequest IS NULL OR F.CancelRequest=0)  AND (F.Refunded IS NULL OR F.Refunded=0) AND (F.RefundRequest IS NULL OR F.RefundRequest=0) AND (F.ReprintTimes IS NULL OR F.ReprintTimes<" & ReceiptUtilities.Company.BottomMargin & ")", True, 30, True, True)
+                Dim FactureDataTable As DataTable = DatabaseHelper.ExecuteQuery("SELECT F.* FROM (Factures AS F INNER JOIN Facture_Item AS FI ON FI.FactureID=F.FactureID) WHERE (CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & Str1 & "' OR CONVERT(varchar(22),F.CustomerPan)='" & CardNum & "' OR F.Net_Code='" & Str1 & "') AND (F.Cancel IS NULL OR F.Cancel=0) AND (F.CancelRequest IS NULL OR F.CancelRequest=0)  AND (F.Refunded IS NULL OR F.Refunded=0) AND (F.RefundRequest IS NULL OR F.RefundRequest=0) AND (F.ReprintTimes IS NULL OR F.ReprintTimes<" & ReceiptUtilities.Company.BottomMargin & ")", True, 30, True, True)
                 ' Raises ReprintTimes and returns the updated rows through OUTPUT in one
                 ' statement. Only factures with at least one unused item match. A returned row
                 ' means the reprint is already counted before anything is printed.
-                FactureDataTable = DatabaseHelper.ExecuteQuery("UPDATE F SET F.ReprintTimes=ISNULL(F.ReprintTimes,0)+1 OUTPUT @@ROWCOUNT,INSERTED.* FROM Factures AS F INNER JOIN Facture_Item AS FI ON F.FactureID=FI.FactureID AND (FI.Used IS NULL OR FI.Used=0) WHERE (CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & Str1 & "' OR CONVERT(varchar(22),F.CustomerPan)='" & Str1 & "' OR F.Net_Code='" & Str1 & "') AND (F.Cancel IS NULL OR F.Cancel=0) AND (F.CancelRequest IS NULL OR F.CancelRequest=0)  AND (F.Refunded IS NULL OR F.Refunded=0) AND (F.RefundRequest IS NULL OR F.RefundRequest=0) AND (F.ReprintTimes IS NULL OR F.ReprintTimes<" & ReceiptUtilities.Company.BottomMargin & ")", True, 30, True, True)
+                FactureDataTable = DatabaseHelper.ExecuteQuery("UPDATE F SET F.ReprintTimes=ISNULL(F.ReprintTimes,0)+1 OUTPUT @@ROWCOUNT,INSERTED.* FROM Factures AS F INNER JOIN Facture_Item AS FI ON F.FactureID=FI.FactureID AND (FI.Used IS NULL OR FI.Used=0) WHERE (CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & Str1 & "' OR CONVERT(varchar(22),F.CustomerPan)='" & CardNum & "' OR F.Net_Code='" & Str1 & "') AND (F.Cancel IS NULL OR F.Cancel=0) AND (F.CancelRequest IS NULL OR F.CancelRequest=0)  AND (F.Refunded IS NULL OR F.Refunded=0) AND (F.RefundRequest IS NULL OR F.RefundRequest=0) AND (F.ReprintTimes IS NULL OR F.ReprintTimes<" & ReceiptUtilities.Company.BottomMargin & ")", True, 30, True, True)
                 If FactureDataTable.Rows.Count = 0 Then
                     ' From here each query tests one reason in a fixed order, and the first match
                     ' picks the message. For example, a cancelled ticket that is also over the
                     ' limit reports the cancellation.
-                    FactureDataTable = DatabaseHelper.ExecuteQuery("SELECT F.* FROM (Factures AS F INNER JOIN Facture_Item AS FI ON FI.FactureID=F.FactureID) WHERE (CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & Str1 & "' OR CONVERT(varchar(22),F.CustomerPan)='" & Str1 & "' OR F.Net_Code='" & Str1 & "')", True, 30, True, True)
+                    FactureDataTable = DatabaseHelper.ExecuteQuery("SELECT F.* FROM (Factures AS F INNER JOIN Facture_Item AS FI ON FI.FactureID=F.FactureID) WHERE (CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & Str1 & "' OR CONVERT(varchar(22),F.CustomerPan)='" & CardNum & "' OR F.Net_Code='" & Str1 & "')", True, 30, True, True)
                     If FactureDataTable.Rows.Count = 0 Then
                         MsgBox("بلیطی با این مشخصات ثبت نشده است!", CType(MsgBoxStyle.Exclamation + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, MsgBoxStyle), "خطا")
                     Else
                         ' This UPDATE has no item join and requires PayBillTypeID>0. Like the
                         ' first UPDATE, a match raises ReprintTimes as it runs.
-                        FactureDataTable = DatabaseHelper.ExecuteQuery("UPDATE F SET F.ReprintTimes=ISNULL(F.ReprintTimes,0)+1 OUTPUT @@ROWCOUNT,INSERTED.* FROM Factures AS F WHERE (CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & Str1 & "' OR CONVERT(varchar(22),F.CustomerPan)='" & Str1 & "' OR F.Net_Code='" & Str1 & "') AND F.PayBillTypeID>0 AND (F.Cancel IS NULL OR F.Cancel=0) AND (F.CancelRequest IS NULL OR F.CancelRequest=0)  AND (F.Refunded IS NULL OR F.Refunded=0) AND (F.RefundRequest IS NULL OR F.RefundRequest=0) AND (F.ReprintTimes IS NULL OR F.ReprintTimes<" & ReceiptUtilities.Company.BottomMargin & ")", True, 30, True, True)
+                        FactureDataTable = DatabaseHelper.ExecuteQuery("UPDATE F SET F.ReprintTimes=ISNULL(F.ReprintTimes,0)+1 OUTPUT @@ROWCOUNT,INSERTED.* FROM Factures AS F WHERE (CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & Str1 & "' OR CONVERT(varchar(22),F.CustomerPan)='" & CardNum & "' OR F.Net_Code='" & Str1 & "') AND F.PayBillTypeID>0 AND (F.Cancel IS NULL OR F.Cancel=0) AND (F.CancelRequest IS NULL OR F.CancelRequest=0)  AND (F.Refunded IS NULL OR F.Refunded=0) AND (F.RefundRequest IS NULL OR F.RefundRequest=0) AND (F.ReprintTimes IS NULL OR F.ReprintTimes<" & ReceiptUtilities.Company.BottomMargin & ")", True, 30, True, True)
                         If FactureDataTable.Rows.Count = 0 Then
                             ' Finds factures that would be eligible except that PayBillTypeID is
                             ' 0.
-                            FactureDataTable = DatabaseHelper.ExecuteQuery("SELECT F.* FROM Factures AS F WHERE (CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & Str1 & "' OR CONVERT(varchar(22),F.CustomerPan)='" & Str1 & "' OR F.Net_Code='" & Str1 & "') AND F.PayBillTypeID=0 AND (F.Cancel IS NULL OR F.Cancel=0) AND (F.CancelRequest IS NULL OR F.CancelRequest=0)  AND (F.Refunded IS NULL OR F.Refunded=0) AND (F.RefundRequest IS NULL OR F.RefundRequest=0) AND (F.ReprintTimes IS NULL OR F.ReprintTimes<" & ReceiptUtilities.Company.BottomMargin & ")", True, 30, True, True)
+                            FactureDataTable = DatabaseHelper.ExecuteQuery("SELECT F.* FROM Factures AS F WHERE (CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & Str1 & "' OR CONVERT(varchar(22),F.CustomerPan)='" & CardNum & "' OR F.Net_Code='" & Str1 & "') AND F.PayBillTypeID=0 AND (F.Cancel IS NULL OR F.Cancel=0) AND (F.CancelRequest IS NULL OR F.CancelRequest=0)  AND (F.Refunded IS NULL OR F.Refunded=0) AND (F.RefundRequest IS NULL OR F.RefundRequest=0) AND (F.ReprintTimes IS NULL OR F.ReprintTimes<" & ReceiptUtilities.Company.BottomMargin & ")", True, 30, True, True)
                             If FactureDataTable.Rows.Count = 0 Then
                                 ' The queries from here on join Facture_Item, so a facture with no
                                 ' items cannot match them.
-                                FactureDataTable = DatabaseHelper.ExecuteQuery("SELECT F.* FROM (Factures AS F INNER JOIN Facture_Item AS FI ON FI.FactureID=F.FactureID) WHERE (CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & Str1 & "' OR CONVERT(varchar(22),F.CustomerPan)='" & Str1 & "' OR F.Net_Code='" & Str1 & "')AND F.Cancel=1", True, 30, True, True)
+                                FactureDataTable = DatabaseHelper.ExecuteQuery("SELECT F.* FROM (Factures AS F INNER JOIN Facture_Item AS FI ON FI.FactureID=F.FactureID) WHERE (CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & Str1 & "' OR CONVERT(varchar(22),F.CustomerPan)='" & CardNum & "' OR F.Net_Code='" & Str1 & "')AND F.Cancel=1", True, 30, True, True)
                                 If FactureDataTable.Rows.Count = 0 Then
-                                    FactureDataTable = DatabaseHelper.ExecuteQuery("SELECT F.* FROM (Factures AS F INNER JOIN Facture_Item AS FI ON FI.FactureID=F.FactureID) WHERE (CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & Str1 & "' OR CONVERT(varchar(22),F.CustomerPan)='" & Str1 & "' OR F.Net_Code='" & Str1 & "')AND F.CancelRequest=1", True, 30, True, True)
+                                    FactureDataTable = DatabaseHelper.ExecuteQuery("SELECT F.* FROM (Factures AS F INNER JOIN Facture_Item AS FI ON FI.FactureID=F.FactureID) WHERE (CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & Str1 & "' OR CONVERT(varchar(22),F.CustomerPan)='" & CardNum & "' OR F.Net_Code='" & Str1 & "')AND F.CancelRequest=1", True, 30, True, True)
                                     If FactureDataTable.Rows.Count = 0 Then
-                                        FactureDataTable = DatabaseHelper.ExecuteQuery("SELECT F.* FROM (Factures AS F INNER JOIN Facture_Item AS FI ON FI.FactureID=F.FactureID) WHERE (CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & Str1 & "' OR CONVERT(varchar(22),F.CustomerPan)='" & Str1 & "' OR F.Net_Code='" & Str1 & "')AND F.Refunded=1", True, 30, True, True)
+                                        FactureDataTable = DatabaseHelper.ExecuteQuery("SELECT F.* FROM (Factures AS F INNER JOIN Facture_Item AS FI ON FI.FactureID=F.FactureID) WHERE (CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & Str1 & "' OR CONVERT(varchar(22),F.CustomerPan)='" & CardNum & "' OR F.Net_Code='" & Str1 & "')AND F.Refunded=1", True, 30, True, True)
                                         If FactureDataTable.Rows.Count = 0 Then
-                                            FactureDataTable = DatabaseHelper.ExecuteQuery("SELECT F.* FROM (Factures AS F INNER JOIN Facture_Item AS FI ON FI.FactureID=F.FactureID) WHERE (CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & Str1 & "' OR CONVERT(varchar(22),F.CustomerPan)='" & Str1 & "' OR F.Net_Code='" & Str1 & "')AND F.RefundRequest=1", True, 30, True, True)
+                                            FactureDataTable = DatabaseHelper.ExecuteQuery("SELECT F.* FROM (Factures AS F INNER JOIN Facture_Item AS FI ON FI.FactureID=F.FactureID) WHERE (CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & Str1 & "' OR CONVERT(varchar(22),F.CustomerPan)='" & CardNum & "' OR F.Net_Code='" & Str1 & "')AND F.RefundRequest=1", True, 30, True, True)
                                             If FactureDataTable.Rows.Count = 0 Then
                                                 ' A NULL ReprintTimes never compares true here, so
                                                 ' such a ticket falls through to the not-found
                                                 ' message.
-                                                FactureDataTable = DatabaseHelper.ExecuteQuery("SELECT F.* FROM (Factures AS F INNER JOIN Facture_Item AS FI ON FI.FactureID=F.FactureID) WHERE (CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & Str1 & "' OR CONVERT(varchar(22),F.CustomerPan)='" & Str1 & "' OR F.Net_Code='" & Str1 & "')AND F.ReprintTimes>=" & ReceiptUtilities.Company.BottomMargin, True, 30, True, True)
+                                                FactureDataTable = DatabaseHelper.ExecuteQuery("SELECT F.* FROM (Factures AS F INNER JOIN Facture_Item AS FI ON FI.FactureID=F.FactureID) WHERE (CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & Str1 & "' OR CONVERT(varchar(22),F.CustomerPan)='" & CardNum & "' OR F.Net_Code='" & Str1 & "')AND F.ReprintTimes>=" & ReceiptUtilities.Company.BottomMargin, True, 30, True, True)
                                                 If FactureDataTable.Rows.Count = 0 Then
                                                     ' Same message as the one shown when nothing matches
                                                     ' at all.
