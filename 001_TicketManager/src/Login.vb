@@ -9,7 +9,7 @@ Public Class Login
             ErrorLabel.Text = "کلمه عبور اشتباه است"
             DatabaseHelper.ReservedFlag = True
             If PasswordTextBox.Text.Replace(" ", "") = "" Then
-                MsgBox("لطفاً کلمه عبور را وارد کنید.", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading + MsgBoxStyle.Question, "خطا")
+                MsgBox("لطفاً کلمه عبور را وارد کنید.", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
                 ReceiptUtilities.CurrentService.AllowedIds = "0"
             Else
                 If PasswordTextBox.Text = DatabaseHelper.LastUpdateStamp Then

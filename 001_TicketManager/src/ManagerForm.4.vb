@@ -30,7 +30,7 @@ Partial Public Class ManagerForm
                 ' A DBNull key means the row has not been saved yet, so there is no ID to attach
                 ' the password to. The message is shown and nothing opens.
                 If grid.Rows(e.RowIndex).Cells(TextColumn3.Name).Value Is DBNull.Value Then
-                    MsgBox("ابتدا ذخیره کنید سپس رمز عبور را تعیین کنید!", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                    MsgBox("ابتدا ذخیره کنید سپس رمز عبور را تعیین کنید!", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
                 ElseIf AuthenticateUser() Then
                     My.Forms.ChangePass.Close()
                     My.Forms.ChangePass.UserID = grid.Rows(e.RowIndex).Cells(TextColumn3.Name).Value
@@ -42,7 +42,7 @@ Partial Public Class ManagerForm
                 End If
             ElseIf grid.Columns(e.ColumnIndex).Name = ButtonColumn4.Name Then
                 If grid.Rows(e.RowIndex).Cells(TextColumn3.Name).Value Is DBNull.Value Then
-                    MsgBox("ابتدا ذخیره کنید سپس سطح دسترسی را تعیین کنید!", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                    MsgBox("ابتدا ذخیره کنید سپس سطح دسترسی را تعیین کنید!", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
                 Else
                     Dim c = New PlaceGrant
                     Dim bytes As Byte()
@@ -84,7 +84,7 @@ Partial Public Class ManagerForm
                 End If
             ElseIf grid.Columns(e.ColumnIndex).Name = ButtonColumn1.Name Then
                 If grid.Rows(e.RowIndex).Cells(DescriptionColumn.Name).Value Is DBNull.Value Then
-                    MsgBox("ابتدا ذخیره کنید سپس دسترسی به گونه بازدید کننده را تعیین کنید!", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                    MsgBox("ابتدا ذخیره کنید سپس دسترسی به گونه بازدید کننده را تعیین کنید!", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
                 Else
                     Dim c = New CategoryGrant
                     Dim bytes() As Byte
@@ -106,7 +106,7 @@ Partial Public Class ManagerForm
                 End If
             ElseIf grid.Columns(e.ColumnIndex).Name = ButtonColumn2.Name Then
                 If grid.Rows(e.RowIndex).Cells(DescriptionColumn.Name).Value Is DBNull.Value Then
-                    MsgBox("ابتدا ذخیره کنید سپس دسترسی به " & If(ReceiptUtilities.Company.MuseumName Is Nothing, "موزه", ReceiptUtilities.Company.MuseumName) & "‌ها را تعیین کنید!", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                    MsgBox("ابتدا ذخیره کنید سپس دسترسی به " & If(ReceiptUtilities.Company.MuseumName Is Nothing, "موزه", ReceiptUtilities.Company.MuseumName) & "‌ها را تعیین کنید!", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
                 Else
                     Dim c = New MuseumGrant
                     Dim bytes() As Byte
@@ -128,7 +128,7 @@ Partial Public Class ManagerForm
                 End If
             ElseIf grid.Columns(e.ColumnIndex).Name = MuseumButtonColumn.Name Then
                 If grid.Rows(e.RowIndex).Cells(TeamColumn.Name).Value Is DBNull.Value Then
-                    MsgBox("ابتدا ذخیره کنید سپس دسترسی به " & If(ReceiptUtilities.Company.MuseumName Is Nothing, "موزه", ReceiptUtilities.Company.MuseumName) & "‌ها را تعیین کنید!", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                    MsgBox("ابتدا ذخیره کنید سپس دسترسی به " & If(ReceiptUtilities.Company.MuseumName Is Nothing, "موزه", ReceiptUtilities.Company.MuseumName) & "‌ها را تعیین کنید!", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
                 Else
                     Dim c = New PlaceAccessGrant
                     Dim bytes() As Byte
@@ -193,7 +193,7 @@ Partial Public Class ManagerForm
                 End With
             ElseIf grid.Columns(e.ColumnIndex).Name = ReopenButtonColumn.Name Then
                 If grid.Rows(e.RowIndex).Cells(TeamColumn.Name).Value Is DBNull.Value Then
-                    MsgBox("ابتدا ذخیره کنید سپس ویرایش کنید!", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                    MsgBox("ابتدا ذخیره کنید سپس ویرایش کنید!", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
                 Else
                     My.Forms.AddSubscriber.Close()
                     With My.Forms.AddSubscriber
@@ -207,7 +207,7 @@ Partial Public Class ManagerForm
                 End If
             ElseIf grid.Columns(e.ColumnIndex).Name = ButtonColumn5.Name Then
                 If grid.Rows(e.RowIndex).Cells(TextColumn3.Name).Value Is DBNull.Value Then
-                    MsgBox("ابتدا ذخیره کنید سپس حذف کنید!", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                    MsgBox("ابتدا ذخیره کنید سپس حذف کنید!", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
                 ElseIf AuthenticateUser() Then
                     ' The row bound to the clicked grid row (the table's own index also counts rows
                     ' deleted before). The row is only marked deleted in the table here.
@@ -215,7 +215,7 @@ Partial Public Class ManagerForm
                 End If
             ElseIf grid.Columns(e.ColumnIndex).Name = ActionColumn.Name Then
                 If grid.Rows(e.RowIndex).Cells(OwnerColumn2.Name).Value Is DBNull.Value Then
-                    MsgBox("ابتدا ذخیره کنید سپس تخفیف راویرایش کنید!", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                    MsgBox("ابتدا ذخیره کنید سپس تخفیف راویرایش کنید!", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
                 Else
                     My.Forms.SelectedPlace.Close()
                     With My.Forms.SelectedPlace

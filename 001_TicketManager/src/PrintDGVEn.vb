@@ -87,7 +87,7 @@ Partial Public Class PrintDGVEn
 
             ' Stops before paper selection indexes into an empty list.
             If PrintDoc.PrinterSettings.PaperSizes.Count = 0 Then
-                MsgBox("تنظیمات چاپگر صحیح نیست!", MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                MsgBox("تنظیمات چاپگر صحیح نیست!", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
                 Exit Sub
             End If
 

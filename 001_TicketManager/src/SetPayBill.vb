@@ -189,7 +189,7 @@ Public Class SetPayBill
                     If PayPriceTextBox.Text = "" And DiscountPercentUpDown.Value = 100 Then PayPriceTextBox.Text = 0
 
                     If PayPriceTextBox.Text = "" Then
-                        MsgBox("مبلغ کالا صحیح نیست!", CType(MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading + MsgBoxStyle.Critical + MsgBoxStyle.Question, MsgBoxStyle), "خطا")
+                        MsgBox("مبلغ کالا صحیح نیست!", CType(MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading + MsgBoxStyle.Critical, MsgBoxStyle), "خطا")
                         Exit Sub
                     End If
                     ' Converts back to stored units. For example, 11,000 shown with a count of 10
@@ -276,7 +276,7 @@ Public Class SetPayBill
             End If
 
         Catch ex As Exception
-            MsgBox("تخفیف باید عدد باشد!", CType(MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading + MsgBoxStyle.Critical + MsgBoxStyle.Question, MsgBoxStyle), "خطا")
+            MsgBox("تخفیف باید عدد باشد!", CType(MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading + MsgBoxStyle.Critical, MsgBoxStyle), "خطا")
             sender.Text = 0
         End Try
     End Sub
@@ -290,7 +290,7 @@ Public Class SetPayBill
                 Try
                     tmp = CInt(sender.Text.Replace(",", "").Replace(",", ""))
                     If tmp * DatabaseHelper.ReservedCount > TotalPrice And sender.Name = DiscountTextBox.Name Then
-                        MsgBox("تخفیف باید کمتر از مبلغ کل باشد!", CType(MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading + MsgBoxStyle.Critical + MsgBoxStyle.Question, MsgBoxStyle), "خطا")
+                        MsgBox("تخفیف باید کمتر از مبلغ کل باشد!", CType(MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading + MsgBoxStyle.Critical, MsgBoxStyle), "خطا")
                         sender.Text = 0
                         tmp = 0
                         sender.SelectAll()
@@ -308,7 +308,7 @@ Public Class SetPayBill
                         End If
                     End If
                 Catch ex As Exception
-                    MsgBox("تخفیف باید عدد باشد!", CType(MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading + MsgBoxStyle.Critical + MsgBoxStyle.Question, MsgBoxStyle), "خطا")
+                    MsgBox("تخفیف باید عدد باشد!", CType(MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading + MsgBoxStyle.Critical, MsgBoxStyle), "خطا")
                     sender.Text = 0
                     sender.SelectAll()
                 End Try

@@ -6,14 +6,14 @@ Partial Public Class TicketOfficeForm
     Private Sub SaveInvoice(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CommandButton5.Click
         Try
             If ReceiptUtilities.OrderLines.Count = 0 Then
-                MsgBox("هیچ موردی انتخاب نشده است!", MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                MsgBox("هیچ موردی انتخاب نشده است!", MsgBoxStyle.Critical Or MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.MsgBoxRtlReading, "خطا")
                 Exit Sub
             End If
 
             ' Continue only if the user has the NormalIssuingTicket permission or a category is
             ' selected.
             If (ReceiptUtilities.IsCategoryAllowed("NormalIssuingTicket") OrElse Not (CategoryComboBox.SelectedValue Is Nothing Or CategoryComboBox.SelectedValue Is DBNull.Value Or CategoryComboBox.Text = "")) = False Then
-                MsgBox("اجازه این کار را ندارید!", MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                MsgBox("اجازه این کار را ندارید!", MsgBoxStyle.Critical Or MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.MsgBoxRtlReading, "خطا")
                 Exit Sub
             End If
             Dim SavedItems As New List(Of ReceiptUtilities.OrderLine)
@@ -153,7 +153,7 @@ Partial Public Class TicketOfficeForm
                     Dim Rt As String = DatabaseHelper.SaveOrder(ReceiptUtilities.CurrentInvoice)
                     ' A non-Nothing result is treated as error text and shown to the user.
                     If Rt Is Nothing = False Then
-                        MsgBox(Rt & vbCrLf & "مجدداً تلاش کنید.", MsgBoxStyle.Question Or MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.MsgBoxRtlReading Or MsgBoxStyle.Critical, "خطا")
+                        MsgBox(Rt & vbCrLf & "مجدداً تلاش کنید.", MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.MsgBoxRtlReading Or MsgBoxStyle.Critical, "خطا")
                     End If
                 End If
             ElseIf dr = Windows.Forms.DialogResult.Abort Then

@@ -135,12 +135,12 @@ Partial Public Class ChangeAppset1
                         End If
 
                     Else
-                        Dim Msg As MsgBoxResult = MsgBox("بيانات الدخول خاطئة" & vbCrLf & "يجب ادخال البيانات التي تعمل وتدخل الي النظام", MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "")
+                        Dim Msg As MsgBoxResult = MsgBox("بيانات الدخول خاطئة" & vbCrLf & "يجب ادخال البيانات التي تعمل وتدخل الي النظام", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "")
                     End If
 
                 Catch ex As Exception
 
-                    Dim Msg As MsgBoxResult = MsgBox("يجب ادخال البيانات التي تعمل وتدخل الي النظام", MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "")
+                    Dim Msg As MsgBoxResult = MsgBox("يجب ادخال البيانات التي تعمل وتدخل الي النظام", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "")
                     Dim msg22 As MsgBoxResult = MsgBox("" & ex.ToString)
 
                 End Try

@@ -265,7 +265,7 @@ Module DatabaseHelper
             Catch ex As Exception
                 MessageTitle = "خطا"
                 MessageText = "به سرور وصل نمی‌باشد!"
-                MessageStyle = MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRtlReading
+                MessageStyle = MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRtlReading
                 Return Nothing
             End Try
 
@@ -344,7 +344,7 @@ Module DatabaseHelper
                     ReceiptUtilities.IsPrinting = False
                     MessageTitle = "خطا"
                     MessageText = "به سرور وصل نمی‌باشد!"
-                    MessageStyle = MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRtlReading
+                    MessageStyle = MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRtlReading
                     Return Nothing
                 End Try
                 ReceiptUtilities.IsPrinting = True
@@ -397,7 +397,7 @@ Module DatabaseHelper
                 Catch ex As Exception
                     ReceiptUtilities.IsPrinting = False
                     MessageText = "به سرور وصل نمی‌باشد!"
-                    MessageStyle = MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRtlReading
+                    MessageStyle = MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRtlReading
                     Return Nothing
                 End Try
                 ReceiptUtilities.IsPrinting = True
@@ -466,7 +466,7 @@ Module DatabaseHelper
                     ReceiptUtilities.IsPrinting = False
                     MessageTitle = "خطا"
                     MessageText = "به سرور وصل نمی‌باشد!"
-                    MessageStyle = MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRtlReading
+                    MessageStyle = MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRtlReading
                     Return Nothing
                 End Try
                 ReceiptUtilities.IsPrinting = True
@@ -500,7 +500,7 @@ Module DatabaseHelper
                     ReceiptUtilities.IsPrinting = False
                     MessageTitle = "خطا"
                     MessageText = "به سرور وصل نمی‌باشد!"
-                    MessageStyle = MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRtlReading
+                    MessageStyle = MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRtlReading
                     Return False
                 End Try
                 ReceiptUtilities.IsPrinting = True
@@ -542,7 +542,7 @@ Module DatabaseHelper
                     ReceiptUtilities.IsPrinting = False
                     MessageTitle = "خطا"
                     MessageText = "به سرور وصل نمی‌باشد!"
-                    MessageStyle = MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRtlReading
+                    MessageStyle = MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRtlReading
                     Return False
                 End Try
                 ReceiptUtilities.IsPrinting = True
@@ -607,7 +607,7 @@ Module DatabaseHelper
                     ReceiptUtilities.IsPrinting = False
                     MessageTitle = "خطا"
                     MessageText = "به سرور وصل نمی‌باشد!"
-                    MessageStyle = MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRtlReading
+                    MessageStyle = MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRtlReading
                     Return False
                 End Try
                 ReceiptUtilities.IsPrinting = True
@@ -693,7 +693,7 @@ Optional ByVal reserved As Integer = -1) As DataTable
                     ReceiptUtilities.IsPrinting = False
                     MessageTitle = "خطا"
                     MessageText = "به سرور وصل نمی‌باشد!"
-                    MessageStyle = MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRtlReading
+                    MessageStyle = MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRtlReading
                     Return Nothing
                 End Try
                 ReceiptUtilities.IsPrinting = True
@@ -729,7 +729,7 @@ Optional ByVal reserved As Integer = -1) As DataTable
             MessageText = ""
             Dim tbl As DataTable = CType(ExecuteQuery("SELECT * FROM Settings", True, 30, True, True), DataTable)
             If tbl Is Nothing Then
-                MsgBox(MessageText, MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.MsgBoxRtlReading, "خطا")
+                MsgBox(MessageText, MsgBoxStyle.Critical Or MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.MsgBoxRtlReading, "خطا")
                 Return False
             End If
             For Each y As DataRow In tbl.Rows
@@ -991,7 +991,7 @@ Optional ByVal reserved As Integer = -1) As DataTable
                     ReceiptUtilities.IsPrinting = False
                     MessageTitle = "خطا"
                     MessageText = "به سرور وصل نمی‌باشد!"
-                    MessageStyle = MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRtlReading
+                    MessageStyle = MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRtlReading
                     Return False
                 End Try
                 ReceiptUtilities.IsPrinting = True
@@ -1046,7 +1046,7 @@ Optional ByVal reserved As Integer = -1) As DataTable
 
     Public Sub ShowError(ByVal ex As Exception)
         If ex.Message.Contains("Timeout expired") Then
-            MessageStyle = MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRtlReading
+            MessageStyle = MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRtlReading
             MessageText = ServiceError.Timeout.ToString
         Else
             MessageStyle = MsgBoxStyle.Exclamation
@@ -1100,7 +1100,7 @@ Optional ByVal reserved As Integer = -1) As DataTable
                     ReceiptUtilities.IsPrinting = False
                     MessageTitle = "خطا"
                     MessageText = "به سرور وصل نمی‌باشد!"
-                    MessageStyle = MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRtlReading
+                    MessageStyle = MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRtlReading
                     Return False
                 End Try
                 ReceiptUtilities.IsPrinting = True

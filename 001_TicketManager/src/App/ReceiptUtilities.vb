@@ -866,10 +866,10 @@ Module ReceiptUtilities
         ' other error keeps its own text. The style and text are stored in DatabaseHelper for
         ' display.
         If ex.Message.Contains("Timeout expired") Then
-            DatabaseHelper.MessageStyle = MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.MsgBoxRtlReading
+            DatabaseHelper.MessageStyle = MsgBoxStyle.Critical Or MsgBoxStyle.MsgBoxRtlReading
             DatabaseHelper.MessageText = ServiceError.Timeout.ToString()
         ElseIf ex.Message.Contains("server was not found") Or ex.Message.Contains("transport-level") Then
-            DatabaseHelper.MessageStyle = MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.MsgBoxRtlReading
+            DatabaseHelper.MessageStyle = MsgBoxStyle.Critical Or MsgBoxStyle.MsgBoxRtlReading
             DatabaseHelper.MessageText = ServiceError.ConnectionFailed.ToString()
         Else
             DatabaseHelper.MessageStyle = MsgBoxStyle.Exclamation
