@@ -176,10 +176,7 @@ Partial Public Class ChangeAppset1
                 Counter += 1
             End While
 
-            Dim ConnectionString As String = "" _
-            & "Data Source=" & ConnectXMLFile.DataSource _
-            & ";User ID=" & ConnectXMLFile.UserID _
-            & ";Password=" & ConnectXMLFile.Password
+            Dim ConnectionString As String = (New SqlConnectionStringBuilder With {.DataSource = ConnectXMLFile.DataSource, .UserID = ConnectXMLFile.UserID, .Password = ConnectXMLFile.Password}).ConnectionString
 
             Dim Connection As New SqlConnection(ConnectionString)
             Using Connection

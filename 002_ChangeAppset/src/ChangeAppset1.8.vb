@@ -13,7 +13,7 @@ Partial Public Class ChangeAppset1
     Private Sub CreateDatabase(bodyp As String, scsb1 As SqlConnectionStringBuilder, failedMsg As String)
 
         Dim query As String = ""
-        Dim faConn As New SqlClient.SqlConnection("Data Source=" + scsb1.DataSource + ";Initial Catalog=" + scsb1.InitialCatalog + ";User ID=" + scsb1.UserID + ";Password=" + scsb1.Password)
+        Dim faConn As New SqlClient.SqlConnection(scsb1.ConnectionString)
         ' Doubling "]" keeps the name valid inside the [ ] delimiters used in every statement
         ' below.
         Dim catalog As String = scsb1.InitialCatalog.Replace("]", "]]")
@@ -71,7 +71,7 @@ Partial Public Class ChangeAppset1
     ''' accepted. Any failure returns False.
     ''' </summary>
     Private Function TestConnection(ByVal scsb1 As SqlConnectionStringBuilder) As Boolean
-        Dim faConn As New SqlClient.SqlConnection("Data Source=" + scsb1.DataSource + ";User ID=" + scsb1.UserID + ";Password=" + scsb1.Password)
+        Dim faConn As New SqlClient.SqlConnection((New SqlConnectionStringBuilder With {.DataSource = scsb1.DataSource, .UserID = scsb1.UserID, .Password = scsb1.Password}).ConnectionString)
         Try
             Try
                 faConn.Open()
@@ -88,7 +88,7 @@ Partial Public Class ChangeAppset1
     ''' This also fails when the named database is missing or the login cannot open it.
     ''' </summary>
     Private Function TestConnectionWithCatalog(ByVal scsb1 As SqlConnectionStringBuilder) As Boolean
-        Dim faConn As New SqlClient.SqlConnection("Data Source=" + scsb1.DataSource + ";Initial Catalog=" + scsb1.InitialCatalog + ";User ID=" + scsb1.UserID + ";Password=" + scsb1.Password)
+        Dim faConn As New SqlClient.SqlConnection(scsb1.ConnectionString)
         Try
             Try
                 faConn.Open()
