@@ -426,6 +426,9 @@ Partial Public Class PrintDGVEn
 
         g2 = Graphics.FromImage(b2)
         g2.DrawImage(b1, New Rectangle(0, 0, width, height), New Rectangle(0, height, width, height), GraphicsUnit.Pixel)
+        g2.Dispose()
+        g1.Dispose()
+        b1.Dispose()
         Return b2
     End Function
 
@@ -448,6 +451,7 @@ Partial Public Class PrintDGVEn
 
         Dim stream As New System.IO.MemoryStream
         barcode.drawBarcode(stream)
+        stream.Position = 0
 
         Dim image1 As Image = Image.FromStream(stream)
         Dim bitmap1 As New Bitmap(image1.Width, height)
@@ -459,7 +463,9 @@ Partial Public Class PrintDGVEn
             New Rectangle(0, 0, image1.Width, height), _
             New Rectangle(0, height, image1.Width, height), _
             GraphicsUnit.Pixel)
-
+        graphic1.Dispose()
+        image1.Dispose()
+        stream.Dispose()
 
         Return bitmap1
     End Function
