@@ -1,4 +1,4 @@
-' ChangeAppset (issue 12), driven through its form's buttons: the settings file chosen and converted
+' ChangeAppset, driven through its form's buttons: the settings file chosen and converted
 ' both ways, the setup scripts beside the program, and a database restored from a chosen backup.
 Imports System.IO
 

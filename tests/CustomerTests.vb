@@ -1,4 +1,4 @@
-' Customers (issue 9): AddCustomer, SelectCustomer and SelectFactures reached the program's way,
+' Customers: AddCustomer, SelectCustomer and SelectFactures reached the program's way,
 ' from the booth (clerk 2222) and the manager's customers tab (3333); rows are read back from PostgreSQL.
 Imports System.Reflection
 Imports App

@@ -1,4 +1,4 @@
-' Gate check (issue 5): the gate user (1111) logs in, ConductorForm opens as the role's first page,
+' Gate check: the gate user (1111) logs in, ConductorForm opens as the role's first page,
 ' and ticket codes go in as the receipt prints them (a sale saved and printed by the booth's
 ' DatabaseHelper.SaveOrder). The gate's museum is chosen in the same form and kept in Appett.ASI.
 Imports App

@@ -1,4 +1,4 @@
-' Manager screen administration (issue 10): users, role permissions, booths, kiosks, customer
+' Manager screen administration: users, role permissions, booths, kiosks, customer
 ' categories and their museum discounts, museums, provinces and countries, partners, customers,
 ' receipt settings and this PC's booth. Each test starts the program as Main does, logs in as the
 ' sample manager (3333) and drives ManagerForm and its dialogs, then reads the database back.

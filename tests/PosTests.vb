@@ -1,4 +1,4 @@
-' Card payment (issue 7): the booth clerk (2222) sells the entrance museum and pays in SetPayBill
+' Card payment: the booth clerk (2222) sells the entrance museum and pays in SetPayBill
 ' with the card button; POS.POS/SamanPOS talk over TCP to the terminal stand-in (stubs/Terminal,
 ' built and started here on the POSIP port 17000), which approves or declines from the amount.
 Imports System.IO

@@ -1,4 +1,4 @@
-' Manager screen reports (issue 11): sales search and totals, ticket details and refund approval with
+' Manager screen reports: sales search and totals, ticket details and refund approval with
 ' its letter, charts, CSV export, the printed report, backup and restore. Each test starts the
 ' program as Main does, logs in as the sample manager (3333) and works over sales saved through the
 ' booth's own save path (DatabaseHelper.SaveFacture).

@@ -1,4 +1,4 @@
-' Booth sales paid in cash (issue 6, job 3): the booth clerk (2222) chooses museums and confirms;
+' Booth sales paid in cash: the booth clerk (2222) chooses museums and confirms;
 ' SetPayBill settles in cash, DatabaseHelper.SaveOrder saves through SaveFacture and prints the
 ' receipts (PrintDGV in Persian, PrintDGVEn for a foreign sale) to the CUPS PDF queue. Receipts are
 ' read back with pdftotext and pdftoppm, their barcodes with ZXing.

@@ -1,4 +1,4 @@
-' What a user can see and reach on the screens at 1024x768 (issues 17, 25 and 28): the booth's side
+' What a user can see and reach on the screens at 1024x768: the booth's side
 ' panel, a reporter's first tab, the settings tab's numbers and the manager's dialogs (the ticket
 ' details among them). Each test starts the program as a user does (TestSupport.StartAs) over a fresh
 ' database.
