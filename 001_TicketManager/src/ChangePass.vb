@@ -34,35 +34,35 @@ Public Class ChangePass
         Try
             DatabaseHelper.ReservedFlag = True
             If OldPasswordBox.Text.Replace(" ", "") = "" And ReceiptUtilities.CurrentService.AllowedIds <> "Full" And PassWord = True Then
-                MsgBox("لطفاً کلمه عبور قدیم را وارد کنید!", 48 + 524288 + 1048576, "خطا") : Exit Sub
+                MsgBox("لطفاً کلمه عبور قدیم را وارد کنید!", MsgBoxStyle.Exclamation + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا") : Exit Sub
             End If
             If NewPasswordBox.Text.Replace(" ", "") = "" Then
-                MsgBox("لطفاً کلمه عبور  جدید را وارد کنید!", 48 + 524288 + 1048576, "خطا") : Exit Sub
+                MsgBox("لطفاً کلمه عبور  جدید را وارد کنید!", MsgBoxStyle.Exclamation + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا") : Exit Sub
             End If
             If RepeatPasswordBox.Text.Replace(" ", "") = "" Then
-                MsgBox("لطفاً کلمه عبور جدید را مجدداً وارد کنید!", 48 + 524288 + 1048576, "خطا") : Exit Sub
+                MsgBox("لطفاً کلمه عبور جدید را مجدداً وارد کنید!", MsgBoxStyle.Exclamation + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا") : Exit Sub
             End If
 
             If RepeatPasswordBox.Text <> NewPasswordBox.Text Then
-                MsgBox("تکرار کلمه عبور صحیح نیست!", 48 + 524288 + 1048576, "خطا") : Exit Sub
+                MsgBox("تکرار کلمه عبور صحیح نیست!", MsgBoxStyle.Exclamation + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا") : Exit Sub
             End If
 
             If ReceiptUtilities.CurrentService.AllowedIds = "Full" Or PassWord = False Then
                 If DatabaseHelper.UpdateUserPassword(NewPasswordBox.Text, UserID, RollComboBox.SelectedValue) Then
-                    MsgBox("تغییرات با موفقیت ذخیره گردید.", 524288 + 1048576, "ثبت") : Me.Close()
+                    MsgBox("تغییرات با موفقیت ذخیره گردید.", MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "ثبت") : Me.Close()
                 Else
-                    MsgBox("ثبت نشد!", 48 + 524288 + 1048576, "خطا")
+                    MsgBox("ثبت نشد!", MsgBoxStyle.Exclamation + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
                 End If
             Else
                 Dim SQLDT As DataTable = DatabaseHelper.GetUserByPassword(OldPasswordBox.Text, RollComboBox.SelectedValue)
                 If SQLDT.Rows.Count > 0 AndAlso SQLDT.Select("UserID=" & UserID).Length > 0 Then
                     If DatabaseHelper.UpdateUserPassword(NewPasswordBox.Text, UserID, RollComboBox.SelectedValue) Then
-                        Me.Close() : MsgBox("تغییرات با موفقیت ذخیره گردید.", 524288 + 1048576, "ثبت")
+                        Me.Close() : MsgBox("تغییرات با موفقیت ذخیره گردید.", MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "ثبت")
                     Else
-                        MsgBox("ثبت نشد!", 48 + 524288 + 1048576, "خطا")
+                        MsgBox("ثبت نشد!", MsgBoxStyle.Exclamation + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
                     End If
                 Else
-                    MsgBox("نام کاربری یا کلمه عبور اشتباه است!", 48 + 524288 + 1048576, "خطا")
+                    MsgBox("نام کاربری یا کلمه عبور اشتباه است!", MsgBoxStyle.Exclamation + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
                 End If
             End If
             If p1 IsNot Nothing AndAlso p1.HasExited = False Then
