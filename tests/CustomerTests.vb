@@ -125,7 +125,7 @@ Public Class CustomerTests
                  StartAs(3, "3333")
                  Try
                      Dim mf = Forms.ManagerForm
-                     mf.MainTabs.SelectedTab = mf.SummaryTabPage
+                     mf.MainTabs.SelectedTab = mf.Tab_Customer
                      Using d As New Dialogs(Later(Sub(f)
                                                 Dim a = DirectCast(f, AddCustomer)
                                                 loaded = a.Text & "|" & a.FirstNameTextBox.Text & "|" & a.MobileTextBox.Text & "|" & a.DiscountNumeric.Value & "|" & a.TelNumbersGrid.RowCount
@@ -133,8 +133,8 @@ Public Class CustomerTests
                                                 Raise(a.TelNumbersGrid, "OnCellContentClick", New DataGridViewCellEventArgs(a.DeleteButtonColumn.Index, 0))
                                                 a.SaveButton.PerformClick()
                                             End Sub))
-                         Dim row = mf.AttachmentGrid.Rows.Cast(Of DataGridViewRow)().First(Function(r) CInt(r.Cells(mf.CustomerCodeColumn.Index).Value) = 1).Index
-                         Raise(mf.AttachmentGrid, "OnCellContentClick", New DataGridViewCellEventArgs(mf.EditCustomerButtonColumn.Index, row))
+                         Dim row = mf.DGV_Customer.Rows.Cast(Of DataGridViewRow)().First(Function(r) CInt(r.Cells(mf.CustomerCodeColumn.Index).Value) = 1).Index
+                         Raise(mf.DGV_Customer, "OnCellContentClick", New DataGridViewCellEventArgs(mf.EditCustomerButtonColumn.Index, row))
                          Assert.Equal({"AddCustomer", "با موفقیت ثبت شد."}, d.Shown)
                      End Using
                  Finally

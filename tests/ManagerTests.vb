@@ -129,22 +129,22 @@ Public Class ManagerTests
         Dim mf = StartAsManager(reset:=False)
         OnUi(Sub()
                  ' The last row is the blank one kept for a new user.
-                 Assert.Equal({"کنترل‌چی", "فروشنده", "مدیر", ""}, Table(mf.AttachmentsGrid).Rows.Cast(Of DataRow).Select(Function(r) r("FullName").ToString))
+                 Assert.Equal({"کنترل‌چی", "فروشنده", "مدیر", ""}, Table(mf.DGVUser).Rows.Cast(Of DataRow).Select(Function(r) r("FullName").ToString))
                  For Each t As TabPage In mf.MainTabs.TabPages
                      mf.MainTabs.SelectedTab = t
                  Next
-                 Assert.Equal("باجه ۱", mf.HistoryGrid.Rows(0).Cells(mf.NoteColumn.Index).Value)
-                 Assert.Equal("کیوسک", mf.EntriesGrid.Rows(0).Cells(mf.VersionColumn.Index).Value)
-                 Assert.Equal("دانشجو", mf.CustomerCategoriesGrid.Rows(0).Cells(mf.CreatedColumn.Index).Value)
-                 Assert.Equal("موزه ملی", mf.ItemsGrid.Rows(0).Cells(mf.DepartmentColumn.Index).Value)
-                 Assert.Equal("تهران", mf.DataGridView1.Rows(0).Cells(mf.CategoryColumn.Index).Value)
-                 Assert.Equal("IR", mf.CountriesGrid.Rows(0).Cells(mf.CreatedColumn2.Index).Value)
+                 Assert.Equal("باجه ۱", mf.DGVTicketbooth.Rows(0).Cells(mf.TopicColTicketbooths.Index).Value)
+                 Assert.Equal("کیوسک", mf.DGVKiosk.Rows(0).Cells(mf.InstanceNameKioskCol.Index).Value)
+                 Assert.Equal("دانشجو", mf.CustomerCategoriesGrid.Rows(0).Cells(mf.TopicColCustomerCategory.Index).Value)
+                 Assert.Equal("موزه ملی", mf.DGVMuseum.Rows(0).Cells(mf.TopicColMuseum.Index).Value)
+                 Assert.Equal("تهران", mf.DGVProvince.Rows(0).Cells(mf.TopicColProvince.Index).Value)
+                 Assert.Equal("IR", mf.CountriesGrid.Rows(0).Cells(mf.AbbCol.Index).Value)
                  Assert.Equal("همکار", mf.PartnerCompaniesGrid.Rows(0).Cells(mf.TitleColumn.Index).Value)
-                 Assert.Equal("0912", mf.AttachmentGrid.Rows(0).Cells(mf.MobileColumn.Index).Value)
+                 Assert.Equal("0912", mf.DGV_Customer.Rows(0).Cells(mf.MobileColumn.Index).Value)
                  ' The customer screens open from their button cells.
                  Using d As New Dialogs()
-                     ClickCell(mf.AttachmentGrid, mf.EditCustomerButtonColumn, 0)
-                     ClickCell(mf.AttachmentGrid, mf.FacturesButtonColumn, 0)
+                     ClickCell(mf.DGV_Customer, mf.EditCustomerButtonColumn, 0)
+                     ClickCell(mf.DGV_Customer, mf.FacturesButtonColumn, 0)
                      Assert.Equal({"AddCustomer", "SelectFactures"}, d.Shown)
                  End Using
              End Sub)
@@ -155,22 +155,22 @@ Public Class ManagerTests
         Dim mf = StartAsManager()
         OnUi(Sub()
                  ' Typed into the blank last row; a role picked in its list without a name is refused at saving.
-                 PickInList(mf.AttachmentsGrid, mf.ComboColumn1, 3, "باجه فروش")
+                 PickInList(mf.DGVUser, mf.RollIDCol, 3, "باجه فروش")
                  Using d As New Dialogs()
-                     mf.DeleteButton2.PerformClick()
+                     mf.SaveUsers.PerformClick()
                      Assert.Equal({"نام کامل را وارد کنید!"}, d.Shown)
                  End Using
                  ' The name is typed into the cell clicked after the pick.
-                 ClickAt(mf.AttachmentsGrid, mf.TextColumn4.Index, 3)
-                 TypeCell(mf.AttachmentsGrid, mf.AttachmentsGrid.CurrentCell.OwningColumn, 3, "فروشنده دوم")
+                 ClickAt(mf.DGVUser, mf.FullNameCol.Index, 3)
+                 TypeCell(mf.DGVUser, mf.DGVUser.CurrentCell.OwningColumn, 3, "فروشنده دوم")
                  Using d As New Dialogs()
-                     mf.DeleteButton2.PerformClick()
+                     mf.SaveUsers.PerformClick()
                      Assert.Equal({"تغییرات با موفقیت ثبت شد."}, d.Shown)
                  End Using
              End Sub)
         Assert.Equal("4|2", Psql("SELECT ""UserID"",""RollID"" FROM ""Users"" WHERE ""FullName""='فروشنده دوم'"))
         mf = StartAsManager(reset:=False)
-        OnUi(Sub() Assert.Equal(3, RowOf(mf.AttachmentsGrid, mf.TextColumn4, "فروشنده دوم")))
+        OnUi(Sub() Assert.Equal(3, RowOf(mf.DGVUser, mf.FullNameCol, "فروشنده دوم")))
     End Sub
 
     <Fact>
@@ -184,7 +184,7 @@ Public Class ManagerTests
                                                      c.RepeatPasswordBox.Text = "5555"
                                                      c.BeginInvoke(Sub() c.SaveButton.PerformClick())
                                                  End Sub)
-                     ClickCell(mf.AttachmentsGrid, mf.ButtonColumn6, RowOf(mf.AttachmentsGrid, mf.TextColumn3, 2))
+                     ClickCell(mf.DGVUser, mf.EditCol, RowOf(mf.DGVUser, mf.PersonalIDCol, 2))
                      Assert.Equal({"Login", "ChangePass", "تغییرات با موفقیت ذخیره گردید."}, d.Shown)
                  End Using
              End Sub)
@@ -203,16 +203,16 @@ Public Class ManagerTests
                                             Assert.Equal({True, False}, p.PlaceGrid.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(p.SelectColumn.Index).FormattedValue))
                                             Tick(1, 2)(f)
                                         End Sub)
-                     ClickCell(mf.AttachmentsGrid, mf.ButtonColumn4, RowOf(mf.AttachmentsGrid, mf.TextColumn3, 2))
+                     ClickCell(mf.DGVUser, mf.AccessCol, RowOf(mf.DGVUser, mf.PersonalIDCol, 2))
                  End Using
                  ' User 1 by selecting its row and pressing Delete, then user 3 by its delete button.
-                 ClickAt(mf.AttachmentsGrid, -1, RowOf(mf.AttachmentsGrid, mf.TextColumn3, 1))
-                 PressKey(mf.AttachmentsGrid, Keys.Delete)
+                 ClickAt(mf.DGVUser, -1, RowOf(mf.DGVUser, mf.PersonalIDCol, 1))
+                 PressKey(mf.DGVUser, Keys.Delete)
                  Using New Dialogs(Login())
-                     ClickCell(mf.AttachmentsGrid, mf.ButtonColumn5, RowOf(mf.AttachmentsGrid, mf.TextColumn3, 3))
+                     ClickCell(mf.DGVUser, mf.DelCol, RowOf(mf.DGVUser, mf.PersonalIDCol, 3))
                  End Using
                  Using New Dialogs()
-                     mf.DeleteButton2.PerformClick()
+                     mf.SaveUsers.PerformClick()
                  End Using
              End Sub)
         Assert.Equal("2|\x0102", Psql("SELECT ""UserID"",""PlaceAccessIDs"" FROM ""Users"" ORDER BY 1"))
@@ -223,10 +223,10 @@ Public Class ManagerTests
         Dim mf = StartAsManager()
         OnUi(Sub()
                  mf.RollComboBox.SelectedValue = CByte(3)
-                 Assert.True(mf.ItemsGrid2.Visible)
-                 Dim kiosks = RowOf(mf.ItemsGrid2, mf.ItemIdColumn, 5)
-                 Assert.Equal(True, mf.ItemsGrid2.Rows(kiosks).Cells(mf.ResolvedColumn2.Index).Value)
-                 mf.ItemsGrid2.Rows(kiosks).Cells(mf.ResolvedColumn2.Index).Value = False
+                 Assert.True(mf.DGVRollAccess.Visible)
+                 Dim kiosks = RowOf(mf.DGVRollAccess, mf.ItemIdColumn, 5)
+                 Assert.Equal(True, mf.DGVRollAccess.Rows(kiosks).Cells(mf.SelectCol.Index).Value)
+                 mf.DGVRollAccess.Rows(kiosks).Cells(mf.SelectCol.Index).Value = False
                  Using New Dialogs(Login())
                      mf.RollButton.PerformClick()
                  End Using
@@ -235,7 +235,7 @@ Public Class ManagerTests
         Assert.Equal(",2,3,4,6,7,8,9,10,11,12,13,14,15,16,17,18,", Psql("SELECT ""ItemIDs"" FROM ""Rolls"" WHERE ""RollID""=3"))
         mf = StartAsManager(reset:=False)
         OnUi(Sub()
-                 Assert.DoesNotContain(mf.DetailsTab, mf.MainTabs.TabPages.Cast(Of TabPage))
+                 Assert.DoesNotContain(mf.TabKiosk, mf.MainTabs.TabPages.Cast(Of TabPage))
                  Assert.Contains(mf.MuseumTab, mf.MainTabs.TabPages.Cast(Of TabPage))
              End Sub)
     End Sub
@@ -244,22 +244,22 @@ Public Class ManagerTests
     Public Sub BoothIsAddedWithItsCategoriesAndMuseums()
         Dim mf = StartAsManager()
         OnUi(Sub()
-                 mf.MainTabs.SelectedTab = mf.DetailsTab2
-                 ClickAt(mf.HistoryGrid, mf.CheckColumn1.Index, 1)
-                 TypeCell(mf.HistoryGrid, mf.NoteColumn, 1, "باجه ۲")
-                 TypeCell(mf.HistoryGrid, mf.DateColumn, 1, "در شمالی")
+                 mf.MainTabs.SelectedTab = mf.TabTicketBooth
+                 ClickAt(mf.DGVTicketbooth, mf.ActiveColTicketbooths.Index, 1)
+                 TypeCell(mf.DGVTicketbooth, mf.TopicColTicketbooths, 1, "باجه ۲")
+                 TypeCell(mf.DGVTicketbooth, mf.PlaceColTicketbooths, 1, "در شمالی")
                  Using New Dialogs()
-                     mf.CloseButton.PerformClick()
+                     mf.SaveTicketbooths.PerformClick()
                  End Using
-                 Dim row = RowOf(mf.HistoryGrid, mf.NoteColumn, "باجه ۲")
+                 Dim row = RowOf(mf.DGVTicketbooth, mf.TopicColTicketbooths, "باجه ۲")
                  Using New Dialogs(Tick(1))
-                     ClickCell(mf.HistoryGrid, mf.ButtonColumn1, row)
+                     ClickCell(mf.DGVTicketbooth, mf.CustomerCategoriesCol_, row)
                  End Using
                  Using New Dialogs(Tick(1))
-                     ClickCell(mf.HistoryGrid, mf.ButtonColumn2, row)
+                     ClickCell(mf.DGVTicketbooth, mf.MuseumCol_, row)
                  End Using
                  Using New Dialogs()
-                     mf.CloseButton.PerformClick()
+                     mf.SaveTicketbooths.PerformClick()
                  End Using
              End Sub)
         Assert.Equal("در شمالی|1|\x01|\x01", Psql("SELECT ""Place"",""Active"",""CustomerCategoryIDs"",""MuseumIDs"" FROM ""Ticketbooths"" WHERE ""TicketboothID""=2"))
@@ -269,11 +269,11 @@ Public Class ManagerTests
     Public Sub KioskIsAddedEditedThroughAddSubscriberAndABadIpIsRefused()
         Dim mf = StartAsManager()
         OnUi(Sub()
-                 mf.MainTabs.SelectedTab = mf.DetailsTab
-                 TypeCell(mf.EntriesGrid, mf.VersionColumn, 0, "کیوسک")
-                 TypeCell(mf.EntriesGrid, mf.LastResponseColumn, 0, "PC1")
-                 TypeCell(mf.EntriesGrid, mf.ClosedAtColumn, 0, "127.0.0.1")
-                 Assert.Equal({"قالب وارد شده برای IP صحیح نمی‌باشد!"}, TypeCell(mf.EntriesGrid, mf.ClosedAtColumn, 0, "10.0.1"))
+                 mf.MainTabs.SelectedTab = mf.TabKiosk
+                 TypeCell(mf.DGVKiosk, mf.InstanceNameKioskCol, 0, "کیوسک")
+                 TypeCell(mf.DGVKiosk, mf.PC_NameCol, 0, "PC1")
+                 TypeCell(mf.DGVKiosk, mf.IPCol, 0, "127.0.0.1")
+                 Assert.Equal({"قالب وارد شده برای IP صحیح نمی‌باشد!"}, TypeCell(mf.DGVKiosk, mf.IPCol, 0, "10.0.1"))
                  Using New Dialogs()
                      mf.KiosksButton.PerformClick()
                  End Using
@@ -288,9 +288,9 @@ Public Class ManagerTests
                                             ' Clicked once this answer has returned, so its message box is answered too.
                                             k.BeginInvoke(Sub() k.SaveButt.PerformClick())
                                         End Sub)
-                     ClickCell(mf.EntriesGrid, mf.ReopenButtonColumn, 0)
+                     ClickCell(mf.DGVKiosk, mf.EditColKiosk, 0)
                  End Using
-                 Assert.Equal("کیوسک ورودی", mf.EntriesGrid.Rows(0).Cells(mf.VersionColumn.Index).Value)
+                 Assert.Equal("کیوسک ورودی", mf.DGVKiosk.Rows(0).Cells(mf.InstanceNameKioskCol.Index).Value)
              End Sub)
         Assert.Equal("کیوسک ورودی|10.0.0.2", Psql("SELECT ""InstanceName"",""IP"" FROM ""Kiosks"""))
     End Sub
@@ -300,10 +300,10 @@ Public Class ManagerTests
         Dim mf = StartAsManager()
         OnUi(Sub()
                  mf.MainTabs.SelectedTab = mf.CustomerCategoryTab
-                 Assert.Equal({"درصد باید مثبت باشد!"}, TypeCell(mf.CustomerCategoriesGrid, mf.UpdatedColumn, 0, "-5"))
-                 ClickAt(mf.CustomerCategoriesGrid, mf.ResolvedColumn.Index, 1)
-                 TypeCell(mf.CustomerCategoriesGrid, mf.CreatedColumn, 1, "سرباز")
-                 TypeCell(mf.CustomerCategoriesGrid, mf.UpdatedColumn, 1, "10")
+                 Assert.Equal({"درصد باید مثبت باشد!"}, TypeCell(mf.CustomerCategoriesGrid, mf.DiscountPerColCustomerCategoryID, 0, "-5"))
+                 ClickAt(mf.CustomerCategoriesGrid, mf.ActiveColCustomerCategoryID.Index, 1)
+                 TypeCell(mf.CustomerCategoriesGrid, mf.TopicColCustomerCategory, 1, "سرباز")
+                 TypeCell(mf.CustomerCategoriesGrid, mf.DiscountPerColCustomerCategoryID, 1, "10")
                  Using New Dialogs()
                      mf.CustomerCategoriesButton.PerformClick()
                  End Using
@@ -318,7 +318,7 @@ Public Class ManagerTests
                                                 p.SaveButton.PerformClick()
                                             Next
                                         End Sub)
-                     ClickCell(mf.CustomerCategoriesGrid, mf.ActionColumn, RowOf(mf.CustomerCategoriesGrid, mf.CreatedColumn, "سرباز"))
+                     ClickCell(mf.CustomerCategoriesGrid, mf.EditMuseumCol, RowOf(mf.CustomerCategoriesGrid, mf.TopicColCustomerCategory, "سرباز"))
                      Assert.Equal({"SelectedPlace", "تخفیف باید از مبلغ کمتر باشد!", "با موفقیت ثبت شد."}, d.Shown)
                  End Using
              End Sub)
@@ -331,10 +331,10 @@ Public Class ManagerTests
         Dim mf = StartAsManager()
         OnUi(Sub()
                  mf.MainTabs.SelectedTab = mf.MuseumTab
-                 Assert.Equal({"مبلغ باید مثبت باشد!"}, TypeCell(mf.ItemsGrid, mf.EstimateColumn2, 0, "-1"))
+                 Assert.Equal({"مبلغ باید مثبت باشد!"}, TypeCell(mf.DGVMuseum, mf.PriceColMuseum, 0, "-1"))
                  ' The image cell takes a PNG from the file dialog and stamps LastUpdate; the grid saves it.
                  Using New Dialogs(Choose(Png()))
-                     GetType(DataGridView).GetMethod("OnCellContentDoubleClick", Hidden).Invoke(mf.ItemsGrid, {New DataGridViewCellEventArgs(mf.AvatarColumn.Index, 0)})
+                     GetType(DataGridView).GetMethod("OnCellContentDoubleClick", Hidden).Invoke(mf.DGVMuseum, {New DataGridViewCellEventArgs(mf.ImageColMuseum.Index, 0)})
                  End Using
                  Using New Dialogs()
                      mf.MuseumsButton.PerformClick()
@@ -352,15 +352,15 @@ Public Class ManagerTests
                                         End Sub, Press("No"))
                      mf.AddMuseumButton.PerformClick()
                  End Using
-                 Dim row = RowOf(mf.ItemsGrid, mf.DepartmentColumn, "کاخ")
-                 Assert.NotNull(mf.ItemsGrid.Rows(row).Cells(mf.AvatarColumn.Index).FormattedValue)
+                 Dim row = RowOf(mf.DGVMuseum, mf.TopicColMuseum, "کاخ")
+                 Assert.NotNull(mf.DGVMuseum.Rows(row).Cells(mf.ImageColMuseum.Index).FormattedValue)
                  Using New Dialogs(Sub(f)
                                        Dim m = CType(f, AddMuseum)
                                        Assert.Equal("300,000", m.PriceTextBox.Text)
                                        m.PriceTextBox.Text = "350000"
                                        m.BeginInvoke(Sub() m.SaveButton.PerformClick())
                                    End Sub)
-                     ClickCell(mf.ItemsGrid, mf.DetailsColumn, row)
+                     ClickCell(mf.DGVMuseum, mf.EditColMuseum, row)
                  End Using
              End Sub)
         Assert.Equal("500000|t|t", Psql("SELECT ""Price"",""Image"" IS NOT NULL,""LastUpdate""<>'140001010000' FROM ""Museums"" WHERE ""MuseumID""=1"))
@@ -372,26 +372,26 @@ Public Class ManagerTests
         ResetDatabase("UsePartnersCategories=True")
         Dim mf = StartAsManager(reset:=False)
         OnUi(Sub()
-                 mf.MainTabs.SelectedTab = mf.AdvancedSettingsTab
+                 mf.MainTabs.SelectedTab = mf.TabProvinceCountry
                  ' A province without its code is refused; its code and a province typed into the blank
                  ' row below it afterwards are both stored by the next save.
-                 TypeCell(mf.DataGridView1, mf.CategoryColumn, 0, "تهران")
+                 TypeCell(mf.DGVProvince, mf.TopicColProvince, 0, "تهران")
                  Using d As New Dialogs()
-                     mf.Button3.PerformClick()
+                     mf.SaveProvince.PerformClick()
                      Assert.Equal({"خطا در ثبت تغییرات!"}, d.Shown)
                  End Using
-                 TypeCell(mf.DataGridView1, mf.RequesterColumn, 0, "1")
-                 TypeCell(mf.DataGridView1, mf.RequesterColumn, 1, "2")
-                 TypeCell(mf.DataGridView1, mf.CategoryColumn, 1, "فارس")
+                 TypeCell(mf.DGVProvince, mf.ProvinceIDCol, 0, "1")
+                 TypeCell(mf.DGVProvince, mf.ProvinceIDCol, 1, "2")
+                 TypeCell(mf.DGVProvince, mf.TopicColProvince, 1, "فارس")
                  TypeCell(mf.CountriesGrid, mf.TicketIdColumn, 0, "1")
                  TypeCell(mf.CountriesGrid, mf.SubjectColumn, 0, "ایران")
-                 TypeCell(mf.CountriesGrid, mf.CreatedColumn2, 0, "IR")
+                 TypeCell(mf.CountriesGrid, mf.AbbCol, 0, "IR")
                  Using d As New Dialogs()
-                     mf.Button3.PerformClick()
-                     mf.Button4.PerformClick()
-                     mf.MainTabs.SelectedTab = mf.DetailsTabPage
+                     mf.SaveProvince.PerformClick()
+                     mf.SaveCountry.PerformClick()
+                     mf.MainTabs.SelectedTab = mf.TabPartnerCompany
                      TypeCell(mf.PartnerCompaniesGrid, mf.TitleColumn, 0, "همکار")
-                     mf.ConfirmButton.PerformClick()
+                     mf.SavePartnerCompanyButt.PerformClick()
                      Assert.Equal(Enumerable.Repeat("تغییرات با موفقیت ثبت شد.", 3), d.Shown)
                  End Using
              End Sub)
@@ -403,21 +403,21 @@ Public Class ManagerTests
         Dim mf = StartAsManager()
         OnUi(Sub()
                  mf.MainTabs.SelectedTab = mf.GeneralSettingsTab
-                 mf.TitleTextBox.Text = "موزه‌های ملی" : mf.DescriptionTextBox.Text = "National Museums"
-                 mf.EmailTextBox.Text = "museum.ir" : mf.DescriptionTextBox3.Text = "info@museum.ir"
-                 mf.NoteTextBox2.Text = "خوش آمدید" : mf.ReferenceTextBox.Text = "بدرود"
-                 mf.EstimateUpDown.Value = 8 : mf.StartMinuteUpDown.Value = 30 : mf.EndHourUpDown.Value = 17 : mf.EndMinuteUpDown2.Value = 45
-                 mf.ClosedRadioButton2.Checked = True : mf.ActiveCheckBox.Checked = True : mf.OpenRadioButton.Checked = True
-                 mf.MinCountUpDown.Value = 7 : mf.PageSizeUpDown.Value = 15
-                 mf.FirstPictureBox.Image = New Bitmap(8, 8)
+                 mf.StoreNameTxt.Text = "موزه‌های ملی" : mf.StoreName_EnTxt.Text = "National Museums"
+                 mf.MainDepartmentTopicTxt.Text = "museum.ir" : mf.MainDepartmentTopicTxt_En.Text = "info@museum.ir"
+                 mf.HeaderTxt.Text = "خوش آمدید" : mf.FishMessageTxt.Text = "بدرود"
+                 mf.NUDInitialHour.Value = 8 : mf.NUDInitialMin.Value = 30 : mf.NUDFinalHour.Value = 17 : mf.NUDFinalMin.Value = 45
+                 mf.RBGroup.Checked = True : mf.CBTicketSeller.Checked = True : mf.RBLarge.Checked = True
+                 mf.NUDTicketValidation.Value = 7 : mf.NUDAddedTime.Value = 15
+                 mf.LogoPic.Image = New Bitmap(8, 8)
                  ' The icon's button (Atach2) fills the icon, not the logo.
                  Using New Dialogs(Choose(Png()))
-                     mf.ExportButton.PerformClick()
+                     mf.Atach2.PerformClick()
                  End Using
                  Using d As New Dialogs()
-                     mf.SaveButton.PerformClick()
-                     mf.ComboBox2.SelectedIndex = 0
-                     mf.Button2.PerformClick()
+                     mf.SaveSetting.PerformClick()
+                     mf.CBTicketbooths.SelectedIndex = 0
+                     mf.OKButt.PerformClick()
                      Assert.Equal({"تغییرات با موفقیت ثبت شد.", "با موفقیت ثبت شد. "}, d.Shown)
                  End Using
              End Sub)
@@ -427,9 +427,9 @@ Public Class ManagerTests
         mf = StartAsManager(reset:=False)
         OnUi(Sub()
                  mf.MainTabs.SelectedTab = mf.GeneralSettingsTab
-                 Assert.Equal({"موزه‌های ملی", "National Museums", "museum.ir", "info@museum.ir", "خوش آمدید", "بدرود"}, {mf.TitleTextBox.Text, mf.DescriptionTextBox.Text, mf.EmailTextBox.Text, mf.DescriptionTextBox3.Text, mf.NoteTextBox2.Text, mf.ReferenceTextBox.Text})
-                 Assert.Equal({8D, 30D, 17D, 45D, 7D, 15D}, {mf.EstimateUpDown.Value, mf.StartMinuteUpDown.Value, mf.EndHourUpDown.Value, mf.EndMinuteUpDown2.Value, mf.MinCountUpDown.Value, mf.PageSizeUpDown.Value})
-                 Assert.True(mf.ClosedRadioButton2.Checked And mf.ActiveCheckBox.Checked And mf.OpenRadioButton.Checked And mf.FirstPictureBox.Image IsNot Nothing)
+                 Assert.Equal({"موزه‌های ملی", "National Museums", "museum.ir", "info@museum.ir", "خوش آمدید", "بدرود"}, {mf.StoreNameTxt.Text, mf.StoreName_EnTxt.Text, mf.MainDepartmentTopicTxt.Text, mf.MainDepartmentTopicTxt_En.Text, mf.HeaderTxt.Text, mf.FishMessageTxt.Text})
+                 Assert.Equal({8D, 30D, 17D, 45D, 7D, 15D}, {mf.NUDInitialHour.Value, mf.NUDInitialMin.Value, mf.NUDFinalHour.Value, mf.NUDFinalMin.Value, mf.NUDTicketValidation.Value, mf.NUDAddedTime.Value})
+                 Assert.True(mf.RBGroup.Checked And mf.CBTicketSeller.Checked And mf.RBLarge.Checked And mf.LogoPic.Image IsNot Nothing)
              End Sub)
         Dim mdb = IO.Path.Combine(BinDir, "bound.mdb")
         ReceiptUtilities.CopyWithoutHeader(IO.Path.Combine(BinDir, "Appett.ASI"), mdb)

@@ -59,8 +59,8 @@ Public Class ReportTests
                      If sales IsNot Nothing Then sales()
                  End Using
                  mf = Forms.ManagerForm
-                 mf.MainTabs.SelectedTab = mf.SettingsTab
-                 mf.CheckBox07.Checked = False
+                 mf.MainTabs.SelectedTab = mf.TabReport
+                 mf.CBToday.Checked = False
              End Sub)
         Assert.True(mf.Visible, "manager screen not open")
         Return mf
@@ -97,34 +97,34 @@ Public Class ReportTests
     Public Sub SalesSearchShowsCountsAndSumsForTheFilter()
         Dim mf = StartAsManager(AddressOf ThreeSales)
         OnUi(Sub()
-                 mf.BrowseButton.PerformClick()
-                 Assert.Equal(3, mf.DetailsGrid.Rows.Count)
-                 Assert.Equal("3", mf.PaymentSummaryTextBox.Text)
-                 Assert.Equal("4,200,000", mf.ReferenceTextBox2.Text)
-                 mf.SearchButton.PerformClick()
-                 Assert.Equal(4, mf.DetailsGrid.Rows.Count)
+                 mf.SearchFacture.PerformClick()
+                 Assert.Equal(3, mf.DGVFacture.Rows.Count)
+                 Assert.Equal("3", mf.TFactureNumber.Text)
+                 Assert.Equal("4,200,000", mf.TSell.Text)
+                 mf.SearchFullFacture.PerformClick()
+                 Assert.Equal(4, mf.DGVFacture.Rows.Count)
                  ' Cash only: two invoices.
-                 mf.MasterCheck.Checked = True : mf.CashPaymentCheckBox.Checked = True
-                 mf.BrowseButton.PerformClick()
-                 Assert.Equal({"1300000", "900000"}, Col(mf.DetailsGrid, "TPrice"))
-                 Assert.Equal("2,200,000", mf.DiscountSummaryTextBox.Text)
-                 mf.CashPaymentCheckBox.Checked = False : mf.MasterCheck.Checked = False
+                 mf.CBPay.Checked = True : mf.CashPaymentCheckBox.Checked = True
+                 mf.SearchFacture.PerformClick()
+                 Assert.Equal({"1300000", "900000"}, Col(mf.DGVFacture, "TPrice"))
+                 Assert.Equal("2,200,000", mf.TCash.Text)
+                 mf.CashPaymentCheckBox.Checked = False : mf.CBPay.Checked = False
                  ' Totals per museum, local and foreign, with each museum's share of the whole.
                  mf.MainTabs2.SelectedTab = mf.DateReportTab
                  mf.BreakdownCheckBox.Checked = True
-                 mf.SecondaryButton.PerformClick()
-                 Assert.Equal({"1000000", "1200000"}, Col(mf.OrdersGrid, "TPrice"))
-                 Assert.Equal({"2000000", "0"}, Col(mf.OrdersGrid, "TPrice_Foreign"))
-                 Assert.Equal({"71", "29"}, Col(mf.OrdersGrid, "Percent"))
+                 mf.SearchDate.PerformClick()
+                 Assert.Equal({"1000000", "1200000"}, Col(mf.DGVReport, "TPrice"))
+                 Assert.Equal({"2000000", "0"}, Col(mf.DGVReport, "TPrice_Foreign"))
+                 Assert.Equal({"71", "29"}, Col(mf.DGVReport, "Percent"))
                  ' Totals by cashier, then the grand total row.
-                 mf.CheckBox1.Checked = True
-                 Assert.Equal({"900000", "3300000", "4200000"}, Col(mf.HistoryGrid2, "TotalPayment").OrderBy(Function(v) CLng(v)))
-                 Assert.Equal("3", Col(mf.HistoryGrid2, "TFactureNumber").Last())
+                 mf.CBTotalReport.Checked = True
+                 Assert.Equal({"900000", "3300000", "4200000"}, Col(mf.DGVTotalReport, "TotalPayment").OrderBy(Function(v) CLng(v)))
+                 Assert.Equal("3", Col(mf.DGVTotalReport, "TFactureNumber").Last())
                  ' One museum: the invoices holding it, each amount rebuilt from that museum's items.
-                 mf.CheckBox1.Checked = False
-                 mf.CategoryComboBox.SelectedValue = CByte(2)
-                 mf.BrowseButton.PerformClick()
-                 Assert.Equal({"300000", "900000"}, Col(mf.DetailsGrid, "TPrice").OrderBy(Function(v) CLng(v)))
+                 mf.CBTotalReport.Checked = False
+                 mf.CBMuseum.SelectedValue = CByte(2)
+                 mf.SearchFacture.PerformClick()
+                 Assert.Equal({"300000", "900000"}, Col(mf.DGVFacture, "TPrice").OrderBy(Function(v) CLng(v)))
              End Sub)
     End Sub
 
@@ -136,17 +136,17 @@ Public Class ReportTests
         Psql("INSERT INTO ""Facture_SpecialCase"" (""FactureID"",""RequestTypeID"",""ApplicantPersonalD"",""VisitorFullName"",""VisitorMelliCode"") VALUES ('" & id.ToString & "',2,2,'علی رضایی','0012345678')")
         Dim barcode = Psql("SELECT ""FactureDate""::text||""FactureTime""::text||""FactureNumber""::text FROM ""Factures""")
         OnUi(Sub()
-                 mf.BrowseButton.PerformClick()
+                 mf.SearchFacture.PerformClick()
                  ' Reject, then No to its question: the request stays.
                  Using New Dialogs(Sub(f) f.BeginInvoke(New Action(Sub()
                                                                       CType(f, SelectedFacture).RejectButt.PerformClick()
                                                                       f.Close()
                                                                   End Sub)), Press("No"))
-                     DoubleClickCell(mf.DetailsGrid, mf.FactureNumberColumn, 0)
+                     DoubleClickCell(mf.DGVFacture, mf.FactureNumberColumn, 0)
                  End Using
                  Assert.Equal("1", Psql("SELECT ""RefundRequest"" FROM ""Factures"""))
                  Using d As New Dialogs(Sub(f) f.BeginInvoke(New Action(AddressOf CType(f, SelectedFacture).AcceptRequestButt.PerformClick)), Press("OK"))
-                     DoubleClickCell(mf.DetailsGrid, mf.FactureNumberColumn, 0)
+                     DoubleClickCell(mf.DGVFacture, mf.FactureNumberColumn, 0)
                      Assert.Contains("استرداد این بلیط با موفقیت ثبت شد. ", d.Shown)
                  End Using
              End Sub)
@@ -154,7 +154,7 @@ Public Class ReportTests
         ' Print: the pledge letter yes, printer and page dialogs OK, the visitor's receipt no.
         Dim letter = PrintedText(Sub() OnUi(Sub()
                                                 Using New Dialogs(Sub(f) f.BeginInvoke(New Action(AddressOf CType(f, SelectedFacture).PrintRequestButt.PerformClick)), Press("Yes"), Press("OK"), Press("OK"), Press("No"), Press("OK"))
-                                                    DoubleClickCell(mf.DetailsGrid, mf.FactureNumberColumn, 0)
+                                                    DoubleClickCell(mf.DGVFacture, mf.FactureNumberColumn, 0)
                                                 End Using
                                             End Sub))
         Assert.True(Shows(letter, barcode))
@@ -166,14 +166,14 @@ Public Class ReportTests
         OnUi(Sub()
                  mf.MainTabs2.SelectedTab = mf.DateReportTab
                  mf.BreakdownCheckBox.Checked = True
-                 mf.SecondaryButton.PerformClick()
-                 mf.PrimaryButton.PerformClick()
+                 mf.SearchDate.PerformClick()
+                 mf.ChartButtDate.PerformClick()
                  Dim chart = mf.ChartPanel.Controls.OfType(Of Chart)().Single()
                  Assert.True(chart.Visible, "chart not on the date tab")
                  Assert.Equal({3000.0, 1200.0}, chart.Series("فروش").Points.Select(Function(p) p.YValue))
-                 mf.BrowseButton.PerformClick()
-                 mf.MainTabs2.SelectedTab = mf.ArchiveTab
-                 mf.ResetButton.PerformClick()
+                 mf.SearchFacture.PerformClick()
+                 mf.MainTabs2.SelectedTab = mf.OrderTab
+                 mf.ChartButtFacture.PerformClick()
                  chart = mf.ChartPanel.Controls.OfType(Of Chart)().Single()
                  Assert.True(chart.Visible, "chart not on the factures tab")
                  Assert.Equal({130.0, 200.0, 90.0}, chart.Series("کل").Points.Select(Function(p) p.YValue))
@@ -186,7 +186,7 @@ Public Class ReportTests
         Dim mf = StartAsManager(AddressOf ThreeSales)
         Dim file = Path.Combine(Path.GetTempPath(), "report-" & Guid.NewGuid.ToString("N") & ".csv")
         OnUi(Sub()
-                 mf.BrowseButton.PerformClick()
+                 mf.SearchFacture.PerformClick()
                  Using New Dialogs(Choose(file), Press("OK"))
                      mf.ExportPaymentsButton.PerformClick()
                  End Using
@@ -202,14 +202,14 @@ Public Class ReportTests
         Dim mf = StartAsManager(AddressOf ThreeSales)
         Dim header As String = Nothing
         Dim report = PrintedText(Sub() OnUi(Sub()
-                                                mf.CheckBox4.Checked = True : mf.AllTicketsCheck.Checked = True
-                                                mf.DueCombo.SelectedValue = 2
-                                                mf.BrowseButton.PerformClick()
+                                                mf.CBCash.Checked = True : mf.CBCashierSelect.Checked = True
+                                                mf.CBUser.SelectedValue = 2
+                                                mf.SearchFacture.PerformClick()
                                                 Using New Dialogs(Sub(f)
                                                                       header = CType(f, PrintText).HeaderRightBox.Text
                                                                       CType(f, PrintText).OkButton.PerformClick()
                                                                   End Sub, Press("No"))
-                                                    mf.Button1.PerformClick()
+                                                    mf.PrintButt.PerformClick()
                                                 End Using
                                             End Sub))
         Assert.Contains("صندوق‌دار: فروشنده", header)
@@ -232,10 +232,10 @@ Public Class ReportTests
         Psql("UPDATE ""Factures"" SET ""Cancel""=1 WHERE ""FactureID""='" & cancelled.ToString & "'")
         Dim boxes As String() = Nothing
         Dim report = PrintedText(Sub() OnUi(Sub()
-                                                mf.BrowseButton.PerformClick()
-                                                boxes = {mf.TextBox07.Text, mf.CountSummaryTextBox.Text, mf.ClearableTextBox2.Text, mf.ClearableTextBox1.Text}
+                                                mf.SearchFacture.PerformClick()
+                                                boxes = {mf.TCashTxt.Text, mf.TCardTxt.Text, mf.TnotPayTxt.Text, mf.TCancelTxt.Text}
                                                 Using New Dialogs(Sub(f) CType(f, PrintText).OkButton.PerformClick(), Press("No"))
-                                                    mf.Button1.PerformClick()
+                                                    mf.PrintButt.PerformClick()
                                                 End Using
                                             End Sub))
         Assert.Equal({"800,000", "1,500,000", "600,000", "1,000,000"}, boxes)
@@ -258,9 +258,9 @@ Public Class ReportTests
                                 End Sub, "UsePartnersCategories=True")
         OnUi(Sub()
                  For Each partner In {"Alpha", "عادی"}
-                     mf.FilterComboBox.SelectedIndex = mf.FilterComboBox.FindStringExact(partner)
-                     mf.BrowseButton.PerformClick()
-                     Assert.Equal({If(partner = "Alpha", "1000000", "900000")}, Col(mf.DetailsGrid, "TPrice"))
+                     mf.CBPartner.SelectedIndex = mf.CBPartner.FindStringExact(partner)
+                     mf.SearchFacture.PerformClick()
+                     Assert.Equal({If(partner = "Alpha", "1000000", "900000")}, Col(mf.DGVFacture, "TPrice"))
                  Next
              End Sub)
     End Sub
@@ -273,7 +273,7 @@ Public Class ReportTests
         OnUi(Sub()
                  mf.MainTabs.SelectedTab = mf.GeneralSettingsTab
                  Using d As New Dialogs(Choose(dir), Press("OK"))
-                     mf.CloseButton2.PerformClick()
+                     mf.BackupBut.PerformClick()
                      Assert.Contains("تهیه نسخه پشتیبان با موفقیت انجام شد.", d.Shown)
                  End Using
              End Sub)
@@ -283,7 +283,7 @@ Public Class ReportTests
         ' Restore: no backup first, yes to the warning.
         OnUi(Sub()
                  Using d As New Dialogs(Choose(bak), Press("No"), Press("Yes"), Press("OK"))
-                     mf.PrintButton.PerformClick()
+                     mf.RestoreBut.PerformClick()
                      Assert.Contains("بازیابی اطلاعات با موفقیت انجام شد.", d.Shown)
                  End Using
              End Sub)
@@ -296,8 +296,8 @@ Public Class ReportTests
         Psql("UPDATE ""Factures"" SET ""ReprintTimes""=1 WHERE ""Payment""=900000")
         OnUi(Sub()
                  mf.ReprintedCheckBox.Checked = True
-                 mf.CheckBox1.Checked = True
-                 Assert.Equal({"900000", "900000"}, Col(mf.HistoryGrid2, "TotalPayment"))
+                 mf.CBTotalReport.Checked = True
+                 Assert.Equal({"900000", "900000"}, Col(mf.DGVTotalReport, "TotalPayment"))
              End Sub)
     End Sub
 
@@ -308,10 +308,10 @@ Public Class ReportTests
                  mf.DailyReportRadio.Checked = True
                  mf.MainTabs2.SelectedTab = mf.DateReportTab
                  Using d As New Dialogs()
-                     mf.SecondaryButton.PerformClick()
+                     mf.SearchDate.PerformClick()
                      Assert.Contains("بایستی یک گزینه را برای تفکیک انتخاب کنید!", d.Shown)
                  End Using
-                 Assert.Equal(0, mf.OrdersGrid.Rows.Count)
+                 Assert.Equal(0, mf.DGVReport.Rows.Count)
              End Sub)
     End Sub
 End Class

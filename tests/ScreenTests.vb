@@ -46,11 +46,11 @@ Public Class ScreenTests
                  mf.MaxCountUpDown.Focus()
                  mf.MaxCountUpDown.Controls.OfType(Of TextBox)().First().Text = "3"
                  Using New Dialogs()
-                     mf.SaveButton.PerformClick()
+                     mf.SaveSetting.PerformClick()
                  End Using
                  mf.Refresh()
                  Application.DoEvents()
-                 For Each n In {mf.EstimateUpDown, mf.StartMinuteUpDown, mf.EndHourUpDown, mf.EndMinuteUpDown2, mf.MinCountUpDown, mf.MaxCountUpDown, mf.PageSizeUpDown}
+                 For Each n In {mf.NUDInitialHour, mf.NUDInitialMin, mf.NUDFinalHour, mf.NUDFinalMin, mf.NUDTicketValidation, mf.MaxCountUpDown, mf.NUDAddedTime}
                      Assert.True(Drawn(n), n.Name & " shows no number")
                  Next
                  ' A right-to-left reader reads each caption, then the control on its left, on every tab (the
@@ -78,14 +78,14 @@ Public Class ScreenTests
         OnUi(Sub()
                  StartAs(3, "3333")
                  Dim mf = Forms.ManagerForm
-                 mf.MainTabs.SelectedTab = mf.SettingsTab
-                 mf.BrowseButton.PerformClick()
+                 mf.MainTabs.SelectedTab = mf.TabReport
+                 mf.SearchFacture.PerformClick()
                  Dim opens As New List(Of Tuple(Of TabPage, Action)) From {
-                     Tuple.Create(Of TabPage, Action)(mf.SettingsTab, Sub() DoubleClickCell(mf.DetailsGrid, mf.FactureNumberColumn, 0)),
+                     Tuple.Create(Of TabPage, Action)(mf.TabReport, Sub() DoubleClickCell(mf.DGVFacture, mf.FactureNumberColumn, 0)),
                      Tuple.Create(Of TabPage, Action)(mf.MuseumTab, Sub() mf.AddMuseumButton.PerformClick()),
-                     Tuple.Create(Of TabPage, Action)(mf.OverviewTab, Sub() ClickCell(mf.AttachmentsGrid, mf.ButtonColumn4, 0)),
-                     Tuple.Create(Of TabPage, Action)(mf.SummaryTabPage, Sub() ClickCell(mf.AttachmentGrid, mf.EditCustomerButtonColumn, 0)),
-                     Tuple.Create(Of TabPage, Action)(mf.SettingsTab, Sub() GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(mf.CustomerComboBox, {EventArgs.Empty}))}
+                     Tuple.Create(Of TabPage, Action)(mf.TabUser, Sub() ClickCell(mf.DGVUser, mf.AccessCol, 0)),
+                     Tuple.Create(Of TabPage, Action)(mf.Tab_Customer, Sub() ClickCell(mf.DGV_Customer, mf.EditCustomerButtonColumn, 0)),
+                     Tuple.Create(Of TabPage, Action)(mf.TabReport, Sub() GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(mf.CustomerComboBox, {EventArgs.Empty}))}
                  For Each o In opens
                      mf.MainTabs.SelectedTab = o.Item1
                      For i = 1 To 3
@@ -110,8 +110,8 @@ Public Class ScreenTests
         OnUi(Sub()
                  StartAs(4, "4444")
                  Dim mf = Forms.ManagerForm
-                 Assert.Same(mf.SettingsTab, mf.MainTabs.SelectedTab)
-                 Assert.True(mf.SettingsTab.Visible, "the first tab is hidden")
+                 Assert.Same(mf.TabReport, mf.MainTabs.SelectedTab)
+                 Assert.True(mf.TabReport.Visible, "the first tab is hidden")
                  Assert.NotNull(mf.CustomerComboBox.DataSource)
              End Sub)
     End Sub

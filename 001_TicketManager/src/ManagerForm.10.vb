@@ -9,25 +9,25 @@ Imports OnBarcode.Barcode.ASPNET
 Partial Public Class ManagerForm
     Inherits System.Windows.Forms.Form
 
-    Private Sub BuildDateChart(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrimaryButton.Click
+    Private Sub BuildDateChart(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ChartButtDate.Click
         Try
             ' The one chart panel moves to the tab whose chart button was pressed.
             DateReportTab.Controls.Add(ChartPanel)
             ChartPanel.BringToFront()
             ChartPanel.Controls.Clear()
-            ChartPanel.Location = OrdersGrid.Location
-            ChartPanel.Size = OrdersGrid.Size
+            ChartPanel.Location = DGVReport.Location
+            ChartPanel.Size = DGVReport.Size
             Dim DT As New DataTable
 
             ' The product-group chart applies only when neither the date nor the time option is
             ' ticked. Any other combination draws separate local and foreign series.
-            If BreakdownCheckBox.Checked = True And CheckBox01.Checked = False And CheckBox02.Checked = False Then
+            If BreakdownCheckBox.Checked = True And CBDateSeverance.Checked = False And CBTimeSeverance.Checked = False Then
                 ' Each Val column is paired with the Title column of the same number. Keep both
                 ' names in step when adding a series.
                 DT.Columns.Add("Val:1:فروش:دسته جنس")
                 DT.Columns.Add("Title:1")
-                If OrdersGrid.DataSource IsNot Nothing Then
-                    For Each dr As DataRow In OrdersGrid.DataSource.rows
+                If DGVReport.DataSource IsNot Nothing Then
+                    For Each dr As DataRow In DGVReport.DataSource.rows
                         Dim NewDR As DataRow = DT.NewRow
                         ' Local and foreign amounts are summed into one bar and divided by 1000 to
                         ' match the axis unit, so 2,500,000 + 500,000 plots as 3000.
@@ -44,8 +44,8 @@ Partial Public Class ManagerForm
                 DT.Columns.Add("Val:4:خارجی")
                 DT.Columns.Add("Title:4")
 
-                If OrdersGrid.DataSource IsNot Nothing Then
-                    For Each dr As DataRow In OrdersGrid.DataSource.rows
+                If DGVReport.DataSource IsNot Nothing Then
+                    For Each dr As DataRow In DGVReport.DataSource.rows
                         Dim NewDR As DataRow = DT.NewRow
                         ' Time charts divide by 10000 to match their axis unit, so 25,000,000
                         ' plots as 2500. A DBNull amount throws here and aborts the whole chart
@@ -53,10 +53,10 @@ Partial Public Class ManagerForm
                         NewDR("Val:3:ایرانی") = dr("TPrice") / 10000
                         NewDR("Val:4:خارجی") = dr("TPrice_Foreign") / 10000
                         ' With neither option ticked, the titles stay empty.
-                        If CheckBox01.Checked = True Then
+                        If CBDateSeverance.Checked = True Then
                             NewDR("Title:3") = dr("FactureDate")
                             NewDR("Title:4") = dr("FactureDate")
-                        ElseIf CheckBox02.Checked = True Then
+                        ElseIf CBTimeSeverance.Checked = True Then
                             NewDR("Title:3") = dr("FactureTime")
                             NewDR("Title:4") = dr("FactureTime")
                         End If
@@ -76,9 +76,9 @@ Partial Public Class ManagerForm
         End Try
     End Sub
 
-    Private Sub BuildTotalChart(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ResetButton.Click
+    Private Sub BuildTotalChart(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ChartButtFacture.Click
         Try
-            ArchiveTab.Controls.Add(ChartPanel)
+            OrderTab.Controls.Add(ChartPanel)
             ChartPanel.BringToFront()
             ChartPanel.Controls.Clear()
             Dim DT As New DataTable
@@ -87,13 +87,13 @@ Partial Public Class ManagerForm
             DT.Columns.Add("Val:4:نقد")
             DT.Columns.Add("Title:4")
             ' The discount series exists only while the grid shows its discount column.
-            If DetailsGrid.Columns(DiscountColumn.Name).Visible = True Then
+            If DGVFacture.Columns(DiscountColumn.Name).Visible = True Then
                 DT.Columns.Add("Val:5:تخفیف")
                 DT.Columns.Add("Title:5")
             End If
-            If DetailsGrid.DataSource IsNot Nothing Then
+            If DGVFacture.DataSource IsNot Nothing Then
 
-                For Each dr As DataRow In DetailsGrid.DataSource.rows
+                For Each dr As DataRow In DGVFacture.DataSource.rows
                     Dim NewDR As DataRow = DT.NewRow
                     NewDR("Val:1:کل") = dr("TPrice") / 10000
                     NewDR("Title:1") = dr("FactureDate")
@@ -104,7 +104,7 @@ Partial Public Class ManagerForm
 
                     ' This must use the same test as the column creation above. Writing to a
                     ' column that was never added throws.
-                    If DetailsGrid.Columns(DiscountColumn.Name).Visible = True Then
+                    If DGVFacture.Columns(DiscountColumn.Name).Visible = True Then
                         NewDR("Val:5:تخفیف") = dr("Discount") / 10000
                         NewDR("Title:5") = dr("FactureDate")
                     End If
@@ -126,19 +126,19 @@ Partial Public Class ManagerForm
 
     ''' <summary>
     ''' The three buttons are told apart by name, and any button other than payments or customer
-    ''' exports OrdersGrid.
+    ''' exports DGVReport.
     ''' </summary>
-    Private Sub ExportGridToCsv(ByVal sender As System.Windows.Forms.Button, ByVal e As System.EventArgs) Handles ExportPaymentsButton.Click, ApplyButton.Click, ExportExcelCustomerButton.Click
+    Private Sub ExportGridToCsv(ByVal sender As System.Windows.Forms.Button, ByVal e As System.EventArgs) Handles ExportPaymentsButton.Click, ExportDateReportButt.Click, ExportExcelCustomerButton.Click
         Dim line As String = ""
         Dim Dv As DataGridView
 
         Try
             If sender.Name = ExportPaymentsButton.Name Then
-                Dv = DetailsGrid
+                Dv = DGVFacture
             ElseIf sender.Name = ExportExcelCustomerButton.Name Then
-                Dv = AttachmentGrid
+                Dv = DGV_Customer
             Else
-                Dv = OrdersGrid
+                Dv = DGVReport
             End If
 
             Dim saveFileDialog1 As New SaveFileDialog()

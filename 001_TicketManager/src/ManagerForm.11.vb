@@ -3,11 +3,11 @@ Imports App
 Partial Public Class ManagerForm
     Inherits Form
 
-    Private Sub PrintButt_Click(sender As Object, e As EventArgs) Handles Button1.Click
+    Private Sub PrintButt_Click(sender As Object, e As EventArgs) Handles PrintButt.Click
         Try
             ' Any visible grid that has no rows stops the print, even if another visible grid has
             ' rows.
-            If (HistoryGrid2.Visible AndAlso HistoryGrid2.RowCount = 0) Or (OrdersGrid.Visible AndAlso OrdersGrid.RowCount = 0) Or (DetailsGrid.Visible AndAlso DetailsGrid.RowCount = 0) Then
+            If (DGVTotalReport.Visible AndAlso DGVTotalReport.RowCount = 0) Or (DGVReport.Visible AndAlso DGVReport.RowCount = 0) Or (DGVFacture.Visible AndAlso DGVFacture.RowCount = 0) Then
                 MsgBox("هیچ ردیفی برای چاپ وجود ندارد!", MsgBoxStyle.Critical Or MsgBoxStyle.MsgBoxRtlReading, "خطا")
                 Exit Sub
             End If
@@ -28,41 +28,41 @@ Partial Public Class ManagerForm
             ' neither is checked, the title is empty and only the time lines are printed.
             If MonthlyReportRadio.Checked Then
                 newTitle = "گزارش فروش روزانه صندوق"
-                newTextCLeft = "تاریخ: " & ComboBox02.Text & "/" & ComboBox06.Text & "/" & ComboBox04.Text & vbNewLine
+                newTextCLeft = "تاریخ: " & YEARCOMBOS.Text & "/" & MONTHCOMBOS.Text & "/" & DAYCOMBOS.Text & vbNewLine
             ElseIf DailyReportRadio.Checked Then
                 newTitle = "گزارش فروش صندوق"
-                newTextCLeft = "از تاریخ: " & ComboBox02.Text & "/" & ComboBox06.Text & "/" & ComboBox04.Text & vbNewLine & "تا تاریخ: " & ComboBox01.Text & "/" & ComboBox05.Text & "/" & ComboBox03.Text & vbNewLine
+                newTextCLeft = "از تاریخ: " & YEARCOMBOS.Text & "/" & MONTHCOMBOS.Text & "/" & DAYCOMBOS.Text & vbNewLine & "تا تاریخ: " & YEARCOMBOF.Text & "/" & MONTHCOMBOF.Text & "/" & DAYCOMBOF.Text & vbNewLine
             End If
             ' Adding 100 and dropping the first character zero-pads 0 to 99 to two digits, e.g. 7
             ' gives "107", then "07". ItemCount is split as HHMM, e.g. 1435 gives "14:35".
             ' FactureDate is split as yyyyMMdd without padding, e.g. 12340506 gives "1234/5/6".
-            newTextCLeft &= "از ساعت: " & (NumericUpDown02.Value + 100).ToString.Substring(1) & ":" & (NumericUpDown01.Value + 100).ToString.Substring(1) & vbNewLine & "تا ساعت: " & (EndHourUpDown2.Value + 100).ToString.Substring(1) & ":" & (EndMinuteUpDown.Value + 100).ToString.Substring(1) & vbNewLine & "زمان و تاریخ چاپ: " & (Math.Floor(DatabaseHelper.ItemCount / 100) + 100).ToString.Substring(1) & ":" & (DatabaseHelper.ItemCount Mod 100 + 100).ToString.Substring(1) & "    " & Math.Floor(DatabaseHelper.FactureDate / 10000) & "/" & Math.Floor(DatabaseHelper.FactureDate / 100) Mod 100 & "/" & DatabaseHelper.FactureDate Mod 100
+            newTextCLeft &= "از ساعت: " & (HourI.Value + 100).ToString.Substring(1) & ":" & (MinI.Value + 100).ToString.Substring(1) & vbNewLine & "تا ساعت: " & (HourF.Value + 100).ToString.Substring(1) & ":" & (MinF.Value + 100).ToString.Substring(1) & vbNewLine & "زمان و تاریخ چاپ: " & (Math.Floor(DatabaseHelper.ItemCount / 100) + 100).ToString.Substring(1) & ":" & (DatabaseHelper.ItemCount Mod 100 + 100).ToString.Substring(1) & "    " & Math.Floor(DatabaseHelper.FactureDate / 10000) & "/" & Math.Floor(DatabaseHelper.FactureDate / 100) Mod 100 & "/" & DatabaseHelper.FactureDate Mod 100
             Dim newContRows As String = ""
-            ' Summary rows are built only when HistoryGrid2 is hidden. The layout used depends on
+            ' Summary rows are built only when DGVTotalReport is hidden. The layout used depends on
             ' which summary boxes are visible.
-            If Not HistoryGrid2.Visible Then
-                If ClearableTextBox2.Visible Then
-                    newContRows = Label11.Text & "                " & ReferenceTextBox2.Text & " " & DatabaseHelper.ReservedLabel & vbNewLine _
-                                & Label3.Text & "             " & ClearableTextBox2.Text & " " & DatabaseHelper.ReservedLabel & vbNewLine _
-                               & Label4.Text & "                    " & ClearableTextBox1.Text & " " & DatabaseHelper.ReservedLabel & vbNewLine _
-                                & Label10.Text & "                    " & NumberSummaryTextBox.Text & " " & DatabaseHelper.ReservedLabel & vbNewLine _
-                               & Label08.Text & "        " & DiscountSummaryTextBox.Text & " " & DatabaseHelper.ReservedLabel & vbNewLine _
-                               & Label09.Text & "                " & PaymentSummaryTextBox.Text & " عدد" & vbNewLine _
-                                & Label12.Text & "                 " & NoteTextBox3.Text & " عدد"
-                ElseIf Not NoteTextBox3.Visible Then
-                    newContRows = Label11.Text & "                " & ReferenceTextBox2.Text & " " & DatabaseHelper.ReservedLabel & vbNewLine _
-                               & Label10.Text & "                    " & NumberSummaryTextBox.Text & " " & DatabaseHelper.ReservedLabel & vbNewLine _
-                               & Label08.Text & "        " & DiscountSummaryTextBox.Text & " " & DatabaseHelper.ReservedLabel & vbNewLine _
-                               & Label09.Text & "                " & PaymentSummaryTextBox.Text & " عدد"
+            If Not DGVTotalReport.Visible Then
+                If TnotPayTxt.Visible Then
+                    newContRows = Label11.Text & "                " & TSell.Text & " " & DatabaseHelper.ReservedLabel & vbNewLine _
+                                & Label3.Text & "             " & TnotPayTxt.Text & " " & DatabaseHelper.ReservedLabel & vbNewLine _
+                               & Label4.Text & "                    " & TCancelTxt.Text & " " & DatabaseHelper.ReservedLabel & vbNewLine _
+                                & Label10.Text & "                    " & TDiscount.Text & " " & DatabaseHelper.ReservedLabel & vbNewLine _
+                               & Label08.Text & "        " & TCash.Text & " " & DatabaseHelper.ReservedLabel & vbNewLine _
+                               & LbFactorCount.Text & "                " & TFactureNumber.Text & " عدد" & vbNewLine _
+                                & Label12.Text & "                 " & TMuseumNumber.Text & " عدد"
+                ElseIf Not TMuseumNumber.Visible Then
+                    newContRows = Label11.Text & "                " & TSell.Text & " " & DatabaseHelper.ReservedLabel & vbNewLine _
+                               & Label10.Text & "                    " & TDiscount.Text & " " & DatabaseHelper.ReservedLabel & vbNewLine _
+                               & Label08.Text & "        " & TCash.Text & " " & DatabaseHelper.ReservedLabel & vbNewLine _
+                               & LbFactorCount.Text & "                " & TFactureNumber.Text & " عدد"
                 Else
-                    newContRows = Label11.Text & "                " & ReferenceTextBox2.Text & " " & DatabaseHelper.ReservedLabel & vbNewLine _
-                   & Label12.Text & "                 " & NoteTextBox3.Text & " عدد"
+                    newContRows = Label11.Text & "                " & TSell.Text & " " & DatabaseHelper.ReservedLabel & vbNewLine _
+                   & Label12.Text & "                 " & TMuseumNumber.Text & " عدد"
                 End If
 
                 ' These checks make sure an item is selected before column 0 (FullName) of the
                 ' selected item is read as the cashier name.
-                If AllTicketsCheck.Checked AndAlso DueCombo.Text <> "" AndAlso DueCombo.SelectedValue IsNot Nothing AndAlso TypeOf DueCombo.SelectedValue Is Integer Then
-                    newTextCLeft &= (vbNewLine & "صندوق‌دار: " & DueCombo.SelectedItem(0))
+                If CBCashierSelect.Checked AndAlso CBUser.Text <> "" AndAlso CBUser.SelectedValue IsNot Nothing AndAlso TypeOf CBUser.SelectedValue Is Integer Then
+                    newTextCLeft &= (vbNewLine & "صندوق‌دار: " & CBUser.SelectedItem(0))
                 End If
             End If
 
@@ -97,16 +97,16 @@ Partial Public Class ManagerForm
                 tmpPDGV.PrintFooter = PrintText.FooterTextBox.Text
                 tmpPDGV.NewFontRows = New Font("B Mitra", 11, FontStyle.Regular)
                 tmpPDGV.FastPrint = DatabaseHelper.FastPrint
-                ' ColumnCount always comes from DetailsGrid, whichever grid is printed.
-                If HistoryGrid2.Visible Then
-                    tmpPDGV.ColumnCount = DetailsGrid.Columns.Count - 1
-                    tmpPDGV.PrintTheDataGridView(HistoryGrid2, Nothing)
-                ElseIf OrdersGrid.Visible Then
-                    tmpPDGV.ColumnCount = DetailsGrid.Columns.Count - 1
-                    tmpPDGV.PrintTheDataGridView(OrdersGrid, Nothing)
-                ElseIf DetailsGrid.Visible Then
-                    tmpPDGV.ColumnCount = DetailsGrid.Columns.Count - 1
-                    tmpPDGV.PrintTheDataGridView(DetailsGrid, Nothing)
+                ' ColumnCount always comes from DGVFacture, whichever grid is printed.
+                If DGVTotalReport.Visible Then
+                    tmpPDGV.ColumnCount = DGVFacture.Columns.Count - 1
+                    tmpPDGV.PrintTheDataGridView(DGVTotalReport, Nothing)
+                ElseIf DGVReport.Visible Then
+                    tmpPDGV.ColumnCount = DGVFacture.Columns.Count - 1
+                    tmpPDGV.PrintTheDataGridView(DGVReport, Nothing)
+                ElseIf DGVFacture.Visible Then
+                    tmpPDGV.ColumnCount = DGVFacture.Columns.Count - 1
+                    tmpPDGV.PrintTheDataGridView(DGVFacture, Nothing)
                 End If
             End If
         Catch ex As Exception

@@ -61,7 +61,7 @@ Partial Public Class ManagerForm
     ''' An image cell with no value (NULL, or the new row) shows no image; Mono's image cell would
     ''' hand the empty value to its ImageConverter and fail to paint the grid.
     ''' </summary>
-    Private Sub ShowNullImageCell(ByVal grid As DataGridView, ByVal e As DataGridViewCellFormattingEventArgs) Handles ItemsGrid.CellFormatting, DataGridView1.CellFormatting, CountriesGrid.CellFormatting
+    Private Sub ShowNullImageCell(ByVal grid As DataGridView, ByVal e As DataGridViewCellFormattingEventArgs) Handles DGVMuseum.CellFormatting, DGVProvince.CellFormatting, CountriesGrid.CellFormatting
         If (e.Value Is Nothing OrElse e.Value Is DBNull.Value) AndAlso TypeOf grid.Columns(e.ColumnIndex) Is DataGridViewImageColumn Then
             e.Value = Nothing
             e.FormattingApplied = True

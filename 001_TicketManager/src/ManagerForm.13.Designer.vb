@@ -19,153 +19,153 @@ Partial Class ManagerForm
         Me.SuspendLayout()
 
         ' Users and role permissions.
-        Me.TextColumn3 = Col(New DataGridViewTextBoxColumn, "PersonalIDCol", "UserID", "کد", True, True)
-        Me.TextColumn4 = Col(New DataGridViewTextBoxColumn, "FullNameCol", "FullName", "نام کامل")
+        Me.PersonalIDCol = Col(New DataGridViewTextBoxColumn, "PersonalIDCol", "UserID", "کد", True, True)
+        Me.FullNameCol = Col(New DataGridViewTextBoxColumn, "FullNameCol", "FullName", "نام کامل")
         Me.TextColumn5 = Col(New DataGridViewTextBoxColumn, "MelliCodeCol", "MelliCode", "کد ملی")
-        Me.TextColumn6 = Col(New DataGridViewTextBoxColumn, "PassWordCol", "PassWord", "", False)
-        Me.ComboColumn1 = Col(New DataGridViewComboBoxColumn, "RollIDCol", "RollID", "سمت")
-        Me.ButtonColumn3 = Col(New DataGridViewButtonColumn, "PlaceAccessCol", "PlaceAccessIDs", "", False)
-        Me.ButtonColumn4 = BtnCol("AccessCol", "دسترسی مکان")
-        Me.ButtonColumn5 = BtnCol("DelCol", "حذف")
-        Me.ButtonColumn6 = BtnCol("EditCol", "رمز عبور")
-        Me.AttachmentsGrid = Grid(New DataGridView, "DGVUser", 990, 260, TextColumn3, TextColumn4, TextColumn5, TextColumn6, ComboColumn1, ButtonColumn3, ButtonColumn4, ButtonColumn5, ButtonColumn6)
+        Me.PassWordCol = Col(New DataGridViewTextBoxColumn, "PassWordCol", "PassWord", "", False)
+        Me.RollIDCol = Col(New DataGridViewComboBoxColumn, "RollIDCol", "RollID", "سمت")
+        Me.PlaceAccessCol = Col(New DataGridViewButtonColumn, "PlaceAccessCol", "PlaceAccessIDs", "", False)
+        Me.AccessCol = BtnCol("AccessCol", "دسترسی مکان")
+        Me.DelCol = BtnCol("DelCol", "حذف")
+        Me.EditCol = BtnCol("EditCol", "رمز عبور")
+        Me.DGVUser = Grid(New DataGridView, "DGVUser", 990, 260, PersonalIDCol, FullNameCol, TextColumn5, PassWordCol, RollIDCol, PlaceAccessCol, AccessCol, DelCol, EditCol)
         Me.DescriptionTextBox2 = New TextBox With {.Name = "TextBox6", .Text = "کاربران", .ReadOnly = True}
-        Me.DeleteButton2 = Btn("SaveUsers", "ثبت کاربران")
+        Me.SaveUsers = Btn("SaveUsers", "ثبت کاربران")
         Me.RollNameBox = New TextBox With {.Name = "TextBox9", .Text = "دسترسی سمت‌ها", .ReadOnly = True}
         Me.RollLabel = Lbl("DateLab", "سمت:")
         Me.RollComboBox = New ComboBox With {.Name = "CBRoll", .DropDownStyle = ComboBoxStyle.DropDownList}
         Me.RollButton = Btn("SaveRollAccess", "ثبت دسترسی")
         Me.ItemIdColumn = Col(New DataGridViewTextBoxColumn, "ItemIDCol", "ItemID", "کد", True, True)
         Me.TitleColumn2 = Col(New DataGridViewTextBoxColumn, "TopicCol", "Topic", "دسترسی", True, True)
-        Me.ResolvedColumn2 = Col(New DataGridViewCheckBoxColumn, "SelectCol", "", "انتخاب")
-        Me.ItemsGrid2 = Grid(New DataGridView, "DGVRollAccess", 600, 250, ItemIdColumn, TitleColumn2, ResolvedColumn2)
-        ItemsGrid2.AllowUserToAddRows = False
-        Me.OverviewTab = Page(New TabPage, "TabUser", "کاربران", DescriptionTextBox2, AttachmentsGrid, DeleteButton2, Break(RollNameBox), RollLabel, RollComboBox, RollButton, Break(ItemsGrid2))
+        Me.SelectCol = Col(New DataGridViewCheckBoxColumn, "SelectCol", "", "انتخاب")
+        Me.DGVRollAccess = Grid(New DataGridView, "DGVRollAccess", 600, 250, ItemIdColumn, TitleColumn2, SelectCol)
+        DGVRollAccess.AllowUserToAddRows = False
+        Me.TabUser = Page(New TabPage, "TabUser", "کاربران", DescriptionTextBox2, DGVUser, SaveUsers, Break(RollNameBox), RollLabel, RollComboBox, RollButton, Break(DGVRollAccess))
 
         ' Ticket booths.
-        Me.DescriptionColumn = Col(New DataGridViewTextBoxColumn, "TicketboothIDCol", "TicketboothID", "کد", True, True)
-        Me.NoteColumn = Col(New DataGridViewTextBoxColumn, "TopicColTicketbooths", "Topic", "نام")
-        Me.DateColumn = Col(New DataGridViewTextBoxColumn, "PlaceColTicketbooths", "Place", "مکان")
-        Me.TextColumn1 = Col(New DataGridViewTextBoxColumn, "CustomerCategoriesCol", "CustomerCategoryIDs", "", False)
-        Me.ButtonColumn1 = BtnCol("CustomerCategoriesCol_", "گونه بازدید کننده")
+        Me.TicketboothIDCol = Col(New DataGridViewTextBoxColumn, "TicketboothIDCol", "TicketboothID", "کد", True, True)
+        Me.TopicColTicketbooths = Col(New DataGridViewTextBoxColumn, "TopicColTicketbooths", "Topic", "نام")
+        Me.PlaceColTicketbooths = Col(New DataGridViewTextBoxColumn, "PlaceColTicketbooths", "Place", "مکان")
+        Me.CustomerCategoriesCol = Col(New DataGridViewTextBoxColumn, "CustomerCategoriesCol", "CustomerCategoryIDs", "", False)
+        Me.CustomerCategoriesCol_ = BtnCol("CustomerCategoriesCol_", "گونه بازدید کننده")
         Me.MuseumColumn = Col(New DataGridViewTextBoxColumn, "MuseumCol", "MuseumIDs", "", False)
-        Me.ButtonColumn2 = BtnCol("MuseumCol_", "موزه‌ها")
-        Me.CheckColumn1 = Col(New DataGridViewCheckBoxColumn, "ActiveColTicketbooths", "Active", "فعال")
-        Me.HistoryGrid = Grid(New DataGridView, "DGVTicketbooth", 990, 380, DescriptionColumn, NoteColumn, DateColumn, TextColumn1, ButtonColumn1, MuseumColumn, ButtonColumn2, CheckColumn1)
-        Me.CloseButton = Btn("SaveTicketbooths", "ثبت")
-        Me.DetailsTab2 = Page(New TabPage, "TabTicketBooth", "باجه‌ها", HistoryGrid, CloseButton)
+        Me.MuseumCol_ = BtnCol("MuseumCol_", "موزه‌ها")
+        Me.ActiveColTicketbooths = Col(New DataGridViewCheckBoxColumn, "ActiveColTicketbooths", "Active", "فعال")
+        Me.DGVTicketbooth = Grid(New DataGridView, "DGVTicketbooth", 990, 380, TicketboothIDCol, TopicColTicketbooths, PlaceColTicketbooths, CustomerCategoriesCol, CustomerCategoriesCol_, MuseumColumn, MuseumCol_, ActiveColTicketbooths)
+        Me.SaveTicketbooths = Btn("SaveTicketbooths", "ثبت")
+        Me.TabTicketBooth = Page(New TabPage, "TabTicketBooth", "باجه‌ها", DGVTicketbooth, SaveTicketbooths)
 
         ' Kiosks.
-        Me.TeamColumn = Col(New DataGridViewTextBoxColumn, "KioskIDCol", "KioskID", "کد", True, True)
+        Me.KioskIDCol = Col(New DataGridViewTextBoxColumn, "KioskIDCol", "KioskID", "کد", True, True)
         Me.ProductColumn = Col(New DataGridViewTextBoxColumn, "SettingColKiosk", "Settings", "", False)
-        Me.VersionColumn = Col(New DataGridViewTextBoxColumn, "InstanceNameKioskCol", "InstanceName", "نام")
-        Me.LastResponseColumn = Col(New DataGridViewTextBoxColumn, "PC_NameCol", "PC_Name", "نام رایانه")
-        Me.ClosedAtColumn = Col(New DataGridViewTextBoxColumn, "IPCol", "IP", "IP")
-        Me.ElapsedColumn = Col(New DataGridViewTextBoxColumn, "PlaceCOl", "Place", "مکان")
+        Me.InstanceNameKioskCol = Col(New DataGridViewTextBoxColumn, "InstanceNameKioskCol", "InstanceName", "نام")
+        Me.PC_NameCol = Col(New DataGridViewTextBoxColumn, "PC_NameCol", "PC_Name", "نام رایانه")
+        Me.IPCol = Col(New DataGridViewTextBoxColumn, "IPCol", "IP", "IP")
+        Me.PlaceCOl = Col(New DataGridViewTextBoxColumn, "PlaceCOl", "Place", "مکان")
         Me.MuseumNameColumn = Col(New DataGridViewTextBoxColumn, "MuseumColKiosk", "MuseumIDs", "", False)
         Me.MuseumButtonColumn = BtnCol("MuseumColKiosk_", "موزه‌ها")
-        Me.ReopenButtonColumn = BtnCol("EditColKiosk", "ویرایش")
+        Me.EditColKiosk = BtnCol("EditColKiosk", "ویرایش")
         Me.FlaggedColumn = Col(New DataGridViewCheckBoxColumn, "ActiveKioskCol", "Active", "فعال")
-        Me.EntriesGrid = Grid(New DataGridView, "DGVKiosk", 990, 380, TeamColumn, ProductColumn, VersionColumn, LastResponseColumn, ClosedAtColumn, ElapsedColumn, MuseumNameColumn, MuseumButtonColumn, ReopenButtonColumn, FlaggedColumn)
+        Me.DGVKiosk = Grid(New DataGridView, "DGVKiosk", 990, 380, KioskIDCol, ProductColumn, InstanceNameKioskCol, PC_NameCol, IPCol, PlaceCOl, MuseumNameColumn, MuseumButtonColumn, EditColKiosk, FlaggedColumn)
         Me.KiosksButton = Btn("SaveKiosks", "ثبت")
-        Me.DetailsTab = Page(New TabPage, "TabKiosk", "کیوسک‌ها", EntriesGrid, KiosksButton)
+        Me.TabKiosk = Page(New TabPage, "TabKiosk", "کیوسک‌ها", DGVKiosk, KiosksButton)
 
         ' Customer categories.
-        Me.OwnerColumn2 = Col(New DataGridViewTextBoxColumn, "CustomerCategoryIDCol", "CustomerCategoryID", "کد", True, True)
-        Me.CreatedColumn = Col(New DataGridViewTextBoxColumn, "TopicColCustomerCategory", "Topic", "نام")
-        Me.UpdatedColumn = Col(New DataGridViewTextBoxColumn, "DiscountPerColCustomerCategoryID", "DiscountPer", "درصد تخفیف")
+        Me.CustomerCategoryIDCol = Col(New DataGridViewTextBoxColumn, "CustomerCategoryIDCol", "CustomerCategoryID", "کد", True, True)
+        Me.TopicColCustomerCategory = Col(New DataGridViewTextBoxColumn, "TopicColCustomerCategory", "Topic", "نام")
+        Me.DiscountPerColCustomerCategoryID = Col(New DataGridViewTextBoxColumn, "DiscountPerColCustomerCategoryID", "DiscountPer", "درصد تخفیف")
         Me.PriorityColumn = Col(New DataGridViewTextBoxColumn, "DiscountColCustomerCategoryID", "Discount", "تخفیف")
         Me.DescriptionColumn2 = Col(New DataGridViewTextBoxColumn, "DesCol", "Description", "توضیحات")
-        Me.ResolvedColumn = Col(New DataGridViewCheckBoxColumn, "ActiveColCustomerCategoryID", "Active", "فعال")
+        Me.ActiveColCustomerCategoryID = Col(New DataGridViewCheckBoxColumn, "ActiveColCustomerCategoryID", "Active", "فعال")
         Me.EscalatedColumn2 = Col(New DataGridViewCheckBoxColumn, "ForeignCol", "Foreign", "خارجی")
-        Me.ActionColumn = BtnCol("EditMuseumCol", "تخفیف موزه‌ها")
-        Me.CustomerCategoriesGrid = Grid(New DataGridView, "DGVCustomerCategory", 990, 380, OwnerColumn2, CreatedColumn, UpdatedColumn, PriorityColumn, DescriptionColumn2, ResolvedColumn, EscalatedColumn2, ActionColumn)
+        Me.EditMuseumCol = BtnCol("EditMuseumCol", "تخفیف موزه‌ها")
+        Me.CustomerCategoriesGrid = Grid(New DataGridView, "DGVCustomerCategory", 990, 380, CustomerCategoryIDCol, TopicColCustomerCategory, DiscountPerColCustomerCategoryID, PriorityColumn, DescriptionColumn2, ActiveColCustomerCategoryID, EscalatedColumn2, EditMuseumCol)
         Me.CustomerCategoriesButton = Btn("SaveCustomerCategory", "ثبت")
         Me.CustomerCategoryTab = Page(New TabPage, "TabCustomerCategory", "گونه بازدید کننده", CustomerCategoriesGrid, CustomerCategoriesButton)
 
         ' Museums.
-        Me.LocationColumn = Col(New DataGridViewTextBoxColumn, "MuseumIDCol", "MuseumID", "کد", True, True)
-        Me.DepartmentColumn = Col(New DataGridViewTextBoxColumn, "TopicColMuseum", "Topic", "نام")
-        Me.SeverityColumn = Col(New DataGridViewTextBoxColumn, "TopicEnColMuseum", "Topic_En", "نام لاتین")
-        Me.VersionColumn2 = Col(New DataGridViewTextBoxColumn, "TopicArColMuseum", "Topic_Ar", "نام عربی")
-        Me.EstimateColumn2 = Col(New DataGridViewTextBoxColumn, "PriceColMuseum", "Price", "مبلغ")
-        Me.ResolutionColumn2 = Col(New DataGridViewTextBoxColumn, "PriceForeignColMuseum", "Price_Foreign", "مبلغ خارجی")
-        Me.ClosedColumn = Col(New DataGridViewCheckBoxColumn, "ActiveColMuseum", "Active", "فعال")
-        Me.ReopenedColumn = Col(New DataGridViewCheckBoxColumn, "ActiveKioskColMuseum", "ActiveKiosk", "کیوسک")
-        Me.ArchivedColumn = Col(New DataGridViewCheckBoxColumn, "SeleCtebleColMuseum", "Selectable", "قابل انتخاب")
-        Me.BillableColumn = Col(New DataGridViewCheckBoxColumn, "BestSellingCol", "BestSelling", "پرفروش")
-        Me.ApprovedColumn = Col(New DataGridViewCheckBoxColumn, "ProposedColMuseum", "Proposed", "پیشنهادی")
+        Me.MuseumIDCol = Col(New DataGridViewTextBoxColumn, "MuseumIDCol", "MuseumID", "کد", True, True)
+        Me.TopicColMuseum = Col(New DataGridViewTextBoxColumn, "TopicColMuseum", "Topic", "نام")
+        Me.TopicEnColMuseum = Col(New DataGridViewTextBoxColumn, "TopicEnColMuseum", "Topic_En", "نام لاتین")
+        Me.TopicArColMuseum = Col(New DataGridViewTextBoxColumn, "TopicArColMuseum", "Topic_Ar", "نام عربی")
+        Me.PriceColMuseum = Col(New DataGridViewTextBoxColumn, "PriceColMuseum", "Price", "مبلغ")
+        Me.PriceForeignColMuseum = Col(New DataGridViewTextBoxColumn, "PriceForeignColMuseum", "Price_Foreign", "مبلغ خارجی")
+        Me.ActiveColMuseum = Col(New DataGridViewCheckBoxColumn, "ActiveColMuseum", "Active", "فعال")
+        Me.ActiveKioskColMuseum = Col(New DataGridViewCheckBoxColumn, "ActiveKioskColMuseum", "ActiveKiosk", "کیوسک")
+        Me.SeleCtebleColMuseum = Col(New DataGridViewCheckBoxColumn, "SeleCtebleColMuseum", "Selectable", "قابل انتخاب")
+        Me.BestSellingCol = Col(New DataGridViewCheckBoxColumn, "BestSellingCol", "BestSelling", "پرفروش")
+        Me.ProposedColMuseum = Col(New DataGridViewCheckBoxColumn, "ProposedColMuseum", "Proposed", "پیشنهادی")
         Me.NotifiedColumn = Col(New DataGridViewCheckBoxColumn, "PrimaryCol", "Primary", "اصلی")
         Me.FlaggedColumn2 = Col(New DataGridViewCheckBoxColumn, "PrimaryKioskCol", "PrimaryKiosk", "اصلی کیوسک")
-        Me.SubjectColumn2 = Col(New DataGridViewTextBoxColumn, "DisPerColMuseum", "DiscountPer", "درصد تخفیف")
-        Me.AttachmentColumn = Col(New DataGridViewTextBoxColumn, "DiscountAmountCol", "Discount", "تخفیف")
-        Me.SlaColumn = Col(New DataGridViewTextBoxColumn, "DiscountForeignCol", "DiscountForeign", "تخفیف خارجی")
-        Me.ChannelColumn2 = Col(New DataGridViewTextBoxColumn, "IntervalTimeCol", "Interval_Time", "فاصله زمانی")
-        Me.AvatarColumn = Col(New DataGridViewImageColumn With {.ImageLayout = DataGridViewImageCellLayout.Zoom}, "ImageColMuseum", "Image", "تصویر")
+        Me.DisPerColMuseum = Col(New DataGridViewTextBoxColumn, "DisPerColMuseum", "DiscountPer", "درصد تخفیف")
+        Me.DiscountAmountCol = Col(New DataGridViewTextBoxColumn, "DiscountAmountCol", "Discount", "تخفیف")
+        Me.DiscountForeignCol = Col(New DataGridViewTextBoxColumn, "DiscountForeignCol", "DiscountForeign", "تخفیف خارجی")
+        Me.IntervalTimeCol = Col(New DataGridViewTextBoxColumn, "IntervalTimeCol", "Interval_Time", "فاصله زمانی")
+        Me.ImageColMuseum = Col(New DataGridViewImageColumn With {.ImageLayout = DataGridViewImageCellLayout.Zoom}, "ImageColMuseum", "Image", "تصویر")
         Me.WatchersColumn = Col(New DataGridViewTextBoxColumn, "LastUpdateColMuseum", "LastUpdate", "", False)
         Me.LinkColumn = Col(New DataGridViewTextBoxColumn, "LayOutIndexColMuseum", "LayOutIndex", "ترتیب")
-        Me.DetailsColumn = BtnCol("EditColMuseum", "ویرایش")
-        Me.RatingColumn = Col(New DataGridViewTextBoxColumn, "DesColMuseum", "Description", "توضیحات")
-        Me.ReferenceColumn = Col(New DataGridViewTextBoxColumn, "DesEnColMuseum", "Description_En", "توضیحات لاتین")
-        Me.HistoryColumn = Col(New DataGridViewTextBoxColumn, "DesArColMuseum", "Description_Ar", "توضیحات عربی")
+        Me.EditColMuseum = BtnCol("EditColMuseum", "ویرایش")
+        Me.DesColMuseum = Col(New DataGridViewTextBoxColumn, "DesColMuseum", "Description", "توضیحات")
+        Me.DesEnColMuseum = Col(New DataGridViewTextBoxColumn, "DesEnColMuseum", "Description_En", "توضیحات لاتین")
+        Me.DesArColMuseum = Col(New DataGridViewTextBoxColumn, "DesArColMuseum", "Description_Ar", "توضیحات عربی")
         Me.TimeLogColumn = Col(New DataGridViewTextBoxColumn, "NetID", "NetID", "NetID")
-        Me.ItemsGrid = Grid(New DataGridView, "DGVMuseum", 990, 380, LocationColumn, DepartmentColumn, SeverityColumn, VersionColumn2, EstimateColumn2, ResolutionColumn2, ClosedColumn, ReopenedColumn, ArchivedColumn, BillableColumn, ApprovedColumn, NotifiedColumn, FlaggedColumn2, SubjectColumn2, AttachmentColumn, SlaColumn, ChannelColumn2, AvatarColumn, WatchersColumn, LinkColumn, DetailsColumn, RatingColumn, ReferenceColumn, HistoryColumn, TimeLogColumn)
+        Me.DGVMuseum = Grid(New DataGridView, "DGVMuseum", 990, 380, MuseumIDCol, TopicColMuseum, TopicEnColMuseum, TopicArColMuseum, PriceColMuseum, PriceForeignColMuseum, ActiveColMuseum, ActiveKioskColMuseum, SeleCtebleColMuseum, BestSellingCol, ProposedColMuseum, NotifiedColumn, FlaggedColumn2, DisPerColMuseum, DiscountAmountCol, DiscountForeignCol, IntervalTimeCol, ImageColMuseum, WatchersColumn, LinkColumn, EditColMuseum, DesColMuseum, DesEnColMuseum, DesArColMuseum, TimeLogColumn)
         Me.MuseumsButton = Btn("SaveMuseum", "ثبت")
         Me.AddMuseumButton = Btn("AddMuseumButt", "افزودن")
-        Me.MuseumTab = Page(New TabPage, "TabMuseum", "موزه‌ها", ItemsGrid, MuseumsButton, AddMuseumButton)
+        Me.MuseumTab = Page(New TabPage, "TabMuseum", "موزه‌ها", DGVMuseum, MuseumsButton, AddMuseumButton)
 
         ' Sales reports: filters on top, the summary below them, the result grids under that.
         Me.MonthlyReportRadio = New RadioButton With {.Name = "NowDayRButt", .Text = "امروز", .AutoSize = True}
         Me.DailyReportRadio = New RadioButton With {.Name = "NowMonthRButt", .Text = "از ابتدای ماه", .AutoSize = True}
-        Me.CheckBox07 = Chk("CBToday", "امروز")
-        Me.ComboBox02 = Cmb("YEARCOMBOS", 60) : Me.ComboBox06 = Cmb("MONTHCOMBOS", 45) : Me.ComboBox04 = Cmb("DAYCOMBOS", 45)
-        Me.Label16 = Lbl("LabFDate3", "تا")
-        Me.ComboBox01 = Cmb("YEARCOMBOF", 60) : Me.ComboBox05 = Cmb("MONTHCOMBOF", 45) : Me.ComboBox03 = Cmb("DAYCOMBOF", 45)
+        Me.CBToday = Chk("CBToday", "امروز")
+        Me.YEARCOMBOS = Cmb("YEARCOMBOS", 60) : Me.MONTHCOMBOS = Cmb("MONTHCOMBOS", 45) : Me.DAYCOMBOS = Cmb("DAYCOMBOS", 45)
+        Me.LabFDate3 = Lbl("LabFDate3", "تا")
+        Me.YEARCOMBOF = Cmb("YEARCOMBOF", 60) : Me.MONTHCOMBOF = Cmb("MONTHCOMBOF", 45) : Me.DAYCOMBOF = Cmb("DAYCOMBOF", 45)
         Me.Label14 = Lbl("Label14", "/") : Me.Label23 = Lbl("Label23", "/")
-        Me.NumericUpDown02 = Num("HourI", 23) : Me.NumericUpDown01 = Num("MinI", 59)
-        Me.EndHourUpDown2 = Num("HourF", 23) : Me.EndMinuteUpDown = Num("MinF", 59)
-        Me.MuseumLabel = Lbl("LabCBMuseum", "موزه:") : Me.CategoryComboBox = Cmb("CBMuseum", 130)
-        Me.DueLabel = Lbl("LabUser", "صندوق‌دار:") : Me.DueCombo = Cmb("CBUser", 130)
-        Me.CategoryLabel = Lbl("LabFTime1", "کیوسک:") : Me.CategoryCombo = Cmb("CBKiosks", 130)
-        Me.Label25 = Lbl("Label25", "گونه:") : Me.ComboBox08 = Cmb("CBCustomerCategory", 130)
-        Me.ProvinceComboBox = Cmb("CBProvince", 110) : Me.ComboBox09 = Cmb("CBCountry", 110)
+        Me.HourI = Num("HourI", 23) : Me.MinI = Num("MinI", 59)
+        Me.HourF = Num("HourF", 23) : Me.MinF = Num("MinF", 59)
+        Me.LabCBMuseum = Lbl("LabCBMuseum", "موزه:") : Me.CBMuseum = Cmb("CBMuseum", 130)
+        Me.LabUser = Lbl("LabUser", "صندوق‌دار:") : Me.CBUser = Cmb("CBUser", 130)
+        Me.LabFTime1 = Lbl("LabFTime1", "کیوسک:") : Me.CBKiosks = Cmb("CBKiosks", 130)
+        Me.Label25 = Lbl("Label25", "گونه:") : Me.CBCustomerCategory = Cmb("CBCustomerCategory", 130)
+        Me.ProvinceComboBox = Cmb("CBProvince", 110) : Me.CBCountry = Cmb("CBCountry", 110)
         Me.CustomerComboBox = Cmb("CB_Customer", 150)
-        Me.FilterLabel = Lbl("LbPartner", "همکار:") : Me.FilterComboBox = Cmb("CBPartner", 130)
-        Me.MasterCheck = Chk("CBPay", "پرداخت شده") : Me.CardPaymentCheckBox = Chk("CBPayCard", "کارت")
-        Me.CashPaymentCheckBox = Chk("CBPayCash", "نقد") : Me.ArchivedCheckBox = Chk("CBPayNet", "اینترنتی")
-        Me.CheckBox6 = Chk("CBNotPay", "پرداخت نشده") : Me.CancelledCheckBox = Chk("CBCancel", "ابطال")
-        Me.CancelRequestCheckBox = Chk("CBCancelRequest", "درخواست ابطال") : Me.CheckBox12 = Chk("CBRefund", "استرداد")
-        Me.CheckBox13 = Chk("CBRefundRequest", "درخواست استرداد") : Me.ActiveCheckBox2 = Chk("CBChangedOrder", "تغییر یافته")
-        Me.CheckBox9 = Chk("CBUsed", "استفاده شده") : Me.CheckBox10 = Chk("CBUnUsed", "استفاده نشده")
-        Me.CheckBox05 = Chk("CBIranian", "ایرانی") : Me.CheckBox06 = Chk("CBForeign", "خارجی")
-        Me.CheckBox4 = Chk("CBCash", "صندوق") : Me.AllTicketsCheck = Chk("CBCashierSelect", "انتخاب صندوق‌دار")
-        Me.AssignedCheck = Chk("CBKiosk", "کیوسک") : Me.CheckBox2 = Chk("CBKioskSelect", "انتخاب کیوسک")
-        Me.ExclusiveCheck = Chk("CBNet", "اینترنتی") : Me.ReprintedCheckBox = Chk("ReprintButt", "چاپ مجدد")
-        Me.DateFilterCheckBox = Chk("CB_WorkDate", "تاریخ کاری") : Me.IfCheckBox = Chk("CB_I_F", "بازه پیوسته")
+        Me.LbPartner = Lbl("LbPartner", "همکار:") : Me.CBPartner = Cmb("CBPartner", 130)
+        Me.CBPay = Chk("CBPay", "پرداخت شده") : Me.CardPaymentCheckBox = Chk("CBPayCard", "کارت")
+        Me.CashPaymentCheckBox = Chk("CBPayCash", "نقد") : Me.CBPayNet = Chk("CBPayNet", "اینترنتی")
+        Me.CBNotPay = Chk("CBNotPay", "پرداخت نشده") : Me.CancelledCheckBox = Chk("CBCancel", "ابطال")
+        Me.CancelRequestCheckBox = Chk("CBCancelRequest", "درخواست ابطال") : Me.CBRefund = Chk("CBRefund", "استرداد")
+        Me.CBRefundRequest = Chk("CBRefundRequest", "درخواست استرداد") : Me.CBChangedOrder = Chk("CBChangedOrder", "تغییر یافته")
+        Me.CBUsed = Chk("CBUsed", "استفاده شده") : Me.CBUnUsed = Chk("CBUnUsed", "استفاده نشده")
+        Me.CBIranian = Chk("CBIranian", "ایرانی") : Me.CBForeign = Chk("CBForeign", "خارجی")
+        Me.CBCash = Chk("CBCash", "صندوق") : Me.CBCashierSelect = Chk("CBCashierSelect", "انتخاب صندوق‌دار")
+        Me.CBKiosk = Chk("CBKiosk", "کیوسک") : Me.CBKioskSelect = Chk("CBKioskSelect", "انتخاب کیوسک")
+        Me.CBNet = Chk("CBNet", "اینترنتی") : Me.ReprintedCheckBox = Chk("ReprintButt", "چاپ مجدد")
+        Me.DateFilterCheckBox = Chk("CB_WorkDate", "تاریخ کاری") : Me.CB_I_F = Chk("CB_I_F", "بازه پیوسته")
         Me.CustomerTotalCheckBox = Chk("CB_CustomerTotal", "فقط مشتریان")
-        Me.CheckBox1 = Chk("CBTotalReport", "جمع صندوق‌داران") : Me.ArchivedCheck = Chk("CBTotalReportCC", "جمع گونه‌ها")
-        Me.BrowseButton = Btn("SearchFacture", "جستجوی فاکتور") : Me.SearchButton = Btn("SearchFullFacture", "جستجوی اقلام")
-        Me.DurationUpDown = Num("TPriceVal", 1000000000) : DurationUpDown.Width = 100
-        Me.Panel3 = Flow(New FlowLayoutPanel With {.Name = "Panel3", .AutoSize = True}, BrowseButton, SearchButton, Cap("مبلغ:"), DurationUpDown)
-        Me.Button1 = Btn("PrintButt", "چاپ")
-        Dim filters = Flow(New FlowLayoutPanel With {.Dock = DockStyle.Top, .Height = 205, .AutoScroll = True}, MonthlyReportRadio, DailyReportRadio, CheckBox07, Cap("از:"), ComboBox02, ComboBox06, ComboBox04, Label16, ComboBox01, Label14, ComboBox05, Label23, ComboBox03,
-            Cap("ساعت از:"), NumericUpDown02, NumericUpDown01, Cap("تا:"), EndHourUpDown2, EndMinuteUpDown, Break(MuseumLabel), CategoryComboBox, DueLabel, DueCombo, CategoryLabel, CategoryCombo,
-            Label25, ComboBox08, Break(Cap("استان:")), ProvinceComboBox, Cap("کشور:"), ComboBox09, Cap("مشتری:"), CustomerComboBox, FilterLabel, FilterComboBox,
-            MasterCheck, CardPaymentCheckBox, CashPaymentCheckBox, ArchivedCheckBox, CheckBox6, CancelledCheckBox, CancelRequestCheckBox, CheckBox12, CheckBox13, ActiveCheckBox2, CheckBox9, CheckBox10,
-            CheckBox05, CheckBox06, CheckBox4, AllTicketsCheck, AssignedCheck, CheckBox2, ExclusiveCheck, ReprintedCheckBox, DateFilterCheckBox, IfCheckBox, CustomerTotalCheckBox, CheckBox1, ArchivedCheck, Panel3, Button1)
+        Me.CBTotalReport = Chk("CBTotalReport", "جمع صندوق‌داران") : Me.CBTotalReportCC = Chk("CBTotalReportCC", "جمع گونه‌ها")
+        Me.SearchFacture = Btn("SearchFacture", "جستجوی فاکتور") : Me.SearchFullFacture = Btn("SearchFullFacture", "جستجوی اقلام")
+        Me.TPriceVal = Num("TPriceVal", 1000000000) : TPriceVal.Width = 100
+        Me.Panel3 = Flow(New FlowLayoutPanel With {.Name = "Panel3", .AutoSize = True}, SearchFacture, SearchFullFacture, Cap("مبلغ:"), TPriceVal)
+        Me.PrintButt = Btn("PrintButt", "چاپ")
+        Dim filters = Flow(New FlowLayoutPanel With {.Dock = DockStyle.Top, .Height = 205, .AutoScroll = True}, MonthlyReportRadio, DailyReportRadio, CBToday, Cap("از:"), YEARCOMBOS, MONTHCOMBOS, DAYCOMBOS, LabFDate3, YEARCOMBOF, Label14, MONTHCOMBOF, Label23, DAYCOMBOF,
+            Cap("ساعت از:"), HourI, MinI, Cap("تا:"), HourF, MinF, Break(LabCBMuseum), CBMuseum, LabUser, CBUser, LabFTime1, CBKiosks,
+            Label25, CBCustomerCategory, Break(Cap("استان:")), ProvinceComboBox, Cap("کشور:"), CBCountry, Cap("مشتری:"), CustomerComboBox, LbPartner, CBPartner,
+            CBPay, CardPaymentCheckBox, CashPaymentCheckBox, CBPayNet, CBNotPay, CancelledCheckBox, CancelRequestCheckBox, CBRefund, CBRefundRequest, CBChangedOrder, CBUsed, CBUnUsed,
+            CBIranian, CBForeign, CBCash, CBCashierSelect, CBKiosk, CBKioskSelect, CBNet, ReprintedCheckBox, DateFilterCheckBox, CB_I_F, CustomerTotalCheckBox, CBTotalReport, CBTotalReportCC, Panel3, PrintButt)
 
         ' Summary boxes; the Label* captions are the ones the report printout reads.
-        Me.Label11 = Lbl("Label11", "فروش:") : Me.ReferenceTextBox2 = Sum("TSell")
-        Me.Label08 = Lbl("Label38", "دریافتی:") : Me.DiscountSummaryTextBox = Sum("TCash")
-        Me.Label10 = Lbl("Label10", "تخفیف:") : Me.NumberSummaryTextBox = Sum("TDiscount")
-        Me.Label09 = Lbl("LbFactorCount", "تعداد فاکتور:") : Me.PaymentSummaryTextBox = Sum("TFactureNumber")
-        Me.Label12 = Lbl("Label12", "نفر موزه:") : Me.NoteTextBox3 = Sum("TMuseumNumber")
-        Me.Label02 = Lbl("Label37", "نقد:") : Me.TextBox07 = Sum("TCashTxt")
-        Me.Label01 = Lbl("LbCard", "کارت:") : Me.CountSummaryTextBox = Sum("TCardTxt")
-        Me.Label3 = Lbl("Label3", "پرداخت نشده:") : Me.ClearableTextBox2 = Sum("TnotPayTxt")
-        Me.Label4 = Lbl("Label4", "ابطال:") : Me.ClearableTextBox1 = Sum("TCancelTxt")
-        Me.LeftPanel = Flow(New FlowLayoutPanel With {.Name = "Panel1", .Dock = DockStyle.Top, .Height = 64}, Label11, ReferenceTextBox2, Label08, DiscountSummaryTextBox, Label10, NumberSummaryTextBox, Label09, PaymentSummaryTextBox, Label12, NoteTextBox3,
-            Break(Label02), TextBox07, Label01, CountSummaryTextBox, Label3, ClearableTextBox2, Label4, ClearableTextBox1)
+        Me.Label11 = Lbl("Label11", "فروش:") : Me.TSell = Sum("TSell")
+        Me.Label08 = Lbl("Label38", "دریافتی:") : Me.TCash = Sum("TCash")
+        Me.Label10 = Lbl("Label10", "تخفیف:") : Me.TDiscount = Sum("TDiscount")
+        Me.LbFactorCount = Lbl("LbFactorCount", "تعداد فاکتور:") : Me.TFactureNumber = Sum("TFactureNumber")
+        Me.Label12 = Lbl("Label12", "نفر موزه:") : Me.TMuseumNumber = Sum("TMuseumNumber")
+        Me.Label02 = Lbl("Label37", "نقد:") : Me.TCashTxt = Sum("TCashTxt")
+        Me.Label01 = Lbl("LbCard", "کارت:") : Me.TCardTxt = Sum("TCardTxt")
+        Me.Label3 = Lbl("Label3", "پرداخت نشده:") : Me.TnotPayTxt = Sum("TnotPayTxt")
+        Me.Label4 = Lbl("Label4", "ابطال:") : Me.TCancelTxt = Sum("TCancelTxt")
+        Me.LeftPanel = Flow(New FlowLayoutPanel With {.Name = "Panel1", .Dock = DockStyle.Top, .Height = 64}, Label11, TSell, Label08, TCash, Label10, TDiscount, LbFactorCount, TFactureNumber, Label12, TMuseumNumber,
+            Break(Label02), TCashTxt, Label01, TCardTxt, Label3, TnotPayTxt, Label4, TCancelTxt)
 
         Me.FactureNumberColumn = Col(New DataGridViewTextBoxColumn, "FactureNumberCol", "FactureNumber", "شماره فاکتور")
         Me.FactureIdColumn = Col(New DataGridViewTextBoxColumn, "FactureIDCol", "FactureID", "", False)
@@ -184,7 +184,7 @@ Partial Class ManagerForm
         Me.PayCodeColumn = Col(New DataGridViewTextBoxColumn, "PayCodeCol", "RRN", "کد پرداخت")
         Me.ReprintTimesColumn = Col(New DataGridViewTextBoxColumn, "ReprintTimesCol", "ReprintTimes", "چاپ مجدد")
         Me.CashierKioskComboColumn = Col(New DataGridViewComboBoxColumn With {.DisplayStyle = DataGridViewComboBoxDisplayStyle.Nothing}, "CashierID_KioskIDCol", "CashierID_KioskID", "صادرکننده")
-        Me.CustomerNameColumn = Col(New DataGridViewTextBoxColumn, "MuseumNameCol", "MuseumName", "نام موزه")
+        Me.MuseumNameCol = Col(New DataGridViewTextBoxColumn, "MuseumNameCol", "MuseumName", "نام موزه")
         Me.NumberColumn = Col(New DataGridViewTextBoxColumn, "NumberCol", "Number", "تعداد")
         Me.UsedNumberColumn = Col(New DataGridViewTextBoxColumn, "UsedNumberCol", "UsedNumber", "تعداد استفاده")
         Me.UsedColumn = Col(New DataGridViewCheckBoxColumn, "UsedCol", "Used", "استفاده شده")
@@ -192,121 +192,121 @@ Partial Class ManagerForm
         Me.CheckedTimeColumn = Col(New DataGridViewTextBoxColumn, "CheckedTimeCol", "CheckedTime", "ساعت ورود")
         Me.CustomerFullNameColumn = Col(New DataGridViewTextBoxColumn, "CustomerFullNameCol", "CustomerFullName", "مشتری")
         Me.ValidityTimeColumn = Col(New DataGridViewTextBoxColumn, "ValidityTimeCol", "ValidityTime", "اعتبار")
-        Me.DetailsGrid = Grid(New DataGridView, "DGVFacture", 0, 0, FactureNumberColumn, FactureIdColumn, FactureDateColumn, FactureTimeColumn, NumbersColumn, PricesColumn, DiscountColumn, TotalPriceColumn, CancelColumn, ForeignColumn,
-            CountryComboColumn, ProvinceComboColumn, CustomerCategoryComboColumn, PayBillTypeComboColumn, PayCodeColumn, ReprintTimesColumn, CashierKioskComboColumn, CustomerNameColumn, NumberColumn, UsedNumberColumn, UsedColumn, CheckedDateColumn, CheckedTimeColumn, CustomerFullNameColumn, ValidityTimeColumn)
+        Me.DGVFacture = Grid(New DataGridView, "DGVFacture", 0, 0, FactureNumberColumn, FactureIdColumn, FactureDateColumn, FactureTimeColumn, NumbersColumn, PricesColumn, DiscountColumn, TotalPriceColumn, CancelColumn, ForeignColumn,
+            CountryComboColumn, ProvinceComboColumn, CustomerCategoryComboColumn, PayBillTypeComboColumn, PayCodeColumn, ReprintTimesColumn, CashierKioskComboColumn, MuseumNameCol, NumberColumn, UsedNumberColumn, UsedColumn, CheckedDateColumn, CheckedTimeColumn, CustomerFullNameColumn, ValidityTimeColumn)
         Me.ExportPaymentsButton = Btn("ExportFactureReportButt", "خروجی")
-        Me.ResetButton = Btn("ChartButtFacture", "نمودار")
-        Me.ArchiveTab = New TabPage With {.Name = "OrderTab", .Text = "فاکتورها"}
-        ArchiveTab.Controls.Add(DetailsGrid)
-        ArchiveTab.Controls.Add(Bar(ExportPaymentsButton, ResetButton))
+        Me.ChartButtFacture = Btn("ChartButtFacture", "نمودار")
+        Me.OrderTab = New TabPage With {.Name = "OrderTab", .Text = "فاکتورها"}
+        OrderTab.Controls.Add(DGVFacture)
+        OrderTab.Controls.Add(Bar(ExportPaymentsButton, ChartButtFacture))
 
         Me.SeverityColumn2 = Col(New DataGridViewTextBoxColumn, "MuseumIDColReport", "MuseumID", "", False)
-        Me.ItemNameColumn = Col(New DataGridViewTextBoxColumn, "TopicColReport", "Topic", "نام موزه")
-        Me.TagsColumn2 = Col(New DataGridViewTextBoxColumn, "OrderDateColReport", "FactureDate", "تاریخ")
-        Me.HistoryColumn2 = Col(New DataGridViewTextBoxColumn, "OrderTimeColReport", "FactureTime", "ساعت")
-        Me.ReferenceColumn2 = Col(New DataGridViewTextBoxColumn, "PriceColReport", "Price", "مبلغ")
-        Me.ChannelColumn = Col(New DataGridViewTextBoxColumn, "Price_ForeignColReport", "Price_Foreign", "مبلغ خارجی")
+        Me.TopicColReport = Col(New DataGridViewTextBoxColumn, "TopicColReport", "Topic", "نام موزه")
+        Me.OrderDateColReport = Col(New DataGridViewTextBoxColumn, "OrderDateColReport", "FactureDate", "تاریخ")
+        Me.OrderTimeColReport = Col(New DataGridViewTextBoxColumn, "OrderTimeColReport", "FactureTime", "ساعت")
+        Me.PriceColReport = Col(New DataGridViewTextBoxColumn, "PriceColReport", "Price", "مبلغ")
+        Me.Price_ForeignColReport = Col(New DataGridViewTextBoxColumn, "Price_ForeignColReport", "Price_Foreign", "مبلغ خارجی")
         Me.DepartmentColumn2 = Col(New DataGridViewTextBoxColumn, "NumberCol_", "Number", "تعداد ایرانی")
         Me.LocationColumn2 = Col(New DataGridViewTextBoxColumn, "NumberForeignCol", "Number_Foreign", "تعداد خارجی")
         Me.ResolutionColumn = Col(New DataGridViewTextBoxColumn, "TPriceCol_Fa", "TPrice", "مبلغ ایرانی")
         Me.WatcherColumn = Col(New DataGridViewTextBoxColumn, "TPriceCol_En", "TPrice_Foreign", "مبلغ خارجی")
-        Me.EstimateColumn = Col(New DataGridViewTextBoxColumn, "PercentCol_", "Percent", "درصد")
-        Me.OrdersGrid = Grid(New DataGridView, "DGVReport", 0, 0, SeverityColumn2, ItemNameColumn, TagsColumn2, HistoryColumn2, ReferenceColumn2, ChannelColumn, DepartmentColumn2, LocationColumn2, ResolutionColumn, WatcherColumn, EstimateColumn)
-        Me.SecondaryButton = Btn("SearchDate", "جستجو")
-        Me.CheckBox01 = Chk("CBDateSeverance", "به تفکیک تاریخ") : Me.CheckBox02 = Chk("CBTimeSeverance", "به تفکیک ساعت")
+        Me.PercentCol_ = Col(New DataGridViewTextBoxColumn, "PercentCol_", "Percent", "درصد")
+        Me.DGVReport = Grid(New DataGridView, "DGVReport", 0, 0, SeverityColumn2, TopicColReport, OrderDateColReport, OrderTimeColReport, PriceColReport, Price_ForeignColReport, DepartmentColumn2, LocationColumn2, ResolutionColumn, WatcherColumn, PercentCol_)
+        Me.SearchDate = Btn("SearchDate", "جستجو")
+        Me.CBDateSeverance = Chk("CBDateSeverance", "به تفکیک تاریخ") : Me.CBTimeSeverance = Chk("CBTimeSeverance", "به تفکیک ساعت")
         Me.BreakdownCheckBox = Chk("CBMuseumSeverance", "به تفکیک موزه")
-        Me.ApplyButton = Btn("ExportDateReportButt", "خروجی") : Me.PrimaryButton = Btn("ChartButtDate", "نمودار")
+        Me.ExportDateReportButt = Btn("ExportDateReportButt", "خروجی") : Me.ChartButtDate = Btn("ChartButtDate", "نمودار")
         Me.ChartTypeComboBox = Cmb("CBChartType", 110)
         Me.ChartPanel = New Panel With {.Name = "PanelChart", .Dock = DockStyle.Fill}
         Me.DateReportTab = New TabPage With {.Name = "DateTab", .Text = "تاریخ و موزه"}
-        DateReportTab.Controls.Add(OrdersGrid)
+        DateReportTab.Controls.Add(DGVReport)
         DateReportTab.Controls.Add(ChartPanel)
-        DateReportTab.Controls.Add(Bar(SecondaryButton, CheckBox01, CheckBox02, BreakdownCheckBox, ApplyButton, PrimaryButton, ChartTypeComboBox))
+        DateReportTab.Controls.Add(Bar(SearchDate, CBDateSeverance, CBTimeSeverance, BreakdownCheckBox, ExportDateReportButt, ChartButtDate, ChartTypeComboBox))
         Me.MainTabs2 = New TabControl With {.Name = "TabControl3", .Dock = DockStyle.Fill, .RightToLeftLayout = True}
-        MainTabs2.TabPages.AddRange(New TabPage() {ArchiveTab, DateReportTab})
+        MainTabs2.TabPages.AddRange(New TabPage() {OrderTab, DateReportTab})
 
         Me.CashierColumn = Col(New DataGridViewComboBoxColumn With {.DisplayStyle = DataGridViewComboBoxDisplayStyle.Nothing}, "CashierID_UserIDCol", "CashierID_KioskID", "نام")
-        Me.PersonCountColumn = Col(New DataGridViewTextBoxColumn, "TNumberCol", "TNumber", "نفر")
+        Me.TNumberCol = Col(New DataGridViewTextBoxColumn, "TNumberCol", "TNumber", "نفر")
         Me.AssigneeColumn = Col(New DataGridViewTextBoxColumn, "DataGridViewTextBoxColumn3", "TFactureNumber", "تعداد فاکتور")
         Me.TagsColumn = Col(New DataGridViewTextBoxColumn, "DataGridViewTextBoxColumn4", "TPrice", "فروش")
         Me.NotesColumn = Col(New DataGridViewTextBoxColumn, "DataGridViewTextBoxColumn5", "TDiscount", "تخفیف")
         Me.ContactColumn = Col(New DataGridViewTextBoxColumn, "DataGridViewTextBoxColumn6", "TotalPayment", "دریافتی")
         Me.EmailColumn = Col(New DataGridViewTextBoxColumn, "CashCol", "Cash", "نقد")
         Me.PhoneColumn = Col(New DataGridViewTextBoxColumn, "CardCol", "Card", "کارت")
-        Me.HistoryGrid2 = Grid(New DataGridView, "DGVTotalReport", 0, 0, CashierColumn, PersonCountColumn, AssigneeColumn, TagsColumn, NotesColumn, ContactColumn, EmailColumn, PhoneColumn)
-        HistoryGrid2.Visible = False
-        For Each g As DataGridView In New DataGridView() {DetailsGrid, OrdersGrid, HistoryGrid2}
+        Me.DGVTotalReport = Grid(New DataGridView, "DGVTotalReport", 0, 0, CashierColumn, TNumberCol, AssigneeColumn, TagsColumn, NotesColumn, ContactColumn, EmailColumn, PhoneColumn)
+        DGVTotalReport.Visible = False
+        For Each g As DataGridView In New DataGridView() {DGVFacture, DGVReport, DGVTotalReport}
             g.Dock = DockStyle.Fill : g.ReadOnly = True : g.AllowUserToAddRows = False : g.AllowUserToDeleteRows = False
         Next
-        Me.SettingsTab = New TabPage With {.Name = "TabReport", .Text = "گزارش فروش"}
-        SettingsTab.Controls.AddRange(New Control() {MainTabs2, HistoryGrid2, LeftPanel, filters})
+        Me.TabReport = New TabPage With {.Name = "TabReport", .Text = "گزارش فروش"}
+        TabReport.Controls.AddRange(New Control() {MainTabs2, DGVTotalReport, LeftPanel, filters})
 
         ' General (receipt) settings.
-        Me.TitleTextBox = Txt("StoreNameTxt") : Me.DescriptionTextBox = Txt("StoreName_EnTxt")
-        Me.SecondValueTextBox = Txt("DepartmentTopicTxt") : Me.FirstValueTextBox = Txt("DepartmentTopicTxt_En")
-        Me.EmailTextBox = Txt("MainDepartmentTopicTxt") : Me.DescriptionTextBox3 = Txt("MainDepartmentTopicTxt_En")
-        Me.NoteTextBox2 = Txt("HeaderTxt") : Me.DescriptionTextBox4 = Txt("HeaderTxt_En")
-        Me.ReferenceTextBox = Txt("FishMessageTxt") : Me.CodeTextBox = Txt("FishMessage_EnTxt")
-        Me.EstimateUpDown = Num("NUDInitialHour", 23) : Me.StartMinuteUpDown = Num("NUDInitialMin", 59)
-        Me.EndHourUpDown = Num("NUDFinalHour", 23) : Me.EndMinuteUpDown2 = Num("NUDFinalMin", 59)
-        Me.MinCountUpDown = Num("NUDTicketValidation", 255) : Me.MaxCountUpDown = Num("NUDReprintTimes", 255)
-        Me.PageSizeUpDown = Num("NUDAddedTime", 1440)
-        Me.OpenRadioButton2 = New RadioButton With {.Name = "RBIndividual", .Text = "بلیت تکی", .AutoSize = True}
-        Me.ClosedRadioButton2 = New RadioButton With {.Name = "RBGroup", .Text = "بلیت گروهی", .AutoSize = True}
-        Me.AllRadioButton = New RadioButton With {.Name = "RBSeperately", .Text = "چاپ جداگانه", .AutoSize = True}
-        Me.ClosedRadioButton = New RadioButton With {.Name = "RBTotally", .Text = "چاپ یکجا", .AutoSize = True}
-        Me.OpenRadioButton = New RadioButton With {.Name = "RBLarge", .Text = "کاغذ بزرگ", .AutoSize = True}
-        Me.PendingRadioButton = New RadioButton With {.Name = "RBSmall", .Text = "کاغذ کوچک", .AutoSize = True}
-        Me.StatusPanel = Bar(AllRadioButton, ClosedRadioButton) : StatusPanel.Name = "Panel4"
-        Me.FilterPanel = Bar(OpenRadioButton, PendingRadioButton) : FilterPanel.Name = "Panel5"
+        Me.StoreNameTxt = Txt("StoreNameTxt") : Me.StoreName_EnTxt = Txt("StoreName_EnTxt")
+        Me.DepartmentTopicTxt = Txt("DepartmentTopicTxt") : Me.DepartmentTopicTxt_En = Txt("DepartmentTopicTxt_En")
+        Me.MainDepartmentTopicTxt = Txt("MainDepartmentTopicTxt") : Me.MainDepartmentTopicTxt_En = Txt("MainDepartmentTopicTxt_En")
+        Me.HeaderTxt = Txt("HeaderTxt") : Me.HeaderTxt_En = Txt("HeaderTxt_En")
+        Me.FishMessageTxt = Txt("FishMessageTxt") : Me.FishMessage_EnTxt = Txt("FishMessage_EnTxt")
+        Me.NUDInitialHour = Num("NUDInitialHour", 23) : Me.NUDInitialMin = Num("NUDInitialMin", 59)
+        Me.NUDFinalHour = Num("NUDFinalHour", 23) : Me.NUDFinalMin = Num("NUDFinalMin", 59)
+        Me.NUDTicketValidation = Num("NUDTicketValidation", 255) : Me.MaxCountUpDown = Num("NUDReprintTimes", 255)
+        Me.NUDAddedTime = Num("NUDAddedTime", 1440)
+        Me.RBIndividual = New RadioButton With {.Name = "RBIndividual", .Text = "بلیت تکی", .AutoSize = True}
+        Me.RBGroup = New RadioButton With {.Name = "RBGroup", .Text = "بلیت گروهی", .AutoSize = True}
+        Me.RBSeperately = New RadioButton With {.Name = "RBSeperately", .Text = "چاپ جداگانه", .AutoSize = True}
+        Me.RBTotally = New RadioButton With {.Name = "RBTotally", .Text = "چاپ یکجا", .AutoSize = True}
+        Me.RBLarge = New RadioButton With {.Name = "RBLarge", .Text = "کاغذ بزرگ", .AutoSize = True}
+        Me.RBSmall = New RadioButton With {.Name = "RBSmall", .Text = "کاغذ کوچک", .AutoSize = True}
+        Me.StatusPanel = Bar(RBSeperately, RBTotally) : StatusPanel.Name = "Panel4"
+        Me.FilterPanel = Bar(RBLarge, RBSmall) : FilterPanel.Name = "Panel5"
         For Each p As Panel In New Panel() {StatusPanel, FilterPanel}
             p.Dock = DockStyle.None : p.AutoSize = True
         Next
-        Dim ticketPanel As FlowLayoutPanel = Bar(OpenRadioButton2, ClosedRadioButton2)
+        Dim ticketPanel As FlowLayoutPanel = Bar(RBIndividual, RBGroup)
         ticketPanel.Dock = DockStyle.None : ticketPanel.AutoSize = True
-        Me.ActiveCheckBox = Chk("CBTicketSeller", "نام فروشنده روی بلیت")
-        Me.FirstPictureBox = Pic("LogoPic") : Me.IconPictureBox = Pic("LogoPic2")
-        Me.DeleteButton = Btn("Atach", "انتخاب لوگو") : Me.CancelButton = Btn("DelLogo", "حذف لوگو")
-        Me.ExportButton = Btn("Atach2", "انتخاب آیکن") : Me.RefreshButton = Btn("DelLogo2", "حذف آیکن")
-        Me.SaveButton = Btn("SaveSetting", "ثبت تنظیمات")
-        Me.ComboBox2 = Cmb("CBTicketbooths", 150) : Me.Button2 = Btn("OKButt", "ثبت باجه این رایانه")
-        Me.CloseButton2 = Btn("BackupBut", "پشتیبان‌گیری") : Me.PrintButton = Btn("RestoreBut", "بازیابی پشتیبان")
+        Me.CBTicketSeller = Chk("CBTicketSeller", "نام فروشنده روی بلیت")
+        Me.LogoPic = Pic("LogoPic") : Me.LogoPic2 = Pic("LogoPic2")
+        Me.Atach = Btn("Atach", "انتخاب لوگو") : Me.DelLogo = Btn("DelLogo", "حذف لوگو")
+        Me.Atach2 = Btn("Atach2", "انتخاب آیکن") : Me.DelLogo2 = Btn("DelLogo2", "حذف آیکن")
+        Me.SaveSetting = Btn("SaveSetting", "ثبت تنظیمات")
+        Me.CBTicketbooths = Cmb("CBTicketbooths", 150) : Me.OKButt = Btn("OKButt", "ثبت باجه این رایانه")
+        Me.BackupBut = Btn("BackupBut", "پشتیبان‌گیری") : Me.RestoreBut = Btn("RestoreBut", "بازیابی پشتیبان")
         Me.GeneralSettingsTab = Page(New TabPage, "TabSetting", "تنظیمات",
-            Cap("نام مجموعه:"), TitleTextBox, Cap("لاتین:"), DescriptionTextBox, Break(Cap("نام بخش:")), SecondValueTextBox, Cap("لاتین:"), FirstValueTextBox,
-            Break(Cap("نام اصلی:")), EmailTextBox, Cap("لاتین:"), DescriptionTextBox3, Break(Cap("سرتیتر:")), NoteTextBox2, Cap("لاتین:"), DescriptionTextBox4,
-            Break(Cap("پیام پایین:")), ReferenceTextBox, Cap("لاتین:"), CodeTextBox,
-            Break(Cap("ساعت شروع:")), EstimateUpDown, StartMinuteUpDown, Cap("ساعت پایان:"), EndHourUpDown, EndMinuteUpDown2,
-            Cap("اعتبار بلیت:"), MinCountUpDown, Cap("دفعات چاپ مجدد:"), MaxCountUpDown, Cap("زمان افزوده:"), PageSizeUpDown,
-            Break(ticketPanel), StatusPanel, FilterPanel, ActiveCheckBox,
-            Break(FirstPictureBox), DeleteButton, CancelButton, IconPictureBox, ExportButton, RefreshButton,
-            Break(SaveButton), Cap("باجه این رایانه:"), ComboBox2, Button2, CloseButton2, PrintButton)
+            Cap("نام مجموعه:"), StoreNameTxt, Cap("لاتین:"), StoreName_EnTxt, Break(Cap("نام بخش:")), DepartmentTopicTxt, Cap("لاتین:"), DepartmentTopicTxt_En,
+            Break(Cap("نام اصلی:")), MainDepartmentTopicTxt, Cap("لاتین:"), MainDepartmentTopicTxt_En, Break(Cap("سرتیتر:")), HeaderTxt, Cap("لاتین:"), HeaderTxt_En,
+            Break(Cap("پیام پایین:")), FishMessageTxt, Cap("لاتین:"), FishMessage_EnTxt,
+            Break(Cap("ساعت شروع:")), NUDInitialHour, NUDInitialMin, Cap("ساعت پایان:"), NUDFinalHour, NUDFinalMin,
+            Cap("اعتبار بلیت:"), NUDTicketValidation, Cap("دفعات چاپ مجدد:"), MaxCountUpDown, Cap("زمان افزوده:"), NUDAddedTime,
+            Break(ticketPanel), StatusPanel, FilterPanel, CBTicketSeller,
+            Break(LogoPic), Atach, DelLogo, LogoPic2, Atach2, DelLogo2,
+            Break(SaveSetting), Cap("باجه این رایانه:"), CBTicketbooths, OKButt, BackupBut, RestoreBut)
 
         ' Provinces and countries.
-        Me.RequesterColumn = Col(New DataGridViewTextBoxColumn, "ProvinceIDCol", "ProvinceID", "کد")
-        Me.CategoryColumn = Col(New DataGridViewTextBoxColumn, "TopicColProvince", "Topic", "استان")
+        Me.ProvinceIDCol = Col(New DataGridViewTextBoxColumn, "ProvinceIDCol", "ProvinceID", "کد")
+        Me.TopicColProvince = Col(New DataGridViewTextBoxColumn, "TopicColProvince", "Topic", "استان")
         Me.AttachmentIconColumn = Col(New DataGridViewImageColumn With {.ImageLayout = DataGridViewImageCellLayout.Zoom}, "ImageCol", "Image", "تصویر")
         Me.UpdatedColumn2 = Col(New DataGridViewTextBoxColumn, "XCol", "X", "X")
         Me.NotesColumn2 = Col(New DataGridViewTextBoxColumn, "YCol", "Y", "Y")
-        Me.SelectColumn = Col(New DataGridViewCheckBoxColumn, "ActiveColProvince", "Active", "فعال")
+        Me.ActiveColProvince = Col(New DataGridViewCheckBoxColumn, "ActiveColProvince", "Active", "فعال")
         Me.OwnerColumn = Col(New DataGridViewTextBoxColumn, "LastUpdateColProvince", "LastUpdate", "", False)
-        Me.DataGridView1 = Grid(New DataGridView, "DGVProvince", 480, 380, RequesterColumn, CategoryColumn, AttachmentIconColumn, UpdatedColumn2, NotesColumn2, SelectColumn, OwnerColumn)
+        Me.DGVProvince = Grid(New DataGridView, "DGVProvince", 480, 380, ProvinceIDCol, TopicColProvince, AttachmentIconColumn, UpdatedColumn2, NotesColumn2, ActiveColProvince, OwnerColumn)
         Me.TicketIdColumn = Col(New DataGridViewTextBoxColumn, "DataGridViewTextBoxColumn1", "CountryID", "کد")
         Me.SubjectColumn = Col(New DataGridViewTextBoxColumn, "DataGridViewTextBoxColumn2", "Topic", "کشور")
-        Me.CreatedColumn2 = Col(New DataGridViewTextBoxColumn, "AbbCol", "Abb", "اختصار")
+        Me.AbbCol = Col(New DataGridViewTextBoxColumn, "AbbCol", "Abb", "اختصار")
         Me.StatusIconColumn = Col(New DataGridViewImageColumn With {.ImageLayout = DataGridViewImageCellLayout.Zoom}, "DataGridViewImageColumn1", "Image", "تصویر")
         Me.ResolvedColumn3 = Col(New DataGridViewCheckBoxColumn, "DataGridViewCheckBoxColumn1", "Active", "فعال")
         Me.EscalatedColumn = Col(New DataGridViewCheckBoxColumn, "ShowCol", "Show", "نمایش")
         Me.DueDateColumn = Col(New DataGridViewTextBoxColumn, "LastUpdateColCountry", "LastUpdate", "", False)
-        Me.CountriesGrid = Grid(New DataGridView, "DGVCountry", 480, 380, TicketIdColumn, SubjectColumn, CreatedColumn2, StatusIconColumn, ResolvedColumn3, EscalatedColumn, DueDateColumn)
-        Me.Button3 = Btn("SaveProvince", "ثبت استان‌ها") : Me.Button4 = Btn("SaveCountry", "ثبت کشورها")
-        Me.AdvancedSettingsTab = Page(New TabPage, "TabProvinceCountry", "استان و کشور", DataGridView1, CountriesGrid, Break(Button3), Button4)
+        Me.CountriesGrid = Grid(New DataGridView, "DGVCountry", 480, 380, TicketIdColumn, SubjectColumn, AbbCol, StatusIconColumn, ResolvedColumn3, EscalatedColumn, DueDateColumn)
+        Me.SaveProvince = Btn("SaveProvince", "ثبت استان‌ها") : Me.SaveCountry = Btn("SaveCountry", "ثبت کشورها")
+        Me.TabProvinceCountry = Page(New TabPage, "TabProvinceCountry", "استان و کشور", DGVProvince, CountriesGrid, Break(SaveProvince), SaveCountry)
 
         ' Partner companies.
         Me.TicketIdColumn2 = Col(New DataGridViewTextBoxColumn, "DataGridViewTextBoxColumn9", "PartnerCompanyID", "کد", True, True)
         Me.TitleColumn = Col(New DataGridViewTextBoxColumn, "DataGridViewTextBoxColumn10", "Topic", "نام")
         Me.PartnerCompaniesGrid = Grid(New DataGridView, "DGVPartnerCompany", 600, 380, TicketIdColumn2, TitleColumn)
-        Me.ConfirmButton = Btn("SavePartnerCompanyButt", "ثبت")
-        Me.DetailsTabPage = Page(New TabPage, "TabPartnerCompany", "شرکت‌های همکار", PartnerCompaniesGrid, ConfirmButton)
+        Me.SavePartnerCompanyButt = Btn("SavePartnerCompanyButt", "ثبت")
+        Me.TabPartnerCompany = Page(New TabPage, "TabPartnerCompany", "شرکت‌های همکار", PartnerCompaniesGrid, SavePartnerCompanyButt)
 
         ' Customers.
         Me.CustomerIdColumn = Col(New DataGridViewTextBoxColumn, "CustomerIDCol", "CustomerID", "", False)
@@ -321,18 +321,18 @@ Partial Class ManagerForm
         Me.PurchaseCeilingColumn = Col(New DataGridViewTextBoxColumn, "PurchaseCeilingCol", "PurchaseCeiling", "سقف خرید")
         Me.EditCustomerButtonColumn = BtnCol("EditCol_Customer", "ویرایش") : EditCustomerButtonColumn.DataPropertyName = "Edit"
         Me.FacturesButtonColumn = BtnCol("FacturesCol", "فاکتورها") : FacturesButtonColumn.DataPropertyName = "Factures"
-        Me.AttachmentGrid = Grid(New DataGridView, "DGV_Customer", 990, 380, CustomerIdColumn, CustomerCodeColumn, FullNameCustomerColumn, FatherNameColumn, BuyTicketCountColumn, TotalOrdersColumn, MobileColumn,
+        Me.DGV_Customer = Grid(New DataGridView, "DGV_Customer", 990, 380, CustomerIdColumn, CustomerCodeColumn, FullNameCustomerColumn, FatherNameColumn, BuyTicketCountColumn, TotalOrdersColumn, MobileColumn,
             CustomerCategoryTypeColumn, TicketValidationColumn, PurchaseCeilingColumn, EditCustomerButtonColumn, FacturesButtonColumn)
-        AttachmentGrid.ReadOnly = True : AttachmentGrid.AllowUserToAddRows = False
+        DGV_Customer.ReadOnly = True : DGV_Customer.AllowUserToAddRows = False
         Me.ExportExcelCustomerButton = Btn("Butt_ExportExcelCustomer", "خروجی")
-        Me.SummaryTabPage = Page(New TabPage, "Tab_Customer", "مشتریان", AttachmentGrid, ExportExcelCustomerButton)
+        Me.Tab_Customer = Page(New TabPage, "Tab_Customer", "مشتریان", DGV_Customer, ExportExcelCustomerButton)
 
         ' The editing grids show no new row of their own under Mono (see KeepBlankRow); museums are added with AddMuseumButton.
-        For Each g As DataGridView In New DataGridView() {AttachmentsGrid, HistoryGrid, EntriesGrid, CustomerCategoriesGrid, ItemsGrid, DataGridView1, CountriesGrid, PartnerCompaniesGrid}
+        For Each g As DataGridView In New DataGridView() {DGVUser, DGVTicketbooth, DGVKiosk, CustomerCategoriesGrid, DGVMuseum, DGVProvince, CountriesGrid, PartnerCompaniesGrid}
             g.AllowUserToAddRows = False
         Next
         Me.MainTabs = New TabControl With {.Name = "MainTabControl", .Dock = DockStyle.Fill, .RightToLeftLayout = True}
-        MainTabs.TabPages.AddRange(New TabPage() {OverviewTab, DetailsTab2, DetailsTab, CustomerCategoryTab, MuseumTab, SettingsTab, GeneralSettingsTab, AdvancedSettingsTab, DetailsTabPage, SummaryTabPage})
+        MainTabs.TabPages.AddRange(New TabPage() {TabUser, TabTicketBooth, TabKiosk, CustomerCategoryTab, MuseumTab, TabReport, GeneralSettingsTab, TabProvinceCountry, TabPartnerCompany, Tab_Customer})
         Me.Controls.Add(MainTabs)
         Me.ClientSize = New Size(1016, 700)
         Me.FormBorderStyle = FormBorderStyle.None

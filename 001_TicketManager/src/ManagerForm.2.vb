@@ -10,16 +10,16 @@ Partial Public Class ManagerForm
     Private Sub OnMainTabIndexChanged(ByVal sender As TabControl, ByVal e As System.EventArgs) Handles MainTabs.SelectedIndexChanged
         Try
             ' A tab with an empty name is handled like the overview tab.
-            If sender.SelectedTab.Name = OverviewTab.Name Or sender.SelectedTab.Name = "" Then
+            If sender.SelectedTab.Name = TabUser.Name Or sender.SelectedTab.Name = "" Then
 
                 _dataTable = DatabaseHelper.ExecuteQuery("SELECT * FROM Rolls WHERE Active=1", True, 30, True, True)
-                ComboColumn1.DataSource = _dataTable
-                ComboColumn1.DisplayMember = "Topic"
-                ComboColumn1.ValueMember = "RollID"
+                RollIDCol.DataSource = _dataTable
+                RollIDCol.DisplayMember = "Topic"
+                RollIDCol.ValueMember = "RollID"
                 ' A separate BindingContext keeps this combo's current row independent of other
                 ' controls bound to the same table.
                 RollComboBox.BindingContext = New BindingContext
-                ' This is the same table ComboColumn1 is bound to, so the blank row shows up in
+                ' This is the same table RollIDCol is bound to, so the blank row shows up in
                 ' the grid column as well.
                 Dim TmpRow As DataRow = _dataTable.NewRow
                 TmpRow("Topic") = ""
@@ -30,22 +30,22 @@ Partial Public Class ManagerForm
                 RollComboBox.ValueMember = "RollID"
                 ' DBNull selects the blank row added above, so no role is preselected.
                 RollComboBox.SelectedValue = DBNull.Value
-                ItemsGrid2.Visible = False
+                DGVRollAccess.Visible = False
 
                 Dim T As DataTable = DatabaseHelper.ExecuteQuery("SELECT * FROM Users", True, 30, True, True)
-                AttachmentsGrid.DataSource = T
+                DGVUser.DataSource = T
 
-            ElseIf sender.SelectedTab.Name = DetailsTab2.Name Then
+            ElseIf sender.SelectedTab.Name = TabTicketBooth.Name Then
 
                 Dim T As DataTable
                 T = DatabaseHelper.ExecuteQuery("SELECT * FROM Ticketbooths", True, 30, True, True)
-                HistoryGrid.DataSource = T
+                DGVTicketbooth.DataSource = T
 
-            ElseIf sender.SelectedTab.Name = DetailsTab.Name Then
+            ElseIf sender.SelectedTab.Name = TabKiosk.Name Then
 
                 Dim T As DataTable
                 T = DatabaseHelper.ExecuteQuery("SELECT * FROM Kiosks", True, 30, True, True)
-                EntriesGrid.DataSource = T
+                DGVKiosk.DataSource = T
 
             ElseIf sender.SelectedTab.Name = CustomerCategoryTab.Name Then
 
@@ -57,9 +57,9 @@ Partial Public Class ManagerForm
 
                 Dim T As DataTable
                 T = DatabaseHelper.ExecuteQuery("SELECT * FROM Museums ORDER BY LayoutIndex", True, 30, True, True)
-                ItemsGrid.DataSource = T
+                DGVMuseum.DataSource = T
 
-            ElseIf sender.SelectedTab.Name = SettingsTab.Name Then
+            ElseIf sender.SelectedTab.Name = TabReport.Name Then
 
                 ' A RadioButton only raises CheckedChanged when its value changes. Clearing it
                 ' first makes the handler run even if it was already checked.
@@ -74,22 +74,22 @@ Partial Public Class ManagerForm
                 CustomerComboBox.SelectedValue = DBNull.Value
 
                 T = DatabaseHelper.ExecuteQuery("SELECT Topic,MuseumID FROM Museums ORDER BY LayoutIndex", True, 30, True, True)
-                CategoryComboBox.DataSource = T
-                CategoryComboBox.DisplayMember = "Topic"
-                CategoryComboBox.ValueMember = "MuseumID"
-                CategoryComboBox.SelectedValue = DBNull.Value
+                CBMuseum.DataSource = T
+                CBMuseum.DisplayMember = "Topic"
+                CBMuseum.ValueMember = "MuseumID"
+                CBMuseum.SelectedValue = DBNull.Value
 
                 T = DatabaseHelper.ExecuteQuery("SELECT FullName,UserID FROM Users WHERE RollID=2 OR RollID=5 ORDER BY FullName", True, 30, True, True)
-                DueCombo.DataSource = T
-                DueCombo.DisplayMember = "FullName"
-                DueCombo.ValueMember = "UserID"
-                DueCombo.SelectedValue = DBNull.Value
+                CBUser.DataSource = T
+                CBUser.DisplayMember = "FullName"
+                CBUser.ValueMember = "UserID"
+                CBUser.SelectedValue = DBNull.Value
 
                 T = DatabaseHelper.ExecuteQuery("SELECT InstanceName,KioskID FROM Kiosks ORDER BY InstanceName", True, 30, True, True)
-                CategoryCombo.DataSource = T
-                CategoryCombo.DisplayMember = "InstanceName"
-                CategoryCombo.ValueMember = "KioskID"
-                CategoryCombo.SelectedValue = DBNull.Value
+                CBKiosks.DataSource = T
+                CBKiosks.DisplayMember = "InstanceName"
+                CBKiosks.ValueMember = "KioskID"
+                CBKiosks.SelectedValue = DBNull.Value
 
                 T = DatabaseHelper.ExecuteQuery("SELECT Topic,ProvinceID FROM Provinces ORDER BY Topic", True, 30, True, True)
                 ProvinceComboBox.DataSource = T
@@ -102,14 +102,14 @@ Partial Public Class ManagerForm
                 ProvinceComboColumn.ValueMember = "ProvinceID"
 
                 T = DatabaseHelper.ExecuteQuery("SELECT Topic,CountryID FROM Countries WHERE Active=1 ORDER BY Topic", True, 30, True, True)
-                ComboBox09.DataSource = T
-                ComboBox09.DisplayMember = "Topic"
-                ComboBox09.ValueMember = "CountryID"
+                CBCountry.DataSource = T
+                CBCountry.DisplayMember = "Topic"
+                CBCountry.ValueMember = "CountryID"
                 ' One table serves both the country combo and the grid column.
                 CountryComboColumn.DataSource = T
                 CountryComboColumn.DisplayMember = "Topic"
                 CountryComboColumn.ValueMember = "CountryID"
-                ComboBox09.SelectedValue = DBNull.Value
+                CBCountry.SelectedValue = DBNull.Value
 
                 ' Two rows are added: value 0 with a fixed label, and a DBNull row with blank text
                 ' that stands for no selection.
@@ -122,10 +122,10 @@ Partial Public Class ManagerForm
                 TmpRow("CustomerCategoryID") = DBNull.Value
                 TmpRow("Topic") = ""
                 T.Rows.Add(TmpRow)
-                ComboBox08.DataSource = T
-                ComboBox08.DisplayMember = "Topic"
-                ComboBox08.ValueMember = "CustomerCategoryID"
-                ComboBox08.SelectedValue = DBNull.Value
+                CBCustomerCategory.DataSource = T
+                CBCustomerCategory.DisplayMember = "Topic"
+                CBCustomerCategory.ValueMember = "CustomerCategoryID"
+                CBCustomerCategory.SelectedValue = DBNull.Value
                 CustomerCategoryComboColumn.DataSource = T
                 CustomerCategoryComboColumn.DisplayMember = "Topic"
                 CustomerCategoryComboColumn.ValueMember = "CustomerCategoryID"
@@ -166,86 +166,86 @@ Partial Public Class ManagerForm
                 TmpRow("PartnerCompanyID") = DBNull.Value
                 TmpRow("Topic") = ""
                 T.Rows.Add(TmpRow)
-                FilterComboBox.DataSource = T
-                FilterComboBox.DisplayMember = "Topic"
-                FilterComboBox.ValueMember = "PartnerCompanyID"
-                FilterComboBox.SelectedValue = DBNull.Value
+                CBPartner.DataSource = T
+                CBPartner.DisplayMember = "Topic"
+                CBPartner.ValueMember = "PartnerCompanyID"
+                CBPartner.SelectedValue = DBNull.Value
 
             ElseIf sender.SelectedTab.Name = GeneralSettingsTab.Name Then
 
                 DatabaseHelper.LoadAppSettings()
                 ' Times are stored as minutes since midnight. For example, 510 gives 8 hours and
                 ' 30 minutes.
-                EstimateUpDown.Value = ReceiptUtilities.Company.Copies \ 60
-                StartMinuteUpDown.Value = ReceiptUtilities.Company.Copies Mod 60
-                EndHourUpDown.Value = ReceiptUtilities.Company.Margin \ 60
-                EndMinuteUpDown2.Value = ReceiptUtilities.Company.Margin Mod 60
-                NoteTextBox2.Text = ReceiptUtilities.Company.HeaderMessage
-                DescriptionTextBox4.Text = ReceiptUtilities.Company.EnglishHeaderMessage
-                ReferenceTextBox.Text = ReceiptUtilities.Company.FooterMessage
-                CodeTextBox.Text = ReceiptUtilities.Company.EnglishFooterMessage
-                TitleTextBox.Text = ReceiptUtilities.Company.OwnerName
-                DescriptionTextBox.Text = ReceiptUtilities.Company.EnglishOwnerName
-                SecondValueTextBox.Text = ReceiptUtilities.Company.MuseumName
-                FirstValueTextBox.Text = ReceiptUtilities.Company.EnglishMuseumName
-                EmailTextBox.Text = ReceiptUtilities.Company.Website
-                DescriptionTextBox3.Text = ReceiptUtilities.Company.Email
+                NUDInitialHour.Value = ReceiptUtilities.Company.Copies \ 60
+                NUDInitialMin.Value = ReceiptUtilities.Company.Copies Mod 60
+                NUDFinalHour.Value = ReceiptUtilities.Company.Margin \ 60
+                NUDFinalMin.Value = ReceiptUtilities.Company.Margin Mod 60
+                HeaderTxt.Text = ReceiptUtilities.Company.HeaderMessage
+                HeaderTxt_En.Text = ReceiptUtilities.Company.EnglishHeaderMessage
+                FishMessageTxt.Text = ReceiptUtilities.Company.FooterMessage
+                FishMessage_EnTxt.Text = ReceiptUtilities.Company.EnglishFooterMessage
+                StoreNameTxt.Text = ReceiptUtilities.Company.OwnerName
+                StoreName_EnTxt.Text = ReceiptUtilities.Company.EnglishOwnerName
+                DepartmentTopicTxt.Text = ReceiptUtilities.Company.MuseumName
+                DepartmentTopicTxt_En.Text = ReceiptUtilities.Company.EnglishMuseumName
+                MainDepartmentTopicTxt.Text = ReceiptUtilities.Company.Website
+                MainDepartmentTopicTxt_En.Text = ReceiptUtilities.Company.Email
                 If ReceiptUtilities.Company.ShowCustomer = True Then
-                    ClosedRadioButton2.Checked = True
+                    RBGroup.Checked = True
                 Else
-                    OpenRadioButton2.Checked = True
+                    RBIndividual.Checked = True
                 End If
                 If ReceiptUtilities.Company.ShowSellerName = True Then
-                    ClosedRadioButton.Checked = True
+                    RBTotally.Checked = True
                 Else
-                    AllRadioButton.Checked = True
+                    RBSeperately.Checked = True
                 End If
-                ' Only Large checks OpenRadioButton; every other paper size checks
-                ' PendingRadioButton.
+                ' Only Large checks RBLarge; every other paper size checks
+                ' RBSmall.
                 If ReceiptUtilities.Company.PaperScale = ReceiptUtilities.PaperScale.Large Then
-                    OpenRadioButton.Checked = True
+                    RBLarge.Checked = True
                 Else
-                    PendingRadioButton.Checked = True
+                    RBSmall.Checked = True
                 End If
-                ActiveCheckBox.Checked = ReceiptUtilities.Company.HasSeller
-                MinCountUpDown.Value = ReceiptUtilities.Company.TopMargin
+                CBTicketSeller.Checked = ReceiptUtilities.Company.HasSeller
+                NUDTicketValidation.Value = ReceiptUtilities.Company.TopMargin
                 MaxCountUpDown.Value = ReceiptUtilities.Company.BottomMargin
-                PageSizeUpDown.Value = ReceiptUtilities.Company.Sequence
-                FirstPictureBox.Image = ReceiptUtilities.Company.LogoImage
-                IconPictureBox.Image = ReceiptUtilities.Company.SecondaryLogo
+                NUDAddedTime.Value = ReceiptUtilities.Company.Sequence
+                LogoPic.Image = ReceiptUtilities.Company.LogoImage
+                LogoPic2.Image = ReceiptUtilities.Company.SecondaryLogo
 
-                ComboBox2.DataSource = DatabaseHelper.ExecuteQuery("SELECT TicketboothID,Topic FROM Ticketbooths", True, 30, True, True)
-                ComboBox2.DisplayMember = "Topic"
-                ComboBox2.ValueMember = "TicketboothID"
+                CBTicketbooths.DataSource = DatabaseHelper.ExecuteQuery("SELECT TicketboothID,Topic FROM Ticketbooths", True, 30, True, True)
+                CBTicketbooths.DisplayMember = "Topic"
+                CBTicketbooths.ValueMember = "TicketboothID"
                 ' Preselects the booth saved in the settings store; the IDs are tinyint (Byte) and the
                 ' lookup compares values of one type.
-                ComboBox2.SelectedValue = CByte(ReceiptUtilities.Company.LeftMargin)
+                CBTicketbooths.SelectedValue = CByte(ReceiptUtilities.Company.LeftMargin)
 
-            ElseIf sender.SelectedTab.Name = AdvancedSettingsTab.Name Then
+            ElseIf sender.SelectedTab.Name = TabProvinceCountry.Name Then
 
                 Dim T As DataTable
 
                 T = DatabaseHelper.ExecuteQuery("SELECT * FROM Provinces ORDER BY ProvinceID", True, 30, True, True)
-                DataGridView1.DataSource = T
+                DGVProvince.DataSource = T
 
                 T = DatabaseHelper.ExecuteQuery("SELECT * FROM Countries ORDER BY CountryID", True, 30, True, True)
                 CountriesGrid.DataSource = T
 
-            ElseIf sender.SelectedTab.Name = DetailsTabPage.Name Then
+            ElseIf sender.SelectedTab.Name = TabPartnerCompany.Name Then
 
                 Dim T As DataTable
 
                 T = DatabaseHelper.ExecuteQuery("SELECT * FROM PartnerCompanies ORDER BY PartnerCompanyID", True, 30, True, True)
                 PartnerCompaniesGrid.DataSource = T
 
-            ElseIf sender.SelectedTab.Name = SummaryTabPage.Name Then
+            ElseIf sender.SelectedTab.Name = Tab_Customer.Name Then
 
                 Dim T As DataTable
                 ' Computed columns: COUNT gives 0 for customers with no factures, while SUM gives
                 ' NULL. The CustomerCategoryID column holds the category Topic rather than the ID.
                 ' Mobile falls back to Phone. Edit and Factures are NULL placeholder columns.
                 T = DatabaseHelper.ExecuteQuery("SELECT C.CustomerID,C.CustomerCode,C.FullName,C.FatherName,ISNULL(C.Mobile,C.Phone) AS Phone,(SELECT Topic FROM CustomerCategories WHERE CustomerCategoryID=C.CustomerCategoryID) AS CustomerCategoryID,C.ValidityTime,C.PurchaseCeiling,(SELECT COUNT(FactureID) FROM Factures WHERE CustomerID=C.CustomerID) AS BuyTicketCount,(SELECT SUM(Payment) FROM Factures WHERE CustomerID=C.CustomerID) AS TotalOrders,NULL AS [Edit],NULL AS Factures FROM Customers AS C ORDER BY C.FullName", True, 30, True, True)
-                AttachmentGrid.DataSource = T
+                DGV_Customer.DataSource = T
 
             End If
         Catch ex As Exception
@@ -260,10 +260,10 @@ Partial Public Class ManagerForm
     ''' Saves the chosen booth as StoreID into the encrypted settings file, then confirms with a
     ''' right-to-left message box.
     ''' </summary>
-    Private Sub SaveStoreSettings(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button2.Click
+    Private Sub SaveStoreSettings(ByVal sender As Object, ByVal e As System.EventArgs) Handles OKButt.Click
 
         ' CUShort needs the selected TicketboothID to fit 0 to 65535.
-        ReceiptUtilities.Company.LeftMargin = CUShort(ComboBox2.SelectedValue)
+        ReceiptUtilities.Company.LeftMargin = CUShort(CBTicketbooths.SelectedValue)
         ' The settings store is only edited as a plain .mdb. Strip the header into AppSett.mdb,
         ' save, replace Appett.ASI with a headered copy, then delete the plain file. The order
         ' matters: saving before this copy would write to the wrong file.

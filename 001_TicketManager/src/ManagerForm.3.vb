@@ -6,15 +6,15 @@ Partial Public Class ManagerForm
     ''' <summary>
     ''' The clicked button is matched by Name to choose which grid and table to save.
     ''' </summary>
-    Private Sub SaveSelectedTableClick(ByVal sender As Button, ByVal e As System.EventArgs) Handles DeleteButton2.Click, CloseButton.Click, KiosksButton.Click, CustomerCategoriesButton.Click, MuseumsButton.Click, Button3.Click, Button4.Click, ConfirmButton.Click
+    Private Sub SaveSelectedTableClick(ByVal sender As Button, ByVal e As System.EventArgs) Handles SaveUsers.Click, SaveTicketbooths.Click, KiosksButton.Click, CustomerCategoriesButton.Click, MuseumsButton.Click, SaveProvince.Click, SaveCountry.Click, SavePartnerCompanyButt.Click
         Dim grid As New DataGridView
         Dim tableName As String = ""
 
         ' Users rows are checked before anything is written. The first row with a blank name or no
         ' role aborts the whole save.
-        If CType(sender, Button).Name = DeleteButton2.Name Then
+        If CType(sender, Button).Name = SaveUsers.Name Then
 
-            For Each row As DataGridViewRow In AttachmentsGrid.Rows
+            For Each row As DataGridViewRow In DGVUser.Rows
                 If (row.IsNewRow OrElse IsBlankRow(row.DataBoundItem.Row)) Then Continue For
                 ' A name made only of spaces counts as empty.
                 If (row.Cells("FullNameCol").Value Is DBNull.Value OrElse row.Cells("FullNameCol").Value.ToString.Replace(" ", "") = "") Then
@@ -28,14 +28,14 @@ Partial Public Class ManagerForm
 
             Next
 
-            grid = AttachmentsGrid
+            grid = DGVUser
             tableName = "Users"
-        ElseIf CType(sender, Button).Name = CloseButton.Name Then
-            grid = HistoryGrid
+        ElseIf CType(sender, Button).Name = SaveTicketbooths.Name Then
+            grid = DGVTicketbooth
             tableName = "Ticketbooths"
 
         ElseIf CType(sender, Button).Name = KiosksButton.Name Then
-            grid = EntriesGrid
+            grid = DGVKiosk
             tableName = "Kiosks"
 
         ElseIf CType(sender, Button).Name = CustomerCategoriesButton.Name Then
@@ -43,18 +43,18 @@ Partial Public Class ManagerForm
             tableName = "CustomerCategories"
 
         ElseIf CType(sender, Button).Name = MuseumsButton.Name Then
-            grid = ItemsGrid
+            grid = DGVMuseum
             tableName = "Museums"
 
-        ElseIf CType(sender, Button).Name = Button3.Name Then
-            grid = DataGridView1
+        ElseIf CType(sender, Button).Name = SaveProvince.Name Then
+            grid = DGVProvince
             tableName = "Provinces"
 
-        ElseIf CType(sender, Button).Name = Button4.Name Then
+        ElseIf CType(sender, Button).Name = SaveCountry.Name Then
             grid = CountriesGrid
             tableName = "Countries"
 
-        ElseIf CType(sender, Button).Name = ConfirmButton.Name Then
+        ElseIf CType(sender, Button).Name = SavePartnerCompanyButt.Name Then
             grid = PartnerCompaniesGrid
             tableName = "PartnerCompanies"
 
@@ -90,9 +90,9 @@ Partial Public Class ManagerForm
     ''' at its end for a new record instead, and gets another once that one is typed into or
     ''' deleted. A blank row is never saved.
     ''' </summary>
-    Private Sub KeepBlankRow(ByVal grid As DataGridView, ByVal e As EventArgs) Handles AttachmentsGrid.DataSourceChanged, AttachmentsGrid.CellEndEdit, AttachmentsGrid.RowsRemoved,
-            HistoryGrid.DataSourceChanged, HistoryGrid.CellEndEdit, HistoryGrid.RowsRemoved, EntriesGrid.DataSourceChanged, EntriesGrid.CellEndEdit, EntriesGrid.RowsRemoved,
-            CustomerCategoriesGrid.DataSourceChanged, CustomerCategoriesGrid.CellEndEdit, CustomerCategoriesGrid.RowsRemoved, DataGridView1.DataSourceChanged, DataGridView1.CellEndEdit, DataGridView1.RowsRemoved,
+    Private Sub KeepBlankRow(ByVal grid As DataGridView, ByVal e As EventArgs) Handles DGVUser.DataSourceChanged, DGVUser.CellEndEdit, DGVUser.RowsRemoved,
+            DGVTicketbooth.DataSourceChanged, DGVTicketbooth.CellEndEdit, DGVTicketbooth.RowsRemoved, DGVKiosk.DataSourceChanged, DGVKiosk.CellEndEdit, DGVKiosk.RowsRemoved,
+            CustomerCategoriesGrid.DataSourceChanged, CustomerCategoriesGrid.CellEndEdit, CustomerCategoriesGrid.RowsRemoved, DGVProvince.DataSourceChanged, DGVProvince.CellEndEdit, DGVProvince.RowsRemoved,
             CountriesGrid.DataSourceChanged, CountriesGrid.CellEndEdit, CountriesGrid.RowsRemoved, PartnerCompaniesGrid.DataSourceChanged, PartnerCompaniesGrid.CellEndEdit, PartnerCompaniesGrid.RowsRemoved
         Dim table As DataTable = grid.DataSource
         If table IsNot Nothing AndAlso (table.Rows.Count = 0 OrElse Not IsBlankRow(table.Rows(table.Rows.Count - 1))) Then table.Rows.Add()
@@ -107,7 +107,7 @@ Partial Public Class ManagerForm
     ''' Mono's combo cell reads the role's shown name back as its RollID and fails; the role picked
     ''' in the list is stored instead, and the edit ends.
     ''' </summary>
-    Private Sub StorePickedRoll(ByVal grid As DataGridView, ByVal e As DataGridViewDataErrorEventArgs) Handles AttachmentsGrid.DataError
+    Private Sub StorePickedRoll(ByVal grid As DataGridView, ByVal e As DataGridViewDataErrorEventArgs) Handles DGVUser.DataError
         If TypeOf grid.EditingControl Is ComboBox Then
             grid.CurrentCell.Value = CType(grid.EditingControl, ComboBox).SelectedValue
             grid.CancelEdit()
@@ -118,7 +118,7 @@ Partial Public Class ManagerForm
     ''' A role picked in the list is committed at once (through StorePickedRoll), so the next click
     ''' and typing land where the user clicks. Mono makes a new list for each edit of the cell.
     ''' </summary>
-    Private Sub CommitPickedRoll(ByVal grid As DataGridView, ByVal e As DataGridViewEditingControlShowingEventArgs) Handles AttachmentsGrid.EditingControlShowing
+    Private Sub CommitPickedRoll(ByVal grid As DataGridView, ByVal e As DataGridViewEditingControlShowingEventArgs) Handles DGVUser.EditingControlShowing
         If TypeOf e.Control Is ComboBox Then AddHandler CType(e.Control, ComboBox).SelectionChangeCommitted, Sub() grid.EndEdit()
     End Sub
 
@@ -129,10 +129,10 @@ Partial Public Class ManagerForm
             ' The list starts and ends with a comma, so each id is wrapped in commas. For example,
             ' items 3 and 7 checked give ",3,7," and none checked gives ",".
             Dim ids As String = ","
-            For Each row As DataGridViewRow In ItemsGrid2.Rows
+            For Each row As DataGridViewRow In DGVRollAccess.Rows
                 ' Unchecked cells and cells never set compare as not True, so their items are left
                 ' out.
-                If (row.Cells(ResolvedColumn2.Name).Value = True) Then
+                If (row.Cells(SelectCol.Name).Value = True) Then
                     ids &= row.Cells(ItemIdColumn.Name).Value & ","
                 End If
             Next
@@ -143,9 +143,9 @@ Partial Public Class ManagerForm
 
                 ' Both role pickers are rebound to the same fresh Rolls table.
                 _dataTable = DatabaseHelper.ExecuteQuery("SELECT * FROM Rolls", True, 30, True, True)
-                ComboColumn1.DataSource = _dataTable
-                ComboColumn1.DisplayMember = "Topic"
-                ComboColumn1.ValueMember = "RollID"
+                RollIDCol.DataSource = _dataTable
+                RollIDCol.DisplayMember = "Topic"
+                RollIDCol.ValueMember = "RollID"
 
                 RollComboBox.DataSource = _dataTable
                 RollComboBox.DisplayMember = "Topic"
@@ -153,7 +153,7 @@ Partial Public Class ManagerForm
 
                 ' The grid is hidden and the selection cleared, so a role must be chosen again
                 ' before further edits.
-                ItemsGrid2.Visible = False
+                DGVRollAccess.Visible = False
                 RollComboBox.SelectedItem = Nothing
             Else
                 MsgBox("خطا در ثبت تغییرات!", MsgBoxStyle.MsgBoxRtlReading + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.Exclamation, "خطا")

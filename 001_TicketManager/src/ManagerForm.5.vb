@@ -10,12 +10,12 @@ Partial Public Class ManagerForm
 #Region "DataGridView events"
 
     ''' <summary>
-    ''' Only double-clicks on a data row in the invoice-number column of DetailsGrid open the
+    ''' Only double-clicks on a data row in the invoice-number column of DGVFacture open the
     ''' invoice; header clicks (row -1) and other columns do nothing.
     ''' </summary>
-    Private Sub FactureRowDoubleClick(ByVal DGV As DataGridView, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DetailsGrid.CellDoubleClick
+    Private Sub FactureRowDoubleClick(ByVal DGV As DataGridView, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DGVFacture.CellDoubleClick
         If e.RowIndex > -1 Then
-            If DGV.Name = DetailsGrid.Name AndAlso DGV.Columns(e.ColumnIndex).Name = FactureNumberColumn.Name Then
+            If DGV.Name = DGVFacture.Name AndAlso DGV.Columns(e.ColumnIndex).Name = FactureNumberColumn.Name Then
                 ' Closes any open copy of the default form so the dialog opens with the new
                 ' FactureID.
                 My.Forms.SelectedFacture.Close()
@@ -26,7 +26,7 @@ Partial Public Class ManagerForm
         End If
     End Sub
 
-    Private Sub BrowseImageCell(ByVal DGV As DataGridView, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles ItemsGrid.CellContentDoubleClick, DataGridView1.CellContentDoubleClick, CountriesGrid.CellContentDoubleClick
+    Private Sub BrowseImageCell(ByVal DGV As DataGridView, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DGVMuseum.CellContentDoubleClick, DGVProvince.CellContentDoubleClick, CountriesGrid.CellContentDoubleClick
         Try
 
             ' Read-only columns never open a file dialog.
@@ -75,15 +75,15 @@ Partial Public Class ManagerForm
     ''' A refused value is discarded (CancelEdit) and the edit cancelled (Cancel): Mono's grid
     ''' stores the value it parsed before this check unless Cancel is set.
     ''' </summary>
-    Private Sub ValidateCellInput(ByVal DGV As DataGridView, ByVal e As System.Windows.Forms.DataGridViewCellValidatingEventArgs) Handles EntriesGrid.CellValidating, CustomerCategoriesGrid.CellValidating, ItemsGrid.CellValidating
+    Private Sub ValidateCellInput(ByVal DGV As DataGridView, ByVal e As System.Windows.Forms.DataGridViewCellValidatingEventArgs) Handles DGVKiosk.CellValidating, CustomerCategoriesGrid.CellValidating, DGVMuseum.CellValidating
         If e.RowIndex > -1 Then
-            If DGV.Columns(e.ColumnIndex).Name = ClosedAtColumn.Name Then
+            If DGV.Columns(e.ColumnIndex).Name = IPCol.Name Then
                 Dim Val As String = e.FormattedValue
                 If (Val.Split(".").Length <> 4 Or (Not IsNumeric(Val.Replace(".", ""))) Or Not Val.Split("."c).All(Function(part) Byte.TryParse(part, Globalization.NumberStyles.None, Globalization.CultureInfo.InvariantCulture, New Byte))) Then
                     MsgBox("قالب وارد شده برای IP صحیح نمی‌باشد!", MsgBoxStyle.Exclamation + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
                     DGV.CancelEdit() : e.Cancel = True
                 End If
-            ElseIf DGV.Columns(e.ColumnIndex).Name = UpdatedColumn.Name Then
+            ElseIf DGV.Columns(e.ColumnIndex).Name = DiscountPerColCustomerCategoryID.Name Then
                 ' IsNumeric runs first so the < 0 comparison never sees text; zero is accepted.
                 If Not IsNumeric(e.FormattedValue) Then
                     MsgBox("درصد باید عدد باشد!", MsgBoxStyle.Exclamation + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
@@ -92,7 +92,7 @@ Partial Public Class ManagerForm
                     MsgBox("درصد باید مثبت باشد!", MsgBoxStyle.Exclamation + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
                     DGV.CancelEdit() : e.Cancel = True
                 End If
-            ElseIf DGV.Columns(e.ColumnIndex).Name = EstimateColumn2.Name Then
+            ElseIf DGV.Columns(e.ColumnIndex).Name = PriceColMuseum.Name Then
                 If Not IsNumeric(e.FormattedValue) Then
                     MsgBox("مبلغ باید عدد باشد!", MsgBoxStyle.Exclamation + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
                     DGV.CancelEdit() : e.Cancel = True
@@ -100,7 +100,7 @@ Partial Public Class ManagerForm
                     MsgBox("مبلغ باید مثبت باشد!", MsgBoxStyle.Exclamation + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
                     DGV.CancelEdit() : e.Cancel = True
                 End If
-            ElseIf DGV.Columns(e.ColumnIndex).Name = ResolutionColumn2.Name Then
+            ElseIf DGV.Columns(e.ColumnIndex).Name = PriceForeignColMuseum.Name Then
                 If Not IsNumeric(e.FormattedValue) Then
                     MsgBox("مبلغ باید عدد باشد!", MsgBoxStyle.Exclamation + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
                     DGV.CancelEdit() : e.Cancel = True
@@ -108,7 +108,7 @@ Partial Public Class ManagerForm
                     MsgBox("مبلغ باید مثبت باشد!", MsgBoxStyle.Exclamation + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
                     DGV.CancelEdit() : e.Cancel = True
                 End If
-            ElseIf DGV.Columns(e.ColumnIndex).Name = ChannelColumn2.Name Then
+            ElseIf DGV.Columns(e.ColumnIndex).Name = IntervalTimeCol.Name Then
                 If Not IsNumeric(e.FormattedValue) Then
                     MsgBox("مبلغ باید عدد باشد!", MsgBoxStyle.Exclamation + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
                     DGV.CancelEdit() : e.Cancel = True
@@ -120,11 +120,11 @@ Partial Public Class ManagerForm
         End If
     End Sub
 
-    Private Sub HandleTotalReportDataError(ByVal DGV As DataGridView, ByVal e As System.Windows.Forms.DataGridViewDataErrorEventArgs) Handles HistoryGrid2.DataError
+    Private Sub HandleTotalReportDataError(ByVal DGV As DataGridView, ByVal e As System.Windows.Forms.DataGridViewDataErrorEventArgs) Handles DGVTotalReport.DataError
         Try
-            ' With CheckBox1 checked, data errors in the cashier column become -1 instead of a
+            ' With CBTotalReport checked, data errors in the cashier column become -1 instead of a
             ' message.
-            If CheckBox1.Checked AndAlso DGV.Columns(e.ColumnIndex).Name = CashierColumn.Name Then
+            If CBTotalReport.Checked AndAlso DGV.Columns(e.ColumnIndex).Name = CashierColumn.Name Then
                 If DGV.Columns.Count > e.ColumnIndex Then
                     DGV.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = -1
                 End If
@@ -139,7 +139,7 @@ Partial Public Class ManagerForm
         End Try
     End Sub
 
-    Private Sub ShowCellErrorMessage(ByVal DGV As DataGridView, ByVal e As System.Windows.Forms.DataGridViewDataErrorEventArgs) Handles DetailsGrid.DataError, OrdersGrid.DataError
+    Private Sub ShowCellErrorMessage(ByVal DGV As DataGridView, ByVal e As System.Windows.Forms.DataGridViewDataErrorEventArgs) Handles DGVFacture.DataError, DGVReport.DataError
         MsgBox(DGV.Rows(e.RowIndex).Cells(e.ColumnIndex).Value.ToString)
     End Sub
 
@@ -154,20 +154,20 @@ Partial Public Class ManagerForm
         If TypeOf (CMB.SelectedValue) Is Byte AndAlso CMB.SelectedValue > 0 AndAlso CMB.Text <> "" Then
             ' Lists active items that either have no roll yet or already belong to this roll.
             Dim DT As DataTable = DatabaseHelper.ExecuteQuery("SELECT ItemID,Topic FROM Items WHERE Active=1 AND (RollID IS NULL OR RollID=" & CMB.SelectedValue & ")", True, 30, True, True)
-            ItemsGrid2.DataSource = DT
-            ItemsGrid2.Visible = True
+            DGVRollAccess.DataSource = DT
+            DGVRollAccess.Visible = True
             For Each Row As DataRow In _dataTable.Rows
                 If Row("RollID") = CMB.SelectedValue Then
                     ' A trailing comma, as in "3,7,", yields an empty entry, which the check below
                     ' skips.
                     Dim IDs As String() = Row("ItemIDs").ToString.Split(",")
-                    For Each ROW0 As DataGridViewRow In ItemsGrid2.Rows
+                    For Each ROW0 As DataGridViewRow In DGVRollAccess.Rows
                         ' Clears the mark first, so rows not in the list end up unchecked.
-                        ROW0.Cells(ResolvedColumn2.Name).Value = False
+                        ROW0.Cells(SelectCol.Name).Value = False
                         For i As Integer = 0 To IDs.Length - 1
                             ' Only Byte IDs are compared; the string entry is converted for the
                             ' comparison.
-                            If ROW0.Cells(ItemIdColumn.Name).Value IsNot DBNull.Value AndAlso TypeOf (ROW0.Cells(ItemIdColumn.Name).Value) Is Byte AndAlso IDs(i) <> "" AndAlso ROW0.Cells(ItemIdColumn.Name).Value = IDs(i) Then ROW0.Cells(ResolvedColumn2.Name).Value = True
+                            If ROW0.Cells(ItemIdColumn.Name).Value IsNot DBNull.Value AndAlso TypeOf (ROW0.Cells(ItemIdColumn.Name).Value) Is Byte AndAlso IDs(i) <> "" AndAlso ROW0.Cells(ItemIdColumn.Name).Value = IDs(i) Then ROW0.Cells(SelectCol.Name).Value = True
                         Next
                     Next
                     ' Only the first row for this roll is used; if none matches, the checkboxes
@@ -185,7 +185,7 @@ Partial Public Class ManagerForm
         ' LayoutIndex order.
         My.Forms.AddMuseum.ShowDialog(Me)
         Dim DT As DataTable = DatabaseHelper.ExecuteQuery("SELECT * FROM Museums ORDER BY LayoutIndex", True, 30, True, True)
-        ItemsGrid.DataSource = DT
+        DGVMuseum.DataSource = DT
     End Sub
 
     Private Sub ApplyTimeModeSelection(ByVal RB As RadioButton, ByVal e As System.EventArgs) Handles MonthlyReportRadio.CheckedChanged, DailyReportRadio.CheckedChanged
@@ -195,46 +195,46 @@ Partial Public Class ManagerForm
                 If RB.Name = MonthlyReportRadio.Name Then
                     ' FactureDate is split as yyyymmdd; 12345678 gives day "78", month "56" and
                     ' year "1234".
-                    ComboBox04.Text = (DatabaseHelper.FactureDate Mod 100).ToString("00")
-                    ComboBox03.Text = (DatabaseHelper.FactureDate Mod 100).ToString("00")
-                    ComboBox06.Text = (Math.Floor(DatabaseHelper.FactureDate / 100) Mod 100).ToString("00")
-                    ComboBox05.Text = (Math.Floor(DatabaseHelper.FactureDate / 100) Mod 100).ToString("00")
-                    ComboBox02.Text = CStr(Math.Floor(DatabaseHelper.FactureDate / 10000))
-                    ComboBox01.Text = CStr(Math.Floor(DatabaseHelper.FactureDate / 10000))
+                    DAYCOMBOS.Text = (DatabaseHelper.FactureDate Mod 100).ToString("00")
+                    DAYCOMBOF.Text = (DatabaseHelper.FactureDate Mod 100).ToString("00")
+                    MONTHCOMBOS.Text = (Math.Floor(DatabaseHelper.FactureDate / 100) Mod 100).ToString("00")
+                    MONTHCOMBOF.Text = (Math.Floor(DatabaseHelper.FactureDate / 100) Mod 100).ToString("00")
+                    YEARCOMBOS.Text = CStr(Math.Floor(DatabaseHelper.FactureDate / 10000))
+                    YEARCOMBOF.Text = CStr(Math.Floor(DatabaseHelper.FactureDate / 10000))
                     ' 00:00 to 23:59 covers whole days.
-                    NumericUpDown02.Value = 0
-                    EndHourUpDown2.Value = 23
-                    NumericUpDown01.Value = 0
-                    EndMinuteUpDown.Value = 59
-                    ComboBox03.Visible = False
-                    ComboBox05.Visible = False
-                    ComboBox01.Visible = False
+                    HourI.Value = 0
+                    HourF.Value = 23
+                    MinI.Value = 0
+                    MinF.Value = 59
+                    DAYCOMBOF.Visible = False
+                    MONTHCOMBOF.Visible = False
+                    YEARCOMBOF.Visible = False
                     Label14.Visible = False
-                    Label16.Visible = False
+                    LabFDate3.Visible = False
                     Label23.Visible = False
-                    CheckBox07.Visible = True
-                    CheckBox07.Checked = True
+                    CBToday.Visible = True
+                    CBToday.Checked = True
                 ElseIf RB.Name = DailyReportRadio.Name Then
-                    ComboBox04.Text = "01"
+                    DAYCOMBOS.Text = "01"
                     ' Mod binds tighter than +, so 100 + 78 = 178 and dropping the first character
                     ' leaves "78", a two-digit pad.
-                    ComboBox03.Text = (100 + FDate Mod 100).ToString.Substring(1)
-                    ComboBox06.Text = (100 + Math.Floor(FDate / 100) Mod 100).ToString.Substring(1)
-                    ComboBox05.Text = (100 + Math.Floor(FDate / 100) Mod 100).ToString.Substring(1)
-                    ComboBox02.Text = CStr(Math.Floor(FDate / 10000))
-                    ComboBox01.Text = CStr(Math.Floor(FDate / 10000))
-                    NumericUpDown02.Value = 0
-                    EndHourUpDown2.Value = 23
-                    NumericUpDown01.Value = 0
-                    EndMinuteUpDown.Value = 59
-                    ComboBox03.Visible = True
-                    ComboBox05.Visible = True
-                    ComboBox01.Visible = True
+                    DAYCOMBOF.Text = (100 + FDate Mod 100).ToString.Substring(1)
+                    MONTHCOMBOS.Text = (100 + Math.Floor(FDate / 100) Mod 100).ToString.Substring(1)
+                    MONTHCOMBOF.Text = (100 + Math.Floor(FDate / 100) Mod 100).ToString.Substring(1)
+                    YEARCOMBOS.Text = CStr(Math.Floor(FDate / 10000))
+                    YEARCOMBOF.Text = CStr(Math.Floor(FDate / 10000))
+                    HourI.Value = 0
+                    HourF.Value = 23
+                    MinI.Value = 0
+                    MinF.Value = 59
+                    DAYCOMBOF.Visible = True
+                    MONTHCOMBOF.Visible = True
+                    YEARCOMBOF.Visible = True
                     Label14.Visible = True
-                    Label16.Visible = True
+                    LabFDate3.Visible = True
                     Label23.Visible = True
-                    CheckBox07.Visible = False
-                    CheckBox07.Checked = False
+                    CBToday.Visible = False
+                    CBToday.Checked = False
                 End If
             End If
         Catch ex As Exception

@@ -3,7 +3,6 @@ Partial Class ManagerForm
 
     Friend WithEvents TicketIdColumn As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents SubjectColumn As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents CreatedColumn2 As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents StatusIconColumn As System.Windows.Forms.DataGridViewImageColumn
     Friend WithEvents PriorityColumn2 As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents AssigneeColumn2 As System.Windows.Forms.DataGridViewTextBoxColumn
@@ -12,53 +11,27 @@ Partial Class ManagerForm
     Friend WithEvents DueDateColumn As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents MaxCountUpDown As System.Windows.Forms.NumericUpDown
     Friend WithEvents PageSizeLabel As System.Windows.Forms.Label
-    Friend WithEvents RequesterColumn As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents CategoryColumn As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents AttachmentIconColumn As System.Windows.Forms.DataGridViewImageColumn
     Friend WithEvents UpdatedColumn2 As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents NotesColumn2 As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents SelectColumn As System.Windows.Forms.DataGridViewCheckBoxColumn
     Friend WithEvents OwnerColumn As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents TeamColumn As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents ProductColumn As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents VersionColumn As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents LastResponseColumn As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents ClosedAtColumn As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents ElapsedColumn As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents MuseumNameColumn As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents MuseumButtonColumn As System.Windows.Forms.DataGridViewButtonColumn
-    Friend WithEvents ReopenButtonColumn As System.Windows.Forms.DataGridViewButtonColumn
     Friend WithEvents FlaggedColumn As System.Windows.Forms.DataGridViewCheckBoxColumn
     Friend WithEvents SeverityColumn2 As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents ItemNameColumn As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents TagsColumn2 As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents HistoryColumn2 As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents ReferenceColumn2 As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents ChannelColumn As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents DepartmentColumn2 As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents LocationColumn2 As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents ResolutionColumn As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents WatcherColumn As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents MilestoneColumn As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents EstimateColumn As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents ExclusiveCheck As System.Windows.Forms.CheckBox
-    Friend WithEvents ArchivedCheckBox As System.Windows.Forms.CheckBox
     Friend WithEvents ReprintedCheckBox As System.Windows.Forms.CheckBox
-    Friend WithEvents FirstValueTextBox As System.Windows.Forms.TextBox
     Friend WithEvents SearchLabel As System.Windows.Forms.Label
-    Friend WithEvents SecondValueTextBox As System.Windows.Forms.TextBox
     Friend WithEvents TitleLabel As System.Windows.Forms.Label
-    Friend WithEvents SearchButton As System.Windows.Forms.Button
-    Friend WithEvents DescriptionTextBox3 As System.Windows.Forms.TextBox
     Friend WithEvents DescriptionLabel As System.Windows.Forms.Label
-    Friend WithEvents EmailTextBox As System.Windows.Forms.TextBox
     Friend WithEvents EmailLabel As System.Windows.Forms.Label
     Friend WithEvents FilterPanel As System.Windows.Forms.Panel
-    Friend WithEvents OpenRadioButton As RadioButton
-    Friend WithEvents PendingRadioButton As RadioButton
     Friend WithEvents StatusPanel As Panel
-    Friend WithEvents AllRadioButton As RadioButton
-    Friend WithEvents ClosedRadioButton As RadioButton
     Friend WithEvents ButtonPanel As Panel
     Friend WithEvents FooterLabel2 As Label
 End Class

@@ -8,32 +8,32 @@ Imports App
 Partial Public Class ManagerForm
     Inherits System.Windows.Forms.Form
 
-    Private Sub SaveTicket_Click(sender As Object, e As EventArgs) Handles SaveButton.Click
-        ReceiptUtilities.Company.LogoImage = FirstPictureBox.Image
-        ReceiptUtilities.Company.SecondaryLogo = IconPictureBox.Image
-        ReceiptUtilities.Company.OwnerName = TitleTextBox.Text
-        ReceiptUtilities.Company.EnglishOwnerName = DescriptionTextBox.Text
-        ReceiptUtilities.Company.MuseumName = SecondValueTextBox.Text
-        ReceiptUtilities.Company.EnglishMuseumName = FirstValueTextBox.Text
-        ReceiptUtilities.Company.Website = EmailTextBox.Text
-        ReceiptUtilities.Company.Email = DescriptionTextBox3.Text
-        ReceiptUtilities.Company.HeaderMessage = NoteTextBox2.Text
-        ReceiptUtilities.Company.EnglishHeaderMessage = DescriptionTextBox4.Text
+    Private Sub SaveTicket_Click(sender As Object, e As EventArgs) Handles SaveSetting.Click
+        ReceiptUtilities.Company.LogoImage = LogoPic.Image
+        ReceiptUtilities.Company.SecondaryLogo = LogoPic2.Image
+        ReceiptUtilities.Company.OwnerName = StoreNameTxt.Text
+        ReceiptUtilities.Company.EnglishOwnerName = StoreName_EnTxt.Text
+        ReceiptUtilities.Company.MuseumName = DepartmentTopicTxt.Text
+        ReceiptUtilities.Company.EnglishMuseumName = DepartmentTopicTxt_En.Text
+        ReceiptUtilities.Company.Website = MainDepartmentTopicTxt.Text
+        ReceiptUtilities.Company.Email = MainDepartmentTopicTxt_En.Text
+        ReceiptUtilities.Company.HeaderMessage = HeaderTxt.Text
+        ReceiptUtilities.Company.EnglishHeaderMessage = HeaderTxt_En.Text
         ' CUShort throws OverflowException if the control allows a negative value.
-        ReceiptUtilities.Company.TopMargin = CUShort(MinCountUpDown.Value)
+        ReceiptUtilities.Company.TopMargin = CUShort(NUDTicketValidation.Value)
         ReceiptUtilities.Company.BottomMargin = CUShort(MaxCountUpDown.Value)
-        ReceiptUtilities.Company.FooterMessage = ReferenceTextBox.Text
-        ReceiptUtilities.Company.EnglishFooterMessage = CodeTextBox.Text
+        ReceiptUtilities.Company.FooterMessage = FishMessageTxt.Text
+        ReceiptUtilities.Company.EnglishFooterMessage = FishMessage_EnTxt.Text
         ' Stored as minutes since midnight, e.g. 8 and 30 give 510.
-        ReceiptUtilities.Company.Copies = CInt(EstimateUpDown.Value * 60 + StartMinuteUpDown.Value)
+        ReceiptUtilities.Company.Copies = CInt(NUDInitialHour.Value * 60 + NUDInitialMin.Value)
         ' E.g. 17 and 45 give 1065. CShort throws OverflowException above 32767.
-        ReceiptUtilities.Company.Margin = CShort(EndHourUpDown.Value * 60 + EndMinuteUpDown2.Value)
-        ReceiptUtilities.Company.ShowCustomer = ClosedRadioButton2.Checked
-        ReceiptUtilities.Company.ShowSellerName = ClosedRadioButton.Checked
-        ReceiptUtilities.Company.HasSeller = ActiveCheckBox.Checked
-        ' Small paper only when PendingRadioButton is checked, otherwise Large.
-        ReceiptUtilities.Company.PaperScale = If(PendingRadioButton.Checked, ReceiptUtilities.PaperScale.Small, ReceiptUtilities.PaperScale.Large)
-        ReceiptUtilities.Company.Sequence = CInt(PageSizeUpDown.Value)
+        ReceiptUtilities.Company.Margin = CShort(NUDFinalHour.Value * 60 + NUDFinalMin.Value)
+        ReceiptUtilities.Company.ShowCustomer = RBGroup.Checked
+        ReceiptUtilities.Company.ShowSellerName = RBTotally.Checked
+        ReceiptUtilities.Company.HasSeller = CBTicketSeller.Checked
+        ' Small paper only when RBSmall is checked, otherwise Large.
+        ReceiptUtilities.Company.PaperScale = If(RBSmall.Checked, ReceiptUtilities.PaperScale.Small, ReceiptUtilities.PaperScale.Large)
+        ReceiptUtilities.Company.Sequence = CInt(NUDAddedTime.Value)
         If DatabaseHelper.SaveAppSettings() Then
             MsgBox("تغییرات با موفقیت ثبت شد.", MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "ثبت")
         Else
@@ -43,7 +43,7 @@ Partial Public Class ManagerForm
         DatabaseHelper.LoadAppSettings()
     End Sub
 
-    Private Sub ChoosePicture_Click(sender As Button, e As EventArgs) Handles DeleteButton.Click, ExportButton.Click
+    Private Sub ChoosePicture_Click(sender As Button, e As EventArgs) Handles Atach.Click, Atach2.Click
         Dim ofd As New OpenFileDialog
         ofd.InitialDirectory = My.Computer.FileSystem.SpecialDirectories.MyPictures
         ofd.Filter = "PNG Files|*.png"
@@ -58,26 +58,26 @@ Partial Public Class ManagerForm
             Else
                 ' Any button whose name contains "2" targets the icon, every other one the logo.
                 If sender.Name.Contains("2") Then
-                    IconPictureBox.ImageLocation = ofd.FileName
-                    IconPictureBox.BackColor = Color.Silver
+                    LogoPic2.ImageLocation = ofd.FileName
+                    LogoPic2.BackColor = Color.Silver
                 Else
-                    FirstPictureBox.ImageLocation = ofd.FileName
-                    FirstPictureBox.BackColor = Color.Silver
+                    LogoPic.ImageLocation = ofd.FileName
+                    LogoPic.BackColor = Color.Silver
                 End If
             End If
         End If
     End Sub
 
-    Private Sub ClearPicture_Click(sender As Button, e As EventArgs) Handles CancelButton.Click, RefreshButton.Click
-        ' The button named like CancelButton clears the logo, any other sender clears the icon.
-        If sender.Name = CancelButton.Name Then
-            FirstPictureBox.Image = Nothing
+    Private Sub ClearPicture_Click(sender As Button, e As EventArgs) Handles DelLogo.Click, DelLogo2.Click
+        ' The button named like DelLogo clears the logo, any other sender clears the icon.
+        If sender.Name = DelLogo.Name Then
+            LogoPic.Image = Nothing
         Else
-            IconPictureBox.Image = Nothing
+            LogoPic2.Image = Nothing
         End If
     End Sub
 
-    Public Sub BackupBut_Click() Handles CloseButton2.Click
+    Public Sub BackupBut_Click() Handles BackupBut.Click
         Dim fbd As New FolderBrowserDialog
         If fbd.ShowDialog = Windows.Forms.DialogResult.OK Then
             Dim PathStr As String = fbd.SelectedPath
@@ -106,7 +106,7 @@ Partial Public Class ManagerForm
         End If
     End Sub
 
-    Private Sub RestoreBackup_Click(sender As Object, e As EventArgs) Handles PrintButton.Click
+    Private Sub RestoreBackup_Click(sender As Object, e As EventArgs) Handles RestoreBut.Click
         Dim ofd As New OpenFileDialog
         ofd.Filter = "Backup Files|*.bak"
         ofd.FilterIndex = 3
@@ -211,14 +211,14 @@ Partial Public Class ManagerForm
     ''' <summary>
     ''' These fields take English text, so the input language switches on focus.
     ''' </summary>
-    Private Sub OpenFirstScreen_Click(sender As Object, e As EventArgs) Handles DescriptionTextBox.GotFocus, CodeTextBox.GotFocus, DescriptionTextBox4.GotFocus
+    Private Sub OpenFirstScreen_Click(sender As Object, e As EventArgs) Handles StoreName_EnTxt.GotFocus, FishMessage_EnTxt.GotFocus, HeaderTxt_En.GotFocus
         ReceiptUtilities.SelectEnglishInput()
     End Sub
 
     ''' <summary>
     ''' These fields take Persian text.
     ''' </summary>
-    Private Sub OpenSecondScreen_Click(sender As Object, e As EventArgs) Handles ReferenceTextBox.GotFocus, TitleTextBox.GotFocus, NoteTextBox2.GotFocus
+    Private Sub OpenSecondScreen_Click(sender As Object, e As EventArgs) Handles FishMessageTxt.GotFocus, StoreNameTxt.GotFocus, HeaderTxt.GotFocus
         ReceiptUtilities.SelectPersianInput()
     End Sub
 End Class

@@ -1,63 +1,29 @@
 Partial Class ManagerForm
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents ActiveCheckBox As System.Windows.Forms.CheckBox
-    Friend WithEvents FilterLabel As System.Windows.Forms.Label
-    Friend WithEvents FilterComboBox As System.Windows.Forms.ComboBox
-    Friend WithEvents DetailsTabPage As System.Windows.Forms.TabPage
-    Friend WithEvents ConfirmButton As System.Windows.Forms.Button
     Friend WithEvents PartnerCompaniesGrid As System.Windows.Forms.DataGridView
     Friend WithEvents TicketIdColumn2 As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents TitleColumn As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents SearchTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents OwnerColumn2 As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents CreatedColumn As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents UpdatedColumn As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents PriorityColumn As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents DescriptionColumn2 As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents ResolvedColumn As System.Windows.Forms.DataGridViewCheckBoxColumn
     Friend WithEvents EscalatedColumn2 As System.Windows.Forms.DataGridViewCheckBoxColumn
-    Friend WithEvents ActionColumn As System.Windows.Forms.DataGridViewButtonColumn
     Friend WithEvents CashierColumn As System.Windows.Forms.DataGridViewComboBoxColumn
-    Friend WithEvents PersonCountColumn As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents AssigneeColumn As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents TagsColumn As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents NotesColumn As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents ContactColumn As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents EmailColumn As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents PhoneColumn As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents LocationColumn As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents DepartmentColumn As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents SeverityColumn As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents VersionColumn2 As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents EstimateColumn2 As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents ResolutionColumn2 As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents ClosedColumn As System.Windows.Forms.DataGridViewCheckBoxColumn
-    Friend WithEvents ReopenedColumn As System.Windows.Forms.DataGridViewCheckBoxColumn
-    Friend WithEvents ArchivedColumn As System.Windows.Forms.DataGridViewCheckBoxColumn
-    Friend WithEvents BillableColumn As System.Windows.Forms.DataGridViewCheckBoxColumn
-    Friend WithEvents ApprovedColumn As System.Windows.Forms.DataGridViewCheckBoxColumn
     Friend WithEvents NotifiedColumn As System.Windows.Forms.DataGridViewCheckBoxColumn
     Friend WithEvents FlaggedColumn2 As System.Windows.Forms.DataGridViewCheckBoxColumn
     Friend WithEvents PinnedColumn As System.Windows.Forms.DataGridViewCheckBoxColumn
-    Friend WithEvents SubjectColumn2 As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents AttachmentColumn As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents SlaColumn As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents ChannelColumn2 As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents AvatarColumn As System.Windows.Forms.DataGridViewImageColumn
     Friend WithEvents WatchersColumn As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents LinkColumn As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents DetailsColumn As System.Windows.Forms.DataGridViewButtonColumn
-    Friend WithEvents RatingColumn As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents ReferenceColumn As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents HistoryColumn As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents TimeLogColumn As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents PageSizeUpDown As System.Windows.Forms.NumericUpDown
     Friend WithEvents CountLabel As System.Windows.Forms.Label
     Friend WithEvents FilterLabel2 As System.Windows.Forms.Label
     Friend WithEvents DateFilterCheckBox As System.Windows.Forms.CheckBox
-    Friend WithEvents SummaryTabPage As System.Windows.Forms.TabPage
     Friend WithEvents NoteTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents AttachmentGrid As System.Windows.Forms.DataGridView
     Friend WithEvents FooterLabel3 As System.Windows.Forms.Label
 End Class

@@ -5,43 +5,43 @@ Partial Public Class ManagerForm
 
 #Region "Search"
     ''' <summary>
-    ''' Handles three buttons that share one filter. BrowseButton lists one row per invoice,
-    ''' SearchButton lists one row per invoice item, and SecondaryButton shows grouped totals split
+    ''' Handles three buttons that share one filter. SearchFacture lists one row per invoice,
+    ''' SearchFullFacture lists one row per invoice item, and SearchDate shows grouped totals split
     ''' into local and foreign sales. Failures are logged, not shown.
     ''' </summary>
-    Private Sub SearchClick(sender As Button, e As EventArgs) Handles BrowseButton.Click, SearchButton.Click, SecondaryButton.Click
+    Private Sub SearchClick(sender As Button, e As EventArgs) Handles SearchFacture.Click, SearchFullFacture.Click, SearchDate.Click
         Try
             ChartPanel.SendToBack()
-            ' SecondaryButton is refused unless at least one grouping option is checked. When the
+            ' SearchDate is refused unless at least one grouping option is checked. When the
             ' end-date combos are hidden, the search covers a single day, so the start date is
             ' copied into the end date.
-            If sender.Name = SecondaryButton.Name And Not (CheckBox01.Checked Or CheckBox02.Checked Or BreakdownCheckBox.Checked) Then
+            If sender.Name = SearchDate.Name And Not (CBDateSeverance.Checked Or CBTimeSeverance.Checked Or BreakdownCheckBox.Checked) Then
                 MsgBox("بایستی یک گزینه را برای تفکیک انتخاب کنید!", MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.MsgBoxRtlReading, "خطا")
                 Exit Sub
-            ElseIf Not ComboBox01.Visible Then
-                ComboBox01.Text = ComboBox02.Text
-                ComboBox05.Text = ComboBox06.Text
-                ComboBox03.Text = ComboBox04.Text
+            ElseIf Not YEARCOMBOF.Visible Then
+                YEARCOMBOF.Text = YEARCOMBOS.Text
+                MONTHCOMBOF.Text = MONTHCOMBOS.Text
+                DAYCOMBOF.Text = DAYCOMBOS.Text
             End If
 
             ' Dates are packed as year*10000 + month*100 + day, so integer order matches date
             ' order. For example, 1400, 5 and 17 give 14000517.
-            Dim StartIfInt32 As Integer = CDbl(ComboBox02.Text) * 10000 + CDbl(ComboBox06.Text) * 100 + CDbl(ComboBox04.Text)
-            Dim EndIfInt32 As Integer = CDbl(ComboBox01.Text) * 10000 + CDbl(ComboBox05.Text) * 100 + CDbl(ComboBox03.Text)
+            Dim StartIfInt32 As Integer = CDbl(YEARCOMBOS.Text) * 10000 + CDbl(MONTHCOMBOS.Text) * 100 + CDbl(DAYCOMBOS.Text)
+            Dim EndIfInt32 As Integer = CDbl(YEARCOMBOF.Text) * 10000 + CDbl(MONTHCOMBOF.Text) * 100 + CDbl(DAYCOMBOF.Text)
             ' Times are packed as hour*100 + minute, so 9:05 becomes 905.
-            Dim TimeStart As Integer = CDec(NumericUpDown02.Value * 100 + NumericUpDown01.Value)
-            Dim TimeEnd As Integer = CDec(EndHourUpDown2.Value * 100 + EndMinuteUpDown.Value)
+            Dim TimeStart As Integer = CDec(HourI.Value * 100 + MinI.Value)
+            Dim TimeEnd As Integer = CDec(HourF.Value * 100 + MinF.Value)
             ' All grids are hidden first; each branch below shows only its own grid.
-            DetailsGrid.Visible = False
-            OrdersGrid.Visible = False
-            HistoryGrid2.Visible = False
+            DGVFacture.Visible = False
+            DGVReport.Visible = False
+            DGVTotalReport.Visible = False
             Dim DateFilter As String
             ' When checked, start and end form one continuous span. Whole days strictly between
             ' them match at any time, the start day matches from TimeStart on, and the end day
             ' matches up to TimeEnd. The "Start<End OR" clause makes both time bounds apply when
             ' start and end fall on the same day. When unchecked, the time window is applied to
             ' every day in the range.
-            If IfCheckBox.Checked Then
+            If CB_I_F.Checked Then
                 ' Filters on WorkDate instead of FactureDate; the time bounds still use
                 ' FactureTime.
                 If DateFilterCheckBox.Checked Then
@@ -65,7 +65,7 @@ Partial Public Class ManagerForm
             Dim DateFilterNotCanceledAndRefundNotRequested As String = "(F.Cancel=0 OR F.Cancel IS NULL) AND (F.CancelRequest=0 OR F.CancelRequest IS NULL)"
             Dim RefundNotRequested As String = "(F.Refunded=0 OR F.Refunded IS NULL) AND (F.RefundRequest=0 OR F.RefundRequest IS NULL)"
             Dim Where_Status As String = ""
-            If ArchivedCheckBox.Visible And ArchivedCheckBox.Checked Then
+            If CBPayNet.Visible And CBPayNet.Checked Then
                 If Where_Status = "" Then
                     Where_Status &= " AND ("
                 End If
@@ -87,7 +87,7 @@ Partial Public Class ManagerForm
                 End If
                 Where_Status &= "(" & DateFilterNotCanceledAndRefundNotRequested & " AND " & RefundNotRequested & " AND F.PayBillTypeID=" & 1 & ")"
             End If
-            If CheckBox6.Checked Then
+            If CBNotPay.Checked Then
                 If Where_Status = "" Then
                     Where_Status &= " AND ("
                 Else
@@ -112,7 +112,7 @@ Partial Public Class ManagerForm
                 End If
                 Where_Status &= " F.CancelRequest=1 "
             End If
-            If CheckBox12.Checked Then
+            If CBRefund.Checked Then
                 If Where_Status = "" Then
                     Where_Status &= " AND ("
                 Else
@@ -120,7 +120,7 @@ Partial Public Class ManagerForm
                 End If
                 Where_Status &= " F.Refunded=1 "
             End If
-            If CheckBox13.Checked Then
+            If CBRefundRequest.Checked Then
                 If Where_Status = "" Then
                     Where_Status &= " AND ("
                 Else
@@ -133,13 +133,13 @@ Partial Public Class ManagerForm
 
             ' Same OR-group pattern as the status boxes, this time on FactureTypeID.
             Dim Where_TF As String = ""
-            If ExclusiveCheck.Visible And ExclusiveCheck.Checked Then
+            If CBNet.Visible And CBNet.Checked Then
                 If Where_TF = "" Then
                     Where_TF &= " AND ("
                 End If
                 Where_TF &= " F.FactureTypeID=" & 3
             End If
-            If AssignedCheck.Visible And AssignedCheck.Checked Then
+            If CBKiosk.Visible And CBKiosk.Checked Then
                 If Where_TF = "" Then
                     Where_TF &= " AND ("
                 Else
@@ -147,7 +147,7 @@ Partial Public Class ManagerForm
                 End If
                 Where_TF &= " F.FactureTypeID=" & 2
             End If
-            If CheckBox4.Visible And CheckBox4.Checked Then
+            If CBCash.Visible And CBCash.Checked Then
                 If Where_TF = "" Then
                     Where_TF &= " AND ("
                 Else
@@ -165,8 +165,8 @@ Partial Public Class ManagerForm
             Dim PrisePriceSum_F As String = "F.Payment"
             ' The value must be a Byte above 0 with non-empty text; otherwise this filter is
             ' skipped.
-            If TypeOf CategoryComboBox.SelectedValue Is Byte AndAlso CategoryComboBox.SelectedValue > 0 AndAlso CategoryComboBox.Text <> "" Then
-                DateFilter &= " AND FI.MuseumID=" & CategoryComboBox.SelectedValue
+            If TypeOf CBMuseum.SelectedValue Is Byte AndAlso CBMuseum.SelectedValue > 0 AndAlso CBMuseum.Text <> "" Then
+                DateFilter &= " AND FI.MuseumID=" & CBMuseum.SelectedValue
                 PrisePriceSum_S = "SUM(CONVERT(bigint,FI.Number*(FI.Price-ISNULL(FI.Discount,0))))"
                 PrisePriceSum_F = "CONVERT(bigint,FI.Number*(FI.Price-ISNULL(FI.Discount,0)))"
             End If
@@ -175,52 +175,52 @@ Partial Public Class ManagerForm
             End If
             ' True is -1 in VB, so the sum is -1 only when exactly one box is checked. Checking
             ' both or neither adds no filter.
-            If CheckBox9.Checked + CheckBox10.Checked = -1 Then
-                DateFilter &= " AND " & If(CheckBox9.Checked, "FI.Used=1", "(FI.Used=0 OR FI.Used IS NULL)")
+            If CBUsed.Checked + CBUnUsed.Checked = -1 Then
+                DateFilter &= " AND " & If(CBUsed.Checked, "FI.Used=1", "(FI.Used=0 OR FI.Used IS NULL)")
             End If
             If TypeOf ProvinceComboBox.SelectedValue Is Byte AndAlso ProvinceComboBox.SelectedValue > 0 AndAlso ProvinceComboBox.Text <> "" Then
                 DateFilter &= " AND F.ProvinceID=" & ProvinceComboBox.SelectedValue
             End If
-            If TypeOf ComboBox09.SelectedValue Is Byte AndAlso ComboBox09.SelectedValue > 0 AndAlso ComboBox09.Text <> "" Then
-                DateFilter &= " AND F.CountryID=" & ComboBox09.SelectedValue
+            If TypeOf CBCountry.SelectedValue Is Byte AndAlso CBCountry.SelectedValue > 0 AndAlso CBCountry.Text <> "" Then
+                DateFilter &= " AND F.CountryID=" & CBCountry.SelectedValue
             End If
             If ReprintedCheckBox.Checked Then
                 DateFilter &= " AND F.ReprintTimes>0 "
             End If
-            If ComboBox08.Visible AndAlso TypeOf ComboBox08.SelectedValue Is Byte AndAlso ComboBox08.SelectedValue > 0 AndAlso ComboBox08.Text <> "" Then
-                DateFilter &= " AND ISNULL(F.CustomerCategoryID,0)=" & ComboBox08.SelectedValue
+            If CBCustomerCategory.Visible AndAlso TypeOf CBCustomerCategory.SelectedValue Is Byte AndAlso CBCustomerCategory.SelectedValue > 0 AndAlso CBCustomerCategory.Text <> "" Then
+                DateFilter &= " AND ISNULL(F.CustomerCategoryID,0)=" & CBCustomerCategory.SelectedValue
             End If
             ' Unlike the other combos, value 0 is accepted here and matches the sales without a
             ' partner (PartnerCompanyID NULL, as SaveFacture stores 0).
-            If TypeOf FilterComboBox.SelectedValue Is Byte AndAlso FilterComboBox.Text <> "" Then
-                If FilterComboBox.SelectedValue = 0 Then
+            If TypeOf CBPartner.SelectedValue Is Byte AndAlso CBPartner.Text <> "" Then
+                If CBPartner.SelectedValue = 0 Then
                     DateFilter &= " AND ISNULL(F.PartnerCompanyID,0)=0"
                 Else
-                    DateFilter &= " AND F.PartnerCompanyID=" & FilterComboBox.SelectedValue
+                    DateFilter &= " AND F.PartnerCompanyID=" & CBPartner.SelectedValue
                 End If
             End If
 
-            ' Same exactly-one test as above; CheckBox06 selects foreign invoices.
-            If CheckBox05.Checked + CheckBox06.Checked = -1 Then
-                DateFilter &= " AND F.[Foreign]=" & If(CheckBox06.Checked, "1", "0")
+            ' Same exactly-one test as above; CBForeign selects foreign invoices.
+            If CBIranian.Checked + CBForeign.Checked = -1 Then
+                DateFilter &= " AND F.[Foreign]=" & If(CBForeign.Checked, "1", "0")
             End If
 
             ' Keeps only invoices that appear more than once in Facture_Archive.
-            If ActiveCheckBox2.Checked Then
+            If CBChangedOrder.Checked Then
                 DateFilter &= " AND F.FactureID in (select FactureID from Facture_Archive group by FactureID HAVING COUNT(Facture_Archive.FactureID)>1)"
             End If
             ' The cashier or kiosk filter applies only when type 1 is the only invoice type
             ' selected.
-            If CheckBox4.Checked And CheckBox4.Visible And Not (AssignedCheck.Checked And AssignedCheck.Visible) And Not (ExclusiveCheck.Checked And ExclusiveCheck.Visible) Then
-                If DueCombo.Visible And AllTicketsCheck.Checked AndAlso Not DueCombo.Text = "" AndAlso Not DueCombo.SelectedValue Is Nothing AndAlso TypeOf DueCombo.SelectedValue Is Integer Then
-                    DateFilter &= " AND F.FactureTypeID=1 And F.CashierID_KioskID = " & DueCombo.SelectedValue
+            If CBCash.Checked And CBCash.Visible And Not (CBKiosk.Checked And CBKiosk.Visible) And Not (CBNet.Checked And CBNet.Visible) Then
+                If CBUser.Visible And CBCashierSelect.Checked AndAlso Not CBUser.Text = "" AndAlso Not CBUser.SelectedValue Is Nothing AndAlso TypeOf CBUser.SelectedValue Is Integer Then
+                    DateFilter &= " AND F.FactureTypeID=1 And F.CashierID_KioskID = " & CBUser.SelectedValue
                 Else
                     DateFilter &= " AND F.FactureTypeID=1 "
                 End If
             End If
-            If AssignedCheck.Checked And Not CheckBox4.Checked And Not (ExclusiveCheck.Checked And ExclusiveCheck.Visible) Then
-                If CategoryCombo.Visible AndAlso CheckBox2.Checked AndAlso Not CategoryCombo.Text = "" AndAlso Not CategoryCombo.SelectedValue Is Nothing AndAlso TypeOf CategoryCombo.SelectedValue Is Byte Then
-                    DateFilter &= " AND F.FactureTypeID=2 AND F.CashierID_KioskID =" & CategoryCombo.SelectedValue
+            If CBKiosk.Checked And Not CBCash.Checked And Not (CBNet.Checked And CBNet.Visible) Then
+                If CBKiosks.Visible AndAlso CBKioskSelect.Checked AndAlso Not CBKiosks.Text = "" AndAlso Not CBKiosks.SelectedValue Is Nothing AndAlso TypeOf CBKiosks.SelectedValue Is Byte Then
+                    DateFilter &= " AND F.FactureTypeID=2 AND F.CashierID_KioskID =" & CBKiosks.SelectedValue
                 Else
                     DateFilter &= " AND F.FactureTypeID=2 "
                 End If
@@ -255,11 +255,11 @@ Partial Public Class ManagerForm
                 MsgBox(DatabaseHelper.MessageText, DatabaseHelper.MessageStyle, DatabaseHelper.MessageTitle)
                 Exit Sub
             End If
-            ReferenceTextBox2.Text = (Convert.ToInt64(dtOnsSale.Rows(0).Item("TotalPrice")) / DatabaseHelper.ReservedCount).ToString("###,##0")
-            DiscountSummaryTextBox.Text = (Convert.ToInt64(dtOffsSale.Rows(0).Item("TotalPrice")) / DatabaseHelper.ReservedCount).ToString("###,##0")
-            NumberSummaryTextBox.Text = (Convert.ToInt64(dtOffsSale.Rows(0).Item("Discount")) / DatabaseHelper.ReservedCount).ToString("###,##0")
-            NoteTextBox3.Text = Convert.ToInt64(dtOnsSale.Rows(0).Item("MuseumNumber")).ToString("###,##0")
-            PaymentSummaryTextBox.Text = Convert.ToInt64(dtOffsSale.Rows(0).Item("FactureNumber")).ToString("###,##0")
+            TSell.Text = (Convert.ToInt64(dtOnsSale.Rows(0).Item("TotalPrice")) / DatabaseHelper.ReservedCount).ToString("###,##0")
+            TCash.Text = (Convert.ToInt64(dtOffsSale.Rows(0).Item("TotalPrice")) / DatabaseHelper.ReservedCount).ToString("###,##0")
+            TDiscount.Text = (Convert.ToInt64(dtOffsSale.Rows(0).Item("Discount")) / DatabaseHelper.ReservedCount).ToString("###,##0")
+            TMuseumNumber.Text = Convert.ToInt64(dtOnsSale.Rows(0).Item("MuseumNumber")).ToString("###,##0")
+            TFactureNumber.Text = Convert.ToInt64(dtOffsSale.Rows(0).Item("FactureNumber")).ToString("###,##0")
             ' Cash (1), card (2) and unpaid (0) sum the live invoices as the status boxes above pick
             ' them; cancelled invoices sum apart. One row per invoice, as in the totals above. An
             ' unpaid invoice keeps Payment 0, so it counts what its items are worth, as the sales
@@ -282,26 +282,26 @@ Partial Public Class ManagerForm
                 Dim PayTypeAdapter As New SqlDataAdapter(PayTypeCommand)
                 PayTypeAdapter.Fill(dtPayTypeSums)
             End Using
-            TextBox07.Text = (Convert.ToInt64(dtPayTypeSums.Rows(0).Item("Cash")) / DatabaseHelper.ReservedCount).ToString("###,##0")
-            CountSummaryTextBox.Text = (Convert.ToInt64(dtPayTypeSums.Rows(0).Item("Card")) / DatabaseHelper.ReservedCount).ToString("###,##0")
-            ClearableTextBox2.Text = (Convert.ToInt64(dtPayTypeSums.Rows(0).Item("NotPaid")) / DatabaseHelper.ReservedCount).ToString("###,##0")
-            ClearableTextBox1.Text = (Convert.ToInt64(dtPayTypeSums.Rows(0).Item("Cancelled")) / DatabaseHelper.ReservedCount).ToString("###,##0")
-            ' Item-only columns are hidden by default; the SearchButton branch turns most of them
+            TCashTxt.Text = (Convert.ToInt64(dtPayTypeSums.Rows(0).Item("Cash")) / DatabaseHelper.ReservedCount).ToString("###,##0")
+            TCardTxt.Text = (Convert.ToInt64(dtPayTypeSums.Rows(0).Item("Card")) / DatabaseHelper.ReservedCount).ToString("###,##0")
+            TnotPayTxt.Text = (Convert.ToInt64(dtPayTypeSums.Rows(0).Item("NotPaid")) / DatabaseHelper.ReservedCount).ToString("###,##0")
+            TCancelTxt.Text = (Convert.ToInt64(dtPayTypeSums.Rows(0).Item("Cancelled")) / DatabaseHelper.ReservedCount).ToString("###,##0")
+            ' Item-only columns are hidden by default; the SearchFullFacture branch turns most of them
             ' back on.
-            DetailsGrid.Columns.Item(CustomerNameColumn.Name).Visible = False
-            DetailsGrid.Columns.Item(CheckedTimeColumn.Name).Visible = False
-            DetailsGrid.Columns.Item(CheckedDateColumn.Name).Visible = False
-            DetailsGrid.Columns.Item(NumberColumn.Name).Visible = False
-            DetailsGrid.Columns.Item(UsedNumberColumn.Name).Visible = False
-            DetailsGrid.Columns.Item(CountryComboColumn.Name).Visible = False
-            DetailsGrid.Columns.Item(ProvinceComboColumn.Name).Visible = False
-            DetailsGrid.Columns.Item(UsedColumn.Name).Visible = False
+            DGVFacture.Columns.Item(MuseumNameCol.Name).Visible = False
+            DGVFacture.Columns.Item(CheckedTimeColumn.Name).Visible = False
+            DGVFacture.Columns.Item(CheckedDateColumn.Name).Visible = False
+            DGVFacture.Columns.Item(NumberColumn.Name).Visible = False
+            DGVFacture.Columns.Item(UsedNumberColumn.Name).Visible = False
+            DGVFacture.Columns.Item(CountryComboColumn.Name).Visible = False
+            DGVFacture.Columns.Item(ProvinceComboColumn.Name).Visible = False
+            DGVFacture.Columns.Item(UsedColumn.Name).Visible = False
 
-            If sender.Name = BrowseButton.Name Then
+            If sender.Name = SearchFacture.Name Then
                 ' The exact-payment filter is added after the summary queries, so the totals above
                 ' do not reflect it.
-                If DurationUpDown.Value > 0 Then DateFilter &= " AND F.Payment=" & DurationUpDown.Value
-                DetailsGrid.Visible = True
+                If TPriceVal.Value > 0 Then DateFilter &= " AND F.Payment=" & TPriceVal.Value
+                DGVFacture.Visible = True
                 ' CashierID_KioskID*10+FactureTypeID packs both values into one column; 12 and
                 ' type 1 give 121. Item columns are NULL so the table has the same shape as the
                 ' item listing.
@@ -317,18 +317,18 @@ Partial Public Class ManagerForm
                     MsgBox(DatabaseHelper.MessageText, DatabaseHelper.MessageStyle, DatabaseHelper.MessageTitle)
                     Exit Sub
                 End If
-                DetailsGrid.DataSource = dtOffsSale
-            ElseIf sender.Name = SearchButton.Name Then
-                DetailsGrid.Columns.Item(CustomerNameColumn.Name).Visible = True
-                DetailsGrid.Columns.Item(CheckedTimeColumn.Name).Visible = True
-                DetailsGrid.Columns.Item(CheckedDateColumn.Name).Visible = True
-                DetailsGrid.Columns.Item(NumberColumn.Name).Visible = True
-                DetailsGrid.Columns.Item(UsedNumberColumn.Name).Visible = True
-                DetailsGrid.Columns.Item(CountryComboColumn.Name).Visible = True
-                DetailsGrid.Columns.Item(UsedColumn.Name).Visible = True
+                DGVFacture.DataSource = dtOffsSale
+            ElseIf sender.Name = SearchFullFacture.Name Then
+                DGVFacture.Columns.Item(MuseumNameCol.Name).Visible = True
+                DGVFacture.Columns.Item(CheckedTimeColumn.Name).Visible = True
+                DGVFacture.Columns.Item(CheckedDateColumn.Name).Visible = True
+                DGVFacture.Columns.Item(NumberColumn.Name).Visible = True
+                DGVFacture.Columns.Item(UsedNumberColumn.Name).Visible = True
+                DGVFacture.Columns.Item(CountryComboColumn.Name).Visible = True
+                DGVFacture.Columns.Item(UsedColumn.Name).Visible = True
                 UsedColumn.Visible = True
-                If DurationUpDown.Value > 0 Then DateFilter &= " AND F.Payment=" & DurationUpDown.Value
-                DetailsGrid.Visible = True
+                If TPriceVal.Value > 0 Then DateFilter &= " AND F.Payment=" & TPriceVal.Value
+                DGVFacture.Visible = True
                 ' No GROUP BY here, so an invoice with several items appears on several rows.
                 dtOffsSale = DatabaseHelper.ExecuteQuery("SELECT F.PayBillTypeID ,F.FactureID,F.FactureNumber,F.FactureDate,F.FactureTime,F.CustomerCategoryID" &
                                       ",FI.Number,(FI.Number*FI.Price) AS Prices," & PrisePriceSum_F & " AS TPrice,F.Discount,F.RRN,F.Cancel,F.[Foreign],F.CountryID,F.ProvinceID,F.ReprintTimes" &
@@ -340,27 +340,27 @@ Partial Public Class ManagerForm
                     MsgBox(DatabaseHelper.MessageText, DatabaseHelper.MessageStyle, DatabaseHelper.MessageTitle)
                     Exit Sub
                 End If
-                DetailsGrid.DataSource = dtOffsSale
-            ElseIf sender.Name = SecondaryButton.Name Then
-                OrdersGrid.Columns(ItemNameColumn.Name).Visible = BreakdownCheckBox.Checked
-                OrdersGrid.Columns(ChannelColumn.Name).Visible = BreakdownCheckBox.Checked
-                OrdersGrid.Columns(ReferenceColumn2.Name).Visible = BreakdownCheckBox.Checked
-                OrdersGrid.Columns(TagsColumn2.Name).Visible = CheckBox01.Checked
-                OrdersGrid.Columns(HistoryColumn2.Name).Visible = CheckBox02.Checked
+                DGVFacture.DataSource = dtOffsSale
+            ElseIf sender.Name = SearchDate.Name Then
+                DGVReport.Columns(TopicColReport.Name).Visible = BreakdownCheckBox.Checked
+                DGVReport.Columns(Price_ForeignColReport.Name).Visible = BreakdownCheckBox.Checked
+                DGVReport.Columns(PriceColReport.Name).Visible = BreakdownCheckBox.Checked
+                DGVReport.Columns(OrderDateColReport.Name).Visible = CBDateSeverance.Checked
+                DGVReport.Columns(OrderTimeColReport.Name).Visible = CBTimeSeverance.Checked
                 ' DateFilter0 is the GROUP BY list, DateFilter1 is the ORDER BY list, and
                 ' DateFilter2 is the SELECT prefix. Dimensions that are not chosen are selected as
                 ' constants, so both result tables always have the same columns.
                 Dim DateFilter0 As String = ""
                 Dim DateFilter1 As String = ""
                 Dim DateFilter2 As String = ""
-                If CheckBox01.Checked Then
+                If CBDateSeverance.Checked Then
                     DateFilter1 &= "F.FactureDate,"
                     DateFilter0 &= "F.FactureDate,"
                     DateFilter2 &= "ISNULL(F.FactureDate,0) AS FactureDate,"
                 Else
                     DateFilter2 &= "0 AS FactureDate,"
                 End If
-                If CheckBox02.Checked Then
+                If CBTimeSeverance.Checked Then
                     ' Groups by hour; a FactureTime of 1435 falls in bucket 14.
                     DateFilter0 &= "FLOOR(F.FactureTime/100),"
                     DateFilter1 &= "FLOOR(F.FactureTime/100),"
@@ -394,17 +394,17 @@ Partial Public Class ManagerForm
                 For i = 0 To dtOffsSale.Rows.Count - 1
                     ' With date or hour grouping, the unsold venue rows get a NULL date or hour,
                     ' which ISNULL turns into 0. Those rows are dropped.
-                    If CheckBox01.Checked AndAlso dtOffsSale.Rows(i).Item("FactureDate") = 0 Then
+                    If CBDateSeverance.Checked AndAlso dtOffsSale.Rows(i).Item("FactureDate") = 0 Then
                         removeList.Add(dtOffsSale.Rows(i))
-                    ElseIf CheckBox02.Checked AndAlso dtOffsSale.Rows(i).Item("FactureTime") = 0 Then
+                    ElseIf CBTimeSeverance.Checked AndAlso dtOffsSale.Rows(i).Item("FactureTime") = 0 Then
                         removeList.Add(dtOffsSale.Rows(i))
                     End If
                     ' Copies the foreign totals from the first foreign row with the same grouping
                     ' keys. Rows with no match keep 0.
                     For j = 0 To dtOnsSale.Rows.Count - 1
                         If BreakdownCheckBox.Checked AndAlso Not (dtOffsSale.Rows(i).Item("MuseumID") = dtOnsSale.Rows(j).Item("MuseumID")) Then Continue For
-                        If CheckBox01.Checked AndAlso Not dtOffsSale.Rows(i).Item("FactureDate") = dtOnsSale.Rows(j).Item("FactureDate") Then Continue For
-                        If CheckBox02.Checked AndAlso Not dtOffsSale.Rows(i).Item("FactureTime") = dtOnsSale.Rows(j).Item("FactureTime") Then Continue For
+                        If CBDateSeverance.Checked AndAlso Not dtOffsSale.Rows(i).Item("FactureDate") = dtOnsSale.Rows(j).Item("FactureDate") Then Continue For
+                        If CBTimeSeverance.Checked AndAlso Not dtOffsSale.Rows(i).Item("FactureTime") = dtOnsSale.Rows(j).Item("FactureTime") Then Continue For
                         dtOffsSale.Rows(i).Item("Number_Foreign") = dtOnsSale.Rows(j).Item("Number_Foreign")
                         dtOffsSale.Rows(i).Item("TPrice_Foreign") = dtOnsSale.Rows(j).Item("TPrice_Foreign")
                         Exit For
@@ -413,17 +413,17 @@ Partial Public Class ManagerForm
                     ' foreign; 250 out of 1000 gives 25. It is computed only for a venue-only
                     ' breakdown, and skipped when the total is 0 to avoid dividing by zero. The
                     ' total box is in the price unit (÷ReservedCount), so the venue's gross is too.
-                    If Not CDbl(ReferenceTextBox2.Text) = 0 AndAlso BreakdownCheckBox.Checked AndAlso Not CheckBox01.Checked AndAlso Not CheckBox02.Checked Then
-                        dtOffsSale.Rows(i).Item("Percent") = CInt(100 * (dtOffsSale.Rows(i).Item("TPrice_Foreign") + dtOffsSale.Rows(i).Item("TPrice")) / DatabaseHelper.ReservedCount / ReferenceTextBox2.Text)
+                    If Not CDbl(TSell.Text) = 0 AndAlso BreakdownCheckBox.Checked AndAlso Not CBDateSeverance.Checked AndAlso Not CBTimeSeverance.Checked Then
+                        dtOffsSale.Rows(i).Item("Percent") = CInt(100 * (dtOffsSale.Rows(i).Item("TPrice_Foreign") + dtOffsSale.Rows(i).Item("TPrice")) / DatabaseHelper.ReservedCount / TSell.Text)
                     End If
                 Next
                 For Each dr As DataRow In removeList
                     dtOffsSale.Rows.Remove(dr)
                 Next
-                OrdersGrid.Columns(EstimateColumn.Name).Visible = BreakdownCheckBox.Checked And Not CheckBox01.Checked And Not CheckBox02.Checked
-                OrdersGrid.Visible = True
-                OrdersGrid.Visible = True
-                OrdersGrid.DataSource = dtOffsSale
+                DGVReport.Columns(PercentCol_.Name).Visible = BreakdownCheckBox.Checked And Not CBDateSeverance.Checked And Not CBTimeSeverance.Checked
+                DGVReport.Visible = True
+                DGVReport.Visible = True
+                DGVReport.DataSource = dtOffsSale
             End If
         Catch ex As Exception
             ' Tags the log entry with this handler's name. The exception is not rethrown.

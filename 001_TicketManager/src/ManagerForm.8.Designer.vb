@@ -21,7 +21,6 @@ Partial Class ManagerForm
     Friend WithEvents PayCodeColumn As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents ReprintTimesColumn As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents CashierKioskComboColumn As System.Windows.Forms.DataGridViewComboBoxColumn
-    Friend WithEvents CustomerNameColumn As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents NumberColumn As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents UsedNumberColumn As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents UsedColumn As System.Windows.Forms.DataGridViewCheckBoxColumn
@@ -42,5 +41,4 @@ Partial Class ManagerForm
     Friend WithEvents PurchaseCeilingColumn As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents EditCustomerButtonColumn As System.Windows.Forms.DataGridViewButtonColumn
     Friend WithEvents FacturesButtonColumn As System.Windows.Forms.DataGridViewButtonColumn
-    Friend WithEvents IfCheckBox As System.Windows.Forms.CheckBox
 End Class

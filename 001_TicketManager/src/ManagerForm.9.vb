@@ -30,19 +30,19 @@ Partial Public Class ManagerForm
         Dim endTime As Integer
         ' With the end-date combos hidden, the end date is copied from the start date, so the
         ' range covers that single day.
-        If Not ComboBox01.Visible Then
-            ComboBox01.Text = ComboBox02.Text
-            ComboBox05.Text = ComboBox06.Text
-            ComboBox03.Text = ComboBox04.Text
+        If Not YEARCOMBOF.Visible Then
+            YEARCOMBOF.Text = YEARCOMBOS.Text
+            MONTHCOMBOF.Text = MONTHCOMBOS.Text
+            DAYCOMBOF.Text = DAYCOMBOS.Text
         End If
         ' Dates are packed as yyyymmdd so they compare as plain integers, e.g. year 2024, month 3,
         ' day 7 gives 20240307.
-        startDate = CInt(CDbl(ComboBox02.Text) * 10000 + CDbl(ComboBox06.Text) * 100 + CDbl(ComboBox04.Text))
-        endDate = CInt(CDbl(ComboBox01.Text) * 10000 + CDbl(ComboBox05.Text) * 100 + CDbl(ComboBox03.Text))
+        startDate = CInt(CDbl(YEARCOMBOS.Text) * 10000 + CDbl(MONTHCOMBOS.Text) * 100 + CDbl(DAYCOMBOS.Text))
+        endDate = CInt(CDbl(YEARCOMBOF.Text) * 10000 + CDbl(MONTHCOMBOF.Text) * 100 + CDbl(DAYCOMBOF.Text))
         ' Times are packed as hhmm, e.g. 9:05 gives 905. Ordering holds because minutes stay below
         ' 100.
-        startTime = CInt(NumericUpDown02.Value * 100 + NumericUpDown01.Value)
-        endTime = CInt(EndHourUpDown2.Value * 100 + EndMinuteUpDown.Value)
+        startTime = CInt(HourI.Value * 100 + MinI.Value)
+        endTime = CInt(HourF.Value * 100 + MinF.Value)
         ' A NULL flag counts as not cancelled, the same as 0.
         notCancelled = "(F.Cancel=0 OR F.Cancel IS NULL) AND(F.CancelRequest=0 OR F.CancelRequest IS NULL)"
         notRefunded = "(F.Refunded=0 OR F.Refunded IS NULL) AND(F.RefundRequest=0 OR F.RefundRequest IS NULL)"
@@ -56,7 +56,7 @@ Partial Public Class ManagerForm
         ' Each ticked status adds one alternative. The first opens " AND (", later ones join with
         ' OR, and the group closes further down. With none ticked there is no status restriction
         ' at all.
-        If ArchivedCheckBox.Visible And ArchivedCheckBox.Checked Then
+        If CBPayNet.Visible And CBPayNet.Checked Then
             If statusFilter = "" Then statusFilter &= " AND ("
             statusFilter = statusFilter & "(" & notCancelled & " AND " & notRefunded & " AND F.PayBillTypeID=" & 3 & ")"
         End If
@@ -76,7 +76,7 @@ Partial Public Class ManagerForm
             End If
             statusFilter = statusFilter & "(" & notCancelled & " AND " & notRefunded & " AND F.PayBillTypeID=" & 1 & ")"
         End If
-        If CheckBox6.Checked Then
+        If CBNotPay.Checked Then
             If statusFilter = "" Then
                 statusFilter &= " AND ("
             Else
@@ -100,7 +100,7 @@ Partial Public Class ManagerForm
             End If
             statusFilter &= " F.CancelRequest=1 "
         End If
-        If CheckBox12.Checked Then
+        If CBRefund.Checked Then
             If statusFilter = "" Then
                 statusFilter &= " AND ("
             Else
@@ -108,7 +108,7 @@ Partial Public Class ManagerForm
             End If
             statusFilter &= " F.Refunded=1 "
         End If
-        If CheckBox13.Checked Then
+        If CBRefundRequest.Checked Then
             If statusFilter = "" Then
                 statusFilter &= " AND ("
             Else
@@ -123,21 +123,21 @@ Partial Public Class ManagerForm
         ' The museum filter applies only when SelectedValue is a Byte above 0. Payment then
         ' becomes the sum of that museum's items instead of the invoice payment, so other museums'
         ' items don't inflate the figure.
-        If TypeOf CategoryComboBox.SelectedValue Is Byte AndAlso CategoryComboBox.SelectedValue > 0 AndAlso CategoryComboBox.Text <> "" Then
-            whereClause &= " AND FI.MuseumID=" & CategoryComboBox.SelectedValue
+        If TypeOf CBMuseum.SelectedValue Is Byte AndAlso CBMuseum.SelectedValue > 0 AndAlso CBMuseum.Text <> "" Then
+            whereClause &= " AND FI.MuseumID=" & CBMuseum.SelectedValue
             paymentColumn = "SUM(CONVERT(bigint,FI.Number*(FI.Price-ISNULL(FI.Discount,0))))"
         End If
         ' In VB True is -1, so this holds only when exactly one box is ticked. Both ticked or
         ' neither ticked adds no filter.
-        If CheckBox9.Checked + CheckBox10.Checked = -1 Then whereClause = whereClause & " AND " & If(CheckBox9.Checked, "FI.Used=1", "(FI.Used=0 OR FI.Used IS NULL)")
+        If CBUsed.Checked + CBUnUsed.Checked = -1 Then whereClause = whereClause & " AND " & If(CBUsed.Checked, "FI.Used=1", "(FI.Used=0 OR FI.Used IS NULL)")
         If TypeOf ProvinceComboBox.SelectedValue Is Byte AndAlso ProvinceComboBox.SelectedValue > 0 AndAlso ProvinceComboBox.Text <> "" Then whereClause &= " AND F.ProvinceID=" & ProvinceComboBox.SelectedValue
-        If TypeOf ComboBox09.SelectedValue Is Byte AndAlso ComboBox09.SelectedValue > 0 AndAlso ComboBox09.Text <> "" Then whereClause &= " AND F.CountryID=" & ComboBox09.SelectedValue
+        If TypeOf CBCountry.SelectedValue Is Byte AndAlso CBCountry.SelectedValue > 0 AndAlso CBCountry.Text <> "" Then whereClause &= " AND F.CountryID=" & CBCountry.SelectedValue
         If ReprintedCheckBox.Checked Then whereClause &= " AND F.ReprintTimes>0 "
-        If ComboBox08.Visible AndAlso TypeOf ComboBox08.SelectedValue Is Byte AndAlso ComboBox08.SelectedValue > 0 AndAlso ComboBox08.Text <> "" Then whereClause &= " AND ISNULL(F.CustomerCategoryID,0)=" & ComboBox08.SelectedValue
-        ' Same exactly-one test. CheckBox06 selects foreign, otherwise non-foreign.
-        If CheckBox05.Checked + CheckBox06.Checked = -1 Then whereClause = whereClause & " AND F.[Foreign]=" & If(CheckBox06.Checked, "1", "0")
+        If CBCustomerCategory.Visible AndAlso TypeOf CBCustomerCategory.SelectedValue Is Byte AndAlso CBCustomerCategory.SelectedValue > 0 AndAlso CBCustomerCategory.Text <> "" Then whereClause &= " AND ISNULL(F.CustomerCategoryID,0)=" & CBCustomerCategory.SelectedValue
+        ' Same exactly-one test. CBForeign selects foreign, otherwise non-foreign.
+        If CBIranian.Checked + CBForeign.Checked = -1 Then whereClause = whereClause & " AND F.[Foreign]=" & If(CBForeign.Checked, "1", "0")
         ' Keeps only invoices that have more than one row in Facture_Archive.
-        If ActiveCheckBox2.Checked Then whereClause &= " AND F.FactureID in (select FactureID from Facture_Archive group by FactureID HAVING COUNT(Facture_Archive.FactureID)>1)"
+        If CBChangedOrder.Checked Then whereClause &= " AND F.FactureID in (select FactureID from Facture_Archive group by FactureID HAVING COUNT(Facture_Archive.FactureID)>1)"
         ' Skipped when the value is DBNull or the text is blank. Single quotes are doubled so the
         ' ID stays inside the SQL string literal.
         If Not (CustomerComboBox.SelectedValue Is DBNull.Value OrElse CustomerComboBox.Text.Replace(" ", "") = "") Then whereClause &= " AND F.CustomerID='" & Replace(CStr(CustomerComboBox.SelectedValue), "'", "''") & "'"
@@ -147,7 +147,7 @@ Partial Public Class ManagerForm
         ' The column is rebuilt on every load. Removal throws when it isn't in the grid yet, and
         ' that case is ignored.
         Try
-            HistoryGrid2.Columns.Remove(CashierColumn.Name)
+            DGVTotalReport.Columns.Remove(CashierColumn.Name)
         Catch ex As Exception
         End Try
         'USERS
@@ -182,7 +182,7 @@ Partial Public Class ManagerForm
             CashierColumn.DataSource = reportTable
             CashierColumn.ValueMember = "CashierID_KioskID"
             CashierColumn.DisplayMember = "Topic"
-            HistoryGrid2.Refresh()
+            DGVTotalReport.Refresh()
             cashCardColumns = ",ISNULL(SUM(CASE WHEN FF.PayBillTypeID =1 THEN CONVERT(bigint,FF.Payment) ELSE 0 END),0) AS Cash,ISNULL(SUM(CASE WHEN FF.PayBillTypeID =2 THEN CONVERT(bigint,FF.Payment) ELSE 0 END),0) AS Card "
             ' The inner query reduces each invoice to one row: item gross (TPrice), ticket count
             ' and payment. The outer query sums those per cashier or kiosk. Sums are converted to
@@ -216,7 +216,7 @@ Partial Public Class ManagerForm
             CashierColumn.DataSource = reportTable
             CashierColumn.ValueMember = "CashierID_KioskID"
             CashierColumn.DisplayMember = "Topic"
-            HistoryGrid2.Refresh()
+            DGVTotalReport.Refresh()
             Dim cashCardColumns2 As String = ",ISNULL(SUM(CASE WHEN FF.PayBillTypeID =1 THEN CONVERT(bigint,FF.Payment) ELSE 0 END),0) AS Cash,ISNULL(SUM(CASE WHEN FF.PayBillTypeID =2 THEN CONVERT(bigint,FF.Payment) ELSE 0 END),0) AS Card "
             ' Same two-level sum as the cashier report, grouped by customer category instead.
             reportTable = DatabaseHelper.ExecuteQuery("SELECT (ISNULL(FF.CustomerCategoryID,0)) AS CashierID_KioskID,ISNULL(SUM(FF.TNumber),0) AS TNumber,ISNULL(COUNT(FF.FactureNumber),0) AS TFactureNumber,ISNULL(SUM(CONVERT(bigint,FF.Tprice)),0) AS TPrice,ISNULL(SUM(CONVERT(bigint,FF.Tprice-FF.Payment)),0) AS TDiscount,ISNULL(SUM(CONVERT(bigint,FF.Payment)),0) AS TotalPayment" & cashCardColumns2 & _
@@ -224,35 +224,35 @@ Partial Public Class ManagerForm
                                 " GROUP BY F.CustomerCategoryID,F.PayBillTypeID,F.FactureNumber,F.Discount,F.Payment) AS FF GROUP BY FF.CustomerCategoryID ORDER BY FF.CustomerCategoryID", True, 30, True, True)
         End If
         ' Re-added after rebinding and forced to the first display position.
-        HistoryGrid2.Columns.Add(CashierColumn)
-        HistoryGrid2.Columns.Item(CashierColumn.Name).DisplayIndex = 0
-        HistoryGrid2.DataSource = reportTable
-        ClearableTextBox2.Text = ""
-        ClearableTextBox1.Text = ""
-        ReferenceTextBox2.Text = ""
-        PaymentSummaryTextBox.Text = ""
-        NoteTextBox3.Text = ""
-        NumberSummaryTextBox.Text = ""
-        DiscountSummaryTextBox.Text = ""
+        DGVTotalReport.Columns.Add(CashierColumn)
+        DGVTotalReport.Columns.Item(CashierColumn.Name).DisplayIndex = 0
+        DGVTotalReport.DataSource = reportTable
+        TnotPayTxt.Text = ""
+        TCancelTxt.Text = ""
+        TSell.Text = ""
+        TFactureNumber.Text = ""
+        TMuseumNumber.Text = ""
+        TDiscount.Text = ""
+        TCash.Text = ""
 
         ' Counters reset to 0 while the other summaries are cleared to blank.
-        CountSummaryTextBox.Text = 0
-        TextBox07.Text = 0
+        TCardTxt.Text = 0
+        TCashTxt.Text = 0
 
 
     End Sub
     ''' <summary>
-    ''' Ticks CheckBox07 only when it is visible and the packed start date equals
+    ''' Ticks CBToday only when it is visible and the packed start date equals
     ''' DatabaseHelper.FactureDate.
     ''' </summary>
-    Private Sub UpdateSameDayCheck(ByVal sender As ComboBox, ByVal e As EventArgs) Handles ComboBox02.SelectedIndexChanged, ComboBox06.SelectedIndexChanged, ComboBox04.SelectedIndexChanged
+    Private Sub UpdateSameDayCheck(ByVal sender As ComboBox, ByVal e As EventArgs) Handles YEARCOMBOS.SelectedIndexChanged, MONTHCOMBOS.SelectedIndexChanged, DAYCOMBOS.SelectedIndexChanged
         ' Returns early when any part is blank, because CDbl throws on an empty string.
-        If ComboBox02.Text = "" Or ComboBox06.Text = "" Or ComboBox04.Text = "" Then Return
+        If YEARCOMBOS.Text = "" Or MONTHCOMBOS.Text = "" Or DAYCOMBOS.Text = "" Then Return
         Try
-            If CheckBox07.Visible And (CDbl(ComboBox02.Text) * 10000 + CDbl(ComboBox06.Text) * 100 + CDbl(ComboBox04.Text) = DatabaseHelper.FactureDate) Then
-                CheckBox07.Checked = True
+            If CBToday.Visible And (CDbl(YEARCOMBOS.Text) * 10000 + CDbl(MONTHCOMBOS.Text) * 100 + CDbl(DAYCOMBOS.Text) = DatabaseHelper.FactureDate) Then
+                CBToday.Checked = True
             Else
-                CheckBox07.Checked = False
+                CBToday.Checked = False
             End If
         Catch ex As Exception
             ' The source is tagged so the log shows which handler failed. The exception is logged

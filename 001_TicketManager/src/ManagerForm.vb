@@ -7,9 +7,9 @@ Partial Class ManagerForm
     ''' </summary>
     Private Sub ManagerForm_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
         If Not App.ReceiptUtilities.Company.UsePartnersCategories Then
-            FilterLabel.Visible = False
-            FilterComboBox.Visible = False
-            MainTabs.TabPages.Remove(DetailsTabPage)
+            LbPartner.Visible = False
+            CBPartner.Visible = False
+            MainTabs.TabPages.Remove(TabPartnerCompany)
         End If
         If Not App.ReceiptUtilities.IsCategoryAllowed("MonthyReport") Then
             ' Monthly is checked before Daily is disabled, so the only selectable mode is already
@@ -19,12 +19,12 @@ Partial Class ManagerForm
             MainTabs2.TabPages.Remove(DateReportTab)
         End If
         If Not App.ReceiptUtilities.IsCategoryAllowed("UserManager") Then
-            AttachmentsGrid.Visible = False
-            DeleteButton2.Visible = False
+            DGVUser.Visible = False
+            SaveUsers.Visible = False
             DescriptionTextBox2.Visible = False
         End If
         If Not App.ReceiptUtilities.IsCategoryAllowed("RollManager") Then
-            ItemsGrid2.Visible = False
+            DGVRollAccess.Visible = False
             RollButton.Visible = False
             RollComboBox.Visible = False
             RollLabel.Visible = False
@@ -32,14 +32,14 @@ Partial Class ManagerForm
         End If
         If Not App.ReceiptUtilities.IsCategoryAllowed("Setting") Then
             MainTabs.TabPages.Remove(GeneralSettingsTab)
-            MainTabs.TabPages.Remove(AdvancedSettingsTab)
+            MainTabs.TabPages.Remove(TabProvinceCountry)
         End If
         ' The overview tab is removed only when both categories are denied; with just one denied,
         ' the blocks above hide that category's controls and the tab stays.
-        If Not App.ReceiptUtilities.IsCategoryAllowed("UserManager") And Not App.ReceiptUtilities.IsCategoryAllowed("RollManager") Then MainTabs.TabPages.Remove(OverviewTab)
-        If Not App.ReceiptUtilities.IsCategoryAllowed("KioskManager") Then MainTabs.TabPages.Remove(DetailsTab)
+        If Not App.ReceiptUtilities.IsCategoryAllowed("UserManager") And Not App.ReceiptUtilities.IsCategoryAllowed("RollManager") Then MainTabs.TabPages.Remove(TabUser)
+        If Not App.ReceiptUtilities.IsCategoryAllowed("KioskManager") Then MainTabs.TabPages.Remove(TabKiosk)
         If Not App.ReceiptUtilities.IsCategoryAllowed("MuseumManager") Then MainTabs.TabPages.Remove(MuseumTab)
-        If Not App.ReceiptUtilities.IsCategoryAllowed("TicketBoothManager") Then MainTabs.TabPages.Remove(DetailsTab2)
+        If Not App.ReceiptUtilities.IsCategoryAllowed("TicketBoothManager") Then MainTabs.TabPages.Remove(TabTicketBooth)
         If Not App.ReceiptUtilities.IsCategoryAllowed("CustomerCategoryManager") Then MainTabs.TabPages.Remove(CustomerCategoryTab)
 
         ' GetNames returns the names ordered by enum value, so each combo index matches that
@@ -53,19 +53,19 @@ Partial Class ManagerForm
         ' ChrW(&H200C) is a zero-width non-joiner: it joins the plural suffix "ها" to the noun
         ' without a visible space, e.g. "موزه" + ZWNJ + "ها".
         MuseumColumn.HeaderText = If(App.ReceiptUtilities.Company.MuseumName, "موزه") & ChrW(&H200C) & "ها"
-        ButtonColumn2.HeaderText = If(App.ReceiptUtilities.Company.MuseumName, "موزه") & ChrW(&H200C) & "ها"
-        ButtonColumn2.Text = If(App.ReceiptUtilities.Company.MuseumName, "موزه") & ChrW(&H200C) & "ها"
+        MuseumCol_.HeaderText = If(App.ReceiptUtilities.Company.MuseumName, "موزه") & ChrW(&H200C) & "ها"
+        MuseumCol_.Text = If(App.ReceiptUtilities.Company.MuseumName, "موزه") & ChrW(&H200C) & "ها"
         MuseumNameColumn.HeaderText = If(App.ReceiptUtilities.Company.MuseumName, "موزه") & ChrW(&H200C) & "ها"
         MuseumButtonColumn.HeaderText = If(App.ReceiptUtilities.Company.MuseumName, "موزه") & ChrW(&H200C) & "ها"
         MuseumButtonColumn.Text = If(App.ReceiptUtilities.Company.MuseumName, "موزه") & ChrW(&H200C) & "ها"
         Label12.Text = "نفر " & If(App.ReceiptUtilities.Company.MuseumName, "موزه") & ":"
         DateReportTab.Text = "تاریخ و " & If(App.ReceiptUtilities.Company.MuseumName, "موزه")
         BreakdownCheckBox.Text = "به تفکیک " & If(App.ReceiptUtilities.Company.MuseumName, "موزه")
-        MuseumLabel.Text = If(App.ReceiptUtilities.Company.MuseumName, "موزه") & ":"
-        ItemNameColumn.HeaderText = "نام " & If(App.ReceiptUtilities.Company.MuseumName, "موزه")
-        CustomerNameColumn.HeaderText = "نام " & If(App.ReceiptUtilities.Company.MuseumName, "موزه")
+        LabCBMuseum.Text = If(App.ReceiptUtilities.Company.MuseumName, "موزه") & ":"
+        TopicColReport.HeaderText = "نام " & If(App.ReceiptUtilities.Company.MuseumName, "موزه")
+        MuseumNameCol.HeaderText = "نام " & If(App.ReceiptUtilities.Company.MuseumName, "موزه")
         MuseumTab.Text = "مدیریت " & If(App.ReceiptUtilities.Company.MuseumName, "موزه") & ChrW(&H200C) & "ها"
-        PersonCountColumn.HeaderText = "نفر" & If(App.ReceiptUtilities.Company.MuseumName, "موزه")
+        TNumberCol.HeaderText = "نفر" & If(App.ReceiptUtilities.Company.MuseumName, "موزه")
         ' This must come after the combo is filled, or setting index 4 throws
         ' ArgumentOutOfRangeException. It selects the fifth name in enum-value order.
         ChartTypeComboBox.SelectedIndex = 4
