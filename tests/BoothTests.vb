@@ -155,11 +155,11 @@ UPDATE ""Museums"" SET ""Image""=decode('iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAYAAAA
                 End Sub)
         OnUi(Sub()
                  ' The next start reads the booth from the settings file.
-                 ReceiptUtilities.Company.LeftMargin = 0
+                 ReceiptUtilities.Company.StoreID = 0
                  Using New Dialogs()
                      Forms.Main.Show()
                  End Using
-                 Assert.Equal(2US, ReceiptUtilities.Company.LeftMargin)
+                 Assert.Equal(2US, ReceiptUtilities.Company.StoreID)
                  Forms.Main.Close()
              End Sub)
     End Sub

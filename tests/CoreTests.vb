@@ -53,7 +53,7 @@ Public Class CoreTests
         Assert.Equal(DialogResult.OK, lg.DialogResult)
         Assert.Equal({screen}, RoleForms())
         Assert.Equal(roll, CInt(ReceiptUtilities.CurrentService.Status))
-        Assert.Equal(1, ReceiptUtilities.Company.LeftMargin)
+        Assert.Equal(1, ReceiptUtilities.Company.StoreID)
         Assert.True(File.Exists(Path.Combine(BinDir, "LastUD.Valtetec")))
     End Sub
 
@@ -101,9 +101,9 @@ Public Class CoreTests
         Assert.Equal("Data Source = localhost; Initial Catalog = TicketManager;uid = ticket; password = ticket;", DatabaseHelper.ConnectionString)
         Assert.Equal("PDF", DatabaseHelper.PrinterName)
         Assert.True(DatabaseHelper.FastPrint)
-        Assert.Equal("Saman,LAN,127.0.0.1,17000,SSP,QR", ReceiptUtilities.Company.Phone)
+        Assert.Equal("Saman,LAN,127.0.0.1,17000,SSP,QR", ReceiptUtilities.Company.POSType)
         Assert.Equal(ReceiptUtilities.SortOrder.None, ReceiptUtilities.Company.SortOrder)
-        Assert.Equal(ReceiptUtilities.SaleChannel.Online, ReceiptUtilities.Company.Channel)
+        Assert.Equal(ReceiptUtilities.SaleChannel.Online, ReceiptUtilities.Company.PriceUnit)
         Assert.True(ReceiptUtilities.CurrentPermissions.CashEnabled And ReceiptUtilities.CurrentPermissions.CardEnabled)
     End Sub
 
@@ -133,8 +133,8 @@ Public Class CoreTests
         Assert.True(DatabaseHelper.LoadAppSettings())
         Assert.Equal({"Owner", "Museum", "Site"}, {ReceiptUtilities.Company.OwnerName, ReceiptUtilities.Company.MuseumName, ReceiptUtilities.Company.Website})
         Assert.Equal(15, ReceiptUtilities.Company.Sequence)
-        Assert.True(ReceiptUtilities.Company.ShowCustomer And ReceiptUtilities.Company.HasSeller And Not ReceiptUtilities.Company.ShowSellerName)
-        Assert.Equal({10US, 3US}, {ReceiptUtilities.Company.TopMargin, ReceiptUtilities.Company.BottomMargin})
+        Assert.True(ReceiptUtilities.Company.GroupTicket And ReceiptUtilities.Company.HasSeller And Not ReceiptUtilities.Company.SingleReceipt)
+        Assert.Equal({10US, 3US}, {ReceiptUtilities.Company.ValidityTime, ReceiptUtilities.Company.ReprintLimit})
         Assert.Equal(32, ReceiptUtilities.Company.Margin)
         Assert.Equal(64, ReceiptUtilities.Company.Copies)
     End Sub

@@ -74,7 +74,7 @@ Public Class GateTests
     Public Sub CopyCodeCountsEntriesWithoutUsingTheTicket()
         Dim gate = StartAsGate()
         OnUi(Sub()
-                 ReceiptUtilities.Company.ShowCustomer = False
+                 ReceiptUtilities.Company.GroupTicket = False
                  Dim copy = Sell(1, 1)
                  Assert.StartsWith("0", copy)
                  Assert.Equal("با موفقیت ثبت شد." & vbCrLf & "1 نفر", Scan(gate, copy))
@@ -93,9 +93,9 @@ Public Class GateTests
                      gate.ConfirmButton.PerformClick()
                      Assert.Equal({"با موفقیت ثبت شد. "}, answers.Shown)
                  End Using
-                 ReceiptUtilities.Company.LeftMargin = 0
+                 ReceiptUtilities.Company.StoreID = 0
                  Assert.Equal(2, CInt(OpenGate().MuseumComboBox.SelectedValue))
-                 Assert.Equal(2, CInt(ReceiptUtilities.Company.LeftMargin))
+                 Assert.Equal(2, CInt(ReceiptUtilities.Company.StoreID))
              End Sub)
     End Sub
 End Class

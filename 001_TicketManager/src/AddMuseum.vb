@@ -26,7 +26,7 @@ Public Class AddMuseum
         Try
             ' KeyPreview lets Escape close the form even when a child control has focus.
             Me.KeyPreview = True
-            If Not ReceiptUtilities.Company.IsFooterEnabled Then
+            If Not ReceiptUtilities.Company.ShowEnTopic Then
                 TopicEnTextBox.Visible = False
                 TopicArTextBox.Visible = False
                 TopicArTextBox.Visible = False
@@ -34,7 +34,7 @@ Public Class AddMuseum
                 Label22Control.Visible = False
             End If
 
-            If Not ReceiptUtilities.Company.IsFooterEnabled Then
+            If Not ReceiptUtilities.Company.ShowEnTopic Then
                 ' With the alternate-language fields hidden, the description box moves up into the
                 ' freed slot beside the name.
                 DescriptionTextBox.Location = TopicEnTextBox.Location
@@ -170,7 +170,7 @@ Public Class AddMuseum
 
                 DatabaseHelper.ExportMuseumImages()
             
-                ReceiptUtilities.Company.Address = ReceiptUtilities.CurrentDate.BarcodeText
+                ReceiptUtilities.Company.LastUpdate = ReceiptUtilities.CurrentDate.BarcodeText
                 If res = MsgBoxResult.Yes Then
                     ' Answering Yes reruns Load while the ID is still empty, so the add-mode reset
                     ' runs again for the next entry.
@@ -192,7 +192,7 @@ Public Class AddMuseum
 
                 DatabaseHelper.ExportMuseumImages()
                
-                ReceiptUtilities.Company.Address = ReceiptUtilities.CurrentDate.BarcodeText
+                ReceiptUtilities.Company.LastUpdate = ReceiptUtilities.CurrentDate.BarcodeText
                 Me.Close()
             Else
                 MsgBox(DatabaseHelper.MessageText, DatabaseHelper.MessageStyle, DatabaseHelper.MessageTitle)

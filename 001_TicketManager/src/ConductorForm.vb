@@ -30,7 +30,7 @@ Public Class ConductorForm
                 MuseumComboBox.DisplayMember = "Topic"
                 MuseumComboBox.ValueMember = "MuseumID"
                 ' MuseumID comes back as Byte (tinyint), and the combo matches values by type too.
-                MuseumComboBox.SelectedValue = CByte(ReceiptUtilities.Company.LeftMargin)
+                MuseumComboBox.SelectedValue = CByte(ReceiptUtilities.Company.StoreID)
                 MuseumComboBox.Visible = True
                 LocationLabel.Visible = True
                 CheckTimer.Enabled = True
@@ -46,12 +46,12 @@ Public Class ConductorForm
         Try
             ' When the selection differs from the stored museum, the button saves the museum and
             ' leaves the typed code unchecked.
-            If MuseumComboBox.Visible AndAlso ReceiptUtilities.Company.LeftMargin <> MuseumComboBox.SelectedValue Then
-                ReceiptUtilities.Company.LeftMargin = MuseumComboBox.SelectedValue
+            If MuseumComboBox.Visible AndAlso ReceiptUtilities.Company.StoreID <> MuseumComboBox.SelectedValue Then
+                ReceiptUtilities.Company.StoreID = MuseumComboBox.SelectedValue
                 ' The settings file is copied without its header to a temporary .mdb and saved
                 ' there. The .ASI is then rebuilt from that copy, and the copy is deleted.
                 ReceiptUtilities.CopyWithoutHeader(My.Application.Info.DirectoryPath + "\Appett.ASI", My.Application.Info.DirectoryPath + "\AppSett.mdb")
-                DatabaseHelper.SaveSettings({"StoreID"}, {CStr(ReceiptUtilities.Company.LeftMargin)})
+                DatabaseHelper.SaveSettings({"StoreID"}, {CStr(ReceiptUtilities.Company.StoreID)})
                 ReceiptUtilities.DeleteFilePermanently(My.Application.Info.DirectoryPath + "\Appett.ASI")
                 ReceiptUtilities.CopyWithHeader(My.Application.Info.DirectoryPath + "\AppSett.mdb", My.Application.Info.DirectoryPath + "\Appett.ASI")
                 ReceiptUtilities.DeleteFilePermanently(My.Application.Info.DirectoryPath + "\AppSett.mdb")
@@ -100,7 +100,7 @@ Public Class ConductorForm
                 If FactureDate < 13960000 Or FactureDate > 14100000 Then
                     StatusLabel.Text = "بارکد معتبر نمی‌باشد!"
                     StatusLabel.ForeColor = Color.Red
-                ElseIf Not ReceiptUtilities.IsWithinDateRange(FactureDate, ReceiptUtilities.Company.TopMargin) Then
+                ElseIf Not ReceiptUtilities.IsWithinDateRange(FactureDate, ReceiptUtilities.Company.ValidityTime) Then
                     StatusLabel.Text = "بلیط منقضی شده است!"
                     StatusLabel.ForeColor = Color.Red
                 Else
@@ -114,7 +114,7 @@ Public Class ConductorForm
                         ' Only items for this museum that are not used and not cancelled are
                         ' updated. The result is one row per updated item, or a single 0 when
                         ' nothing matched.
-                        Dim dt As DataTable = If(bool, DatabaseHelper.ExecuteQuery("DECLARE @Count int;DECLARE @tab table (Number int);UPDATE FI SET FI.CheckedTime=" & DatabaseHelper.ItemCount & ",FI.CheckedDate=" & DatabaseHelper.FactureDate & ",FI.Used=1 OUTPUT INSERTED.Number into @tab FROM Facture_Item AS FI INNER JOIN Factures AS F ON F.FactureID=FI.FactureID AND ((F.FactureNumber=" & TicketNumber & " AND F.FactureDate=" & FactureDate & ") OR (F.Net_Code=" & barcode & ")) AND FI.MuseumID=" & ReceiptUtilities.Company.LeftMargin & " AND (FI.Used=0 OR FI.Used IS NULL) AND (F.Cancel IS NULL OR F.Cancel=0) AND (F.CancelRequest IS NULL OR F.CancelRequest=0) SELECT @Count=@@ROWCOUNT;IF @Count=0" & vbTab & "SELECT @Count ELSE" & vbTab & "SELECT Number FROM @tab", True, 30, True, True), DatabaseHelper.ExecuteQuery("DECLARE @Count int;DECLARE @tab table (Number int);UPDATE FI SET FI.UsedNumber=ISNULL(FI.UsedNumber+1,1) OUTPUT 1 into @tab FROM Facture_Item AS FI INNER JOIN Factures AS F ON F.FactureID=FI.FactureID AND ((F.FactureNumber=" & TicketNumber & " AND F.FactureDate=" & FactureDate & ") OR (F.Net_Code=" & barcode & ")) AND FI.MuseumID=" & ReceiptUtilities.Company.LeftMargin & " AND (FI.Used=0 OR FI.Used IS NULL) AND (F.Cancel IS NULL OR F.Cancel=0) AND (F.CancelRequest IS NULL OR F.CancelRequest=0) SELECT @Count=@@ROWCOUNT;IF @Count=0" & vbTab & "SELECT @Count ELSE" & vbTab & "SELECT Number FROM @tab", True, 30, True, True))
+                        Dim dt As DataTable = If(bool, DatabaseHelper.ExecuteQuery("DECLARE @Count int;DECLARE @tab table (Number int);UPDATE FI SET FI.CheckedTime=" & DatabaseHelper.ItemCount & ",FI.CheckedDate=" & DatabaseHelper.FactureDate & ",FI.Used=1 OUTPUT INSERTED.Number into @tab FROM Facture_Item AS FI INNER JOIN Factures AS F ON F.FactureID=FI.FactureID AND ((F.FactureNumber=" & TicketNumber & " AND F.FactureDate=" & FactureDate & ") OR (F.Net_Code=" & barcode & ")) AND FI.MuseumID=" & ReceiptUtilities.Company.StoreID & " AND (FI.Used=0 OR FI.Used IS NULL) AND (F.Cancel IS NULL OR F.Cancel=0) AND (F.CancelRequest IS NULL OR F.CancelRequest=0) SELECT @Count=@@ROWCOUNT;IF @Count=0" & vbTab & "SELECT @Count ELSE" & vbTab & "SELECT Number FROM @tab", True, 30, True, True), DatabaseHelper.ExecuteQuery("DECLARE @Count int;DECLARE @tab table (Number int);UPDATE FI SET FI.UsedNumber=ISNULL(FI.UsedNumber+1,1) OUTPUT 1 into @tab FROM Facture_Item AS FI INNER JOIN Factures AS F ON F.FactureID=FI.FactureID AND ((F.FactureNumber=" & TicketNumber & " AND F.FactureDate=" & FactureDate & ") OR (F.Net_Code=" & barcode & ")) AND FI.MuseumID=" & ReceiptUtilities.Company.StoreID & " AND (FI.Used=0 OR FI.Used IS NULL) AND (F.Cancel IS NULL OR F.Cancel=0) AND (F.CancelRequest IS NULL OR F.CancelRequest=0) SELECT @Count=@@ROWCOUNT;IF @Count=0" & vbTab & "SELECT @Count ELSE" & vbTab & "SELECT Number FROM @tab", True, 30, True, True))
                         ' Nothing was updated, so the lookups below find out why, from the
                         ' broadest cause to the narrowest.
                         If dt.Rows.Count = 0 OrElse dt.Rows(0)(0) = 0 Then
@@ -130,7 +130,7 @@ Public Class ConductorForm
                             Else
                                 ' The ticket is not cancelled and has an item for this museum, so
                                 ' the update failed only because that item was already used.
-                                dt = DatabaseHelper.ExecuteQuery("SELECT F.FactureID FROM Facture_Item AS FI INNER JOIN Factures AS F ON F.FactureID=FI.FactureID AND ((F.FactureNumber=" & TicketNumber & " AND F.FactureDate=" & FactureDate & ") OR (F.Net_Code=" & barcode & ")) AND FI.MuseumID=" & ReceiptUtilities.Company.LeftMargin, True, 30, True, True)
+                                dt = DatabaseHelper.ExecuteQuery("SELECT F.FactureID FROM Facture_Item AS FI INNER JOIN Factures AS F ON F.FactureID=FI.FactureID AND ((F.FactureNumber=" & TicketNumber & " AND F.FactureDate=" & FactureDate & ") OR (F.Net_Code=" & barcode & ")) AND FI.MuseumID=" & ReceiptUtilities.Company.StoreID, True, 30, True, True)
                                 If dt.Rows.Count = 0 Then
                                     dt = DatabaseHelper.ExecuteQuery("SELECT F.FactureID FROM Factures AS F WHERE ((F.FactureNumber=" & TicketNumber & " AND F.FactureDate=" & FactureDate & ") OR (F.Net_Code=" & barcode & "))", True, 30, True, True)
                                     If dt.Rows.Count = 0 Then

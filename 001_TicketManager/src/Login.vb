@@ -62,7 +62,7 @@ Public Class Login
                             ' make a list of UserPlaceIDs by converting byte array to list
                             If Not NoErr OrElse CloseButton.Visible OrElse Not (ReceiptUtilities.CurrentService.Status = ReceiptUtilities.ServiceStatus.Active _
                                 Or ReceiptUtilities.CurrentService.Status = ReceiptUtilities.ServiceStatus.Blocked Or ReceiptUtilities.CurrentService.Status = ReceiptUtilities.ServiceStatus.Suspended) _
-                                OrElse ReceiptUtilities.CurrentService.Payload IsNot Nothing AndAlso ReceiptUtilities.CurrentService.Payload.ToList().FindIndex(Function(ByVal iii As Byte) iii = ReceiptUtilities.Company.LeftMargin) <> -1 Then
+                                OrElse ReceiptUtilities.CurrentService.Payload IsNot Nothing AndAlso ReceiptUtilities.CurrentService.Payload.ToList().FindIndex(Function(ByVal iii As Byte) iii = ReceiptUtilities.Company.StoreID) <> -1 Then
                             Else
                                 ErrorLabel.Text = "عدم دسترسی به این مکان"
                                 ReceiptUtilities.CurrentService.AllowedIds = "0"

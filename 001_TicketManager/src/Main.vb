@@ -35,9 +35,9 @@ Public Class Main
             ' first run.
             Dim FS As New FileStream(AppDomain.CurrentDomain.BaseDirectory & "\" & "LastUD.Valtetec", FileMode.OpenOrCreate, FileAccess.ReadWrite)
             FS.Close()
-            ReceiptUtilities.Company.Address = File.ReadAllText(AppDomain.CurrentDomain.BaseDirectory & "\" & "LastUD.Valtetec")
+            ReceiptUtilities.Company.LastUpdate = File.ReadAllText(AppDomain.CurrentDomain.BaseDirectory & "\" & "LastUD.Valtetec")
             ' An empty file means no earlier run; "0" stands in for it.
-            If ReceiptUtilities.Company.Address = "" Then ReceiptUtilities.Company.Address = CStr(0)
+            If ReceiptUtilities.Company.LastUpdate = "" Then ReceiptUtilities.Company.LastUpdate = CStr(0)
             File.WriteAllText(AppDomain.CurrentDomain.BaseDirectory & "\" & "LastUD.Valtetec", ReceiptUtilities.CurrentDate.BarcodeText)
             If Not DatabaseHelper.LoadAppSettings() And DatabaseHelper.MessageText <> "" Then
                 MsgBox(DatabaseHelper.MessageText, MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
@@ -109,24 +109,24 @@ Public Class Main
         DatabaseHelper.LoadUsers()
         DatabaseHelper.ExportMuseumImages()
         DatabaseHelper.ExecuteQuery("UPDATE STATISTICS Factures;UPDATE STATISTICS Facture_Item;", False, 30, True, True)
-        ReceiptUtilities.Company.Address = ReceiptUtilities.CurrentDate.BarcodeText
+        ReceiptUtilities.Company.LastUpdate = ReceiptUtilities.CurrentDate.BarcodeText
         UserNameLabel.Text = "نام کاربر: " & ReceiptUtilities.CurrentService.Title
         
         ' ReservedCount is the factor for the unit shown: 1 for rial, 10 for toman, 1000 and 10000
         ' for the thousand units; an unmatched PriceUnit leaves the previous values in place.
-        If ReceiptUtilities.Company.Channel = ReceiptUtilities.SaleChannel.Unknown Then
+        If ReceiptUtilities.Company.PriceUnit = ReceiptUtilities.SaleChannel.Unknown Then
             DatabaseHelper.ReservedLabel = "ریال"
             DatabaseHelper.ReservedValue = "Rial"
             DatabaseHelper.ReservedCount = 1
-        ElseIf ReceiptUtilities.Company.Channel = ReceiptUtilities.SaleChannel.Counter Then
+        ElseIf ReceiptUtilities.Company.PriceUnit = ReceiptUtilities.SaleChannel.Counter Then
             DatabaseHelper.ReservedLabel = "تومان"
             DatabaseHelper.ReservedValue = "Toman"
             DatabaseHelper.ReservedCount = 10
-        ElseIf ReceiptUtilities.Company.Channel = ReceiptUtilities.SaleChannel.Online Then
+        ElseIf ReceiptUtilities.Company.PriceUnit = ReceiptUtilities.SaleChannel.Online Then
             DatabaseHelper.ReservedLabel = "هزارریال"
             DatabaseHelper.ReservedValue = "kRial"
             DatabaseHelper.ReservedCount = 1000
-        ElseIf ReceiptUtilities.Company.Channel = ReceiptUtilities.SaleChannel.Kiosk Then
+        ElseIf ReceiptUtilities.Company.PriceUnit = ReceiptUtilities.SaleChannel.Kiosk Then
             DatabaseHelper.ReservedLabel = "هزارتومان"
             DatabaseHelper.ReservedValue = "kToman"
             DatabaseHelper.ReservedCount = 10000

@@ -190,12 +190,12 @@ Partial Public Class ManagerForm
                 DepartmentTopicTxt_En.Text = ReceiptUtilities.Company.EnglishMuseumName
                 MainDepartmentTopicTxt.Text = ReceiptUtilities.Company.Website
                 MainDepartmentTopicTxt_En.Text = ReceiptUtilities.Company.Email
-                If ReceiptUtilities.Company.ShowCustomer = True Then
+                If ReceiptUtilities.Company.GroupTicket = True Then
                     RBGroup.Checked = True
                 Else
                     RBIndividual.Checked = True
                 End If
-                If ReceiptUtilities.Company.ShowSellerName = True Then
+                If ReceiptUtilities.Company.SingleReceipt = True Then
                     RBTotally.Checked = True
                 Else
                     RBSeperately.Checked = True
@@ -208,8 +208,8 @@ Partial Public Class ManagerForm
                     RBSmall.Checked = True
                 End If
                 CBTicketSeller.Checked = ReceiptUtilities.Company.HasSeller
-                NUDTicketValidation.Value = ReceiptUtilities.Company.TopMargin
-                MaxCountUpDown.Value = ReceiptUtilities.Company.BottomMargin
+                NUDTicketValidation.Value = ReceiptUtilities.Company.ValidityTime
+                MaxCountUpDown.Value = ReceiptUtilities.Company.ReprintLimit
                 NUDAddedTime.Value = ReceiptUtilities.Company.Sequence
                 LogoPic.Image = ReceiptUtilities.Company.LogoImage
                 LogoPic2.Image = ReceiptUtilities.Company.SecondaryLogo
@@ -219,7 +219,7 @@ Partial Public Class ManagerForm
                 CBTicketbooths.ValueMember = "TicketboothID"
                 ' Preselects the booth saved in the settings store; the IDs are tinyint (Byte) and the
                 ' lookup compares values of one type.
-                CBTicketbooths.SelectedValue = CByte(ReceiptUtilities.Company.LeftMargin)
+                CBTicketbooths.SelectedValue = CByte(ReceiptUtilities.Company.StoreID)
 
             ElseIf sender.SelectedTab.Name = TabProvinceCountry.Name Then
 
@@ -263,12 +263,12 @@ Partial Public Class ManagerForm
     Private Sub SaveStoreSettings(ByVal sender As Object, ByVal e As System.EventArgs) Handles OKButt.Click
 
         ' CUShort needs the selected TicketboothID to fit 0 to 65535.
-        ReceiptUtilities.Company.LeftMargin = CUShort(CBTicketbooths.SelectedValue)
+        ReceiptUtilities.Company.StoreID = CUShort(CBTicketbooths.SelectedValue)
         ' The settings store is only edited as a plain .mdb. Strip the header into AppSett.mdb,
         ' save, replace Appett.ASI with a headered copy, then delete the plain file. The order
         ' matters: saving before this copy would write to the wrong file.
         ReceiptUtilities.CopyWithoutHeader(AppHost.Application.Info.DirectoryPath & "\Appett.ASI", AppHost.Application.Info.DirectoryPath & "\AppSett.mdb")
-        DatabaseHelper.SaveSettings(New String() {"StoreID"}, New String() {CStr(ReceiptUtilities.Company.LeftMargin)})
+        DatabaseHelper.SaveSettings(New String() {"StoreID"}, New String() {CStr(ReceiptUtilities.Company.StoreID)})
         ReceiptUtilities.DeleteFilePermanently(AppHost.Application.Info.DirectoryPath & "\Appett.ASI")
         ReceiptUtilities.CopyWithHeader(AppHost.Application.Info.DirectoryPath & "\AppSett.mdb", AppHost.Application.Info.DirectoryPath & "\Appett.ASI")
         ReceiptUtilities.DeleteFilePermanently(AppHost.Application.Info.DirectoryPath & "\AppSett.mdb")

@@ -20,16 +20,16 @@ Partial Public Class ManagerForm
         ReceiptUtilities.Company.HeaderMessage = HeaderTxt.Text
         ReceiptUtilities.Company.EnglishHeaderMessage = HeaderTxt_En.Text
         ' CUShort throws OverflowException if the control allows a negative value.
-        ReceiptUtilities.Company.TopMargin = CUShort(NUDTicketValidation.Value)
-        ReceiptUtilities.Company.BottomMargin = CUShort(MaxCountUpDown.Value)
+        ReceiptUtilities.Company.ValidityTime = CUShort(NUDTicketValidation.Value)
+        ReceiptUtilities.Company.ReprintLimit = CUShort(MaxCountUpDown.Value)
         ReceiptUtilities.Company.FooterMessage = FishMessageTxt.Text
         ReceiptUtilities.Company.EnglishFooterMessage = FishMessage_EnTxt.Text
         ' Stored as minutes since midnight, e.g. 8 and 30 give 510.
         ReceiptUtilities.Company.Copies = CInt(NUDInitialHour.Value * 60 + NUDInitialMin.Value)
         ' E.g. 17 and 45 give 1065. CShort throws OverflowException above 32767.
         ReceiptUtilities.Company.Margin = CShort(NUDFinalHour.Value * 60 + NUDFinalMin.Value)
-        ReceiptUtilities.Company.ShowCustomer = RBGroup.Checked
-        ReceiptUtilities.Company.ShowSellerName = RBTotally.Checked
+        ReceiptUtilities.Company.GroupTicket = RBGroup.Checked
+        ReceiptUtilities.Company.SingleReceipt = RBTotally.Checked
         ReceiptUtilities.Company.HasSeller = CBTicketSeller.Checked
         ' Small paper only when RBSmall is checked, otherwise Large.
         ReceiptUtilities.Company.PaperScale = If(RBSmall.Checked, ReceiptUtilities.PaperScale.Small, ReceiptUtilities.PaperScale.Large)
@@ -128,7 +128,7 @@ Partial Public Class ManagerForm
                     DatabaseHelper.LoadItems()
                     DatabaseHelper.LoadUsers()
                     DatabaseHelper.ExportMuseumImages()
-                    ReceiptUtilities.Company.Address = ReceiptUtilities.CurrentDate.BarcodeText
+                    ReceiptUtilities.Company.LastUpdate = ReceiptUtilities.CurrentDate.BarcodeText
                 Else
                     Answer = MsgBox("اطلاعات جدید شما پاک خواهد شد. آیا مطمئن هستید؟", MsgBoxStyle.YesNo + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "اخطار")
                     If Answer = MsgBoxResult.Yes Then
@@ -141,7 +141,7 @@ Partial Public Class ManagerForm
                         DatabaseHelper.LoadItems()
                         DatabaseHelper.LoadUsers()
                         DatabaseHelper.ExportMuseumImages()
-                        ReceiptUtilities.Company.Address = ReceiptUtilities.CurrentDate.BarcodeText
+                        ReceiptUtilities.Company.LastUpdate = ReceiptUtilities.CurrentDate.BarcodeText
                     End If
                 End If
             Catch ex As Exception

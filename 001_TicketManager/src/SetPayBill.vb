@@ -35,7 +35,7 @@ Public Class SetPayBill
             ' The confirmation prompt appears unless POSType contains both "Saman" and "SSP" and
             ' WaitVal is false. Only in that last case is thePos dereferenced, and it was created
             ' by PayCard_Func.
-            If Not ReceiptUtilities.Company.Phone.Contains("Saman") OrElse Not ReceiptUtilities.Company.Phone.Contains("SSP") OrElse thePos.theSamanPOS.WaitVal Then
+            If Not ReceiptUtilities.Company.POSType.Contains("Saman") OrElse Not ReceiptUtilities.Company.POSType.Contains("SSP") OrElse thePos.theSamanPOS.WaitVal Then
                 Dim result As MsgBoxResult = MsgBox("دستگاه کارتخوان مشغول است درصورت خروج نرم‌افزار بسته خواهد شد." & vbCrLf & "آیا مطمئن هستید که می‌خواهید از نرم‌افزار خارح شوید؟", CType(MsgBoxStyle.YesNo + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading + MsgBoxStyle.Critical + MsgBoxStyle.Question, MsgBoxStyle), "اخطار")
                 If result = MsgBoxResult.Yes Then
                     ' Closing proceeds with Abort so the caller can tell a terminal was abandoned.
@@ -67,7 +67,7 @@ Public Class SetPayBill
 
             ' Method code 2 is the card payment the terminal handlers write. An invoice already
             ' paid by card gets no second card button.
-            PayCardButton.Visible = ReceiptUtilities.Company.ShowPrices AndAlso ReceiptUtilities.CurrentInvoice.Payment.MethodCode <> 2
+            PayCardButton.Visible = ReceiptUtilities.Company.HasPOS AndAlso ReceiptUtilities.CurrentInvoice.Payment.MethodCode <> 2
             ' Without the card button, the save button moves up and the form shrinks by the freed
             ' 36 pixels.
             If Not PayCardButton.Visible Then SaveButton.Location = New Point(SaveButton.Location.X, SaveButton.Location.Y - 36) : Me.Height -= 36
@@ -125,7 +125,7 @@ Public Class SetPayBill
             ' values only.
             DiscountPer_ValueChanged(DiscountPercentUpDown, Nothing)
 
-            If Not ReceiptUtilities.Company.ShowPrices Then
+            If Not ReceiptUtilities.Company.HasPOS Then
                 ' Without a terminal, the dialog settles in cash at once. A Nothing sender selects
                 ' the cash branch.
                 SaveButt_Click(Nothing, Nothing)
@@ -142,7 +142,7 @@ Public Class SetPayBill
     Private Sub SaveButt_Click(ByVal sender As System.Windows.Forms.Button, ByVal e As System.EventArgs) Handles SaveButton.Click, PayCardButton.Click
         Try
             If POSBusy Then
-                If Not ReceiptUtilities.Company.Phone.Contains("Saman") OrElse Not ReceiptUtilities.Company.Phone.Contains("SSP") OrElse thePos.theSamanPOS.WaitVal Then
+                If Not ReceiptUtilities.Company.POSType.Contains("Saman") OrElse Not ReceiptUtilities.Company.POSType.Contains("SSP") OrElse thePos.theSamanPOS.WaitVal Then
                     MsgBox("دستگاه کارتخوان مشغول است!", CType(MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, MsgBoxStyle), "خطا")
                     Exit Sub
                 Else
@@ -214,7 +214,7 @@ Public Class SetPayBill
         ' Nothing when both settings are zero. Otherwise it is two 15-digit zero-padded numbers
         ' joined together. For example, 5 and 1000 give "000000000000005000000000001000".
         Dim StrWord As String = If(ReceiptUtilities.Company.MaxAmount = 0 And ReceiptUtilities.Company.MinAmount = 0, Nothing, ReceiptUtilities.Company.MaxAmount.ToString("000000000000000") & ReceiptUtilities.Company.MinAmount.ToString("000000000000000"))
-        If ReceiptUtilities.Company.ShowCustomer Then
+        If ReceiptUtilities.Company.GroupTicket Then
             ' For example, TerminalNo "12", InvoiceNumber 7 and SequenceNumber 35 give
             ' "12000700035" here and "01200070035" in the other branch.
             TerminalID = ReceiptUtilities.CurrentInvoice.DateCode & ReceiptUtilities.CurrentInvoice.TimeCode.ToString("0000") & ReceiptUtilities.CurrentInvoice.Number.ToString("00000")
@@ -224,37 +224,37 @@ Public Class SetPayBill
         ' POSType is comma-separated, and the checks below match substrings. Field 2 is the
         ' address or port name. Field 3 is the port number or baud rate, except for Saman and Asan
         ' over COM, where it is fixed at 115200.
-        If ReceiptUtilities.Company.Phone.Contains("Mellat") Then
-            If ReceiptUtilities.Company.Phone.Contains("LAN") Then
-                thePos = New POS.POS("LAN", ReceiptUtilities.Company.Phone.Split(",")(2), CInt(ReceiptUtilities.Company.Phone.Split(",")(3)), "Mellat", Nothing, ReceiptUtilities.Company.ShowCounter, IsMyGood, StrWord)
+        If ReceiptUtilities.Company.POSType.Contains("Mellat") Then
+            If ReceiptUtilities.Company.POSType.Contains("LAN") Then
+                thePos = New POS.POS("LAN", ReceiptUtilities.Company.POSType.Split(",")(2), CInt(ReceiptUtilities.Company.POSType.Split(",")(3)), "Mellat", Nothing, ReceiptUtilities.Company.CustomerPassword, IsMyGood, StrWord)
             Else
-                thePos = New POS.POS("COM", ReceiptUtilities.Company.Phone.Split(",")(2), CInt(ReceiptUtilities.Company.Phone.Split(",")(3)), "Mellat", Nothing, ReceiptUtilities.Company.ShowCounter, IsMyGood, StrWord)
+                thePos = New POS.POS("COM", ReceiptUtilities.Company.POSType.Split(",")(2), CInt(ReceiptUtilities.Company.POSType.Split(",")(3)), "Mellat", Nothing, ReceiptUtilities.Company.CustomerPassword, IsMyGood, StrWord)
             End If
-        ElseIf ReceiptUtilities.Company.Phone.Contains("Pasargad") Then
-            If ReceiptUtilities.Company.Phone.Contains("LAN") Then
-                thePos = New POS.POS("LAN", ReceiptUtilities.Company.Phone.Split(",")(2), CInt(ReceiptUtilities.Company.Phone.Split(",")(3)), "Pasargad", Nothing, ReceiptUtilities.Company.ShowCounter, IsMyGood, StrWord)
+        ElseIf ReceiptUtilities.Company.POSType.Contains("Pasargad") Then
+            If ReceiptUtilities.Company.POSType.Contains("LAN") Then
+                thePos = New POS.POS("LAN", ReceiptUtilities.Company.POSType.Split(",")(2), CInt(ReceiptUtilities.Company.POSType.Split(",")(3)), "Pasargad", Nothing, ReceiptUtilities.Company.CustomerPassword, IsMyGood, StrWord)
             Else
-                thePos = New POS.POS("COM", ReceiptUtilities.Company.Phone.Split(",")(2), CInt(ReceiptUtilities.Company.Phone.Split(",")(3)), "Pasargad", Nothing, ReceiptUtilities.Company.ShowCounter, IsMyGood, StrWord)
+                thePos = New POS.POS("COM", ReceiptUtilities.Company.POSType.Split(",")(2), CInt(ReceiptUtilities.Company.POSType.Split(",")(3)), "Pasargad", Nothing, ReceiptUtilities.Company.CustomerPassword, IsMyGood, StrWord)
             End If
-        ElseIf ReceiptUtilities.Company.Phone.Contains("Saman") Then
-            If ReceiptUtilities.Company.Phone.Contains("LAN") Then
-                thePos = New POS.POS("LAN", ReceiptUtilities.Company.Phone.Split(",")(2), CInt(ReceiptUtilities.Company.Phone.Split(",")(3)), "Saman", If(ReceiptUtilities.Company.Phone.Split(",").Length >= 5, ReceiptUtilities.Company.Phone.Split(",")(4), Nothing), ReceiptUtilities.Company.ShowCounter, IsMyGood, StrWord)
+        ElseIf ReceiptUtilities.Company.POSType.Contains("Saman") Then
+            If ReceiptUtilities.Company.POSType.Contains("LAN") Then
+                thePos = New POS.POS("LAN", ReceiptUtilities.Company.POSType.Split(",")(2), CInt(ReceiptUtilities.Company.POSType.Split(",")(3)), "Saman", If(ReceiptUtilities.Company.POSType.Split(",").Length >= 5, ReceiptUtilities.Company.POSType.Split(",")(4), Nothing), ReceiptUtilities.Company.CustomerPassword, IsMyGood, StrWord)
             Else
-                thePos = New POS.POS("COM", ReceiptUtilities.Company.Phone.Split(",")(2), 115200, "Saman", If(ReceiptUtilities.Company.Phone.Split(",").Length >= 4, ReceiptUtilities.Company.Phone.Split(",")(3), Nothing), ReceiptUtilities.Company.ShowCounter, IsMyGood, StrWord)
+                thePos = New POS.POS("COM", ReceiptUtilities.Company.POSType.Split(",")(2), 115200, "Saman", If(ReceiptUtilities.Company.POSType.Split(",").Length >= 4, ReceiptUtilities.Company.POSType.Split(",")(3), Nothing), ReceiptUtilities.Company.CustomerPassword, IsMyGood, StrWord)
             End If
-        ElseIf ReceiptUtilities.Company.Phone.Contains("Asan") Then
-            If ReceiptUtilities.Company.Phone.Contains("LAN") Then
-                thePos = New POS.POS("LAN", ReceiptUtilities.Company.Phone.Split(",")(2), CInt(ReceiptUtilities.Company.Phone.Split(",")(3)), "Asan", ReceiptUtilities.Company.Phone.Split(",")(4), ReceiptUtilities.Company.ShowCounter, IsMyGood, StrWord)
+        ElseIf ReceiptUtilities.Company.POSType.Contains("Asan") Then
+            If ReceiptUtilities.Company.POSType.Contains("LAN") Then
+                thePos = New POS.POS("LAN", ReceiptUtilities.Company.POSType.Split(",")(2), CInt(ReceiptUtilities.Company.POSType.Split(",")(3)), "Asan", ReceiptUtilities.Company.POSType.Split(",")(4), ReceiptUtilities.Company.CustomerPassword, IsMyGood, StrWord)
             Else
-                thePos = New POS.POS("COM", ReceiptUtilities.Company.Phone.Split(",")(2), 115200, "Asan", Nothing, ReceiptUtilities.Company.ShowCounter, IsMyGood, StrWord)
+                thePos = New POS.POS("COM", ReceiptUtilities.Company.POSType.Split(",")(2), 115200, "Asan", Nothing, ReceiptUtilities.Company.CustomerPassword, IsMyGood, StrWord)
             End If
         Else
             ' Without a known bank name, the whole POSType is the address. A "." marks it as a LAN
             ' host.
-            If ReceiptUtilities.Company.Phone.Contains(".") Then
-                thePos = New POS.POS("LAN", ReceiptUtilities.Company.Phone, 17000, "Else", Nothing, ReceiptUtilities.Company.ShowCounter, IsMyGood, StrWord)
+            If ReceiptUtilities.Company.POSType.Contains(".") Then
+                thePos = New POS.POS("LAN", ReceiptUtilities.Company.POSType, 17000, "Else", Nothing, ReceiptUtilities.Company.CustomerPassword, IsMyGood, StrWord)
             Else
-                thePos = New POS.POS("COM", ReceiptUtilities.Company.Phone, 17000, "Else", Nothing, ReceiptUtilities.Company.ShowCounter, IsMyGood, StrWord)
+                thePos = New POS.POS("COM", ReceiptUtilities.Company.POSType, 17000, "Else", Nothing, ReceiptUtilities.Company.CustomerPassword, IsMyGood, StrWord)
             End If
         End If
         ' With a descending sort, an empty identifier is sent instead of TerminalID.

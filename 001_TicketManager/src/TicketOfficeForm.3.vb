@@ -12,7 +12,7 @@ Partial Public Class TicketOfficeForm
         Try
             Dim dt As DataTable
 
-            dt = DatabaseHelper.ExecuteQuery("SELECT * FROM Ticketbooths WHERE TicketboothID=" & Company.LeftMargin, True, 30, True, True)
+            dt = DatabaseHelper.ExecuteQuery("SELECT * FROM Ticketbooths WHERE TicketboothID=" & Company.StoreID, True, 30, True, True)
             ' This reset means a missing booth row or a null Active value counts as inactive, so
             ' the check below closes the application.
             Company.IsTicketBoothStarted = False
@@ -75,10 +75,10 @@ Partial Public Class TicketOfficeForm
             If IsCategoryAllowed("TicketType") Then
                 ContentPanel3.Visible = True
                 ContentPanel4.Visible = True
-                ChoiceRadioButton4.Checked = Company.ShowCustomer
-                ChoiceRadioButton6.Checked = Company.ShowSellerName
-                ChoiceRadioButton3.Checked = Not Company.ShowCustomer
-                ChoiceRadioButton5.Checked = Not Company.ShowSellerName
+                ChoiceRadioButton4.Checked = Company.GroupTicket
+                ChoiceRadioButton6.Checked = Company.SingleReceipt
+                ChoiceRadioButton3.Checked = Not Company.GroupTicket
+                ChoiceRadioButton5.Checked = Not Company.SingleReceipt
             End If
 
             CancelTicketButton.Visible = IsCategoryAllowed("RequestDeleteTicket")
@@ -88,7 +88,7 @@ Partial Public Class TicketOfficeForm
             DatabaseHelper.LoadMuseums()
             DatabaseHelper.ExportMuseumImages()
 
-            Company.Address = CurrentDate.BarcodeText
+            Company.LastUpdate = CurrentDate.BarcodeText
             Dim selectedMuseums As New List(Of Product)
             If IsNothing(Company.MuseumIDs) = False Then
                 Dim mus As Product
@@ -222,7 +222,7 @@ Partial Public Class TicketOfficeForm
                 OptionComboBox2.DataSource = DatabaseHelper.ExecuteQuery("SELECT TicketboothID,Topic FROM Ticketbooths WHERE Active=1", True, 30, True, True)
                 OptionComboBox2.DisplayMember = "Topic"
                 OptionComboBox2.ValueMember = "TicketboothID"
-                OptionComboBox2.SelectedValue = Company.LeftMargin
+                OptionComboBox2.SelectedValue = Company.StoreID
                 OptionComboBox2.Visible = True
                 InfoLabel10.Visible = True
                 CommandButton7.Visible = True

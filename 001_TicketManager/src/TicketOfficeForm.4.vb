@@ -48,8 +48,8 @@ Partial Public Class TicketOfficeForm
     Private Sub SaveRadioChoices(ByVal sender As System.Windows.Forms.RadioButton, ByVal e As System.EventArgs)
         ' A value is written only when the sender belongs to that pair and its panel is visible.
         ' The stored Boolean is True exactly when the first-named button is checked.
-        If (sender.Name = ChoiceRadioButton4.Name Or sender.Name = ChoiceRadioButton3.Name) AndAlso ContentPanel3.Visible = True Then ReceiptUtilities.Company.ShowCustomer = ChoiceRadioButton4.Checked
-        If (sender.Name = ChoiceRadioButton6.Name Or sender.Name = ChoiceRadioButton5.Name) AndAlso ContentPanel4.Visible = True Then ReceiptUtilities.Company.ShowSellerName = ChoiceRadioButton6.Checked
+        If (sender.Name = ChoiceRadioButton4.Name Or sender.Name = ChoiceRadioButton3.Name) AndAlso ContentPanel3.Visible = True Then ReceiptUtilities.Company.GroupTicket = ChoiceRadioButton4.Checked
+        If (sender.Name = ChoiceRadioButton6.Name Or sender.Name = ChoiceRadioButton5.Name) AndAlso ContentPanel4.Visible = True Then ReceiptUtilities.Company.SingleReceipt = ChoiceRadioButton6.Checked
     End Sub
 
     Private Sub ReloadLocationOptions(ByVal sender As System.Windows.Forms.RadioButton, ByVal e As System.EventArgs)

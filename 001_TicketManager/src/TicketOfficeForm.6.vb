@@ -122,10 +122,10 @@ Partial Public Class TicketOfficeForm
                 If ReceiptUtilities.CurrentInvoice.Buyer.Age > 0 AndAlso ReceiptUtilities.CurrentInvoice.Buyer.Rank > 0 Then
                     My.Forms.SetPayBill.ValidityDaysUpDown.Value = ReceiptUtilities.CurrentInvoice.Buyer.Rank
                 Else
-                    My.Forms.SetPayBill.ValidityDaysUpDown.Value = ReceiptUtilities.Company.TopMargin
+                    My.Forms.SetPayBill.ValidityDaysUpDown.Value = ReceiptUtilities.Company.ValidityTime
                 End If
             Else
-                My.Forms.SetPayBill.ValidityDaysUpDown.Value = ReceiptUtilities.Company.TopMargin
+                My.Forms.SetPayBill.ValidityDaysUpDown.Value = ReceiptUtilities.Company.ValidityTime
             End If
             My.Forms.SetPayBill.Number = QuantityBox.Value
             My.Forms.SetPayBill.OrderChanged = _isSyncing
@@ -185,13 +185,13 @@ Partial Public Class TicketOfficeForm
 
     Private Sub SaveStoreSettings(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CommandButton7.Click
         Try
-            ReceiptUtilities.Company.LeftMargin = CUShort(OptionComboBox2.SelectedValue)
+            ReceiptUtilities.Company.StoreID = CUShort(OptionComboBox2.SelectedValue)
             ' Settings live in Appett.ASI with a header. It is unwrapped to AppSett.mdb, updated,
             ' wrapped back, and the plain copy is deleted. If any step throws, the rest are
             ' skipped and the files can be left between states.
             ReceiptUtilities.CopyWithoutHeader(My.Application.Info.DirectoryPath & "\Appett.ASI", My.Application.Info.DirectoryPath & "\AppSett.mdb")
 
-            DatabaseHelper.SaveSettings({"StoreID"}, {CStr(ReceiptUtilities.Company.LeftMargin)})
+            DatabaseHelper.SaveSettings({"StoreID"}, {CStr(ReceiptUtilities.Company.StoreID)})
             ReceiptUtilities.DeleteFilePermanently(My.Application.Info.DirectoryPath & "\Appett.ASI")
             ReceiptUtilities.CopyWithHeader(My.Application.Info.DirectoryPath & "\AppSett.mdb", My.Application.Info.DirectoryPath & "\Appett.ASI")
             ReceiptUtilities.DeleteFilePermanently(My.Application.Info.DirectoryPath & "\AppSett.mdb")

@@ -82,7 +82,7 @@ Partial Public Class TicketOfficeForm
                     OnFormLoad()
                     ' A null or zero ValidityTime falls back to the company default. Only the
                     ' first row is used for date, category, quantity and foreign flag.
-                    If ReceiptUtilities.IsWithinDateRange(CInt(TicketResult.Rows(0).Item(3)), CInt(If(TicketResult.Rows(0).Item("ValidityTime") Is DBNull.Value OrElse TicketResult.Rows(0).Item("ValidityTime") = 0, ReceiptUtilities.Company.TopMargin, TicketResult.Rows(0).Item("ValidityTime")))) Then
+                    If ReceiptUtilities.IsWithinDateRange(CInt(TicketResult.Rows(0).Item(3)), CInt(If(TicketResult.Rows(0).Item("ValidityTime") Is DBNull.Value OrElse TicketResult.Rows(0).Item("ValidityTime") = 0, ReceiptUtilities.Company.ValidityTime, TicketResult.Rows(0).Item("ValidityTime")))) Then
                         Dim bBreak As Boolean
                         ' The booth may sell the ticket only if its category is listed in the
                         ' combo box. A null category there counts as 0, matching ISNULL(...,0) in

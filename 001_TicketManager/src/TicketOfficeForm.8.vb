@@ -15,7 +15,7 @@ Partial Public Class TicketOfficeForm
     Private Sub ReprintButtonClick(ByVal senderObject As Object, ByVal e As System.EventArgs) Handles CommandButton4.Click
         Try
             ' A limit of 0 turns reprinting off, so the input dialog is never opened.
-            If ReceiptUtilities.Company.BottomMargin = 0 Then
+            If ReceiptUtilities.Company.ReprintLimit = 0 Then
                 MsgBox("اجازه چاپ مجدد داده نشده است!", CType(MsgBoxStyle.Exclamation + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, MsgBoxStyle), "خطا")
                 Exit Sub
             End If
@@ -60,11 +60,11 @@ Partial Public Class TicketOfficeForm
                     Str1 = Str1.Substring(0, 12) + CStr(CInt(Str1.Substring(12)))
                 End If
 
-                Dim FactureDataTable As DataTable = DatabaseHelper.ExecuteQuery("SELECT F.* FROM (Factures AS F INNER JOIN Facture_Item AS FI ON FI.FactureID=F.FactureID) WHERE (CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & Str1 & "' OR CONVERT(varchar(22),F.CustomerPan)='" & CardNum & "' OR F.Net_Code='" & Str1 & "') AND (F.Cancel IS NULL OR F.Cancel=0) AND (F.CancelRequest IS NULL OR F.CancelRequest=0)  AND (F.Refunded IS NULL OR F.Refunded=0) AND (F.RefundRequest IS NULL OR F.RefundRequest=0) AND (F.ReprintTimes IS NULL OR F.ReprintTimes<" & ReceiptUtilities.Company.BottomMargin & ")", True, 30, True, True)
+                Dim FactureDataTable As DataTable = DatabaseHelper.ExecuteQuery("SELECT F.* FROM (Factures AS F INNER JOIN Facture_Item AS FI ON FI.FactureID=F.FactureID) WHERE (CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & Str1 & "' OR CONVERT(varchar(22),F.CustomerPan)='" & CardNum & "' OR F.Net_Code='" & Str1 & "') AND (F.Cancel IS NULL OR F.Cancel=0) AND (F.CancelRequest IS NULL OR F.CancelRequest=0)  AND (F.Refunded IS NULL OR F.Refunded=0) AND (F.RefundRequest IS NULL OR F.RefundRequest=0) AND (F.ReprintTimes IS NULL OR F.ReprintTimes<" & ReceiptUtilities.Company.ReprintLimit & ")", True, 30, True, True)
                 ' Raises ReprintTimes and returns the updated rows through OUTPUT in one
                 ' statement. Only factures with at least one unused item match. A returned row
                 ' means the reprint is already counted before anything is printed.
-                FactureDataTable = DatabaseHelper.ExecuteQuery("UPDATE F SET F.ReprintTimes=ISNULL(F.ReprintTimes,0)+1 OUTPUT @@ROWCOUNT,INSERTED.* FROM Factures AS F INNER JOIN Facture_Item AS FI ON F.FactureID=FI.FactureID AND (FI.Used IS NULL OR FI.Used=0) WHERE (CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & Str1 & "' OR CONVERT(varchar(22),F.CustomerPan)='" & CardNum & "' OR F.Net_Code='" & Str1 & "') AND (F.Cancel IS NULL OR F.Cancel=0) AND (F.CancelRequest IS NULL OR F.CancelRequest=0)  AND (F.Refunded IS NULL OR F.Refunded=0) AND (F.RefundRequest IS NULL OR F.RefundRequest=0) AND (F.ReprintTimes IS NULL OR F.ReprintTimes<" & ReceiptUtilities.Company.BottomMargin & ")", True, 30, True, True)
+                FactureDataTable = DatabaseHelper.ExecuteQuery("UPDATE F SET F.ReprintTimes=ISNULL(F.ReprintTimes,0)+1 OUTPUT @@ROWCOUNT,INSERTED.* FROM Factures AS F INNER JOIN Facture_Item AS FI ON F.FactureID=FI.FactureID AND (FI.Used IS NULL OR FI.Used=0) WHERE (CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & Str1 & "' OR CONVERT(varchar(22),F.CustomerPan)='" & CardNum & "' OR F.Net_Code='" & Str1 & "') AND (F.Cancel IS NULL OR F.Cancel=0) AND (F.CancelRequest IS NULL OR F.CancelRequest=0)  AND (F.Refunded IS NULL OR F.Refunded=0) AND (F.RefundRequest IS NULL OR F.RefundRequest=0) AND (F.ReprintTimes IS NULL OR F.ReprintTimes<" & ReceiptUtilities.Company.ReprintLimit & ")", True, 30, True, True)
                 If FactureDataTable.Rows.Count = 0 Then
                     ' From here each query tests one reason in a fixed order, and the first match
                     ' picks the message. For example, a cancelled ticket that is also over the
@@ -75,11 +75,11 @@ Partial Public Class TicketOfficeForm
                     Else
                         ' This UPDATE has no item join and requires PayBillTypeID>0. Like the
                         ' first UPDATE, a match raises ReprintTimes as it runs.
-                        FactureDataTable = DatabaseHelper.ExecuteQuery("UPDATE F SET F.ReprintTimes=ISNULL(F.ReprintTimes,0)+1 OUTPUT @@ROWCOUNT,INSERTED.* FROM Factures AS F WHERE (CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & Str1 & "' OR CONVERT(varchar(22),F.CustomerPan)='" & CardNum & "' OR F.Net_Code='" & Str1 & "') AND F.PayBillTypeID>0 AND (F.Cancel IS NULL OR F.Cancel=0) AND (F.CancelRequest IS NULL OR F.CancelRequest=0)  AND (F.Refunded IS NULL OR F.Refunded=0) AND (F.RefundRequest IS NULL OR F.RefundRequest=0) AND (F.ReprintTimes IS NULL OR F.ReprintTimes<" & ReceiptUtilities.Company.BottomMargin & ")", True, 30, True, True)
+                        FactureDataTable = DatabaseHelper.ExecuteQuery("UPDATE F SET F.ReprintTimes=ISNULL(F.ReprintTimes,0)+1 OUTPUT @@ROWCOUNT,INSERTED.* FROM Factures AS F WHERE (CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & Str1 & "' OR CONVERT(varchar(22),F.CustomerPan)='" & CardNum & "' OR F.Net_Code='" & Str1 & "') AND F.PayBillTypeID>0 AND (F.Cancel IS NULL OR F.Cancel=0) AND (F.CancelRequest IS NULL OR F.CancelRequest=0)  AND (F.Refunded IS NULL OR F.Refunded=0) AND (F.RefundRequest IS NULL OR F.RefundRequest=0) AND (F.ReprintTimes IS NULL OR F.ReprintTimes<" & ReceiptUtilities.Company.ReprintLimit & ")", True, 30, True, True)
                         If FactureDataTable.Rows.Count = 0 Then
                             ' Finds factures that would be eligible except that PayBillTypeID is
                             ' 0.
-                            FactureDataTable = DatabaseHelper.ExecuteQuery("SELECT F.* FROM Factures AS F WHERE (CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & Str1 & "' OR CONVERT(varchar(22),F.CustomerPan)='" & CardNum & "' OR F.Net_Code='" & Str1 & "') AND F.PayBillTypeID=0 AND (F.Cancel IS NULL OR F.Cancel=0) AND (F.CancelRequest IS NULL OR F.CancelRequest=0)  AND (F.Refunded IS NULL OR F.Refunded=0) AND (F.RefundRequest IS NULL OR F.RefundRequest=0) AND (F.ReprintTimes IS NULL OR F.ReprintTimes<" & ReceiptUtilities.Company.BottomMargin & ")", True, 30, True, True)
+                            FactureDataTable = DatabaseHelper.ExecuteQuery("SELECT F.* FROM Factures AS F WHERE (CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & Str1 & "' OR CONVERT(varchar(22),F.CustomerPan)='" & CardNum & "' OR F.Net_Code='" & Str1 & "') AND F.PayBillTypeID=0 AND (F.Cancel IS NULL OR F.Cancel=0) AND (F.CancelRequest IS NULL OR F.CancelRequest=0)  AND (F.Refunded IS NULL OR F.Refunded=0) AND (F.RefundRequest IS NULL OR F.RefundRequest=0) AND (F.ReprintTimes IS NULL OR F.ReprintTimes<" & ReceiptUtilities.Company.ReprintLimit & ")", True, 30, True, True)
                             If FactureDataTable.Rows.Count = 0 Then
                                 ' The queries from here on join Facture_Item, so a facture with no
                                 ' items cannot match them.
@@ -94,7 +94,7 @@ Partial Public Class TicketOfficeForm
                                                 ' A NULL ReprintTimes never compares true here, so
                                                 ' such a ticket falls through to the not-found
                                                 ' message.
-                                                FactureDataTable = DatabaseHelper.ExecuteQuery("SELECT F.* FROM (Factures AS F INNER JOIN Facture_Item AS FI ON FI.FactureID=F.FactureID) WHERE (CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & Str1 & "' OR CONVERT(varchar(22),F.CustomerPan)='" & CardNum & "' OR F.Net_Code='" & Str1 & "')AND F.ReprintTimes>=" & ReceiptUtilities.Company.BottomMargin, True, 30, True, True)
+                                                FactureDataTable = DatabaseHelper.ExecuteQuery("SELECT F.* FROM (Factures AS F INNER JOIN Facture_Item AS FI ON FI.FactureID=F.FactureID) WHERE (CONVERT(char(8),F.FactureDate)+RIGHT('0000' + CONVERT(varchar(4),F.FactureTime),4)+CONVERT(varchar(10),F.FactureNumber)='" & Str1 & "' OR CONVERT(varchar(22),F.CustomerPan)='" & CardNum & "' OR F.Net_Code='" & Str1 & "')AND F.ReprintTimes>=" & ReceiptUtilities.Company.ReprintLimit, True, 30, True, True)
                                                 If FactureDataTable.Rows.Count = 0 Then
                                                     ' Same message as the one shown when nothing matches
                                                     ' at all.
@@ -125,7 +125,7 @@ Partial Public Class TicketOfficeForm
                     OnFormLoad()
                     ' A ValidityTime of NULL or 0 on the facture means the company-wide
                     ' ValidityTime applies.
-                    If ReceiptUtilities.IsWithinDateRange(FactureDataTable.Rows(0).Item("FactureDate"), If(FactureDataTable.Rows(0).Item("ValidityTime") IsNot DBNull.Value AndAlso FactureDataTable.Rows(0).Item("ValidityTime") <> 0, FactureDataTable.Rows(0).Item("ValidityTime"), ReceiptUtilities.Company.TopMargin)) Then
+                    If ReceiptUtilities.IsWithinDateRange(FactureDataTable.Rows(0).Item("FactureDate"), If(FactureDataTable.Rows(0).Item("ValidityTime") IsNot DBNull.Value AndAlso FactureDataTable.Rows(0).Item("ValidityTime") <> 0, FactureDataTable.Rows(0).Item("ValidityTime"), ReceiptUtilities.Company.ValidityTime)) Then
                         Dim FactureScope As New FactureContext()
                         With FactureScope
                             ' Only the first returned facture is printed, although the update
@@ -234,20 +234,20 @@ Partial Public Class TicketOfficeForm
                                 .TotalDiscount = 0}
                             ' With GroupTicket, SingleReceipt prints one receipt holding all
                             ' lines. Without SingleReceipt, each line gets its own receipt.
-                            If ReceiptUtilities.Company.ShowCustomer Then
-                                If ReceiptUtilities.Company.ShowSellerName Then
+                            If ReceiptUtilities.Company.GroupTicket Then
+                                If ReceiptUtilities.Company.SingleReceipt Then
                                     ' A NULL or 0 Foreign flag prints in Persian.
                                     If .MuseumRow.Item("Foreign") Is DBNull.Value OrElse .MuseumRow.Item("Foreign") = 0 Then
-                                        ReceiptUtilities.PrintPersianInvoice(PrintedFacture, FactureGroupArray, False, ReceiptUtilities.Company.ShowCustomer, ReceiptUtilities.Company.PaperScale, CashierNameText)
+                                        ReceiptUtilities.PrintPersianInvoice(PrintedFacture, FactureGroupArray, False, ReceiptUtilities.Company.GroupTicket, ReceiptUtilities.Company.PaperScale, CashierNameText)
                                     Else
-                                        ReceiptUtilities.PrintEnglishInvoice(.MuseumRow.Item("FactureNumber"), .MuseumRow.Item("FactureTypeID"), ReprintFacDateTime, .MuseumRow.Item("FactureTime"), PayValue, FactureGroupArray, 0, True, False, CustomerCategory.Name, ReceiptUtilities.Company.ShowCustomer)
+                                        ReceiptUtilities.PrintEnglishInvoice(.MuseumRow.Item("FactureNumber"), .MuseumRow.Item("FactureTypeID"), ReprintFacDateTime, .MuseumRow.Item("FactureTime"), PayValue, FactureGroupArray, 0, True, False, CustomerCategory.Name, ReceiptUtilities.Company.GroupTicket)
                                     End If
                                 Else
                                     For x As Integer = 0 To FactureGroupArray.Length - 1
                                         If .MuseumRow.Item("Foreign") Is DBNull.Value OrElse .MuseumRow.Item("Foreign") = 0 Then
-                                            ReceiptUtilities.PrintPersianInvoice(PrintedFacture, {FactureGroupArray(x)}, False, ReceiptUtilities.Company.ShowCustomer, ReceiptUtilities.Company.PaperScale, CashierNameText)
+                                            ReceiptUtilities.PrintPersianInvoice(PrintedFacture, {FactureGroupArray(x)}, False, ReceiptUtilities.Company.GroupTicket, ReceiptUtilities.Company.PaperScale, CashierNameText)
                                         Else
-                                            ReceiptUtilities.PrintEnglishInvoice(.MuseumRow.Item("FactureNumber"), .MuseumRow.Item("FactureTypeID"), ReprintFacDateTime, .MuseumRow.Item("FactureTime"), PayValue, {FactureGroupArray(x)}, 0, True, False, CustomerCategory.Name, ReceiptUtilities.Company.ShowCustomer)
+                                            ReceiptUtilities.PrintEnglishInvoice(.MuseumRow.Item("FactureNumber"), .MuseumRow.Item("FactureTypeID"), ReprintFacDateTime, .MuseumRow.Item("FactureTime"), PayValue, {FactureGroupArray(x)}, 0, True, False, CustomerCategory.Name, ReceiptUtilities.Company.GroupTicket)
                                         End If
                                     Next
                                 End If
@@ -265,18 +265,18 @@ Partial Public Class TicketOfficeForm
                                         PayItemArray(p) = FactureGroupArray(p)
                                         PayItemArray(p).Quantity = 1
                                     Next
-                                    If ReceiptUtilities.Company.ShowSellerName Then
+                                    If ReceiptUtilities.Company.SingleReceipt Then
                                         If .MuseumRow.Item("Foreign") Is DBNull.Value OrElse .MuseumRow.Item("Foreign") = 0 Then
-                                            ReceiptUtilities.PrintPersianInvoice(PrintedFacture, PayItemArray, False, ReceiptUtilities.Company.ShowCustomer, ReceiptUtilities.Company.PaperScale, CashierNameText)
+                                            ReceiptUtilities.PrintPersianInvoice(PrintedFacture, PayItemArray, False, ReceiptUtilities.Company.GroupTicket, ReceiptUtilities.Company.PaperScale, CashierNameText)
                                         Else
-                                            ReceiptUtilities.PrintEnglishInvoice(.MuseumRow.Item("FactureNumber"), .MuseumRow.Item("FactureTypeID"), ReprintFacDateTime, .MuseumRow.Item("FactureTime"), PayValue, PayItemArray, 0, True, False, CustomerCategory.Name, ReceiptUtilities.Company.ShowCustomer)
+                                            ReceiptUtilities.PrintEnglishInvoice(.MuseumRow.Item("FactureNumber"), .MuseumRow.Item("FactureTypeID"), ReprintFacDateTime, .MuseumRow.Item("FactureTime"), PayValue, PayItemArray, 0, True, False, CustomerCategory.Name, ReceiptUtilities.Company.GroupTicket)
                                         End If
                                     Else
                                         For j As Integer = 0 To FactureGroupArray.Length - 1
                                             If .MuseumRow.Item("Foreign") Is DBNull.Value OrElse .MuseumRow.Item("Foreign") = 0 Then
-                                                ReceiptUtilities.PrintPersianInvoice(PrintedFacture, {PayItemArray(j)}, False, ReceiptUtilities.Company.ShowCustomer, ReceiptUtilities.Company.PaperScale, CashierNameText)
+                                                ReceiptUtilities.PrintPersianInvoice(PrintedFacture, {PayItemArray(j)}, False, ReceiptUtilities.Company.GroupTicket, ReceiptUtilities.Company.PaperScale, CashierNameText)
                                             Else
-                                                ReceiptUtilities.PrintEnglishInvoice(.MuseumRow.Item("FactureNumber"), .MuseumRow.Item("FactureTypeID"), ReprintFacDateTime, .MuseumRow.Item("FactureTime"), PayValue, {PayItemArray(j)}, 0, True, False, CustomerCategory.Name, ReceiptUtilities.Company.ShowCustomer)
+                                                ReceiptUtilities.PrintEnglishInvoice(.MuseumRow.Item("FactureNumber"), .MuseumRow.Item("FactureTypeID"), ReprintFacDateTime, .MuseumRow.Item("FactureTime"), PayValue, {PayItemArray(j)}, 0, True, False, CustomerCategory.Name, ReceiptUtilities.Company.GroupTicket)
                                             End If
                                         Next
                                     End If

@@ -74,7 +74,7 @@ Module DatabaseHelper
                 com.CommandText = "SELECT SettingValue,SettingName FROM Settings"
                 Combo = New DataTable
                 adp.Fill(Combo)
-                ReceiptUtilities.Company.Channel = SaleChannel.Unknown
+                ReceiptUtilities.Company.PriceUnit = SaleChannel.Unknown
                 For Each Row As DataRow In Combo.Rows
                     If Row(1) = "SecurityLevel" Then
                         ReceiptUtilities.Company.LineSpacing = CInt(Row(0))
@@ -92,40 +92,40 @@ Module DatabaseHelper
                         FastPrint = CBool(Row(0))
                     ElseIf Row(1) = "POSIP" Then
                         If Row(0) IsNot DBNull.Value Then
-                            ReceiptUtilities.Company.Phone = CStr(Row(0))
+                            ReceiptUtilities.Company.POSType = CStr(Row(0))
                         Else
-                            ReceiptUtilities.Company.Phone = CStr(0)
+                            ReceiptUtilities.Company.POSType = CStr(0)
                         End If
-                        ReceiptUtilities.Company.SortOrder = If(ReceiptUtilities.Company.Phone.Split(",").Length >= 6, If(ReceiptUtilities.Company.Phone.Split(",")(5) = "QR", 0, If(ReceiptUtilities.Company.Phone.Split(",")(5) = "Line", 1, 2)), 2)
+                        ReceiptUtilities.Company.SortOrder = If(ReceiptUtilities.Company.POSType.Split(",").Length >= 6, If(ReceiptUtilities.Company.POSType.Split(",")(5) = "QR", 0, If(ReceiptUtilities.Company.POSType.Split(",")(5) = "Line", 1, 2)), 2)
                     ElseIf Row(1) = "POSEnabled" AndAlso Row(0) IsNot DBNull.Value Then
-                        ReceiptUtilities.Company.ShowPrices = CBool(Row(0))
+                        ReceiptUtilities.Company.HasPOS = CBool(Row(0))
                     ElseIf Row(1) = "GetLog" AndAlso Row(0) IsNot DBNull.Value Then
                         ReceiptUtilities.Company.ShowTotal = CBool(Row(0))
                     ElseIf Row(1) = "Phone" AndAlso Row(0) IsNot DBNull.Value Then
                         ReceiptUtilities.Company.IsActive = CBool(Row(0))
                     ElseIf Row(1) = "POSTest" AndAlso Row(0) IsNot DBNull.Value Then
-                        ReceiptUtilities.Company.ShowTime = CBool(Row(0))
+                        ReceiptUtilities.Company.Debug_Mode = CBool(Row(0))
                     ElseIf Row(1) = "StoreID" AndAlso Row(0) IsNot DBNull.Value Then
-                        ReceiptUtilities.Company.LeftMargin = CUShort(Row(0))
+                        ReceiptUtilities.Company.StoreID = CUShort(Row(0))
                     ElseIf Row(1) = "DisplayType" AndAlso Row(0) IsNot DBNull.Value Then
                         ReceiptUtilities.Company.PageLimit = CInt(Row(0))
                     ElseIf Row(1) = "UsePartnersCategories" AndAlso Row(0) IsNot DBNull.Value Then
                         ReceiptUtilities.Company.UsePartnersCategories = CBool(Row(0))
                     ElseIf Row(1) = "Language" AndAlso Row(0) IsNot DBNull.Value Then
-                        ReceiptUtilities.Company.IsFooterEnabled = CBool(Row(0))
+                        ReceiptUtilities.Company.ShowEnTopic = CBool(Row(0))
                     ElseIf Row(1) = "NewVerification" Then
                         If Row(0) IsNot DBNull.Value Then
-                            ReceiptUtilities.Company.ShowCounter = CBool(Row(0))
+                            ReceiptUtilities.Company.CustomerPassword = CBool(Row(0))
                         End If
                     ElseIf Row(1) = "PriceUnit" Then
                         If Row(0) IsNot DBNull.Value AndAlso Row(0) = 1 Then
-                            ReceiptUtilities.Company.Channel = SaleChannel.Counter
+                            ReceiptUtilities.Company.PriceUnit = SaleChannel.Counter
                         ElseIf Row(0) IsNot DBNull.Value AndAlso Row(0) = 2 Then
-                            ReceiptUtilities.Company.Channel = SaleChannel.Online
+                            ReceiptUtilities.Company.PriceUnit = SaleChannel.Online
                         ElseIf Row(0) IsNot DBNull.Value AndAlso Row(0) = 3 Then
-                            ReceiptUtilities.Company.Channel = SaleChannel.Kiosk
+                            ReceiptUtilities.Company.PriceUnit = SaleChannel.Kiosk
                         Else
-                            ReceiptUtilities.Company.Channel = SaleChannel.Unknown
+                            ReceiptUtilities.Company.PriceUnit = SaleChannel.Unknown
                         End If
                     ElseIf Row(1) = "NaghdEnabled" AndAlso Row(0) IsNot DBNull.Value Then
                         Try
@@ -778,12 +778,12 @@ Optional ByVal reserved As Integer = -1) As DataTable
                 End If
                 If y("Settings") IsNot DBNull.Value Then
                     Dim Flags As UShort = CType(y("Settings"), Object)(0)
-                    ReceiptUtilities.Company.ShowCustomer = (-(Flags Mod 2)) <> 0
-                    ReceiptUtilities.Company.ShowSellerName = ((-(Flags Mod 4)) \ 2) <> 0
+                    ReceiptUtilities.Company.GroupTicket = (-(Flags Mod 2)) <> 0
+                    ReceiptUtilities.Company.SingleReceipt = ((-(Flags Mod 4)) \ 2) <> 0
                     ReceiptUtilities.Company.HasSeller = ((-(Flags Mod 8)) \ 4) <> 0
                     ReceiptUtilities.Company.PaperScale = CType(If((Flags Mod 128) \ 64 = 0, 0, 1), PaperScale)
-                    ReceiptUtilities.Company.TopMargin = CType(y("Settings"), Object)(1)
-                    ReceiptUtilities.Company.BottomMargin = CType(y("Settings"), Object)(2)
+                    ReceiptUtilities.Company.ValidityTime = CType(y("Settings"), Object)(1)
+                    ReceiptUtilities.Company.ReprintLimit = CType(y("Settings"), Object)(2)
                     ReceiptUtilities.Company.Margin = CShort(CType(y("Settings"), Object)(3) * 256 + CType(y("Settings"), Object)(4))
                     ReceiptUtilities.Company.Copies = CInt(CType(y("Settings"), Object)(5) * 256 + CType(y("Settings"), Object)(6))
                 End If
@@ -872,7 +872,7 @@ Optional ByVal reserved As Integer = -1) As DataTable
     Public Sub ExportMuseumImages()
         Try
             If Not Directory.Exists(AppDomain.CurrentDomain.BaseDirectory & "Pics") Then Directory.CreateDirectory(AppDomain.CurrentDomain.BaseDirectory & "Pics")
-            Dim LastUpdate As ULong = Convert.ToInt64(ReceiptUtilities.Company.Address)
+            Dim LastUpdate As ULong = Convert.ToInt64(ReceiptUtilities.Company.LastUpdate)
             Dim Tbl As DataTable = CType(ExecuteQuery("SELECT MuseumID,Image FROM Museums WHERE CONVERT(bigint, LastUpdate)>=" & LastUpdate, True, 30, True, True), DataTable)
             If Tbl Is Nothing OrElse Tbl.Rows.Count <= 0 Then Exit Sub
             Dim File As String
@@ -885,7 +885,7 @@ Optional ByVal reserved As Integer = -1) As DataTable
                         FileIO.FileSystem.WriteAllBytes(File, CType(Y("Image"), Byte()), False)
                     End If
                 Catch ex As Exception
-                    MsgBox(ReceiptUtilities.Company.Address & "," & Y("MuseumID") & " :" & ex.ToString)
+                    MsgBox(ReceiptUtilities.Company.LastUpdate & "," & Y("MuseumID") & " :" & ex.ToString)
                 End Try
             Next
         Catch ex As Exception
@@ -998,11 +998,11 @@ Optional ByVal reserved As Integer = -1) As DataTable
                 Com.Parameters.Clear()
                 Com.Parameters.Add("@Settings", SqlDbType.VarBinary)
                 Dim Flags As UShort = 0
-                Flags += (-(CInt(ReceiptUtilities.Company.ShowCustomer))) * 1
-                Flags += (-(CInt(ReceiptUtilities.Company.ShowSellerName))) * 2
+                Flags += (-(CInt(ReceiptUtilities.Company.GroupTicket))) * 1
+                Flags += (-(CInt(ReceiptUtilities.Company.SingleReceipt))) * 2
                 Flags += (-(CInt(ReceiptUtilities.Company.HasSeller))) * 4
                 Flags += CInt(ReceiptUtilities.Company.PaperScale) * 64
-                Com.Parameters("@Settings").Value = New Byte() {CByte(Flags), CByte(ReceiptUtilities.Company.TopMargin), CByte(ReceiptUtilities.Company.BottomMargin), CByte(ReceiptUtilities.Company.Margin \ 256), CByte(ReceiptUtilities.Company.Margin Mod 256), CByte(ReceiptUtilities.Company.Copies \ 256), CByte(ReceiptUtilities.Company.Copies Mod 256)}
+                Com.Parameters("@Settings").Value = New Byte() {CByte(Flags), CByte(ReceiptUtilities.Company.ValidityTime), CByte(ReceiptUtilities.Company.ReprintLimit), CByte(ReceiptUtilities.Company.Margin \ 256), CByte(ReceiptUtilities.Company.Margin Mod 256), CByte(ReceiptUtilities.Company.Copies \ 256), CByte(ReceiptUtilities.Company.Copies Mod 256)}
                 Com.Parameters.Add("@ImageFile", SqlDbType.VarBinary)
                 If ReceiptUtilities.Company.LogoImage IsNot Nothing Then
                     Dim bmp As New Bitmap(ReceiptUtilities.Company.LogoImage, New Size(500, 400))
@@ -1247,15 +1247,15 @@ Optional ByVal reserved As Integer = -1) As DataTable
                 Next
             End If
             Dim Receipts As New List(Of OrderLine())
-            If Company.ShowCustomer Then
-                If Company.ShowSellerName Then Receipts.Add(Lines) Else Receipts.AddRange(Lines.Select(Function(l) New OrderLine() {l}))
+            If Company.GroupTicket Then
+                If Company.SingleReceipt Then Receipts.Add(Lines) Else Receipts.AddRange(Lines.Select(Function(l) New OrderLine() {l}))
             Else
                 For CopyIndex As Decimal = 0 To Lines(0).Quantity - 1
                     Dim PerVisitor As OrderLine() = CType(Lines.Clone(), OrderLine())
                     For p As Integer = 0 To PerVisitor.Length - 1
                         PerVisitor(p).Quantity = 1
                     Next
-                    If Company.ShowSellerName Then Receipts.Add(PerVisitor) Else Receipts.AddRange(PerVisitor.Select(Function(l) New OrderLine() {l}))
+                    If Company.SingleReceipt Then Receipts.Add(PerVisitor) Else Receipts.AddRange(PerVisitor.Select(Function(l) New OrderLine() {l}))
                 Next
             End If
             Dim SaleDate As DateInfo
@@ -1263,9 +1263,9 @@ Optional ByVal reserved As Integer = -1) As DataTable
             SaleDate.Date = New Globalization.PersianCalendar().ToDateTime(Sale.DateCode \ 10000, Sale.DateCode \ 100 Mod 100, Sale.DateCode Mod 100, 0, 0, 0, 0)
             For Each Receipt As OrderLine() In Receipts
                 If Sale.IsForeign Then
-                    PrintEnglishInvoice(Sale.Number, Sale.Method, SaleDate, Sale.TimeCode, Sale.Payment, Receipt, CInt(Receipt.Sum(Function(l) l.Quantity * l.Discount)), False, False, Sale.Discount.Name, Company.ShowCustomer)
+                    PrintEnglishInvoice(Sale.Number, Sale.Method, SaleDate, Sale.TimeCode, Sale.Payment, Receipt, CInt(Receipt.Sum(Function(l) l.Quantity * l.Discount)), False, False, Sale.Discount.Name, Company.GroupTicket)
                 Else
-                    PrintPersianInvoice(Sale, Receipt, False, Company.ShowCustomer, Company.PaperScale, If(Company.HasSeller, CurrentService.Title, Nothing))
+                    PrintPersianInvoice(Sale, Receipt, False, Company.GroupTicket, Company.PaperScale, If(Company.HasSeller, CurrentService.Title, Nothing))
                 End If
             Next
             Return Nothing

@@ -1027,9 +1027,9 @@ Module ReceiptUtilities
         Public EnglishOwnerName As String
         Public LogoImage As Image
         Public SecondaryLogo As Image
-        Public Phone As String
-        Public Address As String
-        Public ShowPrices As Boolean
+        Public POSType As String
+        Public LastUpdate As String
+        Public HasPOS As Boolean
         Public ShowBarcode As Boolean
         Public PageLimit As Integer
         Public HeaderMessage As String
@@ -1042,12 +1042,12 @@ Module ReceiptUtilities
         Public Email As String
         Public Fax As String
         Public Province As String
-        Public Channel As SaleChannel
+        Public PriceUnit As SaleChannel
         Public CompanyCode As String
-        Public IsFooterEnabled As Boolean
+        Public ShowEnTopic As Boolean
         Public ShowHeader As Boolean
         Public ShowTotal As Boolean
-        Public ShowTime As Boolean
+        Public Debug_Mode As Boolean
         Public FontSize As Short
         Public HeaderFontSize As Short
         Public ShowDate As Boolean
@@ -1059,13 +1059,13 @@ Module ReceiptUtilities
         Public PrinterMode As ReceiptUtilities.PrinterMode
         Public Copies As Integer
         Public Margin As Short
-        Public ShowCustomer As Boolean
-        Public ShowSellerName As Boolean
+        Public GroupTicket As Boolean
+        Public SingleReceipt As Boolean
         Public PaperScale As ReceiptUtilities.PaperScale
         Public HasSeller As Boolean
-        Public TopMargin As UShort
-        Public BottomMargin As UShort
-        Public LeftMargin As UShort
+        Public ValidityTime As UShort
+        Public ReprintLimit As UShort
+        Public StoreID As UShort
         Public UseCustomFont As Boolean
         Public IsDefaultPrinter As Boolean
         Public SignatureBytes As Byte()
@@ -1073,7 +1073,7 @@ Module ReceiptUtilities
         Public ShowStamp As Boolean
         Public MaxAmount As ULong
         Public MinAmount As ULong
-        Public ShowCounter As Boolean
+        Public CustomerPassword As Boolean
         Public SortOrder As ReceiptUtilities.SortOrder
         Public Sequence As Integer
         Public IsActive As Boolean

@@ -100,7 +100,7 @@ Namespace POS
                     th.Abort()
                 End If
 
-                If ReceiptUtilities.Company.ShowTime Then
+                If ReceiptUtilities.Company.Debug_Mode Then
                     ' This writes into the caller's array. With three rows the total becomes 1000
                     ' + 500 + the third amount.
                     PaymentAmount(0) = 1000
