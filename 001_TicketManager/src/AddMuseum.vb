@@ -153,7 +153,7 @@ Public Class AddMuseum
             Dim maxLayOutIndex As Integer = 1
             ' ISNULL turns an empty table's MAX into 0, so the first museum gets LayOutIndex 1 and
             ' each later one gets the current maximum plus one.
-            Dim maxLayOut As DataTable = CType(DatabaseHelper.ExecuteQuery("SELECT ISNULL(MAX(LayOutIndex),0) FROM Museums", True, 30, True, True), DataTable)
+            Dim maxLayOut As DataTable = DatabaseHelper.ExecuteQuery("SELECT ISNULL(MAX(LayOutIndex),0) FROM Museums", True, 30, True, True)
             If maxLayOut IsNot Nothing AndAlso maxLayOut.Rows.Count > 0 Then
                 maxLayOutIndex = maxLayOut.Rows(0)(0) + 1
             End If

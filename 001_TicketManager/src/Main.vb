@@ -307,8 +307,6 @@ Public Class Main
         Dim bmp As Image = New Bitmap(width, height)
         Dim Grp As Graphics = Graphics.FromImage(bmp)
         Dim br As Brush = New LinearGradientBrush(New PointF(0, 0), New PointF(0, bmp.Height), sC, EC)
-        Grp.Dispose()
-        Grp = Graphics.FromImage(bmp)
         Grp.FillRectangle(br, New RectangleF(0, 0, bmp.Width, bmp.Height))
         Grp.Dispose()
         br.Dispose()

@@ -73,7 +73,7 @@ Public Class SetPayBill
             If Not PayCardButton.Visible Then SaveButton.Location = New Point(SaveButton.Location.X, SaveButton.Location.Y - 36) : Me.Height -= 36
 
             Dim TB As DataTable
-            TB = CType(DatabaseHelper.ExecuteQuery("SELECT * FROM PayBillTypes", True, 30, True, True), DataTable)
+            TB = DatabaseHelper.ExecuteQuery("SELECT * FROM PayBillTypes", True, 30, True, True)
             PayTypeComboBox.DataSource = TB
             PayTypeComboBox.DisplayMember = "Topic"
             PayTypeComboBox.ValueMember = "PayBillTypeID"

@@ -40,7 +40,7 @@ Partial Public Class TicketOfficeForm
                 End If
             End With
         Catch ex As Exception
-            ex.Source = CStr("CBCustomerCategory_SelectedIndexChanged")
+            ex.Source = "CBCustomerCategory_SelectedIndexChanged"
             ReceiptUtilities.LogException(ex, False)
         End Try
     End Sub
@@ -52,7 +52,7 @@ Partial Public Class TicketOfficeForm
             Me._lastRefreshTicks = ReceiptUtilities.ApplyDiscounts(ReceiptUtilities.OrderLines.ToArray, Me.QuantityBox.Value, _booth, ReceiptUtilities.CurrentDiscount, ReceiptUtilities.OrderLines, 0, 0)
             Me.EntryTextBox2.Text = CStr(Me._lastRefreshTicks)
         Catch ex As Exception
-            ex.Source = CStr("NUDNumber_ValueChanged")
+            ex.Source = "NUDNumber_ValueChanged"
             ReceiptUtilities.LogException(ex, False)
         End Try
     End Sub

@@ -182,7 +182,6 @@ Partial Public Class ChangeAppset1
             Using Connection
                 Connection.Open()
                 Dim Commander As New SqlCommand
-                Commander = New SqlCommand
                 Commander.Connection = Connection
                 Commander.CommandType = CommandType.Text
 

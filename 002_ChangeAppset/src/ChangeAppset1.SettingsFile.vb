@@ -90,8 +90,7 @@ Partial Public Class ChangeAppset1
             Dim cn As New SqlConnection(csb.ConnectionString)
             Try
                 cn.Open()
-                Dim cmd As SqlCommand = New SqlCommand
-                cmd = New SqlCommand()
+                Dim cmd As New SqlCommand()
                 cmd.Connection = cn
                 cmd.CommandType = CommandType.Text
                 ' Batches are split at the lines that hold only GO; a blank batch is not sent.

@@ -727,7 +727,7 @@ Optional ByVal reserved As Integer = -1) As DataTable
     Public Function LoadAppSettings() As Boolean
         Try
             MessageText = ""
-            Dim tbl As DataTable = CType(ExecuteQuery("SELECT * FROM Settings", True, 30, True, True), DataTable)
+            Dim tbl As DataTable = ExecuteQuery("SELECT * FROM Settings", True, 30, True, True)
             If tbl Is Nothing Then
                 MsgBox(MessageText, MsgBoxStyle.Critical Or MsgBoxStyle.MsgBoxRight Or MsgBoxStyle.MsgBoxRtlReading, "خطا")
                 Return False
@@ -821,11 +821,11 @@ Optional ByVal reserved As Integer = -1) As DataTable
     End Function
 
     Public Sub LoadMuseums()
-        Dim MuseumTbl As DataTable = CType(ExecuteQuery("SELECT M.MuseumID,M.Topic,M.Topic_En,M.Topic_Ar,M.[Primary],M.Interval_Time,M.Price,M.Price_Foreign,M.Active,M.ActiveKiosk,M.Description,M.Description_En,M.Description_Ar,M.Selectable,M.LayOutIndex,M.Discount,M.DiscountForeign,M.DiscountPer FROM Museums AS M ORDER BY M.LayoutIndex", True, 30, False, False), DataTable)
+        Dim MuseumTbl As DataTable = ExecuteQuery("SELECT M.MuseumID,M.Topic,M.Topic_En,M.Topic_Ar,M.[Primary],M.Interval_Time,M.Price,M.Price_Foreign,M.Active,M.ActiveKiosk,M.Description,M.Description_En,M.Description_Ar,M.Selectable,M.LayOutIndex,M.Discount,M.DiscountForeign,M.DiscountPer FROM Museums AS M ORDER BY M.LayoutIndex", True, 30, False, False)
 
-        Dim Tbl1 As DataTable = CType(ExecuteQuery("SELECT ISNULL(SUM(Facture_Item.Number),0) AS Number,M.MuseumID FROM (Museums AS M LEFT OUTER JOIN (Factures INNER JOIN Facture_Item ON Factures.FactureID=Facture_Item.FactureID AND Factures.FactureDate=" & FactureDate & ") ON Facture_Item.MuseumID=M.MuseumID) GROUP BY M.MuseumID,M.LayoutIndex ORDER BY M.LayoutIndex", True, 30, False, False), DataTable)
+        Dim Tbl1 As DataTable = ExecuteQuery("SELECT ISNULL(SUM(Facture_Item.Number),0) AS Number,M.MuseumID FROM (Museums AS M LEFT OUTER JOIN (Factures INNER JOIN Facture_Item ON Factures.FactureID=Facture_Item.FactureID AND Factures.FactureDate=" & FactureDate & ") ON Facture_Item.MuseumID=M.MuseumID) GROUP BY M.MuseumID,M.LayoutIndex ORDER BY M.LayoutIndex", True, 30, False, False)
 
-        Dim Tbl2 As DataTable = CType(ExecuteQuery("SELECT ISNULL(SUM(Facture_Item.Number),0) AS Number,M.MuseumID FROM (Museums AS M LEFT OUTER JOIN (Factures INNER JOIN Facture_Item ON Factures.FactureID=Facture_Item.FactureID AND Factures.FactureDate=" & FactureDate & " AND (Facture_Item.Used=0 OR Facture_Item.Used IS NULL)) ON Facture_Item.MuseumID=M.MuseumID) GROUP BY M.MuseumID,M.LayoutIndex ORDER BY M.LayoutIndex", True, 30, False, False), DataTable)
+        Dim Tbl2 As DataTable = ExecuteQuery("SELECT ISNULL(SUM(Facture_Item.Number),0) AS Number,M.MuseumID FROM (Museums AS M LEFT OUTER JOIN (Factures INNER JOIN Facture_Item ON Factures.FactureID=Facture_Item.FactureID AND Factures.FactureDate=" & FactureDate & " AND (Facture_Item.Used=0 OR Facture_Item.Used IS NULL)) ON Facture_Item.MuseumID=M.MuseumID) GROUP BY M.MuseumID,M.LayoutIndex ORDER BY M.LayoutIndex", True, 30, False, False)
         If MuseumTbl Is Nothing OrElse MuseumTbl.Rows.Count = 0 Then Exit Sub
         ReDim ReceiptUtilities.Products(MuseumTbl.Rows.Count - 1)
         Dim i As Integer = 0
@@ -873,7 +873,7 @@ Optional ByVal reserved As Integer = -1) As DataTable
         Try
             If Not Directory.Exists(AppDomain.CurrentDomain.BaseDirectory & "Pics") Then Directory.CreateDirectory(AppDomain.CurrentDomain.BaseDirectory & "Pics")
             Dim LastUpdate As ULong = Convert.ToInt64(ReceiptUtilities.Company.LastUpdate)
-            Dim Tbl As DataTable = CType(ExecuteQuery("SELECT MuseumID,Image FROM Museums WHERE CONVERT(bigint, LastUpdate)>=" & LastUpdate, True, 30, True, True), DataTable)
+            Dim Tbl As DataTable = ExecuteQuery("SELECT MuseumID,Image FROM Museums WHERE CONVERT(bigint, LastUpdate)>=" & LastUpdate, True, 30, True, True)
             If Tbl Is Nothing OrElse Tbl.Rows.Count <= 0 Then Exit Sub
             Dim File As String
             ReceiptUtilities.GrantEveryoneAccess(AppDomain.CurrentDomain.BaseDirectory)
@@ -896,7 +896,7 @@ Optional ByVal reserved As Integer = -1) As DataTable
 
     Public Sub LoadItems()
         Try
-            Dim tbl As DataTable = CType(ExecuteQuery("SELECT * FROM Items", True, 30, True, True), DataTable)
+            Dim tbl As DataTable = ExecuteQuery("SELECT * FROM Items", True, 30, True, True)
             If tbl IsNot Nothing AndAlso tbl.Rows.Count Then
                 ReDim ReceiptUtilities.Categories(tbl.Rows.Count - 1)
                 Dim i As Integer = 0
@@ -916,7 +916,7 @@ Optional ByVal reserved As Integer = -1) As DataTable
     End Sub
 
     Public Sub LoadUsers()
-        Dim tbl As DataTable = CType(ExecuteQuery("SELECT * FROM Users", True, 30, True, True), DataTable)
+        Dim tbl As DataTable = ExecuteQuery("SELECT * FROM Users", True, 30, True, True)
         If tbl Is Nothing OrElse tbl.Rows.Count = 0 Then Exit Sub
         ReDim ReceiptUtilities.Services(tbl.Rows.Count - 1)
         Dim i As Integer = 0
@@ -928,8 +928,8 @@ Optional ByVal reserved As Integer = -1) As DataTable
     End Sub
 
     Public Sub LoadCustomerCategories()
-        Dim tbl As DataTable = CType(ExecuteQuery("SELECT * FROM CustomerCategories", True, 30, True, True), DataTable)
-        Dim tbl2 As DataTable = CType(ExecuteQuery("SELECT * FROM CustomerCategory_PlaceDiscount", True, 30, True, True), DataTable)
+        Dim tbl As DataTable = ExecuteQuery("SELECT * FROM CustomerCategories", True, 30, True, True)
+        Dim tbl2 As DataTable = ExecuteQuery("SELECT * FROM CustomerCategory_PlaceDiscount", True, 30, True, True)
         If tbl IsNot Nothing AndAlso tbl.Rows.Count Then
             ReDim ReceiptUtilities.DiscountRules(tbl.Rows.Count - 1)
             Dim i As Integer = 0

@@ -910,7 +910,7 @@ Module ReceiptUtilities
         Try
             ' CLng turns CustomerCode into a number before it goes into the query text. A
             ' non-numeric code throws, and the error is logged with a message.
-            Dim table As DataTable = CType(DatabaseHelper.ExecuteQuery("SELECT * FROM Customers WHERE CustomerCode=" & CLng(customerRow("CustomerCode")), True, 30, True, True), DataTable)
+            Dim table As DataTable = DatabaseHelper.ExecuteQuery("SELECT * FROM Customers WHERE CustomerCode=" & CLng(customerRow("CustomerCode")), True, 30, True, True)
             ' An unknown CustomerCode leaves no rows, so Rows(0) throws. The form is left partly
             ' unfilled, and the error is shown.
             Dim customer As DataRow = table.Rows(0)
