@@ -176,7 +176,7 @@ Public Class ConductorForm
             ' The flag makes the background load and panel move happen only on the first tick.
             If Not st Then
                 MainPanel.BackgroundImage = System.Drawing.Image.FromFile(AppDomain.CurrentDomain.BaseDirectory + "Image/Background.jpg")
-                StatusPanel.Location = New Point((ReceiptUtilities.LastInvoiceId / 2) - (StatusPanel.Width / 2), StatusPanel.Location.Y)
+                StatusPanel.Location = New Point((ReceiptUtilities.ScreenWidth / 2) - (StatusPanel.Width / 2), StatusPanel.Location.Y)
             End If
             st = True
         Catch ex As Exception

@@ -53,32 +53,32 @@ Public Class Main
             ' ChangeResolution.
             DisplayInterop.ChangeFailures = Screen.PrimaryScreen.Bounds.Height
             DisplayInterop.ResolutionChanges = Screen.PrimaryScreen.Bounds.Width
-            ' LastInvoiceId and SessionCount hold the width and height used for layout, whether or
+            ' ScreenWidth and ScreenHeight hold the width and height used for layout, whether or
             ' not the change succeeded.
             If ReceiptUtilities.Company.PageLimit = ReceiptUtilities.PrinterMode.On AndAlso Not DisplayInterop.ResolutionChanges = 1024 Then
                 If DisplayInterop.ChangeResolution(1024, 768) Then
-                    ReceiptUtilities.LastInvoiceId = 1024
-                    ReceiptUtilities.SessionCount = 768
+                    ReceiptUtilities.ScreenWidth = 1024
+                    ReceiptUtilities.ScreenHeight = 768
                 Else
-                    ReceiptUtilities.LastInvoiceId = Screen.PrimaryScreen.Bounds.Width
-                    ReceiptUtilities.SessionCount = Screen.PrimaryScreen.Bounds.Height
+                    ReceiptUtilities.ScreenWidth = Screen.PrimaryScreen.Bounds.Width
+                    ReceiptUtilities.ScreenHeight = Screen.PrimaryScreen.Bounds.Height
                 End If
             Else
-                ReceiptUtilities.LastInvoiceId = Screen.PrimaryScreen.Bounds.Width
-                ReceiptUtilities.SessionCount = Screen.PrimaryScreen.Bounds.Height
+                ReceiptUtilities.ScreenWidth = Screen.PrimaryScreen.Bounds.Width
+                ReceiptUtilities.ScreenHeight = Screen.PrimaryScreen.Bounds.Height
             End If
             Me.Location = New Point(0, 0)
             Me.WindowState = FormWindowState.Maximized
 
             ' Offsets are from the right edge; at width 1024 Minimize lands at 944 and ExitButton
             ' at 984.
-            Minimize.Location = New Point(ReceiptUtilities.LastInvoiceId - 80, Minimize.Location.Y)
-            ExitButton.Location = New Point(ReceiptUtilities.LastInvoiceId - 40, ExitButton.Location.Y)
-            DateLab.Location = New Point(ReceiptUtilities.LastInvoiceId - 530, DateLab.Location.Y)
-            TimeLab.Location = New Point(ReceiptUtilities.LastInvoiceId - 280, TimeLab.Location.Y)
+            Minimize.Location = New Point(ReceiptUtilities.ScreenWidth - 80, Minimize.Location.Y)
+            ExitButton.Location = New Point(ReceiptUtilities.ScreenWidth - 40, ExitButton.Location.Y)
+            DateLab.Location = New Point(ReceiptUtilities.ScreenWidth - 530, DateLab.Location.Y)
+            TimeLab.Location = New Point(ReceiptUtilities.ScreenWidth - 280, TimeLab.Location.Y)
 
             RectangleShape1.Location = New Point(0, 0)
-            RectangleShape1.Size = New Size(ReceiptUtilities.LastInvoiceId, ReceiptUtilities.ColumnWidth)
+            RectangleShape1.Size = New Size(ReceiptUtilities.ScreenWidth, ReceiptUtilities.HeaderHeight)
 
             GetDate()
             SetHeaderRGB(Math.Floor(DatabaseHelper.ItemCount / 100))
@@ -151,11 +151,11 @@ Public Class Main
             Next
             _form.MdiParent = Me
             _form.Show()
-            ' Children sit below the header, whose height is ColumnWidth, with 5 and 4 pixel
+            ' Children sit below the header, whose height is HeaderHeight, with 5 and 4 pixel
             ' margins.
-            _form.Location = New Point(0, ReceiptUtilities.ColumnWidth)
-            _form.Height = Me.Height - ReceiptUtilities.ColumnWidth - 5
-            _form.Width = ReceiptUtilities.LastInvoiceId - 4
+            _form.Location = New Point(0, ReceiptUtilities.HeaderHeight)
+            _form.Height = Me.Height - ReceiptUtilities.HeaderHeight - 5
+            _form.Width = ReceiptUtilities.ScreenWidth - 4
             _form.AutoScroll = True
             _form.BringToFront()
             SetHeaderRGB(Math.Floor(DatabaseHelper.ItemCount / 100))
@@ -196,17 +196,17 @@ Public Class Main
         End Try
     End Function
     Private Sub SetHeaderRGB(ByVal H As Integer)
-        Dim Goftar As System.Drawing.Color
+        Dim textColor As System.Drawing.Color
         Try
             ' White text from 16:00 to 05:59, Teal from 06:00 to 15:59.
             If H >= 16 Or H < 6 Then 'حالت تاریکی
-                Goftar = System.Drawing.Color.White
+                textColor = System.Drawing.Color.White
             Else                      'حالت روشنایی
-                Goftar = System.Drawing.Color.Teal
+                textColor = System.Drawing.Color.Teal
             End If
-            TimeLab.ForeColor = Goftar
-            DateLab.ForeColor = Goftar
-            UserNameLabel.ForeColor = Goftar
+            TimeLab.ForeColor = textColor
+            DateLab.ForeColor = textColor
+            UserNameLabel.ForeColor = textColor
             Dim StPoint As New Point(0, 0)
             Dim EnPoint As New Point(0, RectangleShape1.Height)
             Dim StColor As Color = Color.FromArgb(255, 148, 190, 228)
@@ -258,7 +258,7 @@ Public Class Main
             Me.RectangleShape1.BackStyle = Microsoft.VisualBasic.PowerPacks.BackStyle.Opaque
             Me.RectangleShape1.FillGradientColor = System.Drawing.Color.Black
             Me.RectangleShape1.Location = New System.Drawing.Point(0, 0)
-            Me.RectangleShape1.Size = New System.Drawing.Size(ReceiptUtilities.LastInvoiceId, ReceiptUtilities.ColumnWidth)
+            Me.RectangleShape1.Size = New System.Drawing.Size(ReceiptUtilities.ScreenWidth, ReceiptUtilities.HeaderHeight)
             Me.RectangleShape1.Name = "RectangleShape1"
             RectangleShape1.BackgroundImage = objBitMap
             ShapeContainer1 = New Microsoft.VisualBasic.PowerPacks.ShapeContainer()

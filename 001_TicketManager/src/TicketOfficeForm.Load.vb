@@ -105,13 +105,13 @@ Partial Public Class TicketOfficeForm
             End If
             _dataTable = Nothing
             ' There are four buttons per row, or two when fewer than five museums are shown. In
-            ' that case _refreshDelay below doubles the button, image and font sizes.
+            ' that case _sizeFactor below doubles the button, image and font sizes.
             Dim btnPictureHeight As Integer = 4
             If selectedMuseums.Count < 5 Then
                 btnPictureHeight = 2
             End If
             Dim i As Integer
-            Dim IceIndex As Integer
+            Dim productIndex As Integer
             i = 0
 
             Dim btnList As New List(Of Button)
@@ -138,21 +138,21 @@ Partial Public Class TicketOfficeForm
                 Next
             End If
             If selectedMuseums.Count < 5 Then
-                _refreshDelay = 2
+                _sizeFactor = 2
             End If
             If DoWithSelectedMuseum Then
                 For i = 0 To btnList.Count - 1
                     btnList(i).BackColor = Color.FromArgb(200, 215, 215, 215)
                     If btnList(i).Name.Contains("Ice_") Then
-                        IceIndex = Products.ToList().FindIndex(Function(p) p.Id = CInt(btnList(i).Tag))
+                        productIndex = Products.ToList().FindIndex(Function(p) p.Id = CInt(btnList(i).Tag))
                         If _booth = MatchMode.Exact Then
                             btnList(i).RightToLeft = RightToLeft.Yes
-                            btnList(i).Font = New Font("B Nazanin", CInt(_refreshDelay * 12), FontStyle.Regular)
-                            btnList(i).Text = Products(IceIndex).Name & " (" & Products(IceIndex).Rank & "," & Products(IceIndex).Weight & ")"
+                            btnList(i).Font = New Font("B Nazanin", CInt(_sizeFactor * 12), FontStyle.Regular)
+                            btnList(i).Text = Products(productIndex).Name & " (" & Products(productIndex).Rank & "," & Products(productIndex).Weight & ")"
                         Else
                             btnList(i).RightToLeft = RightToLeft.No
-                            btnList(i).Font = New Font("Tahoma", CInt(_refreshDelay * 9), FontStyle.Regular)
-                            btnList(i).Text = Products(IceIndex).EnglishName & " (" & Products(IceIndex).Rank & "," & Products(IceIndex).Weight & ")"
+                            btnList(i).Font = New Font("Tahoma", CInt(_sizeFactor * 9), FontStyle.Regular)
+                            btnList(i).Text = Products(productIndex).EnglishName & " (" & Products(productIndex).Rank & "," & Products(productIndex).Weight & ")"
                         End If
                     End If
                 Next
@@ -162,18 +162,18 @@ Partial Public Class TicketOfficeForm
                 Next
                 i = 0
                 For Each m As Product In selectedMuseums
-                    ' The square canvas is 150 * _refreshDelay pixels. The logo is scaled into its
+                    ' The square canvas is 150 * _sizeFactor pixels. The logo is scaled into its
                     ' top 142 x 95 area, leaving the lower part for the bottom-aligned text. A
                     ' button with no logo file has no image.
-                    Dim temppic As New Bitmap(CInt(150 * _refreshDelay), CInt(150 * _refreshDelay))
+                    Dim temppic As New Bitmap(CInt(150 * _sizeFactor), CInt(150 * _sizeFactor))
                     Dim grap As Graphics = Graphics.FromImage(temppic)
 
-                    Dim IceList As New Button
-                    IceList.Name = "Ice_" & (i)
+                    Dim museumButton As New Button
+                    museumButton.Name = "Ice_" & (i)
                     If _booth = MatchMode.Exact Then
-                        IceList.Text = m.Name & " (" & m.Rank & "," & m.Weight & ")"
+                        museumButton.Text = m.Name & " (" & m.Rank & "," & m.Weight & ")"
                     Else
-                        IceList.Text = m.EnglishName & " (" & m.Rank & "," & m.Weight & ")"
+                        museumButton.Text = m.EnglishName & " (" & m.Rank & "," & m.Weight & ")"
                     End If
                     Dim sourcePic As String = AppDomain.CurrentDomain.BaseDirectory & "Pics/pic-" & m.Id & ".png"
                     If File.Exists(sourcePic) Then
@@ -182,32 +182,32 @@ Partial Public Class TicketOfficeForm
                             logo = New Bitmap(fileLogo)
                         End Using
                         Dim logoScaleGrap As Graphics = Graphics.FromImage(logo)
-                        grap.DrawImage(logo, New RectangleF(3, 0, CSng(142 * _refreshDelay), CSng(95 * _refreshDelay)))
+                        grap.DrawImage(logo, New RectangleF(3, 0, CSng(142 * _sizeFactor), CSng(95 * _sizeFactor)))
                         logoScaleGrap.Dispose()
                         logo.Dispose()
-                        IceList.Image = temppic
+                        museumButton.Image = temppic
                     End If
                     grap.Dispose()
-                    IceList.BackgroundImageLayout = ImageLayout.Center
-                    IceList.ImageAlign = ContentAlignment.TopCenter
-                    IceList.TextAlign = ContentAlignment.BottomCenter
-                    IceList.RightToLeft = RightToLeft.Yes
+                    museumButton.BackgroundImageLayout = ImageLayout.Center
+                    museumButton.ImageAlign = ContentAlignment.TopCenter
+                    museumButton.TextAlign = ContentAlignment.BottomCenter
+                    museumButton.RightToLeft = RightToLeft.Yes
 
-                    IceList.Size = temppic.Size
+                    museumButton.Size = temppic.Size
                     ' Buttons are laid out from the right edge. VB's Mod keeps the sign of the
                     ' dividend, so (0 - i) Mod 4 gives 0, -1, -2, -3 and moves each button one
                     ' column further left. For example, with 150-pixel buttons, i = 1 gives x =
                     ' Width - 160 - 160. When i = 4 the column returns to 0 and Floor(4 / 4) moves
                     ' the button to row 1.
-                    IceList.Location = New Point(ContentPanel2.Width - 10 - IceList.Width + ((0 - i) Mod btnPictureHeight) * (IceList.Width + 10), 10 + (IceList.Height + 10) * Floor(i / btnPictureHeight))
-                    IceList.FlatStyle = FlatStyle.Flat
-                    IceList.FlatAppearance.BorderSize = 0
-                    IceList.Font = New Font("B Nazanin", CInt(22 * _refreshDelay), FontStyle.Regular)
+                    museumButton.Location = New Point(ContentPanel2.Width - 10 - museumButton.Width + ((0 - i) Mod btnPictureHeight) * (museumButton.Width + 10), 10 + (museumButton.Height + 10) * Floor(i / btnPictureHeight))
+                    museumButton.FlatStyle = FlatStyle.Flat
+                    museumButton.FlatAppearance.BorderSize = 0
+                    museumButton.Font = New Font("B Nazanin", CInt(22 * _sizeFactor), FontStyle.Regular)
 
-                    IceList.Tag = m.Id
-                    IceList.BackColor = Color.FromArgb(200, 215, 215, 215)
-                    ContentPanel2.Controls.Add(IceList)
-                    AddHandler IceList.MouseDown, AddressOf ForwardButtonMouseDown
+                    museumButton.Tag = m.Id
+                    museumButton.BackColor = Color.FromArgb(200, 215, 215, 215)
+                    ContentPanel2.Controls.Add(museumButton)
+                    AddHandler museumButton.MouseDown, AddressOf ForwardButtonMouseDown
                     i += 1
                 Next
 
@@ -215,8 +215,8 @@ Partial Public Class TicketOfficeForm
 
             ' The side panel grows to a taller screen but never shrinks below its controls (the form
             ' scrolls instead), so its bottom-anchored controls stay clear of ContentPanel3/4.
-            ContentPanel1.Height = Math.Max(ContentPanel1.Height, (SessionCount - ColumnWidth) - 2 * ContentPanel1.Location.Y)
-            ContentPanel2.Height = (SessionCount - ColumnWidth) - 2 * ContentPanel2.Location.Y
+            ContentPanel1.Height = Math.Max(ContentPanel1.Height, (ScreenHeight - HeaderHeight) - 2 * ContentPanel1.Location.Y)
+            ContentPanel2.Height = (ScreenHeight - HeaderHeight) - 2 * ContentPanel2.Location.Y
 
             If IsCategoryAllowed("SetPlace") Then
                 OptionComboBox2.DataSource = DatabaseHelper.ExecuteQuery("SELECT TicketboothID,Topic FROM Ticketbooths WHERE Active=1", True, 30, True, True)
@@ -231,10 +231,10 @@ Partial Public Class TicketOfficeForm
 
             ' The first active product becomes the starting order line, but only if this booth
             ' allows that museum.
-            IceIndex = Products.ToList().FindIndex(AddressOf IsActiveEntry)
-            If IceIndex > -1 AndAlso Company.MuseumIDs IsNot Nothing AndAlso Company.MuseumIDs.ToList.FindIndex(Function(id) id = Products(IceIndex).Id) > -1 Then
+            productIndex = Products.ToList().FindIndex(AddressOf IsActiveEntry)
+            If productIndex > -1 AndAlso Company.MuseumIDs IsNot Nothing AndAlso Company.MuseumIDs.ToList.FindIndex(Function(id) id = Products(productIndex).Id) > -1 Then
                 Dim t As New OrderLine
-                t.Id = Products(IceIndex).Id
+                t.Id = Products(productIndex).Id
                 Dim l As Integer = Products.ToList().FindIndex(Function(p) p.Id = t.Id)
                 If l > -1 Then
                     t.Discount = Products(l).MinQuantity
@@ -254,8 +254,8 @@ Partial Public Class TicketOfficeForm
 
             QuantityBox.Value = 1
 
-            _lastRefreshTicks = ApplyDiscounts(OrderLines.ToArray(), QuantityBox.Value, _booth, CurrentDiscount, OrderLines, 0, 0)
-            EntryTextBox2.Text = _lastRefreshTicks
+            _totalPrice = ApplyDiscounts(OrderLines.ToArray(), QuantityBox.Value, _booth, CurrentDiscount, OrderLines, 0, 0)
+            EntryTextBox2.Text = _totalPrice
 
             EntryTextBox1.Text = ""
             CommandButton3.Text = "افزودن " & If(Company.MuseumName Is Nothing, "موزه", Company.MuseumName)

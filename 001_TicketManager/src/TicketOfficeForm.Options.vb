@@ -36,8 +36,8 @@ Partial Public Class TicketOfficeForm
                 If indexofvisibleite > -1 Then vpi.Discount = CDec(ReceiptUtilities.Products(indexofvisibleite).MinQuantity) : vpi.FinalPrice = CDec(ReceiptUtilities.Products(indexofvisibleite).MaxQuantity)
                 ReceiptUtilities.OrderLines.Add(vpi)
             End If
-            _lastRefreshTicks = ReceiptUtilities.ApplyDiscounts(ReceiptUtilities.OrderLines.ToArray, CInt(QuantityBox.Value), _booth, ReceiptUtilities.CurrentDiscount, ReceiptUtilities.OrderLines, Nothing, Nothing)
-            EntryTextBox2.Text = CStr(_lastRefreshTicks)
+            _totalPrice = ReceiptUtilities.ApplyDiscounts(ReceiptUtilities.OrderLines.ToArray, CInt(QuantityBox.Value), _booth, ReceiptUtilities.CurrentDiscount, ReceiptUtilities.OrderLines, Nothing, Nothing)
+            EntryTextBox2.Text = CStr(_totalPrice)
         Catch ex As Exception
             ex.Source = "MuseumButt_MouseDown"
             ReceiptUtilities.LogException(ex, False)
@@ -87,20 +87,20 @@ Partial Public Class TicketOfficeForm
             If customers.Rows.Count > 0 Then
 
                 CategoryComboBox.Visible = True
-                Dim ANTI_ROWS_TYPELIST As New List(Of DataRow)
+                Dim rowsToRemove As New List(Of DataRow)
 
                 Dim rowScope As New CategoryLoadContext.CategoryRowFilterScope
                 For Each dr As DataRow In customers.Rows
                     rowScope.CategoryRow = dr
                     ' When AllowedCustomerCategories is Nothing, every category row is dropped.
                     If IsNothing(ReceiptUtilities.Company.CustomerCategoryIDs) OrElse ReceiptUtilities.Company.CustomerCategoryIDs.ToList.FindIndex(AddressOf rowScope.MatchesCategoryRow) = -1 Then
-                        ANTI_ROWS_TYPELIST.Add(rowScope.CategoryRow)
+                        rowsToRemove.Add(rowScope.CategoryRow)
                     End If
                 Next
 
                 ' Rows are removed only after the For Each over Rows has finished, because
                 ' removing rows while enumerating them throws.
-                For Each dr As DataRow In ANTI_ROWS_TYPELIST
+                For Each dr As DataRow In rowsToRemove
                     customers.Rows.Remove(dr)
                 Next
             End If
@@ -137,8 +137,8 @@ Partial Public Class TicketOfficeForm
                 Dim indx As Integer = ReceiptUtilities.DiscountRules.ToList.FindIndex(AddressOf MatchesSelectedCategory)
                 If indx > -1 Then
                     ReceiptUtilities.CurrentDiscount = ReceiptUtilities.DiscountRules(indx)
-                    _lastRefreshTicks = ReceiptUtilities.ApplyDiscounts(ReceiptUtilities.OrderLines.ToArray, CInt(QuantityBox.Value), _booth, ReceiptUtilities.CurrentDiscount, ReceiptUtilities.OrderLines, Nothing, Nothing)
-                    EntryTextBox2.Text = CStr(_lastRefreshTicks)
+                    _totalPrice = ReceiptUtilities.ApplyDiscounts(ReceiptUtilities.OrderLines.ToArray, CInt(QuantityBox.Value), _booth, ReceiptUtilities.CurrentDiscount, ReceiptUtilities.OrderLines, Nothing, Nothing)
+                    EntryTextBox2.Text = CStr(_totalPrice)
                 End If
             End If
 
@@ -153,13 +153,13 @@ Partial Public Class TicketOfficeForm
                         loadContext.RowIndex = ReceiptUtilities.Products.ToList.FindIndex(AddressOf filterScope.MatchesControlTag)
                         If _booth = ReceiptUtilities.MatchMode.Exact Then
                             filterScope.TargetControl.RightToLeft = RightToLeft.Yes
-                            ' Font size is rounded by CInt. For example, _refreshDelay 1.25 gives
+                            ' Font size is rounded by CInt. For example, _sizeFactor 1.25 gives
                             ' 15 here and 11 (from 11.25) for Tahoma below.
-                            filterScope.TargetControl.Font = New Font("B Nazanin", CInt(_refreshDelay * 12), FontStyle.Regular)
+                            filterScope.TargetControl.Font = New Font("B Nazanin", CInt(_sizeFactor * 12), FontStyle.Regular)
                             filterScope.TargetControl.Text = ReceiptUtilities.Products(loadContext.RowIndex).Name & " (" & CStr(ReceiptUtilities.Products(loadContext.RowIndex).Rank) & "," & CStr(ReceiptUtilities.Products(loadContext.RowIndex).Weight) & ")"
                         Else
                             filterScope.TargetControl.RightToLeft = RightToLeft.No
-                            filterScope.TargetControl.Font = New Font("Tahoma", CInt(_refreshDelay * 9), FontStyle.Regular)
+                            filterScope.TargetControl.Font = New Font("Tahoma", CInt(_sizeFactor * 9), FontStyle.Regular)
                             filterScope.TargetControl.Text = ReceiptUtilities.Products(loadContext.RowIndex).EnglishName & " (" & CStr(ReceiptUtilities.Products(loadContext.RowIndex).Rank) & "," & CStr(ReceiptUtilities.Products(loadContext.RowIndex).Weight) & ")"
                         End If
                     End If
@@ -174,8 +174,8 @@ Partial Public Class TicketOfficeForm
                         EntryTextBox3.Text = CStr(ReceiptUtilities.Products(loadContext.RowIndex).SalePrice)
                     End If
                 End If
-                _lastRefreshTicks = ReceiptUtilities.ApplyDiscounts(ReceiptUtilities.OrderLines.ToArray, CInt(QuantityBox.Value), _booth, ReceiptUtilities.CurrentDiscount, ReceiptUtilities.OrderLines, Nothing, Nothing)
-                EntryTextBox2.Text = CStr(_lastRefreshTicks)
+                _totalPrice = ReceiptUtilities.ApplyDiscounts(ReceiptUtilities.OrderLines.ToArray, CInt(QuantityBox.Value), _booth, ReceiptUtilities.CurrentDiscount, ReceiptUtilities.OrderLines, Nothing, Nothing)
+                EntryTextBox2.Text = CStr(_totalPrice)
                 ' With no categories at all, selling is blocked by disabling the commands and the
                 ' quantity box.
                 If customers.Rows.Count = 0 Then

@@ -12,31 +12,31 @@ Partial Public Class TicketOfficeForm
                 ' text. DBNull means no category; any other value leaves the price unchanged.
                 If TypeOf .SelectedValue Is Byte AndAlso (.SelectedValue > 0) AndAlso .Text <> "" Then
                     ' FindIndex gives -1 when no rule has this category ID.
-                    Dim CustomerCategoryItemsIndex As Integer = ReceiptUtilities.DiscountRules.ToList.FindIndex(Function(TP As ReceiptUtilities.DiscountRule) TP.Id = .SelectedValue)
-                    If CustomerCategoryItemsIndex > -1 Then
-                        ReceiptUtilities.CurrentDiscount = ReceiptUtilities.DiscountRules(CustomerCategoryItemsIndex)
+                    Dim ruleIndex As Integer = ReceiptUtilities.DiscountRules.ToList.FindIndex(Function(TP As ReceiptUtilities.DiscountRule) TP.Id = .SelectedValue)
+                    If ruleIndex > -1 Then
+                        ReceiptUtilities.CurrentDiscount = ReceiptUtilities.DiscountRules(ruleIndex)
                     Else
                         ReceiptUtilities.CurrentDiscount = Nothing
                     End If
 
-                    Me._lastRefreshTicks = ReceiptUtilities.ApplyDiscounts(ReceiptUtilities.OrderLines.ToArray, Me.QuantityBox.Value, _booth, ReceiptUtilities.CurrentDiscount, ReceiptUtilities.OrderLines, 0, 0)
-                    EntryTextBox2.Text = CStr(Me._lastRefreshTicks)
+                    Me._totalPrice = ReceiptUtilities.ApplyDiscounts(ReceiptUtilities.OrderLines.ToArray, Me.QuantityBox.Value, _booth, ReceiptUtilities.CurrentDiscount, ReceiptUtilities.OrderLines, 0, 0)
+                    EntryTextBox2.Text = CStr(Me._totalPrice)
                 ElseIf .SelectedValue Is DBNull.Value Then
-                    Dim TagAdvancedReservation As List(Of ReceiptUtilities.OrderLine) = New List(Of ReceiptUtilities.OrderLine)
+                    Dim pricedLines As List(Of ReceiptUtilities.OrderLine) = New List(Of ReceiptUtilities.OrderLine)
                     ' Cleared so later quantity changes also price without a category rule.
                     ReceiptUtilities.CurrentDiscount = Nothing
-                    For Each CustomerCategoryItemsItem In ReceiptUtilities.OrderLines
-                        Dim CustomerCategoriesIndex As Integer = ReceiptUtilities.Products.ToList.FindIndex(Function(CC As ReceiptUtilities.Product) CC.ID = CustomerCategoryItemsItem.ID)
-                        If CustomerCategoriesIndex > -1 Then
+                    For Each orderLine In ReceiptUtilities.OrderLines
+                        Dim productIndex As Integer = ReceiptUtilities.Products.ToList.FindIndex(Function(CC As ReceiptUtilities.Product) CC.ID = orderLine.ID)
+                        If productIndex > -1 Then
                             ' Lines whose product is not found keep their current Discount but are
                             ' still priced.
-                            CustomerCategoryItemsItem.Discount = ReceiptUtilities.Products(CustomerCategoriesIndex).MinQuantity
-                            CustomerCategoryItemsItem.FinalPrice = ReceiptUtilities.Products(CustomerCategoriesIndex).MaxQuantity
+                            orderLine.Discount = ReceiptUtilities.Products(productIndex).MinQuantity
+                            orderLine.FinalPrice = ReceiptUtilities.Products(productIndex).MaxQuantity
                         End If
-                        TagAdvancedReservation.Add(CustomerCategoryItemsItem)
+                        pricedLines.Add(orderLine)
                     Next
-                    Me._lastRefreshTicks = ReceiptUtilities.ApplyDiscounts(TagAdvancedReservation.ToArray, Me.QuantityBox.Value, _booth, Nothing, ReceiptUtilities.OrderLines, 0, 0)
-                    Me.EntryTextBox2.Text = CStr(Me._lastRefreshTicks)
+                    Me._totalPrice = ReceiptUtilities.ApplyDiscounts(pricedLines.ToArray, Me.QuantityBox.Value, _booth, Nothing, ReceiptUtilities.OrderLines, 0, 0)
+                    Me.EntryTextBox2.Text = CStr(Me._totalPrice)
                 End If
             End With
         Catch ex As Exception
@@ -49,8 +49,8 @@ Partial Public Class TicketOfficeForm
         Try
             ' Reuses the discount last set by the category handler, so the chosen rule stays in
             ' effect when only the quantity changes.
-            Me._lastRefreshTicks = ReceiptUtilities.ApplyDiscounts(ReceiptUtilities.OrderLines.ToArray, Me.QuantityBox.Value, _booth, ReceiptUtilities.CurrentDiscount, ReceiptUtilities.OrderLines, 0, 0)
-            Me.EntryTextBox2.Text = CStr(Me._lastRefreshTicks)
+            Me._totalPrice = ReceiptUtilities.ApplyDiscounts(ReceiptUtilities.OrderLines.ToArray, Me.QuantityBox.Value, _booth, ReceiptUtilities.CurrentDiscount, ReceiptUtilities.OrderLines, 0, 0)
+            Me.EntryTextBox2.Text = CStr(Me._totalPrice)
         Catch ex As Exception
             ex.Source = "NUDNumber_ValueChanged"
             ReceiptUtilities.LogException(ex, False)

@@ -98,8 +98,8 @@ Partial Public Class TicketOfficeForm
                             ' Turns 0 back into DBNull, reversing the ISNULL in the query.
                             CategoryComboBox.SelectedValue = If(TicketResult.Rows(0).Item(1) = 0, DBNull.Value, TicketResult.Rows(0).Item(1))
                             ReceiptUtilities.OrderLines = New List(Of ReceiptUtilities.OrderLine)
-                            _lastRefreshTicks = ReceiptUtilities.ApplyDiscounts(ReceiptUtilities.OrderLines.ToArray, QuantityBox.Value, _booth, ReceiptUtilities.CurrentDiscount, ReceiptUtilities.OrderLines, 0, 0)
-                            EntryTextBox2.Text = _lastRefreshTicks
+                            _totalPrice = ReceiptUtilities.ApplyDiscounts(ReceiptUtilities.OrderLines.ToArray, QuantityBox.Value, _booth, ReceiptUtilities.CurrentDiscount, ReceiptUtilities.OrderLines, 0, 0)
+                            EntryTextBox2.Text = _totalPrice
                             ' Locks the reloaded values. For more than one ticket the quantity can
                             ' still be lowered but never raised above the original count.
                             CategoryComboBox.Enabled = False

@@ -81,7 +81,7 @@ Partial Public Class TicketOfficeForm
 
     Private _booth As App.ReceiptUtilities.MatchMode
     Dim _isLoading As Boolean
-    Private _lastRefreshTicks As Long
+    Private _totalPrice As Long
     Private _isSyncing As Boolean
     Private _dataTable As DataTable
     Dim _pollingThread As Threading.Thread
@@ -93,6 +93,6 @@ Partial Public Class TicketOfficeForm
     ''' interval and only ticks once started.
     ''' </summary>
     Private WithEvents PollTimer As Timers.Timer = New Timers.Timer(2000)
-    Private _refreshDelay As Double = 1
+    Private _sizeFactor As Double = 1
 
 End Class

@@ -15,7 +15,7 @@ Module ReceiptUtilities
     Public CurrentService As ServiceInfo
     Public CurrentInvoice As Invoice
     Public IsReady As Boolean
-    Public ColumnWidth As Integer = 80
+    Public HeaderHeight As Integer = 80
     Public Items() As ItemRecord
     Public DiscountRules() As DiscountRule
     Public CurrentDiscount As DiscountRule
@@ -27,8 +27,8 @@ Module ReceiptUtilities
     Public CurrentCustomer As Customer
     Public ReceiptCopies As Integer = 1
     Public RandomSource As New Random
-    Public LastInvoiceId As Integer
-    Public SessionCount As Integer
+    Public ScreenWidth As Integer
+    Public ScreenHeight As Integer
 #Region "Public Function And Sub From Project 'Ticket'"
 
     Private DayNames() As String = {"Sunday", "Monday", "Tuesday", "Wednesday", "Thursday", "Friday", "Saturday"}
