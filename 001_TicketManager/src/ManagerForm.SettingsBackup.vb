@@ -121,28 +121,20 @@ Partial Public Class ManagerForm
                     ' If the folder dialog in the backup is cancelled, no backup is taken and the
                     ' restore still runs.
                     BackupBut_Click()
+                Else
+                    Answer = MsgBox("اطلاعات جدید شما پاک خواهد شد. آیا مطمئن هستید؟", MsgBoxStyle.YesNo + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "اخطار")
+                End If
+                If Answer = MsgBoxResult.Yes Then
                     RestoreDatabase(FilePath)
                     Thread.Sleep(1000)
+                    ' Reload the cached lists from the restored database so the app reflects
+                    ' its contents.
                     DatabaseHelper.LoadCustomerCategories()
                     DatabaseHelper.LoadMuseums()
                     DatabaseHelper.LoadItems()
                     DatabaseHelper.LoadUsers()
                     DatabaseHelper.ExportMuseumImages()
                     ReceiptUtilities.Company.LastUpdate = ReceiptUtilities.CurrentDate.BarcodeText
-                Else
-                    Answer = MsgBox("اطلاعات جدید شما پاک خواهد شد. آیا مطمئن هستید؟", MsgBoxStyle.YesNo + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "اخطار")
-                    If Answer = MsgBoxResult.Yes Then
-                        RestoreDatabase(FilePath)
-                        Thread.Sleep(1000)
-                        ' Reload the cached lists from the restored database so the app reflects
-                        ' its contents.
-                        DatabaseHelper.LoadCustomerCategories()
-                        DatabaseHelper.LoadMuseums()
-                        DatabaseHelper.LoadItems()
-                        DatabaseHelper.LoadUsers()
-                        DatabaseHelper.ExportMuseumImages()
-                        ReceiptUtilities.Company.LastUpdate = ReceiptUtilities.CurrentDate.BarcodeText
-                    End If
                 End If
             Catch ex As Exception
                 MsgBox("در بازیابی اطلاعات مشکلی وجود دارد!", MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
