@@ -288,6 +288,19 @@ Public Class ReportTests
                  End Using
              End Sub)
         Assert.Equal("3|4200000", Psql("SELECT count(*)||'|'||sum(""Payment"") FROM ""Factures"""))
+        ' Restore after a backup first (into another folder): the museum list is read again too.
+        Psql("INSERT INTO ""Museums"" (""MuseumID"",""Topic"",""Price"",""Price_Foreign"",""Active"",""LayOutIndex"") VALUES (9,'تازه',100000,300000,1,9)")
+        Dim first = Path.Combine(dir, "first")
+        Directory.CreateDirectory(first)
+        OnUi(Sub()
+                 DatabaseHelper.LoadMuseums()
+                 Assert.Contains(ReceiptUtilities.Products, Function(p) p.Id = 9)
+                 Using d As New Dialogs(Choose(bak), Press("Yes"), Choose(first), Press("OK"), Press("OK"))
+                     mf.RestoreBut.PerformClick()
+                     Assert.Contains("بازیابی اطلاعات با موفقیت انجام شد.", d.Shown)
+                 End Using
+                 Assert.DoesNotContain(ReceiptUtilities.Products, Function(p) p.Id = 9)
+             End Sub)
     End Sub
 
     <Fact>
