@@ -129,7 +129,7 @@ Public Class AddSubscriber
 
     End Sub
 
-    Private Function IsValidOctets(ByVal IP As String) As Boolean
+    Friend Shared Function IsValidOctets(ByVal IP As String) As Boolean
         For Each Part As String In IP.Split("."c)
             Dim Octet As Byte
             If Not Byte.TryParse(Part, Globalization.NumberStyles.None, Globalization.CultureInfo.InvariantCulture, Octet) Then Return False

@@ -79,7 +79,7 @@ Partial Public Class ManagerForm
         If e.RowIndex > -1 Then
             If DGV.Columns(e.ColumnIndex).Name = IPCol.Name Then
                 Dim Val As String = e.FormattedValue
-                If (Val.Split(".").Length <> 4 Or (Not IsNumeric(Val.Replace(".", ""))) Or Not Val.Split("."c).All(Function(part) Byte.TryParse(part, Globalization.NumberStyles.None, Globalization.CultureInfo.InvariantCulture, New Byte))) Then
+                If (Val.Split(".").Length <> 4 Or (Not IsNumeric(Val.Replace(".", ""))) Or Not AddSubscriber.IsValidOctets(Val)) Then
                     MsgBox("قالب وارد شده برای IP صحیح نمی‌باشد!", MsgBoxStyle.Exclamation + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "خطا")
                     DGV.CancelEdit() : e.Cancel = True
                 End If

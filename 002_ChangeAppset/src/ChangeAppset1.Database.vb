@@ -71,7 +71,7 @@ Partial Public Class ChangeAppset1
     ''' accepted. Any failure returns False.
     ''' </summary>
     Private Function TestConnection(ByVal scsb1 As SqlConnectionStringBuilder) As Boolean
-        Dim faConn As New SqlClient.SqlConnection((New SqlConnectionStringBuilder With {.DataSource = scsb1.DataSource, .UserID = scsb1.UserID, .Password = scsb1.Password}).ConnectionString)
+        Dim faConn As New SqlClient.SqlConnection(ServerLogin(scsb1))
         Try
             Try
                 faConn.Open()

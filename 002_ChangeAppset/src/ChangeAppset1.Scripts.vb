@@ -176,7 +176,7 @@ Partial Public Class ChangeAppset1
                 Counter += 1
             End While
 
-            Dim ConnectionString As String = (New SqlConnectionStringBuilder With {.DataSource = ConnectXMLFile.DataSource, .UserID = ConnectXMLFile.UserID, .Password = ConnectXMLFile.Password}).ConnectionString
+            Dim ConnectionString As String = ServerLogin(ConnectXMLFile)
 
             Dim Connection As New SqlConnection(ConnectionString)
             Using Connection

@@ -82,12 +82,16 @@ Partial Public Class ChangeAppset1
         End If
     End Sub
 
+    ''' <summary>The builder's server, user and password, without its catalog, as a connection string.</summary>
+    Private Shared Function ServerLogin(ByVal connection As SqlConnectionStringBuilder) As String
+        Return (New SqlConnectionStringBuilder With {.DataSource = connection.DataSource, .UserID = connection.UserID, .Password = connection.Password}).ConnectionString
+    End Function
+
     Private Sub ExecuteSqlScript(ByVal connection As SqlConnectionStringBuilder, ByVal cmdstring As String)
         Try
             ' Only the server, user and password are copied, so the batches run against the
             ' login's default database unless a script selects one.
-            Dim csb As New SqlConnectionStringBuilder With {.DataSource = connection.DataSource, .UserID = connection.UserID, .Password = connection.Password}
-            Dim cn As New SqlConnection(csb.ConnectionString)
+            Dim cn As New SqlConnection(ServerLogin(connection))
             Try
                 cn.Open()
                 Dim cmd As New SqlCommand()
