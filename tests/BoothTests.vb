@@ -212,6 +212,17 @@ UPDATE ""Museums"" SET ""Image""=decode('iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAYAAAA
                     before = Pdfs()
                     Assert.Empty(WithCode(f.CommandButton4, Sell("2", foreign:=1, category:=2)).Where(Function(s) s <> "theInputBox"))
                     Assert.Contains("Entrance", PdfText(NewReceipts(before, 1).Single()))      ' foreign ticket: English receipt
+                    ' Without GroupTicket (the booth's option), one receipt per visitor of each museum:
+                    ' 3 visitors of the entrance and 1 of the treasury give 4.
+                    ReceiptUtilities.Company.GroupTicket = False
+                    Dim mixed = Sell("2,3", foreign:=1, category:=2)
+                    Sql("UPDATE ""Facture_Item"" SET ""Number""=1 WHERE ""MuseumID""=3 AND ""FactureID""=(SELECT ""FactureID"" FROM ""Factures"" WHERE ""FactureNumber""=" & CInt(mixed.Substring(12)) & ")")
+                    before = Pdfs()
+                    Assert.Empty(WithCode(f.CommandButton4, mixed).Where(Function(s) s <> "theInputBox"))
+                    Dim texts = NewReceipts(before, 4).Select(AddressOf PdfText).ToArray()
+                    Threading.Thread.Sleep(3000)
+                    Assert.Equal(4, Pdfs().Except(before).Count())
+                    Assert.Equal({3, 1}, {texts.Count(Function(t) t.Contains("Entrance")), texts.Count(Function(t) t.Contains("Treasury"))})
                 End Sub)
     End Sub
 

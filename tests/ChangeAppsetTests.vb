@@ -100,5 +100,16 @@ Public Class ChangeAppsetTests
         Call New SqlDataAdapter(New SqlCommand("SELECT SettingName FROM tblSetting", New SqlConnection("Data Source=localhost;Initial Catalog=Melrerex;uid=ticket;password=ticket"))).Fill(rows)
         Assert.Equal(16, rows.Rows.Count)
         Assert.DoesNotContain("Later", rows.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0))))
+        ' A database that is not there yet asks for a folder first; with none chosen, its error is shown.
+        OnUi(Sub()
+                 Using form As New ChangeAppset.ChangeAppset1(), answers As New Dialogs(Choose(backup))
+                     ShowConnectedToMelrerex(form)
+                     form.DatabaseTextBox.Text = "NoSuchDb"
+                     form.ActionButton15.PerformClick()
+                     ' The file and folder dialogs, then the folder's error before the restore's own.
+                     Assert.Equal({"DialogForm", "DialogForm"}, answers.Shown.Take(2))
+                     Assert.Contains("path", answers.Shown(2))
+                 End Using
+             End Sub)
     End Sub
 End Class

@@ -97,6 +97,8 @@ Public Class ReportTests
     Public Sub SalesSearchShowsCountsAndSumsForTheFilter()
         Dim mf = StartAsManager(AddressOf ThreeSales)
         OnUi(Sub()
+                 ' Text that names no customer filters nothing, here and in the totals below.
+                 mf.CustomerComboBox.Text = "بی‌نام"
                  mf.SearchFacture.PerformClick()
                  Assert.Equal(3, mf.DGVFacture.Rows.Count)
                  Assert.Equal("3", mf.TFactureNumber.Text)
@@ -311,6 +313,15 @@ Public Class ReportTests
                  mf.ReprintedCheckBox.Checked = True
                  mf.CBTotalReport.Checked = True
                  Assert.Equal({"900000", "900000"}, Col(mf.DGVTotalReport, "TotalPayment"))
+                 mf.CBTotalReport.Checked = False
+             End Sub)
+        ' A totals query that fails shows its error, as the search before it does.
+        Psql("ALTER TABLE ""Factures"" RENAME COLUMN ""CashierID_KioskID"" TO ""Gone""")
+        OnUi(Sub()
+                 Using d As New Dialogs()
+                     mf.CBTotalReport.Checked = True
+                     Assert.Equal(2, d.Shown.Where(Function(s) s.ToLower().Contains("cashierid_kioskid")).Count())
+                 End Using
              End Sub)
     End Sub
 

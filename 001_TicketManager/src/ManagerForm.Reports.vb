@@ -138,9 +138,9 @@ Partial Public Class ManagerForm
         If CBIranian.Checked + CBForeign.Checked = -1 Then whereClause = whereClause & " AND F.[Foreign]=" & If(CBForeign.Checked, "1", "0")
         ' Keeps only invoices that have more than one row in Facture_Archive.
         If CBChangedOrder.Checked Then whereClause &= " AND F.FactureID in (select FactureID from Facture_Archive group by FactureID HAVING COUNT(Facture_Archive.FactureID)>1)"
-        ' Skipped when the value is DBNull or the text is blank. Single quotes are doubled so the
-        ' ID stays inside the SQL string literal.
-        If Not (CustomerComboBox.SelectedValue Is DBNull.Value OrElse CustomerComboBox.Text.Replace(" ", "") = "") Then whereClause &= " AND F.CustomerID='" & Replace(CStr(CustomerComboBox.SelectedValue), "'", "''") & "'"
+        ' Skipped when no customer is picked (Nothing or DBNull) or the text is blank. Single quotes
+        ' are doubled so the ID stays inside the SQL string literal.
+        If Not (CustomerComboBox.SelectedValue Is Nothing OrElse CustomerComboBox.SelectedValue Is DBNull.Value OrElse CustomerComboBox.Text.Replace(" ", "") = "") Then whereClause &= " AND F.CustomerID='" & Replace(CStr(CustomerComboBox.SelectedValue), "'", "''") & "'"
         If CustomerTotalCheckBox.Checked Then whereClause &= " AND NOT F.CustomerID IS NULL"
         reportTable = New DataTable
         totalTable = New DataTable
@@ -191,6 +191,8 @@ Partial Public Class ManagerForm
             reportTable = DatabaseHelper.ExecuteQuery("SELECT (FF.CashierID_KioskID+100*FF.FactureTypeID) AS CashierID_KioskID,ISNULL(SUM(FF.TNumber),0) AS TNumber,ISNULL(COUNT(FF.FactureNumber),0) AS TFactureNumber,ISNULL(SUM(CONVERT(bigint,FF.Tprice)),0) AS TPrice,ISNULL(SUM(CONVERT(bigint,FF.Tprice-FF.Payment)),0) AS TDiscount,ISNULL(SUM(CONVERT(bigint,FF.Payment)),0) AS TotalPayment" & cashCardColumns & _
                                 " FROM (SELECT SUM(FI.Price*FI.Number) AS TPrice,SUM(FI.Number) AS TNumber,F.CashierID_KioskID,F.PayBillTypeID,F.FactureTypeID,(F.FactureNumber) AS FactureNumber,F.Discount," & paymentColumn & " AS Payment FROM (Factures AS F INNER JOIN (Facture_Item AS FI INNER JOIN Museums AS M ON M.MuseumID=FI.MuseumID) ON F.FactureID=FI.FactureID) WHERE " & whereClause & _
                                 " GROUP BY F.CashierID_KioskID,F.PayBillTypeID,F.FactureTypeID,F.FactureNumber,F.FactureID,F.Discount,F.Payment) AS FF GROUP BY FF.CashierID_KioskID,FF.FactureTypeID ORDER BY FF.FactureTypeID", True, 30, True, True)
+            ' Nothing means the query failed: its message is shown and the grid is left as it was.
+            If reportTable Is Nothing Then MsgBox(DatabaseHelper.MessageText, DatabaseHelper.MessageStyle, DatabaseHelper.MessageTitle) : Return
 
             Dim newRow1 As DataRow = reportTable.NewRow()
             'Sum of All
@@ -222,6 +224,8 @@ Partial Public Class ManagerForm
             reportTable = DatabaseHelper.ExecuteQuery("SELECT (ISNULL(FF.CustomerCategoryID,0)) AS CashierID_KioskID,ISNULL(SUM(FF.TNumber),0) AS TNumber,ISNULL(COUNT(FF.FactureNumber),0) AS TFactureNumber,ISNULL(SUM(CONVERT(bigint,FF.Tprice)),0) AS TPrice,ISNULL(SUM(CONVERT(bigint,FF.Tprice-FF.Payment)),0) AS TDiscount,ISNULL(SUM(CONVERT(bigint,FF.Payment)),0) AS TotalPayment" & cashCardColumns2 & _
                                 " FROM (SELECT SUM(FI.Price*FI.Number) AS TPrice,SUM(FI.Number) AS TNumber,ISNULL(F.CustomerCategoryID,0) AS CustomerCategoryID,F.PayBillTypeID,F.FactureNumber,F.Discount," & paymentColumn & " AS Payment FROM (Factures AS F INNER JOIN (Facture_Item AS FI INNER JOIN Museums AS M ON M.MuseumID=FI.MuseumID) ON F.FactureID=FI.FactureID) WHERE " & whereClause & _
                                 " GROUP BY F.CustomerCategoryID,F.PayBillTypeID,F.FactureNumber,F.Discount,F.Payment) AS FF GROUP BY FF.CustomerCategoryID ORDER BY FF.CustomerCategoryID", True, 30, True, True)
+            ' A failed query leaves the grid empty; its message says why.
+            If reportTable Is Nothing Then MsgBox(DatabaseHelper.MessageText, DatabaseHelper.MessageStyle, DatabaseHelper.MessageTitle)
         End If
         ' Re-added after rebinding and forced to the first display position.
         DGVTotalReport.Columns.Add(CashierColumn)

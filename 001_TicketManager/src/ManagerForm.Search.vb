@@ -225,9 +225,9 @@ Partial Public Class ManagerForm
                     DateFilter &= " AND F.FactureTypeID=2 "
                 End If
             End If
-            ' A blank or spaces-only entry means no customer filter. Single quotes are doubled so
-            ' the value stays inside the SQL string literal.
-            If Not CustomerComboBox.SelectedValue Is DBNull.Value AndAlso Not CustomerComboBox.Text.Replace(" ", "") = "" Then
+            ' A blank or spaces-only entry, or text that names no customer, means no customer
+            ' filter. Single quotes are doubled so the value stays inside the SQL string literal.
+            If CustomerComboBox.SelectedValue IsNot Nothing AndAlso Not CustomerComboBox.SelectedValue Is DBNull.Value AndAlso Not CustomerComboBox.Text.Replace(" ", "") = "" Then
                 DateFilter &= " AND F.CustomerID='" & CustomerComboBox.SelectedValue.ToString.Replace("'", "''") & "'"
             End If
             If CustomerTotalCheckBox.Checked Then

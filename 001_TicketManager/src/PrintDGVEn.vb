@@ -96,9 +96,9 @@ Partial Public Class PrintDGVEn
             RemoveHandler PrintDoc.PrintPage, AddressOf PrintDoc_PrintPage
             AddHandler PrintDoc.PrintPage, AddressOf PrintDoc_PrintPage
 
-            ' This is the size used when no entry is named exactly "A5"; the loop below replaces
-            ' it when one is.
-            PrintDoc.DefaultPageSettings.PaperSize = PrintDoc.PrinterSettings.PaperSizes(1)
+            ' This is the size used when no entry is named exactly "A5": the second size, or the
+            ' only one when just one is listed; the loop below replaces it when one is.
+            PrintDoc.DefaultPageSettings.PaperSize = PrintDoc.PrinterSettings.PaperSizes(Math.Min(1, PrintDoc.PrinterSettings.PaperSizes.Count - 1))
             For i As Integer = 0 To PrintDoc.PrinterSettings.PaperSizes.Count - 1 Step 1
 
                 If PrintDoc.PrinterSettings.PaperSizes(i).PaperName = "A5" Then

@@ -62,6 +62,8 @@ Public Class SamanPOS
         SamanPort.RtsEnable = False
         SamanPort.DtrEnable = False
         SamanPort.Handshake = Handshake.None
+        ' Latin-1 maps each byte to one character and back, so a frame read as text keeps its bytes.
+        SamanPort.Encoding = Encoding.GetEncoding(28591)
         cmbConnectionType = _PortType.Serial
         PurchaseID = _PurchaseID
         NewVerification = _NewVerification
@@ -264,7 +266,7 @@ Public Class SamanPOS
                                 Array.Clear(stateObjectBuffer, 0, stateObjectBuffer.Length)
                                 Dim SocketByte As Integer = s.Receive(stateObjectBuffer, stateObjectBuffer.Length, SocketFlags.None)
                             Else
-                                stateObjectBuffer = System.Text.Encoding.UTF8.GetBytes(ReceiveData)
+                                stateObjectBuffer = SamanPort.Encoding.GetBytes(ReceiveData)
                             End If
                             Dim ReceiveDataHex As String = GetHexStringFromByteArray(stateObjectBuffer, stateObjectBuffer.Length)
                             Dim result3 As String = ""
@@ -599,7 +601,7 @@ Public Class SamanPOS
                                 SamanData2.RRN = c_1256.GetString(ConvertHexStringToByte(ReceiverHex.Substring(e + i, 24)))
                                 i += 24
                             ElseIf data(ib) = 38 Then
-                                SamanData2.TraceNumber = c_1256.GetString(ConvertHexStringToByte(ReceiverHex.Substring(e + 48, 12)))
+                                SamanData2.TraceNumber = c_1256.GetString(ConvertHexStringToByte(ReceiverHex.Substring(e + i, 12)))
                                 i += 12
                             ElseIf data(ib) = 39 Then
                                 SamanData2.ResponseCode = c_1256.GetString(ConvertHexStringToByte(ReceiverHex.Substring(e + i, 4)))
@@ -666,9 +668,9 @@ Public Class SamanPOS
                 End If
             Next
             If SamanData2.Amount = 0 AndAlso SamanData2.AffectedAmount > 0 Then
-                Me.LastSamanData.Amount = SamanData2.AffectedAmount
+                SamanData2.Amount = SamanData2.AffectedAmount
             ElseIf SamanData2.AffectedAmount = 0 AndAlso SamanData2.Amount > 0 Then
-                Me.LastSamanData.AffectedAmount = SamanData2.Amount
+                SamanData2.AffectedAmount = SamanData2.Amount
             End If
             Dim itemIndex = ResponseCodeList.FindIndex(Function(p1) p1.ResultCode = SamanData2.ResponseCode)
             If itemIndex > -1 Then
@@ -829,7 +831,7 @@ Public Class SamanPOS
                                 Array.Clear(stateObjectBuffer, 0, stateObjectBuffer.Length)
                                 Dim SocketByte As Integer = s.Receive(stateObjectBuffer, stateObjectBuffer.Length, SocketFlags.None)
                             Else
-                                stateObjectBuffer = System.Text.Encoding.UTF8.GetBytes(ReceiveData)
+                                stateObjectBuffer = SamanPort.Encoding.GetBytes(ReceiveData)
                             End If
                             Dim ReceiveDataHex As String = GetHexStringFromByteArray(stateObjectBuffer, stateObjectBuffer.Length)
                             Dim result3 As String = ""

@@ -252,19 +252,20 @@ Partial Public Class TicketOfficeForm
                                     Next
                                 End If
                             Else
-                                ' Without GroupTicket, there is one round per unit of the first
-                                ' sorted line's Quantity, and every line prints with Quantity 1.
-                                ' Example: a first line with Quantity 3 and two lines give 3
-                                ' receipts with SingleReceipt and 6 without. The end value is
-                                ' evaluated once, so setting Quantity below does not change the
+                                ' Without GroupTicket, there is one round per visitor, up to the
+                                ' largest Quantity; each round holds, with Quantity 1, the lines
+                                ' whose Quantity reaches it. Example: lines with Quantity 3 and 1
+                                ' give 3 receipts with SingleReceipt and 4 without. The end value
+                                ' is evaluated once, so setting Quantity below does not change the
                                 ' number of rounds.
-                                For CopyIndex As Decimal = 0 To FactureGroupArray(0).Quantity - 1
+                                For CopyIndex As Decimal = 0 To FactureGroupArray.Max(Function(l) l.Quantity) - 1
                                     Dim PayItemArray(FactureGroupArray.Length - 1) As ReceiptUtilities.OrderLine
                                     For p As Integer = 0 To FactureGroupArray.Length - 1
                                         PayItemArray(p) = New ReceiptUtilities.OrderLine
                                         PayItemArray(p) = FactureGroupArray(p)
                                         PayItemArray(p).Quantity = 1
                                     Next
+                                    PayItemArray = PayItemArray.Where(Function(l, p) FactureGroupArray(p).Quantity > CopyIndex).ToArray()
                                     If ReceiptUtilities.Company.SingleReceipt Then
                                         If .MuseumRow.Item("Foreign") Is DBNull.Value OrElse .MuseumRow.Item("Foreign") = 0 Then
                                             ReceiptUtilities.PrintPersianInvoice(PrintedFacture, PayItemArray, False, ReceiptUtilities.Company.GroupTicket, ReceiptUtilities.Company.PaperScale, CashierNameText)
@@ -272,7 +273,7 @@ Partial Public Class TicketOfficeForm
                                             ReceiptUtilities.PrintEnglishInvoice(.MuseumRow.Item("FactureNumber"), .MuseumRow.Item("FactureTypeID"), ReprintFacDateTime, .MuseumRow.Item("FactureTime"), PayValue, PayItemArray, 0, True, False, CustomerCategory.Name, ReceiptUtilities.Company.GroupTicket)
                                         End If
                                     Else
-                                        For j As Integer = 0 To FactureGroupArray.Length - 1
+                                        For j As Integer = 0 To PayItemArray.Length - 1
                                             If .MuseumRow.Item("Foreign") Is DBNull.Value OrElse .MuseumRow.Item("Foreign") = 0 Then
                                                 ReceiptUtilities.PrintPersianInvoice(PrintedFacture, {PayItemArray(j)}, False, ReceiptUtilities.Company.GroupTicket, ReceiptUtilities.Company.PaperScale, CashierNameText)
                                             Else

@@ -212,6 +212,8 @@ Partial Public Class ChangeAppset1
             ErrorMsg &= ex.Message & vbCrLf
         End Try
 
+        If ErrorMsg <> "" Then MsgBox(ErrorMsg, MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.MsgBoxRtlReading, "")
+
     End Sub
 
 End Class
